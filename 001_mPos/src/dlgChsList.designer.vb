@@ -1,0 +1,179 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgChsList
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim DesignerRectTracker1 As CButtonLib.DesignerRectTracker = New CButtonLib.DesignerRectTracker
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(dlgChsList))
+        Dim cBlendItems1 As CButtonLib.cBlendItems = New CButtonLib.cBlendItems
+        Dim DesignerRectTracker2 As CButtonLib.DesignerRectTracker = New CButtonLib.DesignerRectTracker
+        Me.dgLVExp = New System.Windows.Forms.DataGridView
+        Me.dgLVCashOut = New System.Windows.Forms.DataGridView
+        Me.dgLVCashIn = New System.Windows.Forms.DataGridView
+        Me.btOK = New CButtonLib.CButton
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Label3 = New System.Windows.Forms.Label
+        CType(Me.dgLVExp, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dgLVCashOut, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dgLVCashIn, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'dgLVExp
+        '
+        Me.dgLVExp.BackgroundColor = System.Drawing.Color.White
+        Me.dgLVExp.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgLVExp.Location = New System.Drawing.Point(30, 219)
+        Me.dgLVExp.Name = "dgLVExp"
+        Me.dgLVExp.Size = New System.Drawing.Size(588, 181)
+        Me.dgLVExp.TabIndex = 3
+        '
+        'dgLVCashOut
+        '
+        Me.dgLVCashOut.BackgroundColor = System.Drawing.Color.White
+        Me.dgLVCashOut.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgLVCashOut.Location = New System.Drawing.Point(30, 431)
+        Me.dgLVCashOut.Name = "dgLVCashOut"
+        Me.dgLVCashOut.Size = New System.Drawing.Size(588, 144)
+        Me.dgLVCashOut.TabIndex = 5
+        '
+        'dgLVCashIn
+        '
+        Me.dgLVCashIn.BackgroundColor = System.Drawing.Color.White
+        Me.dgLVCashIn.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgLVCashIn.Location = New System.Drawing.Point(30, 52)
+        Me.dgLVCashIn.Name = "dgLVCashIn"
+        Me.dgLVCashIn.Size = New System.Drawing.Size(588, 133)
+        Me.dgLVCashIn.TabIndex = 1
+        '
+        'btOK
+        '
+        Me.btOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btOK.BackColor = System.Drawing.Color.Transparent
+        Me.btOK.BorderColor = System.Drawing.Color.DarkBlue
+        DesignerRectTracker1.IsActive = False
+        DesignerRectTracker1.TrackerRectangle = CType(resources.GetObject("DesignerRectTracker1.TrackerRectangle"), System.Drawing.RectangleF)
+        Me.btOK.CenterPtTracker = DesignerRectTracker1
+        cBlendItems1.iColor = New System.Drawing.Color() {System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer)), System.Drawing.Color.FromArgb(CType(CType(100, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(100, Byte), Integer))}
+        cBlendItems1.iPoint = New Single() {0!, 1.0!}
+        Me.btOK.ColorFillBlend = cBlendItems1
+        Me.btOK.Corners.All = CType(10, Short)
+        Me.btOK.Corners.LowerLeft = CType(10, Short)
+        Me.btOK.Corners.LowerRight = CType(10, Short)
+        Me.btOK.Corners.UpperLeft = CType(10, Short)
+        Me.btOK.Corners.UpperRight = CType(10, Short)
+        Me.btOK.FillType = CButtonLib.CButton.eFillType.FocalGradient
+        Me.btOK.FocalPoints.CenterPtX = 0.2!
+        Me.btOK.FocalPoints.CenterPtY = 0.4!
+        Me.btOK.FocalPoints.FocusPtX = 0!
+        Me.btOK.FocalPoints.FocusPtY = 0!
+        DesignerRectTracker2.IsActive = False
+        DesignerRectTracker2.TrackerRectangle = CType(resources.GetObject("DesignerRectTracker2.TrackerRectangle"), System.Drawing.RectangleF)
+        Me.btOK.FocusPtTracker = DesignerRectTracker2
+        Me.btOK.Font = New System.Drawing.Font("Comic Sans MS", 18.0!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle))
+        Me.btOK.ImageAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.btOK.ImageIndex = 0
+        Me.btOK.ImageSize = New System.Drawing.Size(56, 56)
+        Me.btOK.Location = New System.Drawing.Point(623, 9)
+        Me.btOK.Margin = New System.Windows.Forms.Padding(0)
+        Me.btOK.Name = "btOK"
+        Me.btOK.Padding = New System.Windows.Forms.Padding(12, 12, 0, 0)
+        Me.btOK.SideImage = My.Resources.Resources.Ok_56
+        Me.btOK.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.btOK.SideImageSize = New System.Drawing.Size(56, 56)
+        Me.btOK.Size = New System.Drawing.Size(153, 72)
+        Me.btOK.TabIndex = 6
+        Me.btOK.Text = "OK"
+        Me.btOK.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.btOK.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
+        Me.btOK.TextMargin = New System.Windows.Forms.Padding(40, 0, 0, 0)
+        Me.btOK.TextShadow = System.Drawing.Color.Black
+        Me.btOK.TextSmoothingMode = System.Drawing.Text.TextRenderingHint.SystemDefault
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.White
+        Me.Label1.Location = New System.Drawing.Point(34, 24)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(149, 25)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Opening Cash"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.Color.White
+        Me.Label2.Location = New System.Drawing.Point(34, 191)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(107, 25)
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "Expenses"
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.White
+        Me.Label3.Location = New System.Drawing.Point(34, 403)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(59, 25)
+        Me.Label3.TabIndex = 4
+        Me.Label3.Text = "Skim"
+        '
+        'dlgChsList
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.DimGray
+        Me.ClientSize = New System.Drawing.Size(795, 612)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.btOK)
+        Me.Controls.Add(Me.dgLVCashOut)
+        Me.Controls.Add(Me.dgLVCashIn)
+        Me.Controls.Add(Me.dgLVExp)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlgChsList"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "dlgChsView"
+        CType(Me.dgLVExp, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgLVCashOut, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgLVCashIn, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents dgLVExp As System.Windows.Forms.DataGridView
+    Friend WithEvents dgLVCashOut As System.Windows.Forms.DataGridView
+    Friend WithEvents dgLVCashIn As System.Windows.Forms.DataGridView
+    Friend WithEvents btOK As CButtonLib.CButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,43 @@
+Imports SecuGen
+Imports System.Windows.Forms
+Imports RockeyARM
+Imports System.Security.Cryptography
+Imports DevExpress.Utils
+Imports DevExpress.XtraEditors
+Imports System.Linq
+
+Partial Public Class dlgAdvSetting
+    Inherits System.Windows.Forms.Form
+
+    Private Function GetPrevSyncVal(nKey As Integer, Optional szField As String = "") As Object
+        Dim drCur As DataRow
+        ' Assumes the previous sync set has at least nine tables and the ninth holds one row per
+        ' common setting.
+        Dim dtPrev = _dsPrev.Tables(8)
+        For i = 0 To dtPrev.Rows.Count - 1
+            drCur = dtPrev.Rows(i)
+            If drCur.Item("comid") <> nKey Then
+                Continue For
+            End If
+
+            ' The first row matching the key decides the result. A key without a case here keeps
+            ' scanning, so it ends as Nothing.
+            Select Case drCur.Item("comid")
+                Case enumTSyncCommon.MultiPricingGroup : Return CStr(drCur.Item("comString"))
+                Case enumTSyncCommon.RetailMenuButton : Return CStr(drCur.Item("comString"))
+                Case enumTSyncCommon.TimeAttPromptInputBox : Return CStr(drCur.Item("comInt32"))
+                Case enumTSyncCommon.CutomerPointRedeemRate : Return CDec(drCur.Item("comMoney"))
+                Case enumTSyncCommon.MinRedeemPoint : Return CInt(drCur.Item("comInt32"))
+                ' Any nonzero integer reads as True.
+                Case enumTSyncCommon.RedeemGivenPoint : Return CBool(drCur.Item("comInt32"))
+                Case enumTSyncCommon.CustomerPointType : Return CInt(drCur.Item("comInt32"))
+                Case enumTSyncCommon.CustomerPointEarnWording : Return CStr(drCur.Item("comString"))
+                Case enumTSyncCommon.CustomerPointRedeemWording : Return CStr(drCur.Item("comString"))
+                Case enumTSyncCommon.CustomerPointBalanceWording : Return CStr(drCur.Item("comString"))
+            End Select
+        Next
+
+        ' Nothing also means no row carried this key.
+        Return Nothing
+    End Function
+End Class

@@ -1,0 +1,195 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgCustPoint_Adjustment
+    Inherits System.Windows.Forms.Form
+
+    'Form 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+
+    '注意: 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。  
+    '不要使用代码编辑器修改它。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        Me.txtCstName = New DevExpress.XtraEditors.TextEdit()
+        Me.cbPymType = New DevExpress.XtraEditors.ComboBoxEdit()
+        Me.txtAdjPoint = New DevExpress.XtraEditors.TextEdit()
+        Me.LabelControl1 = New DevExpress.XtraEditors.LabelControl()
+        Me.LabelControl2 = New DevExpress.XtraEditors.LabelControl()
+        Me.LabelControl3 = New DevExpress.XtraEditors.LabelControl()
+        Me.btSelCust = New System.Windows.Forms.Button()
+        Me.LabelControl4 = New DevExpress.XtraEditors.LabelControl()
+        Me.txtRemarks = New System.Windows.Forms.TextBox()
+        Me.TableLayoutPanel1.SuspendLayout()
+        CType(Me.txtCstName.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cbPymType.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAdjPoint.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.OK_Button, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Cancel_Button, 1, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(202, 193)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(146, 29)
+        Me.TableLayoutPanel1.TabIndex = 9
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(3, 3)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(67, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'txtCstName
+        '
+        Me.txtCstName.Location = New System.Drawing.Point(118, 30)
+        Me.txtCstName.Name = "txtCstName"
+        Me.txtCstName.Properties.ReadOnly = True
+        Me.txtCstName.Size = New System.Drawing.Size(141, 20)
+        Me.txtCstName.TabIndex = 1
+        '
+        'cbPymType
+        '
+        Me.cbPymType.Location = New System.Drawing.Point(118, 61)
+        Me.cbPymType.Name = "cbPymType"
+        Me.cbPymType.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.cbPymType.Size = New System.Drawing.Size(141, 20)
+        Me.cbPymType.TabIndex = 4
+        '
+        'txtAdjPoint
+        '
+        Me.txtAdjPoint.Location = New System.Drawing.Point(118, 92)
+        Me.txtAdjPoint.Name = "txtAdjPoint"
+        Me.txtAdjPoint.Size = New System.Drawing.Size(141, 20)
+        Me.txtAdjPoint.TabIndex = 6
+        '
+        'LabelControl1
+        '
+        Me.LabelControl1.Location = New System.Drawing.Point(35, 33)
+        Me.LabelControl1.Name = "LabelControl1"
+        Me.LabelControl1.Size = New System.Drawing.Size(76, 13)
+        Me.LabelControl1.TabIndex = 0
+        Me.LabelControl1.Text = "Customer Name"
+        '
+        'LabelControl2
+        '
+        Me.LabelControl2.Location = New System.Drawing.Point(29, 64)
+        Me.LabelControl2.Name = "LabelControl2"
+        Me.LabelControl2.Size = New System.Drawing.Size(82, 13)
+        Me.LabelControl2.TabIndex = 3
+        Me.LabelControl2.Text = "Adjustment Type"
+        '
+        'LabelControl3
+        '
+        Me.LabelControl3.Location = New System.Drawing.Point(29, 95)
+        Me.LabelControl3.Name = "LabelControl3"
+        Me.LabelControl3.Size = New System.Drawing.Size(82, 13)
+        Me.LabelControl3.TabIndex = 5
+        Me.LabelControl3.Text = "Adjustment Point"
+        '
+        'btSelCust
+        '
+        Me.btSelCust.Location = New System.Drawing.Point(265, 28)
+        Me.btSelCust.Name = "btSelCust"
+        Me.btSelCust.Size = New System.Drawing.Size(67, 23)
+        Me.btSelCust.TabIndex = 2
+        Me.btSelCust.Text = "Customer"
+        '
+        'LabelControl4
+        '
+        Me.LabelControl4.Location = New System.Drawing.Point(70, 125)
+        Me.LabelControl4.Name = "LabelControl4"
+        Me.LabelControl4.Size = New System.Drawing.Size(41, 13)
+        Me.LabelControl4.TabIndex = 7
+        Me.LabelControl4.Text = "Remarks"
+        '
+        'txtRemarks
+        '
+        Me.txtRemarks.AcceptsReturn = True
+        Me.txtRemarks.Location = New System.Drawing.Point(118, 122)
+        Me.txtRemarks.MaxLength = 100
+        Me.txtRemarks.Multiline = True
+        Me.txtRemarks.Name = "txtRemarks"
+        Me.txtRemarks.Size = New System.Drawing.Size(141, 46)
+        Me.txtRemarks.TabIndex = 8
+        '
+        'dlgCustPoint_Adjustment
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(360, 234)
+        Me.Controls.Add(Me.txtRemarks)
+        Me.Controls.Add(Me.LabelControl4)
+        Me.Controls.Add(Me.btSelCust)
+        Me.Controls.Add(Me.LabelControl3)
+        Me.Controls.Add(Me.LabelControl2)
+        Me.Controls.Add(Me.LabelControl1)
+        Me.Controls.Add(Me.txtAdjPoint)
+        Me.Controls.Add(Me.cbPymType)
+        Me.Controls.Add(Me.txtCstName)
+        Me.Controls.Add(Me.TableLayoutPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlgCustPoint_Adjustment"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "dlgCstPym"
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        CType(Me.txtCstName.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cbPymType.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAdjPoint.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents txtCstName As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents cbPymType As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents txtAdjPoint As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LabelControl1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LabelControl3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents btSelCust As System.Windows.Forms.Button
+    Friend WithEvents LabelControl4 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents txtRemarks As System.Windows.Forms.TextBox
+
+End Class

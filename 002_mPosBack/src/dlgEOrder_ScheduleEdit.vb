@@ -1,0 +1,67 @@
+Public Class dlgEOrder_ScheduleEdit
+
+    Public _lID As Long
+    Public _dateNewSchd As Date
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' The dialog stays open when Save returns False, so the caller only gets OK after a
+        ' successful save.
+        If Not Save() Then Return
+        DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Every failure path (no row, null schedule date, any exception) ends at CloseForm, so the
+    ''' caller sees DialogResult.Cancel.
+    ''' </summary>
+    Private Sub dlgMnPriceEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim szSQL As String
+        Dim daTable As DataTable
+
+        szSQL = " SELECT * FROM TOdrTrnHdr WHERE odrtrnhdrid=" & _lID
+
+        daTable = New DataTable
+        Try
+            Using SQLConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sqlserver.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+                SQLConn.FillData(szSQL, daTable, Nothing)
+            End Using
+            If daTable.Rows.Count = 0 Then
+                MsgBox("Record Not Found", MsgBoxStyle.Exclamation)
+                GoTo CloseForm
+            End If
+
+            ' Orders without a schedule date cannot be rescheduled.
+            If daTable.Rows(0)("odrtrnhdrSchdDate") Is DBNull.Value Then
+                MsgBox("Schedule Date Not Set. Cannot Change.", MsgBoxStyle.Exclamation)
+                GoTo CloseForm
+            End If
+
+            dpNewSchd.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor
+            dpNewSchd.Properties.CalendarView = DevExpress.XtraEditors.Repository.CalendarView.TouchUI
+            dpNewSchd.Properties.CalendarTimeEditing = DevExpress.Utils.DefaultBoolean.True
+            dpNewSchd.Properties.Mask.EditMask = gszDateTimeShortFormat
+            dpNewSchd.Properties.Mask.UseMaskAsDisplayFormat = True
+
+            ' Same format as the new-date mask, so both dates read alike.
+            txtCurrentSchd.Text = CDate(daTable.Rows(0)("odrtrnhdrSchdDate")).ToString(gszDateTimeShortFormat)
+            txtCurrentSchd.Enabled = False
+
+        Catch ex As Exception
+            clsCommon.LogException("dlgEOrder_ScheduleEdit.Load ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            GoTo CloseForm
+        End Try
+
+        ' Keeps the success path from falling into CloseForm.
+        Exit Sub
+CloseForm:
+        Cancel_Button.PerformClick()
+    End Sub
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout come from InitializeComponent in the designer partial class.
+''' </summary>
+Public Class frmDebtorList
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MnMainLoyelty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyeltyReserveList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyeltyMemberList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyeltyRedeemMenuList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyeltyMemberScanList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyaltySendMsg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckForUpdateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyaltyReceiptMessage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainLoyaltyActivateProduct As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PaymentTypeListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsUploadRedeemItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CodeUploadListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents KitchenComputerizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainKtnCategory As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainKtnCatSorting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportItemToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainDebit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainNewCustomer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainCustomerList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainTopupAmount As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlPrintBarcode As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlImportMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainEODReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnMainMultidimensionalSales As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesPersonToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MaintananceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainSalesReport2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlStockItemReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockItemSalesReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClosingReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesItemReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockCardsTransactionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockBalanceReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainDeposit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainCustomerEyeRecord As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlAxisGenerateLens As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlBranchesStockTransaction As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainSync As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BranchCheckDataToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainAxisDeposit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesTargetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NegativeStockReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UserLevelPermissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesPaymentReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PurchaseHistoryReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CommissionReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangePasswordToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents StockCardsSummarryTransactionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DailyClosingReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlStockType As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlStockGroup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AxisDepositSummaryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AxisDepositDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainMember As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MemberTransactionHistoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BalanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockLensBalanceReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MemberAdjustmentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainLastClosingCash As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainAccount As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GSTAuditFileGAFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToAutoCountToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GSTCodeListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RepaymentListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GSTReturnFormToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProgramControlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExpensesListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlSalesInvoice As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DOTransferListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReportMaintainanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockPriceAdjustMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReindexDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainInvoice As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KnockOffListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatementReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BalanceReportByTransToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToSQLAccountToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlStockDeposit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockDepositList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MnMainStockDepositBalanceReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockDepositTransactionReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PatchTransactionGSTCodeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimeAttByNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesClosingReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainDiscountSetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiscountSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiscountPermissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiscountOptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DailySalesSummaryReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreditNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StockItemListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

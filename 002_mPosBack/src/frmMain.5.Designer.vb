@@ -1,0 +1,55 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SalesSummaryReportByCustomerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CashierStatusReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MnMainStockControlSortingStockItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeBranchNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalesSummaryByGSTCodeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PurchaseSummaryReportByGSTCodeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PromotionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PromotionSetupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PromotionListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LastSyncDateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MnMainCateringReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItemsWithStockItemsListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainCustPoint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnCustPointAdjustment As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MnCustPointTransHistory As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnCustPointBalList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ItemPriceGroupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SyncMemberOnlyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CustomerInfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CustomerListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PointSummaryListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainStockControlStockCommLvl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PostChatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SendToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BranchesStockTransactionByDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RedeemCheckListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SSTCodeListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tmAlterRcp As System.Windows.Forms.Timer
+    Friend WithEvents RecalculateMovingAverageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SSTReturnFormToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FinancialDetailReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CustomerListingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnMainC2B As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InvestorBonusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IBInfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IBBalanceListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IBTransactionListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IBGenerateBonusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator20 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EOrderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportExportItemToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,300 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmStoBranchesPurchaseInOut
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.btView = New System.Windows.Forms.Button()
+        Me.btAddReturn = New System.Windows.Forms.Button()
+        Me.btAddRecv = New System.Windows.Forms.Button()
+        Me.cbExport = New DevExpress.XtraEditors.ComboBoxEdit()
+        Me.btExport = New DevExpress.XtraEditors.SimpleButton()
+        Me.lbExport = New System.Windows.Forms.Label()
+        Me.btReportPrint = New DevExpress.XtraEditors.SimpleButton()
+        Me.btReportDesign = New DevExpress.XtraEditors.SimpleButton()
+        Me.btReportManage = New DevExpress.XtraEditors.SimpleButton()
+        Me.sluBch = New DevExpress.XtraEditors.SearchLookUpEdit()
+        Me.sluBchView = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.lbBch = New DevExpress.XtraEditors.LabelControl()
+        Me.gpDate = New System.Windows.Forms.GroupBox()
+        Me.dpTo = New System.Windows.Forms.DateTimePicker()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.btSch = New System.Windows.Forms.Button()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.dpFrom = New System.Windows.Forms.DateTimePicker()
+        Me.gcList = New DevExpress.XtraGrid.GridControl()
+        Me.gvList = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.cbExport.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sluBch.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sluBchView, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.gpDate.SuspendLayout()
+        CType(Me.gcList, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvList, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox1.Controls.Add(Me.btView)
+        Me.GroupBox1.Controls.Add(Me.btAddReturn)
+        Me.GroupBox1.Controls.Add(Me.btAddRecv)
+        Me.GroupBox1.Location = New System.Drawing.Point(0, 64)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(995, 41)
+        Me.GroupBox1.TabIndex = 13
+        Me.GroupBox1.TabStop = False
+        '
+        'btView
+        '
+        Me.btView.Location = New System.Drawing.Point(216, 12)
+        Me.btView.Name = "btView"
+        Me.btView.Size = New System.Drawing.Size(75, 23)
+        Me.btView.TabIndex = 2
+        Me.btView.Text = "View"
+        Me.btView.UseVisualStyleBackColor = True
+        '
+        'btAddReturn
+        '
+        Me.btAddReturn.Location = New System.Drawing.Point(112, 12)
+        Me.btAddReturn.Name = "btAddReturn"
+        Me.btAddReturn.Size = New System.Drawing.Size(99, 23)
+        Me.btAddReturn.TabIndex = 1
+        Me.btAddReturn.Text = "New Return"
+        Me.btAddReturn.UseVisualStyleBackColor = True
+        '
+        'btAddRecv
+        '
+        Me.btAddRecv.Location = New System.Drawing.Point(9, 12)
+        Me.btAddRecv.Name = "btAddRecv"
+        Me.btAddRecv.Size = New System.Drawing.Size(99, 23)
+        Me.btAddRecv.TabIndex = 0
+        Me.btAddRecv.Text = "New Receive"
+        Me.btAddRecv.UseVisualStyleBackColor = True
+        '
+        'cbExport
+        '
+        Me.cbExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cbExport.Location = New System.Drawing.Point(766, 41)
+        Me.cbExport.Name = "cbExport"
+        Me.cbExport.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.cbExport.Size = New System.Drawing.Size(144, 20)
+        Me.cbExport.TabIndex = 11
+        '
+        'btExport
+        '
+        Me.btExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btExport.Location = New System.Drawing.Point(916, 40)
+        Me.btExport.Name = "btExport"
+        Me.btExport.Size = New System.Drawing.Size(69, 22)
+        Me.btExport.TabIndex = 12
+        Me.btExport.Text = "Export"
+        '
+        'lbExport
+        '
+        Me.lbExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lbExport.AutoSize = True
+        Me.lbExport.Location = New System.Drawing.Point(711, 44)
+        Me.lbExport.Name = "lbExport"
+        Me.lbExport.Size = New System.Drawing.Size(49, 13)
+        Me.lbExport.TabIndex = 10
+        Me.lbExport.Text = "Export to"
+        '
+        'btReportPrint
+        '
+        Me.btReportPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportPrint.Location = New System.Drawing.Point(827, 12)
+        Me.btReportPrint.Name = "btReportPrint"
+        Me.btReportPrint.Size = New System.Drawing.Size(69, 22)
+        Me.btReportPrint.TabIndex = 8
+        Me.btReportPrint.Text = "Print Report"
+        '
+        'btReportDesign
+        '
+        Me.btReportDesign.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportDesign.Location = New System.Drawing.Point(708, 12)
+        Me.btReportDesign.Name = "btReportDesign"
+        Me.btReportDesign.Size = New System.Drawing.Size(115, 22)
+        Me.btReportDesign.TabIndex = 7
+        Me.btReportDesign.Text = "Design Report"
+        '
+        'btReportManage
+        '
+        Me.btReportManage.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportManage.Location = New System.Drawing.Point(900, 12)
+        Me.btReportManage.Name = "btReportManage"
+        Me.btReportManage.Size = New System.Drawing.Size(85, 22)
+        Me.btReportManage.TabIndex = 9
+        Me.btReportManage.Text = "Manage Report"
+        '
+        'sluBch
+        '
+        Me.sluBch.Location = New System.Drawing.Point(49, 41)
+        Me.sluBch.Name = "sluBch"
+        Me.sluBch.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.sluBch.Properties.View = Me.sluBchView
+        Me.sluBch.Size = New System.Drawing.Size(113, 20)
+        Me.sluBch.TabIndex = 5
+        '
+        'sluBchView
+        '
+        Me.sluBchView.FocusRectStyle = DevExpress.XtraGrid.Views.Grid.DrawFocusRectStyle.RowFocus
+        Me.sluBchView.Name = "sluBchView"
+        Me.sluBchView.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.sluBchView.OptionsView.ShowGroupPanel = False
+        '
+        'lbBch
+        '
+        Me.lbBch.Location = New System.Drawing.Point(9, 44)
+        Me.lbBch.Name = "lbBch"
+        Me.lbBch.Size = New System.Drawing.Size(33, 13)
+        Me.lbBch.TabIndex = 4
+        Me.lbBch.Text = "Branch"
+        '
+        'gpDate
+        '
+        Me.gpDate.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gpDate.Controls.Add(Me.cbExport)
+        Me.gpDate.Controls.Add(Me.btExport)
+        Me.gpDate.Controls.Add(Me.sluBch)
+        Me.gpDate.Controls.Add(Me.lbExport)
+        Me.gpDate.Controls.Add(Me.lbBch)
+        Me.gpDate.Controls.Add(Me.btReportPrint)
+        Me.gpDate.Controls.Add(Me.GroupBox1)
+        Me.gpDate.Controls.Add(Me.btReportDesign)
+        Me.gpDate.Controls.Add(Me.dpTo)
+        Me.gpDate.Controls.Add(Me.btReportManage)
+        Me.gpDate.Controls.Add(Me.Label3)
+        Me.gpDate.Controls.Add(Me.btSch)
+        Me.gpDate.Controls.Add(Me.Label4)
+        Me.gpDate.Controls.Add(Me.dpFrom)
+        Me.gpDate.Location = New System.Drawing.Point(7, 3)
+        Me.gpDate.Name = "gpDate"
+        Me.gpDate.Size = New System.Drawing.Size(995, 123)
+        Me.gpDate.TabIndex = 0
+        Me.gpDate.TabStop = False
+        '
+        'dpTo
+        '
+        Me.dpTo.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dpTo.Location = New System.Drawing.Point(162, 15)
+        Me.dpTo.Name = "dpTo"
+        Me.dpTo.Size = New System.Drawing.Size(82, 20)
+        Me.dpTo.TabIndex = 3
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(6, 18)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(30, 13)
+        Me.Label3.TabIndex = 0
+        Me.Label3.Text = "From"
+        '
+        'btSch
+        '
+        Me.btSch.Location = New System.Drawing.Point(169, 39)
+        Me.btSch.Name = "btSch"
+        Me.btSch.Size = New System.Drawing.Size(75, 23)
+        Me.btSch.TabIndex = 6
+        Me.btSch.Text = "Search"
+        Me.btSch.UseVisualStyleBackColor = True
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(136, 18)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(20, 13)
+        Me.Label4.TabIndex = 2
+        Me.Label4.Text = "To"
+        '
+        'dpFrom
+        '
+        Me.dpFrom.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dpFrom.Location = New System.Drawing.Point(49, 15)
+        Me.dpFrom.Name = "dpFrom"
+        Me.dpFrom.Size = New System.Drawing.Size(81, 20)
+        Me.dpFrom.TabIndex = 1
+        '
+        'gcList
+        '
+        Me.gcList.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gcList.Location = New System.Drawing.Point(7, 108)
+        Me.gcList.MainView = Me.gvList
+        Me.gcList.Name = "gcList"
+        Me.gcList.Size = New System.Drawing.Size(994, 501)
+        Me.gcList.TabIndex = 1
+        Me.gcList.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvList})
+        '
+        'gvList
+        '
+        Me.gvList.GridControl = Me.gcList
+        Me.gvList.Name = "gvList"
+        Me.gvList.OptionsView.ShowFooter = True
+        '
+        'frmStoBranchesPurchaseInOut
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1008, 613)
+        Me.Controls.Add(Me.gcList)
+        Me.Controls.Add(Me.gpDate)
+        Me.Name = "frmStoBranchesPurchaseInOut"
+        Me.Text = "Stock Return List"
+        Me.GroupBox1.ResumeLayout(False)
+        CType(Me.cbExport.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sluBch.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sluBchView, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gpDate.ResumeLayout(False)
+        Me.gpDate.PerformLayout()
+        CType(Me.gcList, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvList, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbExport As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents btExport As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btReportPrint As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btReportDesign As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lbExport As System.Windows.Forms.Label
+    Friend WithEvents btReportManage As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents gpDate As System.Windows.Forms.GroupBox
+    Friend WithEvents btSch As System.Windows.Forms.Button
+    Friend WithEvents gcList As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvList As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents btView As System.Windows.Forms.Button
+    Friend WithEvents btAddReturn As System.Windows.Forms.Button
+    Friend WithEvents btAddRecv As System.Windows.Forms.Button
+    Friend WithEvents dpTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents dpFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents sluBch As DevExpress.XtraEditors.SearchLookUpEdit
+    Friend WithEvents sluBchView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents lbBch As DevExpress.XtraEditors.LabelControl
+End Class

@@ -1,0 +1,247 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmStockNegativeReport
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.cbSch = New DevExpress.XtraEditors.ComboBoxEdit()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.cbExport = New DevExpress.XtraEditors.ComboBoxEdit()
+        Me.btExport = New DevExpress.XtraEditors.SimpleButton()
+        Me.lbExport = New System.Windows.Forms.Label()
+        Me.btSch = New System.Windows.Forms.Button()
+        Me.btReportPrint = New DevExpress.XtraEditors.SimpleButton()
+        Me.btReportDesign = New DevExpress.XtraEditors.SimpleButton()
+        Me.btReportManage = New DevExpress.XtraEditors.SimpleButton()
+        Me.gcList = New DevExpress.XtraGrid.GridControl()
+        Me.gvList = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.gpDate = New System.Windows.Forms.GroupBox()
+        Me.sluBch = New DevExpress.XtraEditors.SearchLookUpEdit()
+        Me.sluBchView = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.lbBch = New DevExpress.XtraEditors.LabelControl()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.cbSch.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cbExport.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gcList, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvList, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.gpDate.SuspendLayout()
+        CType(Me.sluBch.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sluBchView, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox1.Controls.Add(Me.cbSch)
+        Me.GroupBox1.Controls.Add(Me.Label5)
+        Me.GroupBox1.Controls.Add(Me.cbExport)
+        Me.GroupBox1.Controls.Add(Me.btExport)
+        Me.GroupBox1.Controls.Add(Me.lbExport)
+        Me.GroupBox1.Controls.Add(Me.btSch)
+        Me.GroupBox1.Location = New System.Drawing.Point(8, 46)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(848, 42)
+        Me.GroupBox1.TabIndex = 1
+        Me.GroupBox1.TabStop = False
+        '
+        'cbSch
+        '
+        Me.cbSch.EditValue = " "
+        Me.cbSch.Location = New System.Drawing.Point(55, 15)
+        Me.cbSch.Name = "cbSch"
+        Me.cbSch.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.cbSch.Size = New System.Drawing.Size(144, 20)
+        Me.cbSch.TabIndex = 1
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(8, 18)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(41, 13)
+        Me.Label5.TabIndex = 0
+        Me.Label5.Text = "Search"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'cbExport
+        '
+        Me.cbExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cbExport.Location = New System.Drawing.Point(619, 15)
+        Me.cbExport.Name = "cbExport"
+        Me.cbExport.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.cbExport.Size = New System.Drawing.Size(144, 20)
+        Me.cbExport.TabIndex = 4
+        '
+        'btExport
+        '
+        Me.btExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btExport.Location = New System.Drawing.Point(769, 13)
+        Me.btExport.Name = "btExport"
+        Me.btExport.Size = New System.Drawing.Size(69, 22)
+        Me.btExport.TabIndex = 5
+        Me.btExport.Text = "Export"
+        '
+        'lbExport
+        '
+        Me.lbExport.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lbExport.AutoSize = True
+        Me.lbExport.Location = New System.Drawing.Point(564, 18)
+        Me.lbExport.Name = "lbExport"
+        Me.lbExport.Size = New System.Drawing.Size(49, 13)
+        Me.lbExport.TabIndex = 3
+        Me.lbExport.Text = "Export to"
+        '
+        'btSch
+        '
+        Me.btSch.Location = New System.Drawing.Point(208, 13)
+        Me.btSch.Name = "btSch"
+        Me.btSch.Size = New System.Drawing.Size(75, 23)
+        Me.btSch.TabIndex = 2
+        Me.btSch.Text = "Search"
+        Me.btSch.UseVisualStyleBackColor = True
+        '
+        'btReportPrint
+        '
+        Me.btReportPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportPrint.Location = New System.Drawing.Point(679, 14)
+        Me.btReportPrint.Name = "btReportPrint"
+        Me.btReportPrint.Size = New System.Drawing.Size(69, 22)
+        Me.btReportPrint.TabIndex = 3
+        Me.btReportPrint.Text = "Print Report"
+        '
+        'btReportDesign
+        '
+        Me.btReportDesign.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportDesign.Location = New System.Drawing.Point(589, 14)
+        Me.btReportDesign.Name = "btReportDesign"
+        Me.btReportDesign.Size = New System.Drawing.Size(86, 22)
+        Me.btReportDesign.TabIndex = 2
+        Me.btReportDesign.Text = "Design Report"
+        '
+        'btReportManage
+        '
+        Me.btReportManage.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btReportManage.Location = New System.Drawing.Point(752, 14)
+        Me.btReportManage.Name = "btReportManage"
+        Me.btReportManage.Size = New System.Drawing.Size(85, 22)
+        Me.btReportManage.TabIndex = 4
+        Me.btReportManage.Text = "Manage Report"
+        '
+        'gcList
+        '
+        Me.gcList.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gcList.Location = New System.Drawing.Point(8, 94)
+        Me.gcList.MainView = Me.gvList
+        Me.gcList.Name = "gcList"
+        Me.gcList.Size = New System.Drawing.Size(848, 327)
+        Me.gcList.TabIndex = 2
+        Me.gcList.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvList})
+        '
+        'gvList
+        '
+        Me.gvList.GridControl = Me.gcList
+        Me.gvList.Name = "gvList"
+        Me.gvList.OptionsBehavior.Editable = False
+        Me.gvList.OptionsView.ShowFooter = True
+        '
+        'gpDate
+        '
+        Me.gpDate.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gpDate.Controls.Add(Me.sluBch)
+        Me.gpDate.Controls.Add(Me.lbBch)
+        Me.gpDate.Controls.Add(Me.btReportPrint)
+        Me.gpDate.Controls.Add(Me.btReportDesign)
+        Me.gpDate.Controls.Add(Me.btReportManage)
+        Me.gpDate.Location = New System.Drawing.Point(9, 5)
+        Me.gpDate.Name = "gpDate"
+        Me.gpDate.Size = New System.Drawing.Size(847, 46)
+        Me.gpDate.TabIndex = 0
+        Me.gpDate.TabStop = False
+        '
+        'sluBch
+        '
+        Me.sluBch.Location = New System.Drawing.Point(54, 15)
+        Me.sluBch.Name = "sluBch"
+        Me.sluBch.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.sluBch.Properties.View = Me.sluBchView
+        Me.sluBch.Size = New System.Drawing.Size(144, 20)
+        Me.sluBch.TabIndex = 1
+        '
+        'sluBchView
+        '
+        Me.sluBchView.FocusRectStyle = DevExpress.XtraGrid.Views.Grid.DrawFocusRectStyle.RowFocus
+        Me.sluBchView.Name = "sluBchView"
+        Me.sluBchView.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.sluBchView.OptionsView.ShowGroupPanel = False
+        '
+        'lbBch
+        '
+        Me.lbBch.Location = New System.Drawing.Point(10, 18)
+        Me.lbBch.Name = "lbBch"
+        Me.lbBch.Size = New System.Drawing.Size(33, 13)
+        Me.lbBch.TabIndex = 0
+        Me.lbBch.Text = "Branch"
+        '
+        'frmStockNegativeReport
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(858, 433)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.gcList)
+        Me.Controls.Add(Me.gpDate)
+        Me.Name = "frmStockNegativeReport"
+        Me.Text = "frmNegativeStockReport"
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        CType(Me.cbSch.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cbExport.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gcList, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvList, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gpDate.ResumeLayout(False)
+        Me.gpDate.PerformLayout()
+        CType(Me.sluBch.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sluBchView, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbExport As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents btExport As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btReportPrint As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btReportDesign As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents lbExport As System.Windows.Forms.Label
+    Friend WithEvents btReportManage As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btSch As System.Windows.Forms.Button
+    Friend WithEvents gcList As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvList As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents gpDate As System.Windows.Forms.GroupBox
+    Friend WithEvents sluBch As DevExpress.XtraEditors.SearchLookUpEdit
+    Friend WithEvents sluBchView As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents lbBch As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cbSch As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+End Class
