@@ -70,7 +70,7 @@ Partial Class dlgRptChoose
         Me.btRptCashier.Location = New System.Drawing.Point(12, 74)
         Me.btRptCashier.Margin = New System.Windows.Forms.Padding(0)
         Me.btRptCashier.Name = "btRptCashier"
-        Me.btRptCashier.SideImage = Global.mPos.My.Resources.Resources.history_64
+        Me.btRptCashier.SideImage = My.Resources.Resources.history_64
         Me.btRptCashier.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btRptCashier.SideImageSize = New System.Drawing.Size(64, 64)
         Me.btRptCashier.Size = New System.Drawing.Size(170, 58)
@@ -110,7 +110,7 @@ Partial Class dlgRptChoose
         Me.btRptDate.Location = New System.Drawing.Point(13, 11)
         Me.btRptDate.Margin = New System.Windows.Forms.Padding(0)
         Me.btRptDate.Name = "btRptDate"
-        Me.btRptDate.SideImage = Global.mPos.My.Resources.Resources.history_64
+        Me.btRptDate.SideImage = My.Resources.Resources.history_64
         Me.btRptDate.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btRptDate.SideImageSize = New System.Drawing.Size(64, 64)
         Me.btRptDate.Size = New System.Drawing.Size(170, 58)
@@ -151,7 +151,7 @@ Partial Class dlgRptChoose
         Me.btExit.Location = New System.Drawing.Point(13, 200)
         Me.btExit.Margin = New System.Windows.Forms.Padding(0)
         Me.btExit.Name = "btExit"
-        Me.btExit.SideImage = Global.mPos.My.Resources.Resources.exit_48
+        Me.btExit.SideImage = My.Resources.Resources.exit_48
         Me.btExit.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btExit.Size = New System.Drawing.Size(170, 58)
         Me.btExit.TabIndex = 2
@@ -190,7 +190,7 @@ Partial Class dlgRptChoose
         Me.btRptEOD.Location = New System.Drawing.Point(13, 137)
         Me.btRptEOD.Margin = New System.Windows.Forms.Padding(0)
         Me.btRptEOD.Name = "btRptEOD"
-        Me.btRptEOD.SideImage = Global.mPos.My.Resources.Resources.history_64
+        Me.btRptEOD.SideImage = My.Resources.Resources.history_64
         Me.btRptEOD.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btRptEOD.SideImageSize = New System.Drawing.Size(64, 64)
         Me.btRptEOD.Size = New System.Drawing.Size(170, 58)

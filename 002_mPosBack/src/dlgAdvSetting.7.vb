@@ -450,4 +450,19 @@ Type 11: 0.01~0.49=0 | 0.50~0.99=1
         End If
         RefreshListTableButtonName()
     End Sub
+
+    ''' <summary>
+    ''' The dialog closes only after Save succeeds; a failed check leaves the entries open for
+    ''' correction.
+    ''' </summary>
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If Save() = False Then Exit Sub
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
 End Class

@@ -177,7 +177,7 @@ Partial Class dlgOrder_PymChg
         Me.btPnt.Location = New System.Drawing.Point(17, 356)
         Me.btPnt.Margin = New System.Windows.Forms.Padding(0)
         Me.btPnt.Name = "btPnt"
-        Me.btPnt.SideImage = Global.mPosBack.My.Resources.Resources.printer_64
+        Me.btPnt.SideImage = My.Resources.Resources.printer_64
         Me.btPnt.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btPnt.SideImageSize = New System.Drawing.Size(96, 96)
         Me.btPnt.Size = New System.Drawing.Size(124, 107)

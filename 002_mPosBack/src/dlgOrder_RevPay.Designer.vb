@@ -77,7 +77,7 @@ Partial Class dlgOrder_RevPay
         Me.btCancel.Margin = New System.Windows.Forms.Padding(0)
         Me.btCancel.Name = "btCancel"
         Me.btCancel.Padding = New System.Windows.Forms.Padding(0, 20, 0, 0)
-        Me.btCancel.SideImage = Global.mPosBack.My.Resources.Resources.Delete_40
+        Me.btCancel.SideImage = My.Resources.Resources.Delete_40
         Me.btCancel.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btCancel.SideImageSize = New System.Drawing.Size(56, 56)
         Me.btCancel.Size = New System.Drawing.Size(109, 79)

@@ -106,7 +106,7 @@ Partial Class dlgRcvCashDebit
         Me.btCancel.Margin = New System.Windows.Forms.Padding(0)
         Me.btCancel.Name = "btCancel"
         Me.btCancel.Padding = New System.Windows.Forms.Padding(0, 20, 0, 0)
-        Me.btCancel.SideImage = Global.mPosBack.My.Resources.Resources.Delete_40
+        Me.btCancel.SideImage = My.Resources.Resources.Delete_40
         Me.btCancel.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btCancel.SideImageSize = New System.Drawing.Size(56, 56)
         Me.btCancel.Size = New System.Drawing.Size(109, 79)
@@ -149,7 +149,7 @@ Partial Class dlgRcvCashDebit
         Me.btOK.Margin = New System.Windows.Forms.Padding(0)
         Me.btOK.Name = "btOK"
         Me.btOK.Padding = New System.Windows.Forms.Padding(0, 20, 0, 0)
-        Me.btOK.SideImage = Global.mPosBack.My.Resources.Resources.Ok_56
+        Me.btOK.SideImage = My.Resources.Resources.Ok_56
         Me.btOK.SideImageAlign = System.Drawing.ContentAlignment.TopLeft
         Me.btOK.SideImageSize = New System.Drawing.Size(56, 56)
         Me.btOK.Size = New System.Drawing.Size(123, 79)

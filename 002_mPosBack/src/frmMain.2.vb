@@ -2,10 +2,24 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
+    ''' Loads the shared settings first, then enables the menu for the user's rights. The receipt
+    ''' timer runs only for the store key that the POS screen starts it for.
+    ''' </summary>
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Call InitVal()
+        Call DoUserAccessPermission()
+        Call DoVisibleMenu()
+
+        If clsKeyCode.GetKeyCode = "C7yR" Then
+            tmAlterRcp.Start()
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Runs the close confirmation. The window stays open when the user picks Cancel; otherwise the
     ''' global main-window reference is released.
     ''' </summary>
-    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         If lcbExit Then Return
 

@@ -179,7 +179,7 @@ Partial Public Class frmMain
         mdUtil.mdWait(False)
     End Sub
 
-    Private Sub CustomerListToolStripMenuItem_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomerListToolStripMenuItem.Click
+    Private Sub CustomerListToolStripMenuItem_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomerListToolStripMenuItem.Click, mnMainCustomerList.Click
         If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.CstInfo, True) Then Exit Sub
 
         Dim sCaption As String = "Customer List"
@@ -763,5 +763,577 @@ Partial Public Class frmMain
         Dim dlg As New dlgScheduleBackup
         dlg.ShowDialog(Me)
     End Sub
+
+#Region "Menu items opening their forms"
+    ''' <summary>
+    ''' Opens an MDI child the way the handlers above do: a window already open under the same
+    ''' caption is brought to the front, otherwise fnNew makes the form and it is shown with that
+    ''' caption.
+    ''' </summary>
+    Private Sub DoShowMdi(ByVal sCaption As String, ByVal fnNew As Func(Of Form))
+        If mdTools.mdActiveExistForm(sCaption) Then Exit Sub
+
+        mdUtil.mdWait(True)
+
+        Dim objFrm As Form = fnNew()
+        objFrm.Text = sCaption
+
+        mdUtil.mdMdiShow(objFrm)
+        mdUtil.mdWait(False)
+    End Sub
+
+    Private Sub MnMainAdministrationCompanyInformation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainAdministrationCompanyInformation.Click
+        Dim dlg As New dlgCompInfo
+        dlg.Text = "Company Information"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub ChangeBranchNameToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeBranchNameToolStripMenuItem.Click
+        Dim dlg As New dlgBranchNameEdit
+        dlg.Text = "Change Branch Name"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainUserAccounts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainUserAccounts.Click
+        DoShowMdi("User Accounts", Function() New frmUserList)
+    End Sub
+
+    Private Sub UserLevelPermissionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserLevelPermissionToolStripMenuItem.Click
+        Dim dlg As New dlgUserRptLevel
+        dlg.Text = "User Level Permission"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub ChangePasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangePasswordToolStripMenuItem.Click
+        Dim dlg As New dlgChangePassword
+        dlg.Text = "Change Password"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainUnitSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainUnitSetup.Click
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeUnit
+        dlg.Text = "Unit Setup"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainKitchenSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainKitchenSetup.Click
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeKitchen
+        dlg.Text = "Department Setup"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub PaymentTypeListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PaymentTypeListToolStripMenuItem.Click
+        Dim dlg As New dlgPymTypeList
+        dlg.Text = "Payment Type List"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainAdvanceSetting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainAdvanceSetting.Click
+        Dim dlg As New dlgAdvSetting
+        dlg.Text = "Advance Setting"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainLastClosingCash_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainLastClosingCash.Click
+        Dim dlg As New dlgChrCtrlDelBatch
+        dlg.Text = "Last Closing Cash"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub DiscountSetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountSetupToolStripMenuItem.Click
+        Dim dlg As New dlgDiscountInfo
+        dlg.Text = "Discount Setup"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub DiscountPermissionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountPermissionToolStripMenuItem.Click
+        Dim dlg As New dlgDiscountPermission
+        dlg.Text = "Discount Permission"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub DiscountOptionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountOptionToolStripMenuItem.Click
+        Dim dlg As New dlgDiscountOption
+        dlg.Text = "Discount Option"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainSalesReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainSalesReport.Click
+        DoShowMdi("Sales Report With Detail", Function() New frmSalesReport With {._nViewType = frmSalesReport.enumViewType.Sales})
+    End Sub
+
+    Private Sub DailySalesSummaryReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DailySalesSummaryReportToolStripMenuItem.Click
+        DoShowMdi("Daily Sales Summary Report", Function() New frmSalesDailySummaryReport)
+    End Sub
+
+    Private Sub mnMainMultidimensionalSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainMultidimensionalSales.Click
+        DoShowMdi("Multidimensional Sales Analysis", Function() New frmRptMultiDiaSales)
+    End Sub
+
+    Private Sub MnMainSalesReport2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainSalesReport2.Click
+        DoShowMdi("Sales Transaction Report", Function() New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.Sales})
+    End Sub
+
+    Private Sub SalesItemReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesItemReportToolStripMenuItem.Click
+        DoShowMdi("Sales Analysis Report", Function() New frmSalesItemReport)
+    End Sub
+
+    Private Sub SalesSummaryReportByCustomerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesSummaryReportByCustomerToolStripMenuItem.Click
+        DoShowMdi("Sales Summary Report By Customer", Function() New frmSalesSummaryReportByCust)
+    End Sub
+
+    Private Sub SalesSummaryByGSTCodeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesSummaryByGSTCodeToolStripMenuItem.Click
+        DoShowMdi("Sales Summary Report By GST Code", Function() New frmSalesSummaryReportByGST With {._nType = frmSalesSummaryReportByGST.enumViewType.Sales})
+    End Sub
+
+    Private Sub CashierStatusReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CashierStatusReportToolStripMenuItem.Click
+        DoShowMdi("Cashier Status Report", Function() New frmRptCashierStatus)
+    End Sub
+
+    Private Sub DailyClosingReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DailyClosingReportToolStripMenuItem.Click
+        Dim dlg As New dlgDailyClosingReport
+        dlg.Text = "Daily Closing Report"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub SalesClosingReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesClosingReportToolStripMenuItem.Click
+        DoShowMdi("Cash Sales Closing Report", Function() New frmSalesClosingReport)
+    End Sub
+
+    Private Sub ClosingReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClosingReportToolStripMenuItem.Click
+        DoShowMdi("Closing Report", Function() New frmRptClosingReport)
+    End Sub
+
+    Private Sub mnMainEODReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainEODReport.Click
+        Dim dlg As New dlgRptChrBackSel
+        dlg._bEOD = True
+        dlg.Text = "EOD Report"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub SalesPaymentReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesPaymentReportToolStripMenuItem.Click
+        DoShowMdi("Sales Payment Report", Function() New frmSalesPaymentReport)
+    End Sub
+
+    Private Sub TimeAttByNameToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimeAttByNameToolStripMenuItem.Click
+        DoShowMdi("Time Attendance By Name", Function() New frmTimeAttList)
+    End Sub
+
+    Private Sub DebtorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DebtorToolStripMenuItem.Click
+        DoShowMdi("Debtor", Function() New frmDebtorList)
+    End Sub
+
+    Private Sub CreateTableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateTableToolStripMenuItem.Click
+        Dim dlg As New frmOrder_TableCreate
+        ' As on the POS, the table plan opens maximised; _bCreate turns on the layout editing.
+        dlg._bCreate = True
+        dlg.Text = "Create Table"
+        clsShare.MaximizedWindow(dlg)
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub TimeAttandanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimeAttandanceToolStripMenuItem.Click
+        DoShowMdi("Time Attendance", Function() New frmTimeAttList)
+    End Sub
+
+    Private Sub TimeScheduleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimeScheduleToolStripMenuItem.Click
+        DoShowMdi("Time Schedule", Function() New frmTmtSchd)
+    End Sub
+
+    Private Sub SalesPersonToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesPersonToolStripMenuItem.Click
+        Dim dlg As New dlgSalesPerson
+        dlg.Text = "Sales Person"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainDeposit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainDeposit.Click
+        Dim dlg As New dlgDpstInfo
+        dlg.Text = "Deposit"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub AxisDepositSummaryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxisDepositSummaryToolStripMenuItem.Click
+        DoShowMdi("Deposit Summary", Function() New frmAxisDpstList)
+    End Sub
+
+    Private Sub SalesTargetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalesTargetToolStripMenuItem.Click
+        Dim dlg As New dlgSalesTarget
+        dlg.Text = "Sales Target"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MemberTransactionHistoryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MemberTransactionHistoryToolStripMenuItem.Click
+        DoShowMdi("Member Transaction History", Function() New frmMemberTransactionHistory)
+    End Sub
+
+    Private Sub BalanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BalanceToolStripMenuItem.Click
+        DoShowMdi("Member Balance", Function() New frmMemberBalance)
+    End Sub
+
+    Private Sub MnMainMenuItems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainMenuItems.Click
+        DoShowMdi("Menu Items", Function() New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem})
+    End Sub
+
+    Private Sub MnMainMenuCategories_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainMenuCategories.Click
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeMnCat
+        dlg.Text = "Menu Categories"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainItemProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainItemProperties.Click
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeMnProp
+        dlg.Text = "Item Properties"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainItemPriceProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainItemPriceProperties.Click
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeMnPrice
+        dlg.Text = "Item Price Properties"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub OrderListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OrderListToolStripMenuItem.Click
+        DoShowMdi("Sorting - Order List", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortOrder})
+    End Sub
+
+    Private Sub KitchenListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KitchenListToolStripMenuItem.Click
+        DoShowMdi("Sorting - Kitchen List", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortKtn})
+    End Sub
+
+    Private Sub ReceiptListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReceiptListToolStripMenuItem.Click
+        DoShowMdi("Sorting - Receipt List", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortRcp})
+    End Sub
+
+    Private Sub CategoryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CategoryToolStripMenuItem.Click
+        DoShowMdi("Sorting - Category", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnCat})
+    End Sub
+
+    Private Sub MnMainKtnCategory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainKtnCategory.Click
+        Dim dlg As New dlgMnKtnDtlCat
+        dlg.Text = "Kitchen Item Category"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub ExportItemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportItemToolStripMenuItem.Click
+        Dim dlg As New dlgImportMenu
+        dlg._ImportType = dlgImportMenu.enumImportType.Catering
+        dlg.Text = "Export Item"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockItems_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockItems.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Items", Function() New frmStoItmList)
+    End Sub
+
+    Private Sub StockPriceAdjustMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockPriceAdjustMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Price Adjust", Function() New frmStockPriceAdj)
+    End Sub
+
+    Private Sub MnMainStockControlStockCategories_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockCategories.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgEditList
+        dlg._DialogType = dlgEditList.enumDialogType.TypeStoItmCat
+        dlg.Text = "Stock Categories"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockType.Click, StockTypeToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgStockType
+        dlg.Text = "Stock Type"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockGroup.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgStockGroup
+        dlg.Text = "Stock Group"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockTransfer.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Transfer", Function() New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeStoTranfer})
+    End Sub
+
+    Private Sub MnMainStockControlReceiveStockItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlReceiveStockItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Receive Stock Item", Function() New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeRecvStoItem})
+    End Sub
+
+    Private Sub MnMainStockControlReorderStockItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlReorderStockItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Reorder Stock Item", Function() New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeReOrderStoItem})
+    End Sub
+
+    Private Sub MnMainStockControlSortingStockItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlSortingStockItem.Click, StockItemListToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Sorting Stock Item", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeStoItemSortOrder})
+    End Sub
+
+    Private Sub MnMainStockControlSupplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlSupplier.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Supplier", Function() New frmSprList)
+    End Sub
+
+    Private Sub MnMainStockControlStockAdjustment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustment.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgStoAdj
+        dlg.Text = "Stock Adjustment"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockAdjustmentByDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentByDetails.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Adjustment by Details", Function() New frmStoAdjustDetailList)
+    End Sub
+
+    Private Sub MnMainStockControlPhysicalStockWorksheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPhysicalStockWorksheet.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgRptStockPhyWorksheet
+        dlg.Text = "Physical Stock Worksheet"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockAdjustmentList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentList.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Adjustment List", Function() New frmStoAdjustList)
+    End Sub
+
+    Private Sub MnMainStockControlSalesInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlSalesInvoice.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+
+        ' The type picked first, franchise or customer, decides which invoice the dialog makes.
+        Dim dlgSel As New dlgSalesInvTypeSel
+        If dlgSel.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Dim dlg As New dlgSalesInvoice
+        dlg._nViewType = dlgSel._nType
+        dlg._trnhdrid = 0
+        dlg.Text = "Sales Invoice"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockTransactionList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockTransactionList.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Transaction Enquiry", Function() New frmStockTransList)
+    End Sub
+
+    Private Sub MnMainStockControlPurchaseInOutTransaction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPurchaseInOutTransaction.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Purchase In/Out Transaction", Function() New frmStoPurchaseInOutTransaction)
+    End Sub
+
+    Private Sub MnMainStockControlAxisGenerateLens_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlAxisGenerateLens.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgAxisStoLenGen
+        dlg.Text = "Generate Stock Lens"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlBranchesStockTransaction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlBranchesStockTransaction.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Branches Stock Transaction", Function() New frmStoIssList)
+    End Sub
+
+    Private Sub MnMainStockDepositList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositList.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Deposit", Function() New frmStoDpstList)
+    End Sub
+
+    Private Sub MnMainStockDepositBalanceReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositBalanceReport.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Deposit Balance Report By Customer", Function() New frmStoDpstBalanceReport)
+    End Sub
+
+    Private Sub MnMainStockDepositTransactionReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositTransactionReport.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Deposit Transaction History", Function() New frmStoDpstTransactionHistory)
+    End Sub
+
+    Private Sub MnMainStockControlImportMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlImportMenu.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgImportMenu
+        dlg._ImportType = dlgImportMenu.enumImportType.Stock
+        dlg.Text = "Import Menu"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainStockControlStockItemReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockItemReport.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Item Report", Function() New frmStockItemsReport)
+    End Sub
+
+    Private Sub StockItemSalesReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockItemSalesReportToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Item With Quantity", Function() New frmStockItemsQtyReport With {._bWithQty = True})
+    End Sub
+
+    Private Sub StockBalanceReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockBalanceReportToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Balance Report", Function() New frmStockItemsStoBalance)
+    End Sub
+
+    Private Sub StockCardsTransactionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockCardsTransactionToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Stock Cards Transaction", Function() New frmStockTransList)
+    End Sub
+
+    Private Sub NegativeStockReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NegativeStockReportToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Negative Stock Report", Function() New frmStockNegativeReport)
+    End Sub
+
+    Private Sub PurchaseHistoryReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PurchaseHistoryReportToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        DoShowMdi("Purchase History Report", Function() New frmGdRcvList)
+    End Sub
+
+    Private Sub StockLensBalanceReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockLensBalanceReportToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        Dim dlg As New dlgStoLensBal
+        dlg.Text = "Stock Lens Balance Report"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub CreditNoteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreditNoteToolStripMenuItem.Click
+        DoShowMdi("Credit Note List", Function() New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.CN})
+    End Sub
+
+    Private Sub KnockOffListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnockOffListToolStripMenuItem.Click
+        DoShowMdi("Knock Off List", Function() New frmKnockOffList)
+    End Sub
+
+    Private Sub StatementReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatementReportToolStripMenuItem.Click
+        DoShowMdi("Statement Report", Function() New frmRptStatementReport)
+    End Sub
+
+    Private Sub BalanceReportByTransToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BalanceReportByTransToolStripMenuItem.Click
+        DoShowMdi("Balance Report by Transaction", Function() New frmInvBalReportByTrans)
+    End Sub
+
+    Private Sub mnMainLoyeltyReserveList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyeltyReserveList.Click
+        DoShowMdi("Reserve List", Function() New frmMbRdmPsvList)
+    End Sub
+
+    Private Sub cmsUploadRedeemItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUploadRedeemItem.Click
+        Dim dlg As New dlgMbPutRdmItem
+        dlg.Text = "Upload Redeem Item"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub mnMainLoyeltyRedeemMenuList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyeltyRedeemMenuList.Click
+        DoShowMdi("Redeem Menu List", Function() New frmMbRdmMenuList)
+    End Sub
+
+    Private Sub mnMainLoyeltyMemberList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyeltyMemberList.Click
+        DoShowMdi("Member List", Function() New frmMbInfoList)
+    End Sub
+
+    Private Sub mnMainLoyeltyMemberScanList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyeltyMemberScanList.Click
+        DoShowMdi("Member Scan List", Function() New frmMbMbTrnList)
+    End Sub
+
+    ''' <summary>
+    ''' Sends one message to every member, as Message To All in the member list does: an empty
+    ''' member list is what addresses them all.
+    ''' </summary>
+    Private Sub mnMainLoyaltySendMsg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltySendMsg.Click
+        Dim pDialog As New dlgMbPushMsg
+        If pDialog.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+
+        Dim szMsg As String = pDialog.txtMsg.Text.Trim
+        If szMsg = "" Then Exit Sub
+
+        Dim objMemb As New MemberWebSvc.Service1
+        objMemb.Url = mdConst.mdGetMemberWebSvcURL(objMemb.Url)
+        objMemb.MMMchtSendPushMsg("0.0.0.0", "", "", clsCommon.GetMchtCode(), szMsg)
+    End Sub
+
+    Private Sub mnMainLoyaltyReceiptMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyReceiptMessage.Click
+        Dim dlg As New dlgMbRcpMsg
+        dlg.Text = "Receipt Message"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub CodeUploadListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodeUploadListToolStripMenuItem.Click
+        DoShowMdi("Code Upload List", Function() New frmMbUploadCodeList)
+    End Sub
+
+    Private Sub GSTReturnFormToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GSTReturnFormToolStripMenuItem.Click
+        Dim dlg As New dlgRptGSTReturn
+        dlg.Text = "GOODS AND SERVICES TAX RETURN"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub GSTAuditFileGAFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GSTAuditFileGAFToolStripMenuItem.Click
+        DoShowMdi("GST Audit File (GAF)", Function() New frmAccGAF)
+    End Sub
+
+    Private Sub ExportToAutoCountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToAutoCountToolStripMenuItem.Click
+        DoShowMdi("Export To Auto Count", Function() New frmPostAutoCount)
+    End Sub
+
+    Private Sub ExportToSQLAccountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToSQLAccountToolStripMenuItem.Click
+        DoShowMdi("Export To SQL Account", Function() New frmPostSQLAcc)
+    End Sub
+
+    Private Sub ExpensesListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpensesListingToolStripMenuItem.Click
+        DoShowMdi("Expenses Listing", Function() New frmStoPurchaseInOutTransaction With {._bIsExpenses = True})
+    End Sub
+
+    Private Sub MnMainToolsBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainToolsBackup.Click
+        ' The backup runs as its own process, owned by this window, as the -runbackup start does.
+        clsSQLBackupRestore.DoBackup(Me.Handle.ToString, "")
+    End Sub
+
+    Private Sub MnMainLanguageEnglish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainLanguageEnglish.Click, MnMainLanguageChinese.Click
+        ' The choice is kept where mdSetCulture reads it; forms opened from now on load in it.
+        mdRegistry.mdRegSetString("Language", If(sender Is MnMainLanguageEnglish, "en-US", "zh-CHS"))
+        mdTools.mdSetCulture()
+    End Sub
+
+    Private Sub MnMainToolsManageDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainToolsManageDB.Click
+        Dim dlg As New dlgDBManage
+        dlg.Text = "Manage DB"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub CheckForUpdateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdateToolStripMenuItem.Click, UpdateVersionToolStripMenuItem.Click
+        Dim szCmpCode As String = ""
+        clsCommon.GetCompanyCode(szCmpCode)
+        dlgDBDataSync.CheckUpdateAndInternetConnection(szCmpCode, False)
+    End Sub
+
+    Private Sub ProgramControlToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgramControlToolStripMenuItem.Click
+        Dim dlg As New dlgProgramModule
+        dlg.Text = "Program Control"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub ReindexDatabaseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReindexDatabaseToolStripMenuItem.Click
+        clsCommon.ReindexDatabase()
+    End Sub
+
+    Private Sub PatchTransactionGSTCodeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PatchTransactionGSTCodeToolStripMenuItem.Click
+        Dim dlg As New dlgPatchGSTCode
+        dlg.Text = "Patch Transaction GST Code"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub mnMainNewCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainNewCustomer.Click
+        Dim dlg As New dlgCstInfo
+        dlg.Text = "New Customer"
+        dlg.ShowDialog(Me)
+    End Sub
+
+#End Region
 
 End Class

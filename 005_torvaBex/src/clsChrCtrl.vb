@@ -295,7 +295,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL += " SET @TotalExpenses = IsNull((select SUM(chrtrnAmount) from VChrTrn where MachineName=N'" & szMachineName & "' and (chrtrnType=" & enumChrType.TypeExpenses & " Or chrtrnType=" & enumChrType.TypeBankIn & ") and chrtrnBatch=" & _nBatchNo & "),0)" & vbCrLf '------- AMT FROM Cash Expenses
         szSQL += " select @TotalSales + @TotalOpenCash + @TotalExpenses" & vbCrLf
         mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
-        Return mdDBUtil.mdVal(ds.Tables(1)(0).Item(0))
+        Return mdUtil.mdVal(ds.Tables(1)(0).Item(0))
     End Function
 
     ''' <summary>
@@ -341,7 +341,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         ElseIf nType = enumChrType.TypePendingClose Then
             Sqlcmd &= " set @BatchNo=ISNULL((select max(chrtrnBatch) from TChrTrn),0)+1; " & vbCrLf
             Sqlcmd &= " set @PendingBatchNo=(SELECT TOP 1 chrtrnBatch from VChrTrn where MachineName=@MachineName AND chrtrnType=1 order by chrtrndbid desc); " & vbCrLf
-            Sqlcmd &= " IF @PendingBatchNo is null BEGIN SELECT N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "CannotFindFirstCashierBatchNo", "")) & "' RETURN END " & vbCrLf
+            Sqlcmd &= " IF @PendingBatchNo is null BEGIN SELECT N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CannotFindFirstCashierBatchNo", "")) & "' RETURN END " & vbCrLf
         Else
             ' Other types reuse _nBatchNo, which must already be set by LoadInfo, GetCashierSales
             ' or an earlier SaveOpen. Otherwise it is 0.
@@ -442,7 +442,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         If nType = enumChrType.TypeClose Then
             decNewTrnAmt = -decNewTrnAmt
         Else
-            szErrMsg = mdDBUtil.mdGetLangString("Global", "InternalError", "")
+            szErrMsg = mdTools.mdGetLangString("Global", "InternalError", "")
             Exit Function
         End If
 
@@ -473,28 +473,28 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         ' EOD cannot close over a pending close, so the pending batch must be closed on its own
         ' first.
         If bEOD Then
-            Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "PleaseCloseFirstCashBeforeEOD", "")) & "';  Return; " & vbCrLf
+            Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "PleaseCloseFirstCashBeforeEOD", "")) & "';  Return; " & vbCrLf
         End If
         Sqlcmd &= " set @BatchNo=(select chrtrnBatch from VChrTrn where MachineName=@MachineName and chrtrndbid=@chrtrndbid)  " & vbCrLf
         Sqlcmd &= " Set @trhhdridEnd=(select chrtrnLasttrnhdrid from VChrTrn where MachineName=@MachineName and chrtrndbid=@chrtrndbid) " & vbCrLf
         Sqlcmd &= " set @BatchNoTmp=(select top 1 chrtrnBatch from VChrTrn where MachineName=@MachineName and chrtrnBatch=@BatchNo and (chrtrnType=2) )   " & vbCrLf
         Sqlcmd &= " if(@BatchNoTmp is not null) begin  " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "CashierAlreadyClose", "")) & "' RETURN END " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CashierAlreadyClose", "")) & "' RETURN END " & vbCrLf
         Sqlcmd &= " end else begin; " & vbCrLf
         Sqlcmd &= " set @BatchNo=(select top 1 chrtrnBatch from VChrTrn where MachineName=@MachineName order by chrtrndbid desc)  " & vbCrLf
         Sqlcmd &= " if(@BatchNo is null) begin   " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "CashierNotYetOpen", "")) & "' RETURN END " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CashierNotYetOpen", "")) & "' RETURN END " & vbCrLf
         Sqlcmd &= " else begin   " & vbCrLf
         Sqlcmd &= " set @BatchNoTmp=(select top 1 chrtrnBatch from VChrTrn where MachineName=@MachineName and chrtrnBatch=@BatchNo and (chrtrnType=2) )   " & vbCrLf
         Sqlcmd &= " if(@BatchNoTmp is not null) begin  " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "CashierAlreadyClose", "")) & "' RETURN END " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CashierAlreadyClose", "")) & "' RETURN END " & vbCrLf
         Sqlcmd &= " end; " & vbCrLf
         ' The unfinished-bill check sits inside the no-pending branch, so it only applies when
         ' closing the latest batch for EOD.
         If bEOD Then ' '---  If is EOD Check Bill Verify OR Not
             Sqlcmd &= " set @count=(IsNull((SELECT count(*) from TOdrHdr where odrhdrFinish=0 ),0)); " & vbCrLf
             Sqlcmd &= " if(@count>0) begin  " & vbCrLf
-            Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "BillNotFinish", "")) & "'; RETURN END; " & vbCrLf
+            Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "BillNotFinish", "")) & "'; RETURN END; " & vbCrLf
         End If
         Sqlcmd &= " end; " & vbCrLf
         Sqlcmd &= " begin transaction " & vbCrLf
@@ -652,16 +652,16 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
 
         Sqlcmd &= " SET @count=(SELECT Top 1 chrtrnType FROM TChrTrn order by chrtrndbid desc)"
         Sqlcmd &= " if(@count=" & enumChrType.TypeEOD & ") begin  " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "AlreadyPerformEOD", "")) & "' RETURN END; " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "AlreadyPerformEOD", "")) & "' RETURN END; " & vbCrLf
         Sqlcmd &= " set @BatchNo=(select MAX(chrtrnBatch) from TChrTrn)  " & vbCrLf
         Sqlcmd &= " if(@BatchNo is null) begin   " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "CashierNotYetOpen", "")) & "' RETURN END " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CashierNotYetOpen", "")) & "' RETURN END " & vbCrLf
         Sqlcmd &= " select @countChrOpen=(select COUNT(*) from TChrTrn where chrtrnType=1);  " & vbCrLf
         Sqlcmd &= " select @countChrClose=(select COUNT(*) from TChrTrn where chrtrnType=2);  " & vbCrLf
         ' Compares open and close counts over the whole table. Any unmatched batch blocks EOD and
         ' is listed in a second result set.
         Sqlcmd &= " if(@countChrOpen <> @countChrClose) begin;   " & vbCrLf
-        Sqlcmd &= " SELECT N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "PleaseCloseTheAllCashier", "")) & "'; " & vbCrLf
+        Sqlcmd &= " SELECT N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "PleaseCloseTheAllCashier", "")) & "'; " & vbCrLf
         Sqlcmd &= " SELECT chrtrnCreateTime, chrtrnUserName, MachineName FROM VChrTrn WHERE chrtrnBatch IN (SELECT chrtrnBatch FROM TChrTrn WHERE chrtrnType IN (1,2) GROUP BY chrtrnBatch HAVING COUNT(*)=1); " & vbCrLf
         Sqlcmd &= " RETURN END; " & vbCrLf
         ' The newest cashier row must carry the current highest transaction id. For example, if
@@ -671,11 +671,11 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         Sqlcmd &= " set @chrtrnLasttrnhdrid=(select top 1 chrtrnLasttrnhdrid from VChrTrn  order by chrtrndbid desc);   " & vbCrLf
         Sqlcmd &= " set @count=(IsNull((SELECT count(*) from TOdrHdr where odrhdrFinish=0 ),0)); " & vbCrLf
         Sqlcmd &= " if(@count>0) begin  " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "BillNotFinish", "")) & "'; RETURN END; " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "BillNotFinish", "")) & "'; RETURN END; " & vbCrLf
         Sqlcmd &= " Set @trnhdrid=(ISNULL((select MAX(trnhdrid) from TTrnHdr),0)); " & vbCrLf
         Sqlcmd &= " SET @trnhdrid=@trnhdrid + 1; " & vbCrLf
         Sqlcmd &= " if (@trnhdrid-1)<>@chrtrnLasttrnhdrid BEGIN  " & vbCrLf
-        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdDBUtil.mdGetLangString("Global", "TransactionAfterEODAndNotOpenCashPleaseOpenCashierAgain", "")) & "'; RETURN END; " & vbCrLf
+        Sqlcmd &= " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "TransactionAfterEODAndNotOpenCashPleaseOpenCashierAgain", "")) & "'; RETURN END; " & vbCrLf
         Sqlcmd &= " begin transaction " & vbCrLf
         clsDBExec.SQLGetDocName(Sqlcmd, "@docUserNameid", szUserName, False)
         clsDBExec.SQLGetDocName(Sqlcmd, "@docMachineNameid", clsCommon.GetCashierMachineName(szUserName), False)
@@ -716,12 +716,12 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
                         ' Rows without a machine name are named by user. Otherwise the
                         ' multi-cashier mode decides whether the machine or the user is shown.
                         If dr("MachineName") = "" Then
-                            szErrMsg2 += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "by", "") & dr("chrtrnUserName")
+                            szErrMsg2 += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "by", "") & dr("chrtrnUserName")
                         Else
                             If clsCommon.MultiCashierType() = enumMultiCashierType.MachineName Then
-                                szErrMsg2 += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "OnMachineName", "") & dr("MachineName")
+                                szErrMsg2 += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "OnMachineName", "") & dr("MachineName")
                             Else
-                                szErrMsg2 += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "ByUserName", "") & dr("chrtrnUserName")
+                                szErrMsg2 += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(dr("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "ByUserName", "") & dr("chrtrnUserName")
                             End If
                         End If
                     Next

@@ -1136,7 +1136,7 @@ PrintEnd:
         Dim sErr As String = ""
 
         Try
-            re = clsDBExec.CopyTable(CInt(mdDBUtil.mdVal(szOdrHdrid)), CStr(mdDBUtil.mdVal(decDestTblNo)), szUsrName, decFromTblNo)
+            re = clsDBExec.CopyTable(CInt(mdUtil.mdVal(szOdrHdrid)), CStr(mdUtil.mdVal(decDestTblNo)), szUsrName, decFromTblNo)
             If (re = False) Then
                 clsCommon.LogException("CopyTblItem--CopyTable---Fail-", Nothing)
 
@@ -1816,7 +1816,7 @@ ErrorExit:
 
             szSingleOdrDtlid = nOdrdtlid.Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
             For index = 0 To szSingleOdrDtlid.Count - 1
-                odrDtlid.Add(CInt(mdDBUtil.mdVal(szSingleOdrDtlid(index))))
+                odrDtlid.Add(CInt(mdUtil.mdVal(szSingleOdrDtlid(index))))
             Next
 
             pntHdrid = New List(Of Integer)
@@ -1912,62 +1912,62 @@ quitSub:
             rowOdDtl("odrdtlDesp3") = szPriceProp
             rowOdDtl("odrdtlTakeAway") = bTakeAway
 
-            rowOdDtl("odrdtlQty") = mdDBUtil.mdVal(szQty)
+            rowOdDtl("odrdtlQty") = mdUtil.mdVal(szQty)
 
-            rowOdDtl("odrdtlPrice") = mdDBUtil.mdVal(szPrice)
+            rowOdDtl("odrdtlPrice") = mdUtil.mdVal(szPrice)
 
-            rowOdDtl("odrdtlPropAddAmt") = mdDBUtil.mdVal(odrdtlPropAddAmt)
-            rowOdDtl("odrdtlPropMinusAmt") = mdDBUtil.mdVal(odrdtlPropMinusAmt)
-            rowOdDtl("odrdtlPropMinusPercent") = mdDBUtil.mdVal(odrdtlPropMinusPercent)
-            rowOdDtl("odrdtlLineAmt") = mdDBUtil.mdVal(odrdtlLineAmt)
-            rowOdDtl("odrdtlLineType") = mdDBUtil.mdVal(odrdtlLineType)
-            rowOdDtl("ktnid") = mdDBUtil.mdVal(ktnid)
+            rowOdDtl("odrdtlPropAddAmt") = mdUtil.mdVal(odrdtlPropAddAmt)
+            rowOdDtl("odrdtlPropMinusAmt") = mdUtil.mdVal(odrdtlPropMinusAmt)
+            rowOdDtl("odrdtlPropMinusPercent") = mdUtil.mdVal(odrdtlPropMinusPercent)
+            rowOdDtl("odrdtlLineAmt") = mdUtil.mdVal(odrdtlLineAmt)
+            rowOdDtl("odrdtlLineType") = mdUtil.mdVal(odrdtlLineType)
+            rowOdDtl("ktnid") = mdUtil.mdVal(ktnid)
 
 
             rowOdDtl("odrdtlSSTCode") = odrdtlSSTCode
-            rowOdDtl("odrdtlSSTPercent") = mdDBUtil.mdVal(odrdtlSSTPercent)
+            rowOdDtl("odrdtlSSTPercent") = mdUtil.mdVal(odrdtlSSTPercent)
             rowOdDtl("odrdtlIsSvcChg") = IIf(odrdtlIsSvcChg = "0", False, True)
 
-            rowOdDtl("odrdtlSvcChgAmt") = (mdDBUtil.mdVal(odrdtlLineAmt) / 100 * mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")))
+            rowOdDtl("odrdtlSvcChgAmt") = (mdUtil.mdVal(odrdtlLineAmt) / 100 * mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")))
 
             If (mdConst.gbUseSST = True) Then
 
                 If (mdConst.gbTaxInclusive = True) Then
-                    rowOdDtl("odrdtlSSTAmt") = (mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) / (mdDBUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) + 100) * mdDBUtil.mdVal(rowOdDtl("odrdtlSSTPercent")))
+                    rowOdDtl("odrdtlSSTAmt") = (mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) / (mdUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) + 100) * mdUtil.mdVal(rowOdDtl("odrdtlSSTPercent")))
                 Else
-                    rowOdDtl("odrdtlSSTAmt") = (mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdDBUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) / 100))
+                    rowOdDtl("odrdtlSSTAmt") = (mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) / 100))
 
                 End If
                 If (rowOdDtl("odrdtlIsSvcChg") = True) Then
-                    rowOdDtl("odrdtlSvcChgAmt") = (mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
+                    rowOdDtl("odrdtlSvcChgAmt") = (mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
                 End If
             ElseIf (mdConst.gbUseGST = True) Then
 
                 Dim totalGST As Decimal
 
 
-                totalGST = CDec(mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
+                totalGST = CDec(mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
 
 
                 odrdtlSvcChgAmt = 0
                 odrdtlSSTAmt = 0
                 If (mdConst.gbTaxInclusive = True) Then
-                    odrdtlSvcChgAmt = CDec((CDec(totalGST) * 100) / (100 + mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
-                    odrdtlSSTAmt = CDec(((mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) + totalGST) * mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))) / (100 + mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
+                    odrdtlSvcChgAmt = CDec((CDec(totalGST) * 100) / (100 + mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
+                    odrdtlSSTAmt = CDec(((mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) + totalGST) * mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))) / (100 + mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
                 Else
                     odrdtlSvcChgAmt = totalGST
-                    odrdtlSSTAmt = ((mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) + totalGST) * mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))) / 100
+                    odrdtlSSTAmt = ((mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) + totalGST) * mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))) / 100
                 End If
                 rowOdDtl("odrdtlSvcChgAmt") = odrdtlSvcChgAmt
                 rowOdDtl("odrdtlSSTAmt") = odrdtlSSTAmt
             Else
-                rowOdDtl("odrdtlSSTAmt") = (mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdDBUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) / 100))
+                rowOdDtl("odrdtlSSTAmt") = (mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdUtil.mdVal(rowOdDtl("odrdtlSSTPercent")) / 100))
                 If (rowOdDtl("odrdtlIsSvcChg") = True) Then
-                    rowOdDtl("odrdtlSvcChgAmt") = (mdDBUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdDBUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
+                    rowOdDtl("odrdtlSvcChgAmt") = (mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) * (mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent")) / 100))
 
                 End If
             End If
-            If (mdDBUtil.mdVal(odrdtlLineType) = mdConst.enumTrnDtlLineType.PromotionItem) Then
+            If (mdUtil.mdVal(odrdtlLineType) = mdConst.enumTrnDtlLineType.PromotionItem) Then
             End If
 
             dtTemp.AcceptChanges()
@@ -2539,7 +2539,7 @@ quitSub:
         Else
             Dim dtDateTo As DateTime = CDate(objDateTo)
 
-            cndStr = " trnhdrCreateDate between " & mdSqlComm.mdSQLDateTime(dtDateFrom, True) & " AND " & mdSqlComm.mdSQLDateTime(dtDateTo, True)
+            cndStr = " trnhdrCreateDate between " & mdDBUtil.mdSQLDateTime(dtDateFrom, True) & " AND " & mdDBUtil.mdSQLDateTime(dtDateTo, True)
         End If
 
 
@@ -2684,13 +2684,13 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         dt = New DataTable
 
-        odrNo = mdDBUtil.mdVal(szodrNo)
-        pageNumber = CInt(mdDBUtil.mdVal(szPageNum))
+        odrNo = mdUtil.mdVal(szodrNo)
+        pageNumber = CInt(mdUtil.mdVal(szPageNum))
         If pageNumber = 0 Then
             pageNumber = 1
         End If
         sSql = sqlConditionOrderDetail
-        sSql = String.Format(sSql, CInt(mdDBUtil.mdVal(szKtnid)), pageNumber, odrNo, CInt(mdDBUtil.mdVal(szUp)))
+        sSql = String.Format(sSql, CInt(mdUtil.mdVal(szKtnid)), pageNumber, odrNo, CInt(mdUtil.mdVal(szUp)))
         mdSqlComm.mdSQLFillData(sSql, dt)
         dt.TableName = "KtnOdrDtlTable"
 
@@ -2718,20 +2718,20 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
         mnChrResponse = clsChrCtrl.GetCashierStatus(szUserName)
         If ChrType = enumChrType.TypeOpen Then
             If mnChrResponse = clsChrCtrl.enumChrStatus.StatusOpen Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyOpen", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
             ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusPendingClose Then
                 If (gbAllowChrPendingClose = True) Then
                 Else
-                    Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyOpen", "")
+                    Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
                 End If
 
             End If
         ElseIf ChrType = enumChrType.TypeClose Then
             If mnChrResponse = clsChrCtrl.enumChrStatus.StatusClose Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyClose", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
 
             ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyClose", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
             Else
                 cc = New clsChrCtrl
                 Return CStr(cc.GetCashierSales(szUserName))
@@ -2739,7 +2739,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
         ElseIf ChrType = enumChrType.TypeExpenses Or ChrType = enumChrType.TypeBankIn Or
         ChrType = enumChrType.TypeAdditionalCash Then
             If mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashNotYetOpen", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashNotYetOpen", "")
             End If
         Else
             Return "Error: Invalid Cashier Type"
@@ -2762,19 +2762,19 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
         mnChrResponse = clsChrCtrl.GetCashierStatus(szUserName)
         If ChrType = enumChrType.TypeOpen Then
             If mnChrResponse = clsChrCtrl.enumChrStatus.StatusOpen Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyOpen", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
             ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusPendingClose Then
                 If (gbAllowChrPendingClose = True) Then
                     ChrType = enumChrType.TypePendingClose
                 Else
-                    Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyOpen", "")
+                    Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
                 End If
 
             End If
         ElseIf ChrType = enumChrType.TypeExpenses Or ChrType = enumChrType.TypeBankIn Or
         ChrType = enumChrType.TypeAdditionalCash Then
             If mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
-                Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashNotYetOpen", "")
+                Return "Error: " + mdTools.mdGetLangString("Global", "CashNotYetOpen", "")
 
             End If
         Else
@@ -2811,11 +2811,11 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
         clsChrCtrl.GetCashierStatus(eChrResponse, nCashierClose, szUserName)
         nCashAlreadyClose = eChrResponse
         If nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusClose Then
-            Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyClose", "")
+            Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
 
         ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusEODClose Then
 
-            Return "Error: " + mdDBUtil.mdGetLangString("Global", "CashAlreadyClose", "")
+            Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
         ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusOpen Then
             bMultiClose = True
         End If
@@ -2852,12 +2852,12 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
 
         If clsChrCtrl.GetEODLastTransid(mnLastTransid, nLastNo, bEODClose) = False Then
-            Return "Error: " + mdDBUtil.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
+            Return "Error: " + mdTools.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
 
         End If
 
         If bEODClose = True Then
-            Return "Error: " + mdDBUtil.mdGetLangString("Global", "EODAlreadyClose", "")
+            Return "Error: " + mdTools.mdGetLangString("Global", "EODAlreadyClose", "")
         End If
 
         If nLastNo = -1 Then
@@ -2871,25 +2871,25 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
                 dtBatch = New DataTable
                 mdSqlComm.mdSQLFillData(sSQL, dtBatch)
 
-                strUnClose = mdDBUtil.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
+                strUnClose = mdTools.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
 
                 For Each drBatch In dtBatch.Rows
                     If strUnClose <> "" Then strUnClose = strUnClose & vbCrLf
                     If drBatch("MachineName") = "" Then
-                        strUnClose += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "by", "") & drBatch("chrtrnUserName")
+                        strUnClose += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "by", "") & drBatch("chrtrnUserName")
 
                     ElseIf clsCommon.MultiCashierType = enumMultiCashierType.MachineName Then
-                        strUnClose += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "OnMachineName", "") & drBatch("MachineName")
+                        strUnClose += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "OnMachineName", "") & drBatch("MachineName")
 
                     Else
-                        strUnClose += mdDBUtil.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdDBUtil.mdGetLangString("Global", "ByUserName", "") & drBatch("chrtrnUserName")
+                        strUnClose += mdTools.mdGetLangString("Global", "DateOpenCash", "") & Format(drBatch("chrtrnCreateTime"), gszDateTimeShortFormat) & mdTools.mdGetLangString("Global", "ByUserName", "") & drBatch("chrtrnUserName")
                     End If
                 Next
 
                 Return "Error: " + strUnClose
             End If
 
-            Return "Error: " + mdDBUtil.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
+            Return "Error: " + mdTools.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
 
         End If
 

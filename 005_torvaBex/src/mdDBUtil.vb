@@ -19,6 +19,32 @@ Module mdDBUtil
 
     End Function
 
+    Public Function mdSQLDateTime(ByVal dtDateTime As DateTime, Optional ByVal bTime As Boolean = True) As String
+
+        If bTime = True Then
+            Return "'" & dtDateTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+        Else
+            Return "'" & dtDateTime.ToString("yyyy-MM-dd") & "'"
+        End If
+
+    End Function
+
+    Public Function mdSQLDateMilliTime(ByVal dtDateTime As DateTime) As String
+
+        Return "'" & dtDateTime.ToString("yyyy-MM-dd HH:mm:ss:fff") & "'"
+
+    End Function
+
+    ''' <summary>
+    ''' Counts one more change of szTable in TSyncCtrl, inside the caller's batch, so that the sync
+    ''' sends the table again: to the branch szBchid, or to every branch when it is empty.
+    ''' </summary>
+    Public Sub mdDBUpdateChangeTable(ByRef szSQL As String, ByVal szTable As String, Optional ByVal szBchid As String = "")
+        szSQL &= " UPDATE TSyncCtrl SET syncUpdateid=syncUpdateid+1 WHERE syncTblName=N'" & mdSQLMkStr(szTable) & "'"
+        If szBchid <> "" Then szSQL &= " AND bchid=" & szBchid
+        szSQL &= " " & vbCrLf
+    End Sub
+
     Public Sub mdDBInstStringSet(ByVal szField As String, ByVal Value As Object, _
                  ByRef sqlSet As String, Optional ByVal bTSqlKey As Boolean = False)
 
@@ -86,9 +112,9 @@ Module mdDBUtil
 
 
             Case VariantType.Date       ' date
-                sqlValue = sqlValue & mdSqlComm.mdSQLDateTime(Value)
+                sqlValue = sqlValue & mdSQLDateTime(Value)
                 If sqlSet <> "|" Then
-                    sqlSet = sqlSet & "" & szField & "=" & mdSqlComm.mdSQLDateTime(Value)
+                    sqlSet = sqlSet & "" & szField & "=" & mdSQLDateTime(Value)
                 End If
 
 
@@ -175,9 +201,9 @@ Module mdDBUtil
 
 
             Case VariantType.Date       ' date
-                sqlValue = sqlValue.Append(mdSqlComm.mdSQLDateTime(Value))
+                sqlValue = sqlValue.Append(mdSQLDateTime(Value))
                 If Not sqlSet Is Nothing Then
-                    sqlSet.Append(szField & "=" & mdSqlComm.mdSQLDateTime(Value))
+                    sqlSet.Append(szField & "=" & mdSQLDateTime(Value))
                 End If
 
 
@@ -207,6 +233,7 @@ Module mdDBUtil
 
     End Sub
 
+#If False Then ' mdTools and mdUtil (003) hold these in every program that links this module; callers use theirs.
     Public Function mdDBIsTimeStampEq(ByVal byteA() As Byte, ByVal byteB() As Byte) As Boolean
 
         If byteA Is DBNull.Value And byteB Is DBNull.Value Then
@@ -412,6 +439,7 @@ Module mdDBUtil
         str = value
 
     End Sub
+#End If
 
     Public Function mdConvertDateToLong(ByVal convertdate As Object) As Long
         If Not TypeOf convertdate Is Date Then
@@ -427,6 +455,11 @@ Module mdDBUtil
         Dim datetime As New Date(1970, 1, 1)
         Return CLng((CType(convertdate, Date) - datetime).TotalMilliseconds)
 
+    End Function
+
+    Public Function mdConvertExcelDateToLong(ByVal excelDate As Object) As Long
+        ' Excel keeps a date as its OLE Automation serial number.
+        Return mdConvertDateToLong(Date.FromOADate(CDbl(excelDate)))
     End Function
 
     Public Function mdConvertLongToDate(ByVal timestamp As Long, Optional bToLocalTime As Boolean = False) As Object

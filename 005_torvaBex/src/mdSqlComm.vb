@@ -1,22 +1,6 @@
 Imports System.Data.SqlClient
 
 Module mdSqlComm
-    Public Function mdSQLDateTime(ByVal dtDateTime As DateTime, Optional ByVal bTime As Boolean = True) As String
-
-        If bTime = True Then
-            Return "'" & dtDateTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
-        Else
-            Return "'" & dtDateTime.ToString("yyyy-MM-dd") & "'"
-        End If
-
-    End Function
-
-    Public Function mdSQLDateMilliTime(ByVal dtDateTime As DateTime) As String
-
-        Return "'" & dtDateTime.ToString("yyyy-MM-dd HH:mm:ss:fff") & "'"
-
-    End Function
-
     Private Function mdSQLOpenConnection(ByRef Conn As SqlClient.SqlConnection) As Boolean
 
         '== Conn Open==========

@@ -126,7 +126,7 @@ Namespace MemberWebSvc
             ' first assignment. It must run before the local test below, which reads the address
             ' just set. The endpoint comes from the application settings, so it is changed in
             ' configuration rather than in code.
-            Me.Url = Global.mPosBack.My.MySettings.Default.mPosBack_localhost_Service1
+            Me.Url = My.MySettings.Default.mPosBack_localhost_Service1
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 ' Sends the current Windows credentials to a localhost endpoint. This assignment
                 ' goes through the shadowed property, which sets the explicit flag to true, so the

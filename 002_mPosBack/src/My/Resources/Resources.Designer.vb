@@ -1231,9 +1231,27 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized string.
         '''</summary>
+        Friend ReadOnly Property SQL_FIX_COMPANY() As String
+            Get
+                Return ResourceManager.GetString("SQL_FIX_COMPANY", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
         Friend ReadOnly Property SQL_GetChrLastTransID() As String
             Get
                 Return ResourceManager.GetString("SQL_GetChrLastTransID", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_INDEXING() As String
+            Get
+                Return ResourceManager.GetString("SQL_INDEXING", resourceCulture)
             End Get
         End Property
 
@@ -1330,6 +1348,15 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized string.
         '''</summary>
+        Friend ReadOnly Property SQL_SYNC_COMMON() As String
+            Get
+                Return ResourceManager.GetString("SQL_SYNC_COMMON", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
         Friend ReadOnly Property SQL_SYNC_CTRL() As String
             Get
                 Return ResourceManager.GetString("SQL_SYNC_CTRL", resourceCulture)
@@ -1342,6 +1369,15 @@ Namespace My.Resources
         Friend ReadOnly Property SQL_TimeAttLog() As String
             Get
                 Return ResourceManager.GetString("SQL_TimeAttLog", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_TRIGGERS() As String
+            Get
+                Return ResourceManager.GetString("SQL_TRIGGERS", resourceCulture)
             End Get
         End Property
 
@@ -2005,6 +2041,150 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized string.
         '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_73() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_73", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_74() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_74", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_75() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_75", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_76() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_76", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_77() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_77", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_78() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_78", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_79() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_79", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_80() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_80", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_81() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_81", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_82() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_82", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_83() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_83", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_84() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_84", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_85() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_85", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_86() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_86", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_87() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_87", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property SQL_UPDATE_C2B() As String
+            Get
+                Return ResourceManager.GetString("SQL_UPDATE_C2B", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
         Friend ReadOnly Property SQL_UPDATE_REQ() As String
             Get
                 Return ResourceManager.GetString("SQL_UPDATE_REQ", resourceCulture)
@@ -2221,6 +2401,15 @@ Namespace My.Resources
             Get
                 Dim obj As Object = ResourceManager.GetObject("wait_transparent", resourceCulture)
                 Return CType(obj, System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property XML_RPT_PARADIGM_MALL() As String
+            Get
+                Return ResourceManager.GetString("XML_RPT_PARADIGM_MALL", resourceCulture)
             End Get
         End Property
     End Module

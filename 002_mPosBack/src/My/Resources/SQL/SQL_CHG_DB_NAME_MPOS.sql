@@ -1,0 +1,1 @@
+-- SQL_CHG_DB_NAME_MPOS: not used by the code

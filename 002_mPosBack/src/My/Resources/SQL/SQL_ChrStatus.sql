@@ -1,0 +1,1 @@
+-- SQL_ChrStatus: not used by the code

@@ -1,0 +1,1 @@
+-- SQL_FIX_COMPANY: nothing to do after the base schema

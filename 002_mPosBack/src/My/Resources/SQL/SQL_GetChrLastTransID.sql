@@ -1,0 +1,1 @@
+-- SQL_GetChrLastTransID: not used by the code

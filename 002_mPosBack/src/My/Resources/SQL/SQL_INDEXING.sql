@@ -1,0 +1,1 @@
+-- SQL_INDEXING: nothing to do after the base schema

@@ -1,0 +1,1 @@
+-- SQL_IsChrStatusClosed: not used by the code

@@ -1,0 +1,1 @@
+-- SQL_KtnTrnHdr: not used by the code

@@ -1,0 +1,1 @@
+-- SQL_RestoreDB2008: not used by the code

@@ -1,0 +1,1 @@
+-- SQL_RestoreDB_old: not used by the code

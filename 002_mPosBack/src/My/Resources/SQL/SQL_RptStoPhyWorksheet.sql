@@ -1,0 +1,1 @@
+-- SQL_RptStoPhyWorksheet: not used by the code

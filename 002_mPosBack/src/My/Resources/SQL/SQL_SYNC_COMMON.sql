@@ -1,0 +1,1 @@
+-- SQL_SYNC_COMMON: nothing to do after the base schema

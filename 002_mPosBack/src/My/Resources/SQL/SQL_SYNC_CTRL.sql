@@ -1,0 +1,1 @@
+-- SQL_SYNC_CTRL: nothing to do after the base schema

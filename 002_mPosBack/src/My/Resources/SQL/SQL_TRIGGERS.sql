@@ -1,0 +1,1 @@
+-- SQL_TRIGGERS: nothing to do after the base schema

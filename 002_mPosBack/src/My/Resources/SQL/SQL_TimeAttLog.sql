@@ -1,0 +1,1 @@
+-- SQL_TimeAttLog: not used by the code

@@ -1,0 +1,22 @@
+-- SQL_UPDATE_02: the rows a first start, the login and the jobs read
+IF NOT EXISTS(SELECT * FROM TCommon) BEGIN
+DECLARE @i int
+SET @i=1
+WHILE @i<=250 BEGIN
+INSERT INTO TCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) VALUES(@i,0,0,0,0,N'',0)
+SET @i=@i+1
+END
+UPDATE TCommon SET comInt32=1 WHERE comid=177
+UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid=4
+END
+IF NOT EXISTS(SELECT * FROM TCompany) INSERT INTO TCompany(cmpid,cmpName,cmpBchName,cmpFullAddr,cmpActComName,cmpMchtId,cmpEOrderMchtCode,cmpRegNo,cmpGSTNo,cmpSSTNo,bchid) VALUES(1,N'My Company',N'',N'',N'',N'',N'',N'',N'',N'',0)
+IF NOT EXISTS(SELECT * FROM TUser) INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrMegnaticCard,usrCardNumber,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,usrCommLevel,usrPrinterName,bchid) VALUES(1,N'admin',N'Administrator',N'H8JHKBL7',N'',N'',1,-1,-1,-1,-1,0,N'',0)
+IF NOT EXISTS(SELECT * FROM TPymType) INSERT INTO TPymType(pymtypeid,pymtypeName,pymtypeIndex,pymtypeActive,pymtypeCash,pymtypeOpenDrw,pymtypeGovTax,pymtypeSvcTax,pymtypeAllowMultipym,pymtypeInternalUse,pymtypeIsSystemCtrl,pymtypeSignBill,pymtypeShowCardName,pymtypeExpenses,pymtypeValue,pymtypeExFee,pymtypeAccCode,pymtypeOthersText,pymtypeCardPrefixNo,pymtypeSyncFlag,cmpid,bchid) VALUES
+(1,N'Cash',1,1,1,1,1,1,1,0,1,0,0,0,0,0,N'',N'',N'',0,1,0),
+(2,N'Credit Card',2,1,0,0,1,1,1,0,0,0,1,0,0,0,N'',N'',N'',0,1,0),
+(9,N'Mix',9,1,0,1,1,1,0,1,1,0,0,0,0,0,N'',N'',N'',0,1,0),
+(18,N'Deposit',18,1,0,0,1,1,1,1,1,0,0,0,0,0,N'',N'',N'',0,1,0),
+(19,N'Invoice',19,1,0,0,1,1,0,1,1,0,0,0,0,0,N'',N'',N'',0,1,0),
+(20,N'Member Card',20,1,0,0,1,1,1,1,1,0,0,0,0,0,N'',N'',N'',0,1,0)
+IF NOT EXISTS(SELECT * FROM TDocName) INSERT INTO TDocName(docnameid,docName,bchid) VALUES(1,N'',0)
+IF NOT EXISTS(SELECT * FROM TUnit) INSERT INTO TUnit(unitID,unitName,unitIndex,bchid) VALUES(1,N'Unit',1,0)

@@ -1,0 +1,1 @@
+-- SQL_UPDATE_07: nothing to do after the base schema

@@ -1,0 +1,1 @@
+-- SQL_UPDATE_10: nothing to do after the base schema

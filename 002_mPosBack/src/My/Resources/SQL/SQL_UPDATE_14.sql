@@ -1,0 +1,1 @@
+-- SQL_UPDATE_14: nothing to do after the base schema

@@ -1,0 +1,1 @@
+-- SQL_UPDATE_27: nothing to do after the base schema

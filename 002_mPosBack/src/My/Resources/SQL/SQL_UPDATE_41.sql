@@ -1,0 +1,1 @@
+-- SQL_UPDATE_41: nothing to do after the base schema

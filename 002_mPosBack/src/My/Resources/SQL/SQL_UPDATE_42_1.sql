@@ -1,0 +1,1 @@
+-- SQL_UPDATE_42_1: nothing to do after the base schema

@@ -1,0 +1,1 @@
+-- SQL_UPDATE_42_4: nothing to do after the base schema

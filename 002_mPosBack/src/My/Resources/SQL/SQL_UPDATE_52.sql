@@ -1,0 +1,1 @@
+-- SQL_UPDATE_52: nothing to do after the base schema

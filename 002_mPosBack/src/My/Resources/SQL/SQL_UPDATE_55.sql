@@ -1,0 +1,1 @@
+-- SQL_UPDATE_55: nothing to do after the base schema

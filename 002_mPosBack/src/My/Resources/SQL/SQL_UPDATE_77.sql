@@ -1,0 +1,1 @@
+-- SQL_UPDATE_77: nothing to do after the base schema

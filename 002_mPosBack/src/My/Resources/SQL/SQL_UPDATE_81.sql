@@ -1,0 +1,1 @@
+-- SQL_UPDATE_81: nothing to do after the base schema

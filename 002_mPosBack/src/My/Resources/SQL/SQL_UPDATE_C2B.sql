@@ -1,0 +1,1 @@
+-- SQL_UPDATE_C2B: nothing to do after the base schema
