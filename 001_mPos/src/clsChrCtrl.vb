@@ -36,6 +36,7 @@ Public Class clsChrCtrl
         ChrNotInit = 0
         ChrNotOpen = 1
         ChrAlreadyOpen = 2
+        ChrPendingClose = 3
     End Enum
 #End Region
 
@@ -193,7 +194,6 @@ DROP TABLE #temptable;
         Dim szSQL As String = String.Format(SQL_ChrStatus, mdDBUtil.mdSQLMkStr(clsCommon.GetCashierMachineName(szUserName)))
 
         mdSqlComm.mdSQLFillData(szSQL, odtTrn)
-        ' LastType 3 has no enumChrStatus member and is returned as the raw value.
         Return odtTrn(0).Item("LastType")
 
     End Function

@@ -489,7 +489,7 @@ Public Class clsCustPoint_C2B
         Dim decAmt As Decimal = 0
         Dim dt As New DataTable
         ' Lines of type TOL are left out of the total, and only the current branch is read.
-        szSql = " Select SUM(trndtlLineAmt) FROM TTrnDtl WHERE trnhdrid=" & nTrnhdrid & " and bchid=" & gnBchid & " AND trndtlLineType<>" & enuTrnDtlType.TOL
+        szSql = " Select SUM(trndtlLineAmt) FROM TTrnDtl WHERE trnhdrid=" & nTrnhdrid & " and bchid=" & gnBchid & " AND trndtlLineType<>" & enumTrnDtlType.TOL
         mdSQLFillData(szSql, dt, Nothing)
         If dt.Rows.Count > 0 Then
             decAmt = mdVal(dt.Rows(0)(0))

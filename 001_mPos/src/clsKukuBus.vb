@@ -33,7 +33,7 @@ Public Class clsTopic
         wsql.Timeout = 60000
         wsql.Url = mdGetHQWebSvcURL("")
         Try
-            bOK = wsql.SQLFillData("0", szCompanyCode, szSQL, WebSvcHQ.enumSQLType.TypeCommand, Nothing, Nothing, szErrMsg)
+            bOK = wsql.SQLFillData("0", szCompanyCode, szSQL, WebSvcHQ.enumSQLType.TestConnection, Nothing, Nothing, szErrMsg)
 
             ' An error text from the service wins over the returned flag, so the call is reported
             ' as failed even if bOK came back True.

@@ -25,8 +25,11 @@ Public Class clsPrintDevRpt
         cRptDesigner.Run(ds)
 
     End Sub
+    ''' <summary>
+    ''' Called without bPreview (002 clsAxis's daily closing report), the report opens in a preview.
+    ''' </summary>
     Public Sub DevReportPrint(ByVal fParent As Object, ByVal ds As DataSet, ByVal RptType As clsXmlSto.enumXmlStoType, _
-                            ByVal bPreview As Boolean, Optional ByVal bShowDialog As Boolean = True, Optional ByVal szPrinterName As String = "")
+                            Optional ByVal bPreview As Boolean = True, Optional ByVal bShowDialog As Boolean = True, Optional ByVal szPrinterName As String = "")
         Dim cRptDesigner As New clsRptDesigner(fParent, RptType, 0)
         If Not cRptDesigner.SelectReportid(dlgRptSelect.enumAction.Print) Then Exit Sub
 

@@ -578,8 +578,8 @@ cleanup:
                         Next
 
 
-                        szSQL &= " Update " & szSQLDBName & "..TCommon set comDateTime=GetDate() where comid=" & enumComItem.MasterDBRefreshDateTime & vbCrLf
-                        szSQL &= " Update " & szSQLDBName & "..TCommon set comInt32=comInt32+1 where comid=" & enumComItem.MasterDBRevision & vbCrLf
+                        szSQL &= " Update " & szSQLDBName & "..TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+                        szSQL &= " Update " & szSQLDBName & "..TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
                         szSQL &= " COMMIT TRANSACTION" & vbCrLf
 
@@ -661,7 +661,7 @@ cleanup:
 
         szRawAddr = "http://{0}:56980/upload.aspx"
 
-        If clsKeyCode.GetCode() = "pKhG54" Then
+        If clsKeyCode.GetKeyCode() = "pKhG54" Then
             szServer = "upload.example"
         Else
             szServer = mdRegGetLocalMachineString("CloudServer", "cloud.example")
@@ -811,7 +811,7 @@ cleanup:
                     Else
 
                         'update Force to cannot usecommand button
-                        Dim szUpdate As String = " UPDATE TCommon SET comInt32=1 WHERE comid=" & enumComItem.ShowUpdateReminder
+                        Dim szUpdate As String = " UPDATE TCommon SET comInt32=1 WHERE comid=" & enumComID.ShowUpdateReminder
                         mdDBExecString(szUpdate)
 
                         _szError = "Version Not Match! Please Use Lastest Program."

@@ -97,7 +97,7 @@ Public Class ctrlBtnAry
     ''' </summary>
     Private Sub LoadImage(ByVal bt As Button, ByVal nType As Integer)
 
-        Dim szImagePath As String = clsShare.GetCommonAppDataPath()
+        Dim szImagePath As String = clsMbCom.GetCommonAppDataPath()
         Dim szType As String
         Dim bFound As Boolean = False
 
@@ -287,6 +287,23 @@ Public Class ctrlBtnAry
             Next
         End With
 
+    End Sub
+
+    ''' <summary>
+    ''' Puts a button on pnlItm for each listed item that has none yet and lays them all out with
+    ''' ResizeBtn. A click calls the parent form's MnCatClick for a category and MnItmClick for any
+    ''' other button, with the button as sender.
+    ''' </summary>
+    Public Sub ArrangeBtn()
+        For Each cBtItm As clsBtItm In _cParentBtItm._lstBtItm
+            If cBtItm._btBtn IsNot Nothing Then Continue For
+            cBtItm._btBtn = New Button
+            cBtItm._btBtn.BackgroundImage = cBtItm._imgButton
+            Dim szHandler As String = If(cBtItm._nType = enumBtnType.Cat, "MnCatClick", "MnItmClick")
+            AddHandler cBtItm._btBtn.Click, Sub(s, e) CallByName(_objParent, szHandler, CallType.Method, s, e)
+            pnlItm.Controls.Add(cBtItm._btBtn)
+        Next
+        ResizeBtn()
     End Sub
 
     Public Sub LoadPropBtn(ByVal sender As Button, ByVal btCatUp As Button, ByVal nItmId As Integer, ByVal nCatId As Integer)

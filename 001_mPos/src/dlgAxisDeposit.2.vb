@@ -3,6 +3,7 @@ Partial Public Class dlgAxisDeposit
 
     Private _dtList As DataTable
     Public _nTrnhdrid As Integer
+    Public _dtTrnHdr As DataTable
     Private _nVoidtrnhdrId As Integer
     Private _bLVDirtyRow As Integer
 

@@ -42,14 +42,14 @@ Partial Public Class dlgAxisDeposit
 
                 ' The header row must exist for trnhdrid. Every later dt(0) access reads it.
                 _decRoundAmt = dt(0)("trnhdrRoundAmt")
-                If gcVFD IsNot Nothing Then
+                If _gcVFD IsNot Nothing Then
                     ' The display line is right-aligned to 20 characters. For example, "Total:
                     ' 12.50" is 14 characters and gets 6 leading spaces. Longer text is left as
                     ' is.
                     Dim nTotal As Integer = 20
                     Dim sGTtotal As String = "Total:   " & _decRoundAmt.ToString(gszCurrencyFormat)
-                    gcVFD.MsgLine1 = sGTtotal.PadLeft(nTotal, " "c)
-                    gcVFD.MsgLine2 = ""
+                    _gcVFD.MsgLine1 = sGTtotal.PadLeft(nTotal, " "c)
+                    _gcVFD.MsgLine2 = ""
                 End If
 
                 _decGrossAmt = dt(0)("trnhdrRoundAmt")

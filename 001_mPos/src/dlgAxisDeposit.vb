@@ -185,7 +185,7 @@ Partial Public Class dlgAxisDeposit
         If gbMustOpenCash = True Then
             Dim nStatus As Integer
             nStatus = CInt(clsChrCtrl.GetCashierStatus(""))
-            If nStatus = enumCashOpenStatus.NEW_DAY Or nStatus = enumCashOpenStatus.CASH_CLOSED Then
+            If nStatus = clsChrCtrl.enumChrStatus.ChrNotInit Or nStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Then
                 dlgMsgBox.ShowMsg(Me, "Cash not yet open.", MsgBoxStyle.OkOnly)
                 Return blnOK
             End If

@@ -89,13 +89,13 @@ Public Class dlgChrOpen
         ' Only open and pending-close types check the current cashier status; other types save
         ' directly.
         If _nType = enumChrType.TypeOpen OrElse _nType = enumChrType.TypePendingClose Then
-            Dim nPrevCashierStatus As clsChrCtrl.enumCashierStatus = clsChrCtrl.GetCashierStatus("")
+            Dim nPrevCashierStatus As clsChrCtrl.enumChrStatus = clsChrCtrl.GetCashierStatus("")
             Dim nChrType As mdConst.enumChrType = _nType
 
-            If nPrevCashierStatus = clsChrCtrl.enumCashierStatus.Status_Close Then
+            If nPrevCashierStatus = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashAlreadyOpen", ""), MsgBoxStyle.Information)
                 Return bRes
-            ElseIf nPrevCashierStatus = clsChrCtrl.enumCashierStatus.Status_PendingClose Then
+            ElseIf nPrevCashierStatus = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                 ' When pending close is allowed, _nType itself is switched, so the opening is
                 ' saved as pending close and stays so on any retry.
                 If mdConst.gbAllowChrPendingClose = True Then

@@ -516,9 +516,9 @@ Public Class dlgOrder_RptTransList
 
         '---------------check cashier open---------------
         If gbMustOpenCash Then
-            Dim CashSts As enumCashierSts
+            Dim CashSts As clsChrCtrl.enumChrStatus
             CashSts = clsChrCtrl.GetCashierStatus("")
-            If CashSts = enumCashierSts.CashierSts_Close Or CashSts = enumCashierSts.CashierSts_NoAuth Then
+            If CashSts = clsChrCtrl.enumChrStatus.ChrNotOpen Or CashSts = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 Call dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "CashNotYetOpen", ""), vbOKOnly)
                 Exit Sub
             End If
@@ -931,9 +931,9 @@ Public Class dlgOrder_RptTransList
 
         '---------------check cashier open---------------
         If gbMustOpenCash Then
-            Dim CashSts As enumCashierSts
+            Dim CashSts As clsChrCtrl.enumChrStatus
             CashSts = clsChrCtrl.GetCashierStatus("")
-            If CashSts = enumCashierSts.CashierSts_Close Or CashSts = enumCashierSts.CashierSts_NoAuth Then
+            If CashSts = clsChrCtrl.enumChrStatus.ChrNotOpen Or CashSts = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 Call dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "CashNotYetOpen", ""), vbOKOnly)
                 Exit Sub
             End If

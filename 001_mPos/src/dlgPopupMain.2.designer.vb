@@ -1,6 +1,8 @@
 Partial Class dlgPopupMain
     Inherits System.Windows.Forms.Form
 
+    Private components As System.ComponentModel.IContainer
+
     Friend WithEvents btJoinTbl As CButtonLib.CButton
     Friend WithEvents btMoveTbl As CButtonLib.CButton
     Friend WithEvents btCashOpen As CButtonLib.CButton

@@ -148,17 +148,17 @@ Partial Public Class dlgPopupMain
         clsChrCtrl.GetCashierStatus(ChrSts, iCashier, "")
 
         Select Case ChrSts
-            Case clsChrCtrl.enumChrStatus.CHRSts_Close
+            Case clsChrCtrl.enumChrStatus.ChrNotOpen
                 dlgMsgBox.ShowMsg(fParent, mdGetLangString("Global", "CashAlreadyClose", ""), MsgBoxStyle.Information)
 
-            Case clsChrCtrl.enumChrStatus.CHRSts_Holiday
+            Case clsChrCtrl.enumChrStatus.ChrNotInit
                 dlgMsgBox.ShowMsg(fParent, mdGetLangString("Global", "CashAlreadyClose", ""), MsgBoxStyle.Information)
 
             Case Else
                 ' An open cashier cannot be closed as part of the end-of-day close. Outside the
                 ' end-of-day close it is closed in multi-cashier mode. Any other status is closed
                 ' with bMultiCashier False.
-                If ChrSts = clsChrCtrl.enumChrStatus.CHRSts_Open Then
+                If ChrSts = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
                     If bEOD = True Then
                         dlgMsgBox.ShowMsg(fParent, mdGetLangString("Global", "PleaseCloseFirstCashier", ""), MsgBoxStyle.Information)
                         Exit Function

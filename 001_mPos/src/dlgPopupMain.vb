@@ -280,17 +280,17 @@ Partial Public Class dlgPopupMain
 
         If Not clsPkgCtrl.ChkPkg(Me, enumSubPkg.FnbOpenAndCloseCashAndEOD, True) Then Exit Sub
 
-        Dim lChrSts As enumChrStatus = clsChrCtrl.GetCashierStatus("")
+        Dim lChrSts As clsChrCtrl.enumChrStatus = clsChrCtrl.GetCashierStatus("")
         Dim n As enumChrType = enumChrType.TypeOpen
 
         ' Only an already opened cashier is refused outright. Pending close is refused unless
         ' reopening is allowed, and every other status opens a new cashier.
-        If lChrSts = enumChrStatus.CashierStatusOpened Then
+        If lChrSts = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
             'Error: kaunter telah pun dibuka
             dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashAlreadyOpen", ""), MsgBoxStyle.Information)
             Exit Sub
         Else
-            If lChrSts = enumChrStatus.CashierStatusPendingClose Then
+            If lChrSts = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                 If gbAllowChrPendingClose Then
                     'Chose to reopen pending close chr
                     n = enumChrType.TypePendingClose
@@ -325,11 +325,11 @@ Partial Public Class dlgPopupMain
 
         If Not clsPkgCtrl.ChkPkg(Me, enumSubPkg.FnbCashierExpensesSkimControl, True) Then Exit Sub
 
-        Dim lChrSts As enumChrStatus = clsChrCtrl.GetCashierStatus("")
+        Dim lChrSts As clsChrCtrl.enumChrStatus = clsChrCtrl.GetCashierStatus("")
 
         ' Entries need a cashier that has been opened and not fully closed, so a pending-close
         ' cashier still accepts them.
-        If lChrSts = enumChrStatus.CashierStatusNotYetOpen OrElse lChrSts = enumChrStatus.CashierStatusClosed Then
+        If lChrSts = clsChrCtrl.enumChrStatus.ChrNotInit OrElse lChrSts = clsChrCtrl.enumChrStatus.ChrNotOpen Then
             'Error: kaunter belum dibuka
             dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashNotYetOpen", ""), MsgBoxStyle.Information)
             Exit Sub

@@ -369,8 +369,8 @@ Public Class frmEOrder_AutoSend
 
         ' Both queries run as one batch: Tables(0) holds the tax row and Tables(1) the service
         ' charge row. If a row is missing, its globals keep their current values.
-        szSqlquery = szSqlquery & " Select comFloat, comString  from TCommon where comid=" & enumComCode.GSTTax & "; "
-        szSqlquery = szSqlquery & " Select comFloat, comString  from TCommon where comid=" & enumComCode.SvcChgFee & "; "
+        szSqlquery = szSqlquery & " Select comFloat, comString  from TCommon where comid=" & enumComID.GSTTax & "; "
+        szSqlquery = szSqlquery & " Select comFloat, comString  from TCommon where comid=" & enumComID.SvcChgFee & "; "
 
         Call mdSQLFillData(szSqlquery, dsTmp)
 

@@ -12,6 +12,26 @@ Imports System.Threading
 Partial Public Class frmKtnMain
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Fills the panel arrays in grid order, reads this station's kitchen and display flags before
+    ''' the columns are built (InitListItem reads the flags), then shows the first open orders as
+    ''' Next does. With no kitchen for this station the panels stay empty until one is picked.
+    ''' </summary>
+    Private Sub frmKtnMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        _dgLV = New DataGridView() {dgLV1, dgLV2, dgLV3, dgLV4, dgLV5, dgLV6}
+        _lbTbl = New Label() {lbTbl1, lbTbl2, lbTbl3, lbTbl4, lbTbl5, lbTbl6}
+
+        Dim bHasKtn As Boolean = InitKtn()
+
+        For nIndex As Integer = 0 To _dgLV.Length - 1
+            lcdtList(nIndex) = New DataTable
+            Call InitListStyle(_dgLV(nIndex))
+            Call InitListItem(lcdtList(nIndex), _dgLV(nIndex))
+        Next
+
+        If bHasKtn Then Call btNext_ClickButtonArea(btNext, Nothing)
+    End Sub
+
     Private Sub tmRefresh_Tick(sender As Object, e As EventArgs) Handles tmRefresh.Tick
 
     End Sub

@@ -370,6 +370,15 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
 
     End Sub
 
+    ''' <summary>
+    ''' Shows on the panel's Refresh button, in red, that its grid no longer matches the database;
+    ''' False restores the normal colour.
+    ''' </summary>
+    Private Sub DoRefreshBtn(ByVal nIndex As Integer, ByVal bRefresh As Boolean)
+        Dim ctl() As Control = Me.Controls.Find("btRefresh" & (nIndex + 1), True)
+        If ctl.Length > 0 Then ctl(0).ForeColor = If(bRefresh, Color.Red, Color.Black)
+    End Sub
+
     Private Sub btTblSel_ClickButtonArea(ByVal Sender As Object, ByVal e As MouseEventArgs) Handles _
     btTblSel3.ClickButtonArea, _
     btTblSel2.ClickButtonArea, _

@@ -496,7 +496,7 @@ Partial Public Class frmMainRetail
         If gbMustOpenCash Then
             Dim nRegStatus As Integer = clsChrCtrl.GetCashierStatus("")
             ' Only Closed or NotFound blocks payment, and only when gbMustOpenCash is set.
-            If nRegStatus = enumCashRegisterStatus.Closed Or nRegStatus = enumCashRegisterStatus.NotFound Then
+            If nRegStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Or nRegStatus = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashNotYetOpen", ""), MsgBoxStyle.OkOnly)
                 Return
             End If

@@ -237,13 +237,13 @@ Partial Public Class frmMainRetail
         ' filter uses the server clock.
         Dim szSQL As String = " Select * from VPmtSchdDtl  where pmtschdhdrActive=1 and pmtschdhdrDateFrom<Getdate() ;"
 
-        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComCode.RetailShowTotalItem) & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComCode.RetailShowCustDlg) & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComCode.ItmMasItmPriceType) & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComID.RetailShowTotalItem) & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComID.RetailShowCustDlg) & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComID.ItmMasItmPriceType) & "; "
         szSQL &= " Select comString  from TSyncCommon where bchid=" & CStr(gnBchid) & " and comid=" & CStr(enumSyncCommon.RetailMenuButton) & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComCode.NegativeTotalAmt) & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComID.NegativeTotalAmt) & "; "
         szSQL &= " Select gstaccid,gstaccCode,gstaccPercent from TGSTAcc where gstaccIsPurchaseCode=0 and bchid=" & gnBchid & " order by gstaccCode; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComCode.SetRetailTrnDetailDispFormat) & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & CStr(enumComID.SetRetailTrnDetailDispFormat) & "; "
         szSQL &= " Select COUNT(*) from TDscntRef ; "
         'New GST Changes
         szSQL &= " Select sstaccid,sstaccCode,sstaccPercent from TSSTAcc where sstaccActive=1 and bchid=" & gnBchid & " order by sstaccPercent ; "
@@ -315,10 +315,10 @@ Partial Public Class frmMainRetail
                 Dim nChrStatus As Integer = CInt(clsChrCtrl.GetCashierStatus(""))
                 Dim nType As enumChrType = enumChrType.TypeOpen
 
-                If nChrStatus = enumChrStatus.Open Then
+                If nChrStatus = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
                     dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashAlreadyOpen", ""), vbInformation)
                     Exit Sub
-                ElseIf nChrStatus = enumChrStatus.PendingClose Then
+                ElseIf nChrStatus = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                     If gbAllowChrPendingClose = True Then
                         nType = enumChrType.TypePendingClose
                     Else
@@ -343,7 +343,7 @@ Partial Public Class frmMainRetail
                 Dim nChrStatus As Integer = CInt(clsChrCtrl.GetCashierStatus(""))
 
                 ' Bank-in, expenses and additional cash need an open cashier.
-                If nChrStatus = enumChrStatus.Close Then
+                If nChrStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Then
                     dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "CashNotYetOpen", ""), vbInformation)
                     Exit Sub
                 End If

@@ -139,5 +139,62 @@ Partial Public Class frmMainRetail
     End Class
 #End Region
 
+    ''' <summary>
+    ''' Adds a free-text line: name, price and tax flags come from dlgOrder_PropAdd. Needs the
+    ''' open-item right.
+    ''' </summary>
+    Public Sub DoOpenItem()
+        If (glUsrLevel2 And enumUsrLevel2.LevelCanDoOpenItem) = 0 Then
+            dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoPermission", ""), MsgBoxStyle.OkOnly)
+            Exit Sub
+        End If
+
+        Dim f As New dlgOrder_PropAdd
+        f.lbProp.Text = "Name"
+        f._FormType = dlgOrder_PropAdd.enumFormType.TypeOpenItem
+        If f.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Dim dr As DataRow = _dtOdrDtl.NewRow
+        dr("odrdtlDesp1") = f._szProp
+        dr("odrdtlDesp2") = ""
+        dr("odrdtlDesp3") = ""
+        dr("odrdtlDisp") = GenDisp(dr("odrdtlDesp1"), dr("odrdtlDesp2"), dr("odrdtlDesp3"))
+        dr("odrdtlQty") = 1
+        dr("odrdtlUnitName") = ""
+        dr("odrdtlUomRate") = 1
+        dr("odrdtlPrice") = f._decPrice
+        dr("odrdtlTakeAway") = False
+        dr("TakeAway") = ""
+        dr("Barcode") = ""
+        dr("odrdtlRdmPhoneNumber") = ""
+        dr("odrdtlCreateUser") = glUsrName
+        dr("odrdtlCmbParent") = False
+        dr("odrdtlKtnTime") = DBNull.Value
+        dr("odrdtlCreateTime") = DBNull.Value
+        For Each szCol As String In New String() {"odrdtlcatMaxPrice", "stoitmid", "catitmid", "itmtypeid", "itmgrpid", "odrdtlBillNo", "odrdtlSpCat", _
+            "odrdtlid", "odrdtlQtyPaid", "pnthdrid", "pntdtlIndex", "odrdtlIndex", "odrdtlRowVer64", "ktnid", "mnitmid", "odrdtlKtnEnd", _
+            "odrdtlKtnPrepared", "odrdtlCreateUserDocid", "odrdtlPropAddAmt", "odrdtlPropMinusAmt", "odrdtlPropMinusPercent", "odrdtlCmbGp", _
+            "odrdtlRdmPoint", "odrdtlRdmMbinfid", "odrdtlRdmPsvid", "odrdtlDuration", "odrdtlSSTAmt", "odrdtlSvcChgPercent", "odrdtlSvcChgAmt", _
+            "odrdtlSvcTaxPercent", "odrdtlSvcTaxAmt"}
+            dr(szCol) = 0
+        Next
+        dr("odrdtlLineType") = enumTrnDtlLineType.LineOpenItem
+        dr("odrdtlIsSvcChg") = If(f._bSvcChg, 1, 0)
+        dr("odrdtlIsGovTax") = If(f._bGovTax, 1, 0)
+        ' With SST or GST the dialog's tax code and percent apply; otherwise a taxed item takes
+        ' gdecTaxFee.
+        If gbUseSST Or gbUseGST Then
+            dr("odrdtlSSTCode") = f._szGSTCode
+            dr("odrdtlSSTPercent") = f._decGSTPercent
+        Else
+            dr("odrdtlSSTCode") = ""
+            dr("odrdtlSSTPercent") = If(f._bGovTax, gdecTaxFee, Decimal.Zero)
+        End If
+        _dtOdrDtl.Rows.Add(dr)
+        LVRefresh()
+
+        SetCustDisp(1, f._szProp, ContentAlignment.TopLeft)
+        SetCustDisp(2, "1x " & f._decPrice.ToString("#,##0.00;-#,##0.00"), ContentAlignment.TopRight)
+    End Sub
 
 End Class

@@ -518,4 +518,14 @@ Partial Public Class frmMainRetail
         Return False
     End Function
 
+    ''' <summary>
+    ''' Eyewear sales are saved by the same split-cash save; the deposit bill they settle is linked
+    ''' through trnhdrDpstRefid on dtTrnHdr, which SplitCashNew writes and checks.
+    ''' </summary>
+    Private Function AxisSplitCash(ByRef dtOdrHdr As DataTable, ByRef dtOdrDtl As DataTable, ByRef dtOdrDtlRowVer As DataTable, ByVal lstDtlid As List(Of Integer), ByVal lstDtlQty As List(Of Decimal), _
+                                   ByVal szCmd As String, ByVal szUserName As String, ByRef szErr As String, ByRef lstPntHdrid As List(Of Integer), _
+                                   ByVal dtTrnHdr As DataTable, ByVal dtPym As DataTable, ByVal bVerify As Boolean, ByVal bDeleteOdrRec As Boolean) As Boolean
+        Return clsDBExec.SplitCashNew(dtOdrHdr, dtOdrDtl, dtOdrDtlRowVer, lstDtlid, lstDtlQty, szCmd, szUserName, szErr, lstPntHdrid, dtTrnHdr, dtPym, bVerify, bDeleteOdrRec, "")
+    End Function
+
 End Class

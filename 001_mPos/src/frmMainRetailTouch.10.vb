@@ -124,8 +124,8 @@ Partial Public Class frmMainRetailTouch
         ' When the cash drawer must be opened, deposits are refused while the drawer is new or its
         ' end of day has expired.
         If gbMustOpenCash Then
-            Dim nCashStatus As enumDrawerStatus = clsChrCtrl.GetCashierStatus("")
-            If nCashStatus = enumDrawerStatus.NdEodExpired Or nCashStatus = enumDrawerStatus.NdNew Then
+            Dim nCashStatus As clsChrCtrl.enumChrStatus = clsChrCtrl.GetCashierStatus("")
+            If nCashStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Or nCashStatus = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "CashNotYetOpen", ""), MsgBoxStyle.OkOnly)
                 Return
             End If

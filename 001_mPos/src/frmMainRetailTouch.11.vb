@@ -334,16 +334,16 @@ Partial Public Class frmMainRetailTouch
         Dim szSQL As String = " Select * from VPmtSchdDtl " & _
         " where pmtschdhdrActive=1 and pmtschdhdrDateFrom<Getdate() ;"
 
-        szSQL += " Select comInt32  from TCommon where comid=" & TCommon.enumComid.UIShowTotalItem & "; "
-        szSQL += " Select comInt32  from TCommon where comid=" & TCommon.enumComid.UIShowCustDlg & "; "
-        szSQL += " Select comInt32  from TCommon where comid=" & TCommon.enumComid.ItmPriceType & "; "
+        szSQL += " Select comInt32  from TCommon where comid=" & enumComID.UIShowTotalItem & "; "
+        szSQL += " Select comInt32  from TCommon where comid=" & enumComID.UIShowCustDlg & "; "
+        szSQL += " Select comInt32  from TCommon where comid=" & enumComID.ItmPriceType & "; "
         'UIMenuButton
-        szSQL += " Select comString  from TSyncCommon where bchid=" & gnBchid & " and comid=" & TCommon.enumComid.ComTouch_MenuButton & "; "
-        szSQL += " Select comInt32  from TCommon where comid=" & TCommon.enumComid.NegativeTotalAmt & "; "
+        szSQL += " Select comString  from TSyncCommon where bchid=" & gnBchid & " and comid=" & enumComID.ComTouch_MenuButton & "; "
+        szSQL += " Select comInt32  from TCommon where comid=" & enumComID.NegativeTotalAmt & "; "
 
         szSQL += " Select gstaccid,gstaccCode,gstaccPercent from TGSTAcc where gstaccIsPurchaseCode=0 and bchid=" & gnBchid & " order by gstaccCode; "
         'TrnDtlFormat
-        szSQL += " Select comInt32  from TCommon where comid=" & TCommon.enumComid.TrnDtlFormat & "; "
+        szSQL += " Select comInt32  from TCommon where comid=" & enumComID.TrnDtlFormat & "; "
 
         szSQL += " Select COUNT(*) from TDscntRef ; "
         szSQL += " Select sstaccid,sstaccCode,sstaccPercent from TSSTAcc where sstaccActive=1 and bchid=" & gnBchid & " order by sstaccPercent ; "

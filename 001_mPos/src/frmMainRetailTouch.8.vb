@@ -393,7 +393,7 @@ Partial Public Class frmMainRetailTouch
                     'Send Cust Display
                     SetCustDisp(1, "Payment:  " & dlgPayment._decPaymentAmt.ToString(gszCurrencyFormat), ContentAlignment.TopRight)
                     SetCustDisp(2, "Change :  " & decChange.ToString(gszCurrencyFormat), ContentAlignment.TopRight)
-                    If gcVFD IsNot Nothing Then gcVFD.HoldMsg(10000)
+                    If _gcVFD IsNot Nothing Then _gcVFD.HoldMsg(10000)
 
                     Me.Activate()
 

@@ -125,7 +125,7 @@ Partial Public Class frmOrder_Main_1
             End If
 
             ' Only this path reloads the detail after printing. The multi-table path does not.
-            DisplayDetail(_dtOdrHdr.Rows(0)("odrhdrid"))
+            DisplayDetail(_dtOdrHdr.Rows(0)("odrhdrid"), "", False)
 
         End If
 
@@ -339,13 +339,13 @@ Partial Public Class frmOrder_Main_1
 
             Dim decPrice As Decimal = mdVal(frm.txtQty.Text)
 
-            DoEditQty(decPrice, False)
+            DoEditQty(decPrice, False, 0D)
 
         Else
 
             Dim decPrice As Decimal = mdVal(frm.txtQty.Text)
 
-            DoEditQty(decPrice, False)
+            DoEditQty(decPrice, False, 0D)
 
         End If
 
@@ -497,7 +497,7 @@ Partial Public Class frmOrder_Main_1
             Dim szMsg As String
 
             nStatus = clsChrCtrl.GetCashierStatus("")
-            If nStatus = clsChrCtrl.enumChrStatus.ChrOpened Or nStatus = clsChrCtrl.enumChrStatus.ChrNotStarted Then
+            If nStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Or nStatus = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 szMsg = mdTools.mdGetLangString("Global", "CashNotYetOpen")
                 dlgMsgBox.ShowMsg(Me, szMsg)
                 Exit Sub
@@ -592,7 +592,7 @@ Partial Public Class frmOrder_Main_1
             Dim szMsg As String
 
             nStatus = clsChrCtrl.GetCashierStatus("")
-            If nStatus = clsChrCtrl.enumChrStatus.ChrOpened Or nStatus = clsChrCtrl.enumChrStatus.ChrNotStarted Then
+            If nStatus = clsChrCtrl.enumChrStatus.ChrNotOpen Or nStatus = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 szMsg = mdTools.mdGetLangString("Global", "CashNotYetOpen")
                 dlgMsgBox.ShowMsg(Me, szMsg)
                 Exit Sub

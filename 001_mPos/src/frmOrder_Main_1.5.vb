@@ -426,4 +426,96 @@ Partial Public Class frmOrder_Main_1
         If sz3 <> "" Then GenDisp &= vbCrLf
         GenDisp &= sz3
     End Function
+
+    ''' <summary>The combo items offered with menu item nMnItmID (none for an item without combo).</summary>
+    Private Function GetCmbItem(ByVal nMnItmID As Integer) As DataTable
+        Return mdSqlComm.mdSQLFillParam(" SELECT * FROM VMapMnCmb WHERE mncmbParentid=@p0 ORDER BY mncmbChildGrp, mncmbChildIndex ", nMnItmID).Tables(0)
+    End Function
+
+    ''' <summary>
+    ''' Caches the menu and store categories and the payment types, and shows the top-level menu
+    ''' categories as buttons; a category opens its items (MnCatClick), an item goes into the order
+    ''' (MnItmClick).
+    ''' </summary>
+    Private Sub InitItem()
+        Dim ds As New DataSet
+        mdSQLFillData(" Select * from VMnCatOrder where mncatActive<>0 Order by mncatIndex; " & _
+                      " SELECT *, N'' AS mncatPrefix FROM VStoItmCat WHERE stoitmCatActive=1 ORDER BY stoitmCatIndex; " & _
+                      " SELECT * FROM TPymType WHERE pymtypeActive=1 ORDER BY pymtypeIndex; ", ds, Nothing)
+        _dtMnCat.Merge(ds.Tables(0), False, MissingSchemaAction.Ignore)
+        _dtStoCat.Merge(ds.Tables(1), False, MissingSchemaAction.Ignore)
+        _dtPmt.Merge(ds.Tables(2), False, MissingSchemaAction.Add)
+        For Each dr As DataRow In _dtStoCat.Rows
+            dr("DispName") = dr("stoitmCatName")
+        Next
+
+        ctlBtnAryCat.Clear()
+        For Each dr As DataRow In _dtMnCat.Rows
+            dr("DispName") = dr("mncatName")
+            If mdVal(dr("mncatParentid")) > 0 Then Continue For
+            AddBtItm(ctlBtnAryCat, ctrlBtnAry.enumBtnType.Cat, dr("mncatName"), dr("mncatid"), dr("mncatid"), dr("ktnid"), dr("mncatBackColor"), dr("mncatForeColor"), dr("mncatTN"))
+        Next
+        ctlBtnAryCat.ArrangeBtn()
+    End Sub
+
+    Private Sub AddBtItm(ByVal ctlAry As ctrlBtnAry, ByVal nType As ctrlBtnAry.enumBtnType, ByVal szText As String, ByVal nID As Integer, ByVal nCatid As Integer, _
+                         ByVal ktnid As Object, ByVal nBackColor As Object, ByVal nForeColor As Object, ByVal bImg As Object)
+        Dim btm As New ctrlBtnAry.clsBtItm
+        btm._nType = nType
+        ' "&" is doubled so the button shows it instead of underlining the next letter.
+        btm._szText = szText.Replace("&", "&&")
+        btm._nID = nID
+        btm._nSpCatid = nCatid
+        btm._ktnid = mdVal(ktnid)
+        btm._nBackColor = mdVal(nBackColor)
+        btm._nForeColor = mdVal(nForeColor)
+        If bImg IsNot Nothing AndAlso bImg IsNot DBNull.Value Then btm._imgButton = clsCommon.ConvertByteArrayToImage(bImg)
+        btm._cParentBtItm = ctlAry._cParentBtItm
+        ctlAry._cParentBtItm.Add(btm)
+    End Sub
+
+    ''' <summary>Shows the items and sub-categories of the category clicked.</summary>
+    Public Sub MnCatClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim nCatid As Integer = CType(sender.Tag, ctrlBtnAry.clsBtItm)._nID
+        Dim ds As DataSet = mdSqlComm.mdSQLFillParam( _
+            " Select * from VMapCatItmOrder where mncatid=@p0 and mnitmActive<>0 and mnitmHide=0 Order by mnitmSortOrder; " & _
+            " Select * from VMnCatOrder where mncatParentid=@p0 and mncatActive<>0 Order by mncatIndex; ", nCatid)
+        If ds.Tables(0).Rows.Count = 0 AndAlso ds.Tables(1).Rows.Count = 0 Then Exit Sub
+
+        ctlBtnAryItm.Clear()
+        ctlBtnAryItm._cParentBtItm._btFromBtn = CType(sender, Button)
+        ' In swap mode the items cover the categories, so a Back button comes first.
+        If gbcatItmSwap Then
+            AddBtItm(ctlBtnAryItm, ctrlBtnAry.enumBtnType.MnItm, "Back", 0, 0, 0, 0, 0, Nothing)
+            ctlBtnAryItm._cParentBtItm._lstBtItm(0)._nBtnBit = ctrlBtnAry.enumBtnBit.BitBack
+        End If
+        For Each dr As DataRow In ds.Tables(1).Rows
+            AddBtItm(ctlBtnAryItm, ctrlBtnAry.enumBtnType.Cat, dr("mncatName"), dr("mncatid"), dr("mncatid"), dr("ktnid"), dr("mncatBackColor"), dr("mncatForeColor"), dr("mncatTN"))
+        Next
+        For Each dr As DataRow In ds.Tables(0).Rows
+            AddBtItm(ctlBtnAryItm, ctrlBtnAry.enumBtnType.MnItm, dr("mnitmName"), dr("mnitmid"), nCatid, dr("ktnid"), dr("mnitmBackColor"), dr("mnitmForeColor"), dr("mnitmTN"))
+        Next
+        ctlBtnAryItm.ArrangeBtn()
+        If gbcatItmSwap Then
+            ctlBtnAryCat.Visible = False
+            ctlBtnAryItm.Visible = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds the clicked menu item to the order: a combo item through the combo window, any other
+    ''' one through MnItmSel. Back returns to the categories.
+    ''' </summary>
+    Public Sub MnItmClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim btm As ctrlBtnAry.clsBtItm = CType(sender.Tag, ctrlBtnAry.clsBtItm)
+        If btm._nBtnBit = ctrlBtnAry.enumBtnBit.BitBack Then
+            ctlBtnAryCat.Visible = True
+            ctlBtnAryItm.Visible = False
+            Exit Sub
+        End If
+        If lbHdrClosed.Visible OrElse _dtOdrHdr.Rows.Count = 0 Then Exit Sub
+        If DoMnCmbNew(sender, btm._nID) = False Then
+            MnItmSel(btm._nID, 0, btm._nSpCatid, "", False, 0, 0)
+        End If
+    End Sub
 End Class

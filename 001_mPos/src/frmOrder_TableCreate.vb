@@ -800,4 +800,176 @@ ErrX:
         tmEorder.Start()
     End Sub
 
+#Region "Table plan"
+    ''' <summary>
+    ''' Loads the plan: each TTblPos table into the slot of its id (Save numbers them by slot) and,
+    ''' outside design mode, the take-away (id 100000) and special-table (id 100001) buttons at the
+    ''' top right. The background picture (TCommon 187) is read on the first load only.
+    ''' </summary>
+    Private Sub DispDetail()
+        Dim ds As New DataSet
+        mdSqlComm.mdSQLFillData(" SELECT * FROM TTblPos ORDER BY tblposid; SELECT comImg FROM TCommon WHERE comid=" & 187 & "; ", ds, Nothing)
+        Array.Clear(_TblData, 0, _TblData.Length)
+        LoadPos(ds.Tables(0))
+        If Not _Init AndAlso ds.Tables(1).Rows.Count > 0 AndAlso ds.Tables(1).Rows(0)(0) IsNot DBNull.Value Then
+            _Picture = clsCommon.ConvertBase64ToImage(ds.Tables(1).Rows(0)(0).ToString)
+        End If
+        _bPaintBackground = _Picture IsNot Nothing
+        If _bCreate Then Exit Sub
+        Dim nLeft As Integer = Me.ClientSize.Width - 120
+        For Each nID As Integer In New Integer() {100000, 100001}
+            Dim n As Integer = GetDirtyArray()
+            _TblData(n) = New clsTableData(nID)
+            _TblData(n)._szTableNum = If(nID = 100000, "", "*")
+            _TblData(n)._nType = enumTableShape.ShapeRectangle
+            _TblData(n)._rectPos = New Rectangle(nLeft, If(nID = 100000, 10, 75), 109, 58)
+        Next
+    End Sub
+
+    ''' <summary>Fills the table slots from TTblPos rows or a template's Position rows.</summary>
+    Private Sub LoadPos(ByVal dtPos As DataTable)
+        For Each dr As DataRow In dtPos.Rows
+            Dim n As Integer = CInt(dr("tblposid")) - 1
+            If n < 0 OrElse n >= _TblData.Length - 2 Then Continue For
+            _TblData(n) = New clsTableData(n + 1)
+            _TblData(n)._szTableNum = dr("tblposNum").ToString
+            _TblData(n)._rectPos = New Rectangle(mdVal(dr("tblposidX")), mdVal(dr("tblposidY")), mdVal(dr("tblposidW")), mdVal(dr("tblposidH")))
+            _TblData(n)._nType = mdVal(dr("tblposidType"))
+            _TblData(n)._nAngle = mdVal(dr("tblposAngle"))
+            _TblData(n)._nTableGrpId = mdVal(dr("tblgrpid"))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Puts the open orders (GetDirtyTable) on their tables by table number, the take-away orders
+    ''' as a count on the take-away button, and in the multi-table modes marks the tables that can
+    ''' be picked (1) and the current one as picked (2). The slots whose time changes are kept for
+    ''' the repaint of a time-only refresh.
+    ''' </summary>
+    Private Sub DoTable(ByVal ds As DataSet)
+        If ds.Tables.Count = 0 Then Exit Sub
+        Dim bMulti As Boolean = (_TableSelType = enumTableSelType.TypeMultiTableBill Or _TableSelType = enumTableSelType.TypeMultiTableCash)
+        Dim nTakeAway As Integer = 0
+        For Each dr As DataRow In ds.Tables(0).Rows
+            If dr("odrhdrOrderNo").ToString.StartsWith("TA") Then nTakeAway += 1
+        Next
+        For n As Integer = 0 To _TblData.Length - 1
+            _rcRefrech(n) = Rectangle.Empty
+            If _TblData(n) Is Nothing Then Continue For
+            With _TblData(n)
+                ._nOdrHdrid = 0
+                ._nSel = 0
+                ._decTotalAmt = 0
+                If ._nID = 100000 Then
+                    ._szTblRefNo = If(nTakeAway > 0, nTakeAway.ToString, "")
+                    Continue For
+                End If
+                For Each dr As DataRow In ds.Tables(0).Rows
+                    If String.Compare(dr("odrhdrOrderNo").ToString, ._szTableNum, True) <> 0 OrElse ._nID = 100001 Then Continue For
+                    ._nOdrHdrid = dr("odrhdrid")
+                    ._nMinutesDiff = mdVal(dr("minutesDiff"))
+                    ._nOdrhdrTblGrp = mdVal(dr("odrhdrTblGrp"))
+                    ._nOdrhdrDuration = mdVal(dr("odrhdrDuration"))
+                    ._nOdrhdrPntBill = CBool(mdVal(dr("odrhdrPntBill")))
+                    ._szTblRefNo = dr("odrhdrTblRefNo").ToString
+                    ._szEdrRefNo = dr("odrhdrEodrRefNo").ToString
+                    ._nNoSendItem = mdVal(dr("NoSendItem"))
+                    ._decTotalAmt = mdVal(dr("TotalAmt"))
+                    _rcRefrech(n) = ._rectPos
+                Next
+                If bMulti AndAlso ._nOdrHdrid <> 0 Then ._nSel = If(._szTableNum = _szTableNum, 2, 1)
+            End With
+        Next
+        _bResetRect = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws the background picture and every table: its shape turned by its angle, coloured by
+    ''' state (free, open, bill printed, picked), with its number and, for an open order, the
+    ''' minutes since ordering and the selected display details.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        If _Init = False Then Exit Sub
+        If _Picture IsNot Nothing Then e.Graphics.DrawImage(_Picture, Me.ClientRectangle)
+        e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
+        Using fnt As New Font(gszFontName, If(_nFontSize > 0, _nFontSize, 12), FontStyle.Bold), sf As New StringFormat
+            sf.Alignment = StringAlignment.Center
+            sf.LineAlignment = StringAlignment.Center
+            For Each tbl As clsTableData In _TblData
+                If tbl Is Nothing OrElse Not tbl._rectPos.IntersectsWith(e.ClipRectangle) Then Continue For
+                Dim clr As Color = Color.SeaGreen
+                If tbl._nID >= 100000 Then
+                    clr = Color.SlateBlue
+                ElseIf tbl._nSel = 2 Then
+                    clr = Color.RoyalBlue
+                ElseIf tbl._nOdrHdrid <> 0 Then
+                    clr = If(tbl._nOdrhdrPntBill, Color.DarkOrange, Color.Firebrick)
+                End If
+                Dim rc As Rectangle = tbl._rectPos
+                Dim state As Drawing2D.GraphicsState = e.Graphics.Save()
+                e.Graphics.TranslateTransform(rc.X + rc.Width / 2.0F, rc.Y + rc.Height / 2.0F)
+                e.Graphics.RotateTransform(tbl._nAngle)
+                Dim rcShape As New Rectangle(-rc.Width \ 2, -rc.Height \ 2, rc.Width, rc.Height)
+                Using br As New SolidBrush(clr)
+                    If tbl._nType = enumTableShape.ShapeRound Then e.Graphics.FillEllipse(br, rcShape) Else e.Graphics.FillRectangle(br, rcShape)
+                End Using
+                e.Graphics.Restore(state)
+
+                Dim szText As String = If(tbl._nID = 100000, "Take Away", If(tbl._nID = 100001, "Special", tbl._szTableNum))
+                If tbl._nID = 100000 AndAlso tbl._szTblRefNo <> "" Then szText &= " (" & tbl._szTblRefNo & ")"
+                If tbl._nOdrHdrid <> 0 AndAlso tbl._nID < 100000 Then
+                    szText &= vbCrLf & tbl._nMinutesDiff & " min"
+                    If _bShowTableRef AndAlso tbl._szTblRefNo <> "" Then szText &= vbCrLf & tbl._szTblRefNo
+                    If _bShowEorderRef AndAlso tbl._szEdrRefNo <> "" Then szText &= vbCrLf & tbl._szEdrRefNo
+                    If _bShowTotalAmount Then szText &= vbCrLf & tbl._decTotalAmt.ToString("#,##0.00")
+                End If
+                e.Graphics.DrawString(szText, fnt, Brushes.White, rc, sf)
+            Next
+        End Using
+        MyBase.OnPaint(e)
+    End Sub
+
+    ''' <summary>
+    ''' Design mode: adds a round, square or rectangular table, by the menu item used, where the
+    ''' context menu was opened, numbered after the highest number in use.
+    ''' </summary>
+    Private Sub NewRoundTableToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim nNum As Integer = 0
+        For Each tbl As clsTableData In _TblData
+            If tbl IsNot Nothing Then nNum = Math.Max(nNum, CInt(mdVal(tbl._szTableNum)))
+        Next
+        Dim n As Integer = GetDirtyArray()
+        _TblData(n) = New clsTableData(n + 1)
+        _TblData(n)._szTableNum = (nNum + 1).ToString
+        If sender Is NewRoundTableToolStripMenuItem Then
+            _TblData(n)._nType = enumTableShape.ShapeRound
+        ElseIf sender Is NewSqualTableToolStripMenuItem Then
+            _TblData(n)._nType = enumTableShape.ShapeSquare
+        Else
+            _TblData(n)._nType = enumTableShape.ShapeRectangle
+        End If
+        _TblData(n)._rectPos = New Rectangle(_ptCursor.X, _ptCursor.Y, If(_TblData(n)._nType = enumTableShape.ShapeRectangle, 140, 80), 80)
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Design mode: replaces the plan with a template saved by btSave.</summary>
+    Private Sub btLoad_Click(ByVal sender As Object, ByVal e As EventArgs)
+        pnlTemplete.Visible = False
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = "XML file| *.xml"
+        ofd.InitialDirectory = _szTempleteFolder
+        If ofd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim objDS As New DataSet
+        objDS.ReadXml(ofd.FileName)
+        If Not objDS.Tables.Contains("Position") Then Exit Sub
+        Array.Clear(_TblData, 0, _TblData.Length)
+        LoadPos(objDS.Tables("Position"))
+        _Picture = Nothing
+        If objDS.Tables.Contains("Image") AndAlso objDS.Tables("Image").Rows.Count > 0 Then
+            _Picture = clsCommon.ConvertBase64ToImage(objDS.Tables("Image").Rows(0)("comImg").ToString)
+        End If
+        Me.Invalidate()
+    End Sub
+#End Region
+
 End Class

@@ -15,6 +15,18 @@ Module mdMain
 
     Public _gfDualScreen As frmDualScreen = Nothing
 
+    ''' <summary>
+    ''' TCommon/TSyncCommon rows that start-up reads, numbered as mPosBack reads the same rows.
+    ''' </summary>
+    Private Enum AppmetaKey
+        EmpTimeClockVerification = 4
+        pkgVersion = 10
+        stockCentralized = 103
+    End Enum
+
+    ''' <summary>TCommon row that must hold 1 for this program to run against the database.</summary>
+    Private Const pkgModule As Integer = 177
+
     Public Declare Function BringWindowToTop Lib "user32" (ByVal hwnd As Long) As Long
 
 

@@ -1729,10 +1729,10 @@ end;
         szCritObjective = " (select ISNULL(SUM(StoTransQty),0)   from @OutTblCF where  stoitmid=sia.stoitmid)  as [CF] " &
 ", (select ISNULL(SUM(StoTransQty),0)   from @OutTblBL where  stoitmid=sia.stoitmid)  as [BL] " &
 ", (select ISNULL(SUM(StoTransQty),0)   from @OutTblBL where  stoitmid=sia.stoitmid and StoTransType IN (" _
-& stockTransType.SellToSupplierFromPos & "," _
-& stockTransType.SellToSupplierFromPosVoid & "," _
-& stockTransType.SellToSupplierFromPosCons & "," _
-& stockTransType.SellToSupplierFromPosConsVoid & "" _
+& enumStoTransType.SellToSupplierFromPos & "," _
+& enumStoTransType.SellToSupplierFromPosVoid & "," _
+& enumStoTransType.SellToSupplierFromPosCons & "," _
+& enumStoTransType.SellToSupplierFromPosConsVoid & "" _
 & "))  as [SdBL] "
         If Not bIsStoBal Then
             pColCriAdd = ", TransInvQty float, TransInvSumPrice money, TransVoidQty float, TransRefundQty float, TransRecvQty float, TransAdjQty float, TransferQty float, TransInvCost float, TransVoidCost float, TransRefundCost float, TransRecvCost float, TransAdjCost float, TransferCost float"
@@ -1740,45 +1740,45 @@ end;
             ' TransInvQty is the sales quantity negated, less voids. Sales rows totalling -5 and
             ' void rows totalling +1 give 5 - 1 = 4.
             szCritObjective = szCritObjective & ", (select -ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-                                      " where  (StoTransType=" & stockTransType.StoPosSales & " or StoTransType=" & stockTransType.StoPosSalesCons & ")" &
+                                      " where  (StoTransType=" & enumStoTransType.StoPosSales & " or StoTransType=" & enumStoTransType.StoPosSalesCons & ")" &
                                       "  and stoitmid=sia.stoitmid)" &
                                       "-ISNULL((select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-                                      " where  (StoTransType=" & stockTransType.StoPosVoid & " or StoTransType=" & stockTransType.StoPosVoidCons & ")   and stoitmid=sia.stoitmid),0)  as [TransInvQty]"
+                                      " where  (StoTransType=" & enumStoTransType.StoPosVoid & " or StoTransType=" & enumStoTransType.StoPosVoidCons & ")   and stoitmid=sia.stoitmid),0)  as [TransInvQty]"
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(tt.odrdtlPrice),0)  from @TrnTbl tt  " &
                                       " where  tt.stoitmid=sia.stoitmid)  as [TransInvSumPrice] "
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-                " where  (StoTransType=" & stockTransType.StoPosVoid & " or StoTransType=" & stockTransType.StoPosVoidCons & ")  and stoitmid=sia.stoitmid)  as [TransVoidQty]"
+                " where  (StoTransType=" & enumStoTransType.StoPosVoid & " or StoTransType=" & enumStoTransType.StoPosVoidCons & ")  and stoitmid=sia.stoitmid)  as [TransVoidQty]"
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-                " where  (StoTransType=" & stockTransType.StoPosRefund & " or StoTransType=" & stockTransType.SellToSupplierFromPosRefund & ")  and stoitmid=sia.stoitmid)  as [TransRefundQty]"
+                " where  (StoTransType=" & enumStoTransType.StoPosRefund & " or StoTransType=" & enumStoTransType.SellToSupplierFromPosRefund & ")  and stoitmid=sia.stoitmid)  as [TransRefundQty]"
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-            " where  (StoTransType=" & stockTransType.SellToSupplierNET & " or StoTransType=" & stockTransType.StoPosRecv & ") and stoitmid=sia.stoitmid)+(select ISNULL(ISNULL(SUM(StoTransQty),0) ,0)   from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnV & " and stoitmid=sia.stoitmid)-((select ISNULL(SUM(StoTransQty),0)   from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnVSeller & " and stoitmid=sia.stoitmid)+(select ISNULL(SUM(StoTransQty),0)   from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnVBuyer & " and stoitmid=sia.stoitmid))  as [TransRecvQty]"
+            " where  (StoTransType=" & enumStoTransType.SellToSupplierNET & " or StoTransType=" & enumStoTransType.StoPosRecv & ") and stoitmid=sia.stoitmid)+(select ISNULL(ISNULL(SUM(StoTransQty),0) ,0)   from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnV & " and stoitmid=sia.stoitmid)-((select ISNULL(SUM(StoTransQty),0)   from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnVSeller & " and stoitmid=sia.stoitmid)+(select ISNULL(SUM(StoTransQty),0)   from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnVBuyer & " and stoitmid=sia.stoitmid))  as [TransRecvQty]"
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-            " where  StoTransType=" & stockTransType.StoAdj & " and stoitmid=sia.stoitmid)  as [TransAdjQty]"
+            " where  StoTransType=" & enumStoTransType.StoAdj & " and stoitmid=sia.stoitmid)  as [TransAdjQty]"
             szCritObjective = szCritObjective & ", (select ISNULL(SUM(StoTransQty),0)   from @OutTbl" &
-            " where  (StoTransType=" & stockTransType.StoTransferFrom & " or StoTransType=" & stockTransType.StoTransferTo & ") and stoitmid=sia.stoitmid)  as [TransferQty]"
+            " where  (StoTransType=" & enumStoTransType.StoTransferFrom & " or StoTransType=" & enumStoTransType.StoTransferTo & ") and stoitmid=sia.stoitmid)  as [TransferQty]"
             ' Cost columns multiply the plain average of StoTransCost over the matching rows by
             ' their summed quantity. Sales rows (-2 at 3) and (-1 at 5) give an average of 4,
             ' times 3 units = 12.
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*(-ISNULL(SUM(StoTransQty),0) ))  end from @OutTbl" &
-            " where  (StoTransType=" & stockTransType.StoPosSales & " or StoTransType=" & stockTransType.StoPosSalesCons & ") and stoitmid=sia.stoitmid)" &
-            "-ISNULL((select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl where  (StoTransType=" & stockTransType.StoPosVoid & " or StoTransType=" & stockTransType.StoPosVoidCons & " or StoTransType=" & stockTransType.StoPosRefund & " or StoTransType=" & stockTransType.SellToSupplierFromPosRefund & ")   and stoitmid=sia.stoitmid),0)  as [TransInvCost]"
+            " where  (StoTransType=" & enumStoTransType.StoPosSales & " or StoTransType=" & enumStoTransType.StoPosSalesCons & ") and stoitmid=sia.stoitmid)" &
+            "-ISNULL((select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl where  (StoTransType=" & enumStoTransType.StoPosVoid & " or StoTransType=" & enumStoTransType.StoPosVoidCons & " or StoTransType=" & enumStoTransType.StoPosRefund & " or StoTransType=" & enumStoTransType.SellToSupplierFromPosRefund & ")   and stoitmid=sia.stoitmid),0)  as [TransInvCost]"
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-                " where  (StoTransType=" & stockTransType.StoPosVoid & " or StoTransType=" & stockTransType.StoPosVoidCons & ")   and stoitmid=sia.stoitmid)  as [TransVoidCost]"
+                " where  (StoTransType=" & enumStoTransType.StoPosVoid & " or StoTransType=" & enumStoTransType.StoPosVoidCons & ")   and stoitmid=sia.stoitmid)  as [TransVoidCost]"
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-                " where  (StoTransType=" & stockTransType.StoPosRefund & " or StoTransType=" & stockTransType.SellToSupplierFromPosRefund & ")   and stoitmid=sia.stoitmid)  as [TransRefundCost]"
+                " where  (StoTransType=" & enumStoTransType.StoPosRefund & " or StoTransType=" & enumStoTransType.SellToSupplierFromPosRefund & ")   and stoitmid=sia.stoitmid)  as [TransRefundCost]"
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-            " where  (StoTransType=" & stockTransType.SellToSupplierNET & " or  StoTransType=" & stockTransType.StoPosRecv & ") and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnV & " and stoitmid=sia.stoitmid)-((select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnVSeller & " and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
-            " where  StoTransType=" & stockTransType.StoPosRecvVoidOnVBuyer & " and stoitmid=sia.stoitmid))  as [TransRecvCost]"
+            " where  (StoTransType=" & enumStoTransType.SellToSupplierNET & " or  StoTransType=" & enumStoTransType.StoPosRecv & ") and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnV & " and stoitmid=sia.stoitmid)-((select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnVSeller & " and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" & _
+            " where  StoTransType=" & enumStoTransType.StoPosRecvVoidOnVBuyer & " and stoitmid=sia.stoitmid))  as [TransRecvCost]"
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-            " where  StoTransType=" & stockTransType.StoAdj & " and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-            " where  StoTransType=" & stockTransType.StoAdjVoid & " and stoitmid=sia.stoitmid)  as [TransAdjCost]"
+            " where  StoTransType=" & enumStoTransType.StoAdj & " and stoitmid=sia.stoitmid)+(select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
+            " where  StoTransType=" & enumStoTransType.StoAdjVoid & " and stoitmid=sia.stoitmid)  as [TransAdjCost]"
             szCritObjective = szCritObjective & ", (select CASE WHEN COUNT(*)=0 then 0 else ((SUM(StoTransCost)/COUNT(*))*ISNULL(SUM(StoTransQty),0) )  end from @OutTbl" &
-            " where  (StoTransType=" & stockTransType.StoTransferFrom & " or StoTransType=" & stockTransType.StoTransferTo & ") and stoitmid=sia.stoitmid)  as [TransferCost]"
+            " where  (StoTransType=" & enumStoTransType.StoTransferFrom & " or StoTransType=" & enumStoTransType.StoTransferTo & ") and stoitmid=sia.stoitmid)  as [TransferCost]"
         End If
 
         sqlstr = ""

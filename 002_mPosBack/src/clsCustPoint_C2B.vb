@@ -25,7 +25,7 @@ Public Class clsCustPoint_C2B
         objWs.Url = mdGetHQWebSvcURL("")
 
         Try
-            bRes = objWs.SQLFillData("0", szCompCode, szSqlCmd, WebSvcHQ.enumSQLType.type_String, Nothing, Nothing, szErrMsg)
+            bRes = objWs.SQLFillData("0", szCompCode, szSqlCmd, WebSvcHQ.enumSQLType.TestConnection, Nothing, Nothing, szErrMsg)
             ' Any error text from the service counts as failure, even when the call itself
             ' returned True.
             If szErrMsg <> "" Then

@@ -772,12 +772,12 @@ Partial Public Class clsDBExec
                 ' StoTransQty -12.
                 sbSQL.AppendLine(" IF (@trndtlLineType=" & enumTrnDtlLineType.LineRefund & ") BEGIN ")
                 sbSQL.AppendLine(" SET @stoQty=(-1*@trndtlPaidQty*@uomRate) ")
-                sbSQL.AppendLine(" SET @mnTranType=" & enumMnTranType.LineRefund & " ")
-                sbSQL.AppendLine(" SET @stoTranType=" & enumStoTranType.LineRefund & " ")
+                sbSQL.AppendLine(" SET @mnTranType=" & enumStoTransType.ReturnItemRefundMn & " ")
+                sbSQL.AppendLine(" SET @stoTranType=" & enumStoTransType.ReturnItemRefundSto & " ")
                 sbSQL.AppendLine(" END ELSE BEGIN ")
                 sbSQL.AppendLine(" SET @stoQty=(@trndtlPaidQty*@uomRate) ")
-                sbSQL.AppendLine(" SET @mnTranType=" & enumMnTranType.LineSales & " ")
-                sbSQL.AppendLine(" SET @stoTranType=" & enumStoTranType.LineSales & " ")
+                sbSQL.AppendLine(" SET @mnTranType=" & enumStoTransType.TransInvMn & " ")
+                sbSQL.AppendLine(" SET @stoTranType=" & enumStoTransType.TransInvSto & " ")
                 sbSQL.AppendLine(" END ")
                 sbSQL.AppendLine(" if (@mnitmid >0) BEGIN ")
                 ' One movement row is written per mapped stock item. All rows from one line share

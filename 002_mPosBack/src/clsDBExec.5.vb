@@ -573,7 +573,7 @@ Partial Public Class clsDBExec
                     End Try
                 End If
 
-                mdDataTableRefresh(dsTemp.Tables(1), dtOdrDtl, "odrdtlIndex", , True)
+                mdDataTableRefresh(dsTemp.Tables(1), dtOdrDtl, "odrdtlIndex", False, True)
 
             ElseIf szCmd = "JoinTable" Then
                 If dtOdrHdr.Columns.Contains("odrhdrEodrRefid") AndAlso dtOdrHdr.Rows(0)("odrhdrEodrRefid") IsNot DBNull.Value AndAlso _

@@ -372,5 +372,26 @@ Public Class clsDevEx
         Return CStr(TmpData)
     End Function
 
+    ''' <summary>
+    ''' Exports the grid's rows as the list forms do, in the format named by szType (CSV, PDF,
+    ''' Text, XLS or XLSX) to a file the user picks. Any other name does nothing.
+    ''' </summary>
+    Public Shared Sub ExportGrid(ByVal fOwner As Form, ByVal gcList As GridControl, ByVal szType As String)
+        Dim arrExt() As String = {"CSV", "PDF", "Text", "XLS", "XLSX"}
+        If Array.IndexOf(arrExt, szType) < 0 Then Exit Sub
+        Dim szExt As String = If(szType = "Text", "TXT", szType)
+        Dim dlg As New SaveFileDialog
+        dlg.RestoreDirectory = False
+        dlg.DefaultExt = "*." & szExt
+        dlg.Filter = szExt & " File|*." & szExt
+        If dlg.ShowDialog(fOwner) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Select Case szType
+            Case "CSV" : gcList.ExportToCsv(dlg.FileName)
+            Case "PDF" : gcList.ExportToPdf(dlg.FileName)
+            Case "Text" : gcList.ExportToText(dlg.FileName)
+            Case "XLS" : gcList.ExportToXls(dlg.FileName)
+            Case "XLSX" : gcList.ExportToXlsx(dlg.FileName)
+        End Select
+    End Sub
 
 End Class

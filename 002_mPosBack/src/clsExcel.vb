@@ -65,12 +65,12 @@ Public Class clsExcel
         GC.Collect()
         GC.WaitForPendingFinalizers()
 
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWSht)
+        If Runtime.InteropServices.Marshal.IsComObject(xlWSht) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWSht)
         xlWSht = Nothing
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWBk)
+        If Runtime.InteropServices.Marshal.IsComObject(xlWBk) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlWBk)
         xlWBk = Nothing
         xlApp.Quit()
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(xlApp)
+        If Runtime.InteropServices.Marshal.IsComObject(xlApp) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlApp)
         xlApp = Nothing
 
         mdUtil.mdWait(False)

@@ -487,15 +487,15 @@ Public Class clsExcelCom
         GC.WaitForPendingFinalizers()   '等待資源釋放完成
         ' The sheet and workbook are released before Quit, and the Application last, so no child
         ' reference outlives the Excel process.
-        Marshal.FinalReleaseComObject(excelWorkSheet)  '釋放ComObject
+        If Marshal.IsComObject(excelWorkSheet) Then Marshal.FinalReleaseComObject(excelWorkSheet)  '釋放ComObject
 
         excelWorkSheet = Nothing
-        Marshal.FinalReleaseComObject(excelWorkBook)  '釋放ComObject
+        If Marshal.IsComObject(excelWorkBook) Then Marshal.FinalReleaseComObject(excelWorkBook)  '釋放ComObject
 
         excelWorkBook = Nothing
         excelApp.Quit()  '結束Excel
 
-        Marshal.FinalReleaseComObject(excelApp)   '釋放ComObject
+        If Marshal.IsComObject(excelApp) Then Marshal.FinalReleaseComObject(excelApp)   '釋放ComObject
         excelApp = Nothing
 
         mdUtil.mdWait(False)

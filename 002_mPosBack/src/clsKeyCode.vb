@@ -22,7 +22,7 @@ Public Class clsKeyCode
 
 
     Public Shared Function IsKeyCodeValid(ByVal szKeyCode As String, ByVal szMerchantCode As String) As Boolean
-        If szKeyCode = mPosBack.clsKeyCode.GetKeyCode() Then Return True
+        If szKeyCode = clsKeyCode.GetKeyCode() Then Return True
         If szKeyCode = gszAryKeyCode(0) Then Return True
 
         Return False
@@ -736,7 +736,7 @@ Public Class clsKeyCode
         If bErr = False Then
             szErrorMsg = "Register Error"
         Else
-            Call mPosBack.clsKeyCode.EncryptKeyCode(szKeyCode, True)
+            Call clsKeyCode.EncryptKeyCode(szKeyCode, True)
 
             Dim sqlCmp As String = ""
             Dim sqlCmpVal As String = ""

@@ -290,6 +290,8 @@ lbl_Next:
         End If
     End Sub
 End Class
+' One copy: 003_lanlaTor's clsHWUniqueCode and clsIniPf are built instead of these two.
+#If False Then
 Public Class clsHWUniqueCode
     Private Shared _szHash As String = ""
     Private Shared _nVal As Integer = 0
@@ -504,6 +506,7 @@ Public Class clsIniPf
         End If
     End Function
 End Class
+#End If
 Public Class clsLV
     ''' <summary>
     ''' Width of the first VScrollBar child, or 0 when it is hidden or absent.

@@ -28,7 +28,10 @@ Public Class clsPrintDevRpt
         End If
         oRpt.Run(ds)
     End Sub
-    Public Sub DevReportPrint(fParent As Object, ds As DataSet, RptType As clsXmlSto.enumXmlStoType, bPreview As Boolean, Optional bShowDialog As Boolean = False)
+    ''' <summary>
+    ''' Called without bPreview (clsAxis's daily closing report), the report opens in a preview.
+    ''' </summary>
+    Public Sub DevReportPrint(fParent As Object, ds As DataSet, RptType As clsXmlSto.enumXmlStoType, Optional bPreview As Boolean = True, Optional bShowDialog As Boolean = False)
         Dim oRpt = New clsRptDesigner(CType(fParent, Form), RptType, 0)
 
         If Not oRpt.SelectReportid(dlgRptSelect.enumAction.Print) Then

@@ -86,6 +86,7 @@ Public Class clsXmlSto
         TpyeRptSMSList = 73
         TypeEorderOrderList = 74
         TypeEorderSummaryList = 75
+        TypeRptInvBalanceReport = 76
     End Enum
 
 #End Region

@@ -40,4 +40,15 @@ Partial Public Class dlgAdvSetting
         ' Nothing also means no row carried this key.
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' The stored value of TCommon row nKey as loaded (table 6 of _dsPrev): szField, or comInt32 when
+    ''' szField is "". It may be DBNull; Nothing means the row does not exist.
+    ''' </summary>
+    Private Function GetPrevVal(nKey As Integer, szField As String) As Object
+        For Each drCur As DataRow In _dsPrev.Tables(6).Rows
+            If drCur.Item("comid") = nKey Then Return drCur.Item(If(szField = "", "comInt32", szField))
+        Next
+        Return Nothing
+    End Function
 End Class

@@ -94,7 +94,7 @@ Type 11: 0.01~0.49=0 | 0.50~0.99=1
     ''' groups 1 and 2 and blanks 3 to 5. Fields past the fifth are ignored.
     ''' </summary>
     Private Sub DisplayPricingGroupName(ByVal szValue As String)
-        Dim szStr() As String = szValue.Split({"|"})
+        Dim szStr() As String = szValue.Split("|"c)
 
         Try
             txtPriceGroup1.Text = szStr(0)
@@ -173,7 +173,7 @@ Type 11: 0.01~0.49=0 | 0.50~0.99=1
         Dim i, j As Integer
 
         If szValue = "" Then Exit Sub
-        szStr = szValue.Split({"|"})
+        szStr = szValue.Split("|"c)
         Try
             For i = 0 To szStr.Length - 1
                 For j = 0 To _clsRetailButton.Count - 1
@@ -377,7 +377,7 @@ Type 11: 0.01~0.49=0 | 0.50~0.99=1
             RefreshListTableButtonName()
             Exit Sub
         End If
-        szStr = szValue.Split({"|"})
+        szStr = szValue.Split("|"c)
         Try
             For j = 0 To _clsTblButton.Count - 1
                 ' All flags are cleared first, so only names in the stored value end up shown.

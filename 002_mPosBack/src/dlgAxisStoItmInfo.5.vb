@@ -473,4 +473,88 @@ Partial Public Class dlgAxisStoItmInfo
 
     End Sub
 
+    ''' <summary>
+    ''' A new category is made in the category dialog for the department picked here, as the stock
+    ''' item list does; the list is then reloaded so the new id can be selected.
+    ''' </summary>
+    Private Sub sluCat_AddNewValue(sender As Object, e As AddNewValueEventArgs) Handles sluCat.AddNewValue
+        Dim dlg As New dlgCatInfo
+        dlg.ckActive.Checked = True
+        dlg._nKtnid = _nKtnId
+        dlg._nBchid = gnBchid
+        dlg._bIsMnItem = False
+        dlg._nCatid = 0
+        If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Call cbDept_SelectedIndexChanged(Nothing, Nothing)
+        e.NewValue = dlg._nCatid
+    End Sub
+
+    ''' <summary>
+    ''' Adds a group the way a colour tag is added above: the name must be new, the id is the
+    ''' branch's highest plus one, and head office writes one row for each of its active branches.
+    ''' The batch returns 0 for a duplicate name, else the new id, then the refreshed group list.
+    ''' </summary>
+    Private Sub sluGrp_AddNewValue(sender As Object, e As AddNewValueEventArgs) Handles sluGrp.AddNewValue
+        Dim dlg As New dlgEditInfo
+        dlg.Text = "Add New " & lbGroup.Text
+        dlg.btColor.Visible = False
+        dlg.ckActive.Visible = False
+        If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+
+        Dim szSQL As String = _
+            " declare @itmgrpid int " & vbCrLf & _
+            " if (Select count(*) From TItmGrp Where itmgrpName=@itmgrpName and bchid=@bchid)>0 BEGIN select 0 RETURN END " & vbCrLf & _
+            " select @itmgrpid=ISNULL((Select max(itmgrpid) From TItmGrp where bchid=@bchid),0)+1 " & vbCrLf & _
+            " begin transaction " & vbCrLf & _
+            " if @bchid=9999 BEGIN " & vbCrLf & _
+            "   insert into TItmGrp(itmgrpid,itmgrpName,itmgrpDesp,bchid) Select @itmgrpid,@itmgrpName,@itmgrpDesp,bchinfoid from TBchInfo where bchid=@bchid and bchinfoActive=1 " & vbCrLf & _
+            "   UPDATE TSyncCtrl SET syncUpdateid=syncUpdateid+1 WHERE syncTblName=N'TItmGrp' AND bchid IN (Select bchinfoid from TBchInfo where bchid=@bchid and bchinfoActive=1) " & vbCrLf & _
+            " END ELSE BEGIN " & vbCrLf & _
+            "   insert into TItmGrp(itmgrpid,itmgrpName,itmgrpDesp,bchid) values(@itmgrpid,@itmgrpName,@itmgrpDesp,@bchid) " & vbCrLf & _
+            " END " & vbCrLf & _
+            " COMMIT TRANSACTION " & vbCrLf & _
+            " Select @itmgrpid " & vbCrLf & _
+            " Select itmgrpid,itmgrpName,itmgrpDesp from TItmGrp where bchid=@refbchid order by itmgrpName "
+
+        Dim ds As New DataSet
+        Using conn As New SqlConnection(mdConst.mdGetSQLConnectString()), da As New SqlDataAdapter(szSQL, conn)
+            da.SelectCommand.Parameters.AddWithValue("@itmgrpName", dlg.txtName.Text.Trim)
+            da.SelectCommand.Parameters.AddWithValue("@itmgrpDesp", dlg.txtDesp.Text.Trim)
+            da.SelectCommand.Parameters.AddWithValue("@bchid", mdConst.gnBchid)
+            da.SelectCommand.Parameters.AddWithValue("@refbchid", _nRefBchid)
+            da.Fill(ds)
+        End Using
+
+        If CInt(ds.Tables(0)(0)(0)) = 0 Then
+            MsgBox(lbGroup.Text & " already exists", MsgBoxStyle.Exclamation)
+        Else
+            sluGrp.Properties.DataSource = ds.Tables(1)
+            e.NewValue = ds.Tables(0)(0)(0)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The minimum price follows a new selling price through the tag's percentage, as it does when
+    ''' the tag is picked. With no tag, or under the key that uses tags for commission, nothing
+    ''' changes, and text that is not yet a number is left alone.
+    ''' </summary>
+    Private Sub txtSellPrice_TextChanged(sender As Object, e As EventArgs) Handles txtSellPrice.TextChanged
+        If sluType.EditValue Is Nothing OrElse clsKeyCode.GetKeyCode() = "pKhG54" Then Exit Sub
+        If Not IsNumeric(txtSellPrice.Text) Then Exit Sub
+        Call sluType_EditValueChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the three commission boxes from levels 1 to 3 of commission level nCommLvlId, as listed
+    ''' in _dtCommLevel. An id not in the list leaves them as they are.
+    ''' </summary>
+    Private Sub GetCommValue(ByVal nCommLvlId As Integer)
+        Dim rows() As DataRow = _dtCommLevel.Select("stocommlvlid=" & nCommLvlId)
+        If rows.Length = 0 Then Exit Sub
+        txtCommission.Text = CDec(mdUtil.mdVal(rows(0)("stocommlvlLevel1"))).ToString("#,##0.00;-#,##0.00")
+        txtCommission2.Text = CDec(mdUtil.mdVal(rows(0)("stocommlvlLevel2"))).ToString("#,##0.00;-#,##0.00")
+        txtCommission3.Text = CDec(mdUtil.mdVal(rows(0)("stocommlvlLevel3"))).ToString("#,##0.00;-#,##0.00")
+    End Sub
+
 End Class

@@ -75,7 +75,7 @@ Partial Class dlgCstInfo
         Me.CtrlCustInfo1.ShowLayoutWidth = True
         Me.CtrlCustInfo1.Size = New System.Drawing.Size(545, 621)
         Me.CtrlCustInfo1.TabIndex = 0
-        Me.CtrlCustInfo1.ViewType = mPosBack.mdConst.enumTCstViewType.Cst
+        Me.CtrlCustInfo1.ViewType = mdConst.enumTCstViewType.Cst
         '
         'dlgCstInfo
         '

@@ -1,7 +1,7 @@
 Imports ctrlTextBox
 
 Public Class dlgCstInfo
-    Public _nViewType As mPosBack.mdConst.enumTCstViewType = mdConst.enumTCstViewType.Cst
+    Public _nViewType As mdConst.enumTCstViewType = mdConst.enumTCstViewType.Cst
     Public _nId As Int32 = 0
     Public _szCstDispName As String = ""
     Public _nCstType As mdConst.enumTCstType = mdConst.enumTCstType.Personal

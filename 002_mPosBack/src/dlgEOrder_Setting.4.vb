@@ -122,4 +122,31 @@ Partial Public Class dlgEOrder_Setting
         End If
     End Sub
 
+    ''' <summary>
+    ''' Uploads the logo ("mv") and banner ("kq") picked or cleared since the last save, under the
+    ''' keys the merchant configuration stores their file names in. A cleared picture is sent as an
+    ''' empty field. Nothing is sent when neither changed.
+    ''' </summary>
+    Private Sub SaveLogo()
+        Dim lstUpload As New List(Of clsHttpFileUpload.UploadSpec)
+        If _bIsLogoDirty Then
+            lstUpload.Add(If(pbxCmpLogo.Image Is Nothing, New clsHttpFileUpload.UploadSpec(CObj(""), "mv"), New clsHttpFileUpload.UploadSpec(_byteImgLogo, _szLogoFileName, "mv")))
+        End If
+        If _bIsBannerDirty Then
+            lstUpload.Add(If(pbxCmpBanner.Image Is Nothing, New clsHttpFileUpload.UploadSpec(CObj(""), "kq"), New clsHttpFileUpload.UploadSpec(_byteImgBanner, _szBannerFileName, "kq")))
+        End If
+        If lstUpload.Count = 0 Then Exit Sub
+
+        lstUpload.Insert(0, New clsHttpFileUpload.UploadSpec(CObj(gszEOderMchtCode), "kp"))
+        Try
+            If clsApiSvc.UpdateMchtImage(lstUpload.ToArray) Then
+                _bIsLogoDirty = False : _bIsLogoDel = False
+                _bIsBannerDirty = False : _bIsBannerDel = False
+            End If
+        Catch ex As Exception
+            clsCommon.LogException("dlgEOrder_Setting.SaveLogo.Error : ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
 End Class

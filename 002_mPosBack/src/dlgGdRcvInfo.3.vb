@@ -465,9 +465,9 @@ Partial Public Class dlgGdRcvInfo
         ' The date is always shown as day/month/year, whatever the current culture is.
         dpInvDate.CustomFormat = "dd/MM/yyyy"
         If _Type = enumRcvhdrLineType.RcvhdrLineExpenses Then
-            CtrlItemScan1.SetFormType = ctrlItemScan.enumFormType.ftExpenses
+            CtrlItemScan1.SetFormType = ctrlItemScan.enumFormType.PurchaseInOutExpenses
         Else
-            CtrlItemScan1.SetFormType = ctrlItemScan.enumFormType.ftGoodRcvRet
+            CtrlItemScan1.SetFormType = ctrlItemScan.enumFormType.PurchaseInOutRcvRtn
         End If
         Return True
     End Function

@@ -137,27 +137,27 @@ FormCancel:
                                         TaskScheduler._TASK_LOGON_TYPE.TASK_LOGON_NONE)
         ' Each loop releases until the reference count reaches 0, so no COM reference to the
         ' scheduler outlives this method.
-        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(pFolder) <> 0)
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pFolder) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pFolder) <> 0)
             System.Windows.Forms.Application.DoEvents()
         End While
         pFolder = Nothing
 
-        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(tgr) <> 0)
+        While (System.Runtime.InteropServices.Marshal.IsComObject(tgr) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(tgr) <> 0)
             System.Windows.Forms.Application.DoEvents()
         End While
         tgr = Nothing
 
-        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(pExecActionAs) <> 0)
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pExecActionAs) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pExecActionAs) <> 0)
             System.Windows.Forms.Application.DoEvents()
         End While
         pExecActionAs = Nothing
 
-        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(pTask) <> 0)
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pTask) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pTask) <> 0)
             System.Windows.Forms.Application.DoEvents()
         End While
         pTask = Nothing
 
-        While (System.Runtime.InteropServices.Marshal.ReleaseComObject(pService) <> 0)
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pService) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pService) <> 0)
             System.Windows.Forms.Application.DoEvents()
         End While
         pService = Nothing

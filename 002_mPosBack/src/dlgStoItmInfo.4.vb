@@ -820,4 +820,24 @@ TransEnd:
         mdUtil.mdWait(False)
     End Function
 
+    ''' <summary>
+    ''' A branch keeps the item as the head office sent it and saves only its own reorder level and
+    ''' order quantity in TStoItmMvg. As in Save, an empty box keeps the stored value.
+    ''' </summary>
+    Private Function SaveStoItmMvg() As Boolean
+        Dim cmd As New SqlCommand(" UPDATE TStoItmMvg SET stoitmReOrder=ISNULL(@ReOrder,stoitmReOrder), stoitmOrderQty=ISNULL(@OrderQty,stoitmOrderQty) WHERE stoitmid=@stoitmid AND bchid=@bchid ")
+        cmd.Parameters.Add("@ReOrder", SqlDbType.Int).Value = If(txtReOrder.Text.Trim = "", DBNull.Value, CObj(CInt(mdVal(txtReOrder.Text))))
+        cmd.Parameters.Add("@OrderQty", SqlDbType.Float).Value = If(txtOrderQty.Text.Trim = "", DBNull.Value, CObj(CDbl(mdVal(txtOrderQty.Text))))
+        cmd.Parameters.Add("@stoitmid", SqlDbType.Int).Value = _nId
+        cmd.Parameters.Add("@bchid", SqlDbType.Int).Value = gnBchid
+        Try
+            Using oSC As New clsSQLConn(mdGetSQLConnectString)
+                Return oSC.ExecuteCommand(cmd)
+            End Using
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return False
+        End Try
+    End Function
+
 End Class

@@ -327,4 +327,38 @@ Partial Public Class frmEOrder_ItemList
         ' Results are grouped in pattern order, not sorted by name.
         Return filters.Split("|").SelectMany(Function(filter) System.IO.Directory.GetFiles(sourceFolder, filter, searchOption)).ToArray()
     End Function
+
+    ''' <summary>
+    ''' Gives the focused item the picture checked in the gallery: a server picture by its id (ih), a
+    ''' folder picture (negative ih) by its thumbnail and full-size crops. The list is then reloaded.
+    ''' </summary>
+    Private Sub btUpdate_Click(sender As Object, e As EventArgs)
+        Dim drItem As DataRow = gvList.GetFocusedDataRow()
+        Dim lstChecked As List(Of GalleryItem) = GalleryControl1.Gallery.GetCheckedItems()
+        If drItem Is Nothing OrElse lstChecked.Count = 0 Then Exit Sub
+        Dim arrImg() As DataRow = _dtImgList.Select("ih=" & lstChecked(0).Value)
+        If arrImg.Length = 0 Then Exit Sub
+
+        Dim lstUpload As New List(Of clsHttpFileUpload.UploadSpec)
+        lstUpload.Add(New clsHttpFileUpload.UploadSpec(CObj(gszEOderMchtCode), "kp"))
+        lstUpload.Add(New clsHttpFileUpload.UploadSpec(CObj(drItem("odrmnitmid")), "odrmnitmid"))
+        If arrImg(0)("ih") < 0 Then
+            lstUpload.Add(New clsHttpFileUpload.UploadSpec(CType(arrImg(0)("TNFileImg"), Byte()), Path.GetFileName(arrImg(0)("kw")), "kw"))
+            lstUpload.Add(New clsHttpFileUpload.UploadSpec(CType(arrImg(0)("FSFileImg"), Byte()), Path.GetFileName(arrImg(0)("kx")), "kx"))
+        Else
+            lstUpload.Add(New clsHttpFileUpload.UploadSpec(CObj(arrImg(0)("ih")), "ih"))
+        End If
+
+        mdWait(True)
+        Try
+            Dim dtRet As DataTable = Nothing
+            If clsApiSvc.UpdateImage(lstUpload.ToArray, dtRet) Then DispDetail()
+        Catch ex As Exception
+            clsCommon.LogException("frmEOrder_ItemList.btUpdate.Error : ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            mdWait(False)
+        End Try
+    End Sub
+
 End Class

@@ -1144,17 +1144,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub MnMainStockDepositList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositList.Click
-        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
         DoShowMdi("Stock Deposit", Function() New frmStoDpstList)
     End Sub
 
     Private Sub MnMainStockDepositBalanceReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositBalanceReport.Click
-        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
         DoShowMdi("Stock Deposit Balance Report By Customer", Function() New frmStoDpstBalanceReport)
     End Sub
 
     Private Sub MnMainStockDepositTransactionReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockDepositTransactionReport.Click
-        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
         DoShowMdi("Stock Deposit Transaction History", Function() New frmStoDpstTransactionHistory)
     End Sub
 

@@ -495,25 +495,25 @@ DROP TABLE #tempfull;
         If cbType.SelectedIndex = 0 Then
             'Cash Receipt
             If cbView.Text = "Non-Void" Then
-                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumStockTransType.CashReceipt
+                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineSales
                 szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrVoidDate IS NULL "
             ElseIf cbView.Text = "Void" Then
-                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumStockTransType.CashReceiptVoid
+                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineSalesVoid
                 szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrVoidDate IS NOT NULL "
             Else
-                szSchFilter = szSchFilter & " AND (VTrnHdr.trnhdrType=" & enumStockTransType.CashReceipt
-                szSchFilter = szSchFilter & " OR VTrnHdr.trnhdrType=" & enumStockTransType.CashReceiptVoid & ") "
+                szSchFilter = szSchFilter & " AND (VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineSales
+                szSchFilter = szSchFilter & " OR VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineSalesVoid & ") "
             End If
         ElseIf cbType.SelectedIndex = 1 Then
             If cbView.Text = "Non-Void" Then
-                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & CType(enumStockTransType.Invoice2, Integer)
+                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & CType(enumTrnHdrLineType.HdrLineInvoice, Integer)
                 szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrVoidDate IS NULL "
             ElseIf cbView.Text = "Void" Then
-                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumStockTransType.InvoiceVoid
+                szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineCreditNote
                 szSchFilter = szSchFilter & " AND VTrnHdr.trnhdrVoidDate IS NOT NULL "
             Else
-                szSchFilter = szSchFilter & " AND (VTrnHdr.trnhdrType=" & enumStockTransType.Invoice2
-                szSchFilter = szSchFilter & " OR VTrnHdr.trnhdrType=" & enumStockTransType.InvoiceVoid & ") "
+                szSchFilter = szSchFilter & " AND (VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineInvoice
+                szSchFilter = szSchFilter & " OR VTrnHdr.trnhdrType=" & enumTrnHdrLineType.HdrLineCreditNote & ") "
             End If
         Else
             If cbView.Text = "Non-Void" Then

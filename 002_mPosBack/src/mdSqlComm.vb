@@ -99,6 +99,25 @@ Module mdSqlComm
             Return False
         End Try
     End Function
+    ''' <summary>
+    ''' Runs a batch whose values come as parameters: @p0, @p1, ... take prms(0), prms(1), ...
+    ''' (Nothing is sent as NULL). Returns one table per result set; a failure is logged and thrown.
+    ''' </summary>
+    Public Function mdSQLFillParam(ByVal SQL As String, ByVal ParamArray prms() As Object) As DataSet
+        Dim ds As New DataSet
+        Try
+            Using sqlConn As New SqlConnection(mdConst.mdGetSQLConnectString()), da As New SqlDataAdapter(SQL, sqlConn)
+                For i As Integer = 0 To prms.Length - 1
+                    da.SelectCommand.Parameters.AddWithValue("@p" & i, If(prms(i), DBNull.Value))
+                Next
+                da.Fill(ds)
+            End Using
+        Catch ex As Exception
+            mdExceptionHandler.mdLogException(ex, , , "SQL: " & SQL)
+            Throw
+        End Try
+        Return ds
+    End Function
     Private Function subSQLFillData(ByRef DataFill As Object, _
                                     Optional ByVal srcTableName As String = Nothing) As Boolean
         Dim b As Boolean = True
@@ -265,12 +284,12 @@ GiveUp:
                 dtData = DataFill.Clone
                 dtData.TableName = "tmp"
 
-                res = HQWebSvc.SQLFillData("0", CompCode, SQL, WebSvcHQ.enumSQLType.DataTable, Nothing, dtData, sAPIServerErrMsg)
+                res = HQWebSvc.SQLFillData("0", CompCode, SQL, WebSvcHQ.enumSQLType.FillDataTable, Nothing, dtData, sAPIServerErrMsg)
 
                 DataFill.Merge(dtData)
             ElseIf TypeName(DataFill) = "DataSet" Then
                 Dim dsData As DataSet = New DataSet
-                res = HQWebSvc.SQLFillData("0", CompCode, SQL, WebSvcHQ.enumSQLType.DataSet, dsData, Nothing, sAPIServerErrMsg)
+                res = HQWebSvc.SQLFillData("0", CompCode, SQL, WebSvcHQ.enumSQLType.FillDataSet, dsData, Nothing, sAPIServerErrMsg)
                 If DataFill.Tables.Count > 0 Then
                     clsCommon.LogException("mdSQLFillDataByCloud DataSet have record - SQL: " & SQL, Nothing)
                     Throw New System.Exception("mdSQLFillDataByCloud DataSet have record - SQL: " & SQL)

@@ -46,7 +46,7 @@ Public Class clsAESEncrypt
 
     'AES for common usage
     Private Shared Function AES_Encrypt(ByVal szKey As String, ByVal input As String) As String
-        Dim aes As New Security.Cryptography.RijndaelManaged
+        Dim aes As New RijndaelManaged
 
         Dim szStr As String = "", szRet As String
         Dim cryptoTransform As System.Security.Cryptography.ICryptoTransform
@@ -107,7 +107,7 @@ Public Class clsAESEncrypt
 
 
     Private Shared Function AES_Decrypt(ByVal szKey As String, ByVal input As String) As String
-        Dim aes As New Security.Cryptography.RijndaelManaged
+        Dim aes As New RijndaelManaged
 
         Try
             If input.StartsWith("A#") Then Return ""

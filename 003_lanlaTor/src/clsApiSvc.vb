@@ -170,6 +170,23 @@ Public Class clsApiSvc
     End Function
 
     ''' <summary>
+    ''' The merchant's online order lines not yet loaded into the POS, as GetOrderList returns them
+    ''' (tables ListOfTrnHdr and ListOfTrnDtl). The caller marks the lines it sends with
+    ''' SetDtlLoaded. Like the other calls, the service path is the function's name.
+    ''' </summary>
+    Public Shared Function GetAutoSendOrderList() As DataSet
+        Dim objTObj As New JObject
+        objTObj.Add("av", "5000")
+        objTObj.Add("f", 40000)
+        objTObj.Add("kp", gszEOderMchtCode)
+        Dim objRet As Object = GetJsonResponse(mdGetEOrderURL() & "/api/Back/GetAutoSendOrderList", objTObj)
+        If Not (objRet.ToString.StartsWith("{") AndAlso objRet.ToString.EndsWith("}")) Then
+            Throw New Exception("clsApiSvc.GetAutoSendOrderList : " & objRet.ToString)
+        End If
+        Return JsonConvert.DeserializeObject(Of DataSet)(JsonConvert.SerializeObject(objRet))
+    End Function
+
+    ''' <summary>
     ''' Object and array replies both return normally. Only a non-JSON reply throws.
     ''' </summary>
     Public Shared Sub SetHdrRefId(ByVal szRefID As String, ByVal szTblNo As String, ByVal nOdrHdrId As Integer)

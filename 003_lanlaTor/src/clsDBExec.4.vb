@@ -26,8 +26,8 @@ Partial Public Class clsDBExec
         ' Four queries run in one round trip, and the result tables are read by position, so their
         ' order must stay the same. The first two TCommon rows must exist. The payment type
         ' lookups tolerate no rows.
-        szTVal = szTVal & " SELECT comInt32 FROM TCommon WHERE comid=" & clsCommon.enumCommColumn.commSYSCreditCardPymtypeid & "; "
-        szTVal = szTVal & " SELECT comInt32 FROM TCommon WHERE comid=" & clsCommon.enumCommColumn.commSYSQRPymtypeid & "; "
+        szTVal = szTVal & " SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumCommColumn.commSYSCreditCardPymtypeid & "; "
+        szTVal = szTVal & " SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumCommColumn.commSYSQRPymtypeid & "; "
         szTVal = szTVal & " select pymtypeid from TPymType where pymtypeName='CC MC' ; "
         szTVal = szTVal & " select pymtypeid from TPymType where pymtypeName='QR MC' ; "
         ds = New DataSet
@@ -153,7 +153,7 @@ Partial Public Class clsDBExec
         ' The save goes ahead only when the stored value matches the one this build expects, and
         ' the expected value depends on gnBchid. The check runs before the transaction opens, so
         ' its RETURN has nothing to roll back. Its message comes back to the caller through szErr.
-        szSQL = szSQL & " IF (SELECT COUNT(*) FROM TCommon WHERE comid=" & clsCommon.enumCommColumn.commSVREnableMultiUserPerTable & " AND comInt32=" & If(gnBchid = 9999, 1000, 1437) & ")=0 BEGIN " & vbCrLf
+        szSQL = szSQL & " IF (SELECT COUNT(*) FROM TCommon WHERE comid=" & mdConst.enumCommColumn.commSVREnableMultiUserPerTable & " AND comInt32=" & If(gnBchid = 9999, 1000, 1437) & ")=0 BEGIN " & vbCrLf
         szSQL = szSQL & " SELECT N'Program Version Not Match. Please use latest version.' RETURN END " & vbCrLf
 
         szSQL = szSQL & " begin transaction " & vbCrLf
@@ -164,19 +164,19 @@ Partial Public Class clsDBExec
         szSQL = szSQL & " Set @StoTransid=(ISNULL((Select max(StoTransid) From TStoTrans),0))+1; " & vbCrLf
         szSQL = szSQL & " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
 
-        szSQL = szSQL & " SET @docPrefix=(SELECT comString from TCommon where comid=" & clsCommon.enumCommColumn.commSYSTrnInvPrefix & ")" & vbCrLf
+        szSQL = szSQL & " SET @docPrefix=(SELECT comString from TCommon where comid=" & mdConst.enumCommColumn.commSYSTrnInvPrefix & ")" & vbCrLf
         ' Settings are read inside the locked transaction, so one bill uses one consistent set of
         ' tax and service settings.
-        szSQL = szSQL & " SET @bUseGST=(Select comInt32 from TCommon where  comid=" & clsCommon.enumCommColumn.commSVRGSTEnable & "); " & vbCrLf
-        szSQL = szSQL & " SET @bGSTInclusive=(Select comInt32 from TCommon where  comid=" & clsCommon.enumCommColumn.commSVRGSTInclusive & "); " & vbCrLf
+        szSQL = szSQL & " SET @bUseGST=(Select comInt32 from TCommon where  comid=" & mdConst.enumCommColumn.commSVRGSTEnable & "); " & vbCrLf
+        szSQL = szSQL & " SET @bGSTInclusive=(Select comInt32 from TCommon where  comid=" & mdConst.enumCommColumn.commSVRGSTInclusive & "); " & vbCrLf
         ' These SR defaults are used only by the GST branch. The other branches replace them per
         ' line from the order line.
         szSQL = szSQL & " SET @gstaccid=(select gstaccid from TGSTAcc where gstaccCode=N'SR'); " & vbCrLf
         szSQL = szSQL & " SET @trndtlGSTCode=(select gstaccGovCode from TGSTAcc where gstaccid=@gstaccid); " & vbCrLf
         szSQL = szSQL & " SET @trndtlGSTPercent=(select gstaccPercent from TGSTAcc where gstaccid=@gstaccid); " & vbCrLf
-        szSQL = szSQL & " SET @SvcPercent=(Select comFloat from TCommon where  comid=" & clsCommon.enumCommColumn.commSVRPercentage & "); " & vbCrLf
-        szSQL = szSQL & " SET @bUseSST=(Select comInt32 from TCommon where  comid=" & clsCommon.enumCommColumn.commSYSSSTEnable & "); " & vbCrLf
-        szSQL = szSQL & " SET @SSTPercent=(Select comFloat from TCommon where  comid=" & clsCommon.enumCommColumn.commSYSSSTPercentage & "); " & vbCrLf
+        szSQL = szSQL & " SET @SvcPercent=(Select comFloat from TCommon where  comid=" & mdConst.enumCommColumn.commSVRPercentage & "); " & vbCrLf
+        szSQL = szSQL & " SET @bUseSST=(Select comInt32 from TCommon where  comid=" & mdConst.enumCommColumn.commSYSSSTEnable & "); " & vbCrLf
+        szSQL = szSQL & " SET @SSTPercent=(Select comFloat from TCommon where  comid=" & mdConst.enumCommColumn.commSYSSSTPercentage & "); " & vbCrLf
 
         SQLGetDocName(szSQL, "@docUserNameid", szUserName, False)
 
@@ -214,9 +214,9 @@ Partial Public Class clsDBExec
 
         ' The next header id comes from the TCommon counter. MAX+1 is used only when the counter
         ' is missing or NULL. The detail id below works the same way.
-        szSQL = szSQL & " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & clsCommon.enumCommColumn.commSVRLastTrnHdrid & ")+1) " & vbCrLf
+        szSQL = szSQL & " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumCommColumn.commSVRLastTrnHdrid & ")+1) " & vbCrLf
         szSQL = szSQL & " if @trnhdrid is null BEGIN " & " SET @trnhdrid=(ISNULL((select MAX(trnhdrid) from TTrnHdr),0)+1) " & " END " & vbCrLf
-        szSQL = szSQL & " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & clsCommon.enumCommColumn.commSVRLastTrndtlid & ")+1) " & vbCrLf
+        szSQL = szSQL & " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumCommColumn.commSVRLastTrndtlid & ")+1) " & vbCrLf
         szSQL = szSQL & " if @trndtlid is null BEGIN " & " SET @trndtlid=(ISNULL((Select MAX(trndtlid) from TTrnDtl),0)+1) " & " END " & vbCrLf
 
         ' The ids are integers, so the OR list holds plain numbers.
@@ -790,8 +790,8 @@ Partial Public Class clsDBExec
         End If
         szSQL = szSQL & " END " & vbCrLf
         ' Both counters store the last id actually used.
-        szSQL = szSQL & " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & clsCommon.enumCommColumn.commSVRLastTrnHdrid & vbCrLf
-        szSQL = szSQL & " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & clsCommon.enumCommColumn.commSVRLastTrndtlid & vbCrLf
+        szSQL = szSQL & " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & mdConst.enumCommColumn.commSVRLastTrnHdrid & vbCrLf
+        szSQL = szSQL & " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & mdConst.enumCommColumn.commSVRLastTrndtlid & vbCrLf
         szSQL = szSQL & " COMMIT TRANSACTION " & vbCrLf
         ' Dropped after commit. Paths that return early leave it for the session to drop.
         szSQL = szSQL & " If(OBJECT_ID('tempdb..#OdrDtl') Is Not Null) Begin Drop Table #OdrDtl End " & vbCrLf

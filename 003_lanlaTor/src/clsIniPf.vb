@@ -1,36 +1,64 @@
-Imports System.Runtime.InteropServices
-
 Public Class clsIniPf
-    ''' <summary>
-    ''' VBByRefStr passes each VB string by reference, so the native call can write the value it
-    ''' reads back into the caller's buffer string.
-    ''' </summary>
-    <DllImport("kernel32", EntryPoint:="GetPrivateProfileStringW", CharSet:=CharSet.Unicode, SetLastError:=True, ExactSpelling:=True)>
-    Private Shared Function GetPrivateProfileString(
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpApplicationName As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpKeyName As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpDefault As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpReturnedString As String,
-        ByVal nSize As Integer,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpFileName As String) _
-    As Integer
+    ' Mono has no kernel32: the three profile calls read and write the .ini file here, as
+    ' Windows does ([Section] lines, key=value entries, names matched without regard to case).
+    Private Shared Function GetPrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByRef lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+        Dim szValue As String = IniRead(lpFileName, lpApplicationName, lpKeyName)
+        If szValue Is Nothing Then szValue = lpDefault
+        szValue = Left(szValue, nSize - 1)
+        lpReturnedString = szValue & vbNullChar
+        Return szValue.Length
     End Function
 
-    <DllImport("kernel32", EntryPoint:="WritePrivateProfileStringW", CharSet:=CharSet.Unicode, SetLastError:=True, ExactSpelling:=True)>
-    Private Shared Function WritePrivateProfileString(
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpAppName As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpKeyName As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpString As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpFileName As String) _
-    As Integer
+    Private Shared Function WritePrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+        Try
+            Dim lstLine As New List(Of String)
+            If IO.File.Exists(lpFileName) Then lstLine.AddRange(IO.File.ReadAllLines(lpFileName))
+            Dim nSection As Integer = lstLine.FindIndex(Function(x) String.Equals(x.Trim, "[" & lpAppName & "]", StringComparison.OrdinalIgnoreCase))
+            If nSection < 0 Then
+                lstLine.Add("[" & lpAppName & "]")
+                nSection = lstLine.Count - 1
+            End If
+            Dim nEnd As Integer = nSection + 1
+            Do While nEnd < lstLine.Count AndAlso Not lstLine(nEnd).TrimStart.StartsWith("[")
+                If IniKey(lstLine(nEnd), lpKeyName) Then
+                    lstLine(nEnd) = lpKeyName & "=" & lpString
+                    IO.File.WriteAllLines(lpFileName, lstLine)
+                    Return 1
+                End If
+                nEnd += 1
+            Loop
+            lstLine.Insert(nEnd, lpKeyName & "=" & lpString)
+            IO.File.WriteAllLines(lpFileName, lstLine)
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
     End Function
-    <DllImport("kernel32", EntryPoint:="GetPrivateProfileIntW", CharSet:=CharSet.Unicode, SetLastError:=True, ExactSpelling:=True)>
-    Private Shared Function GetPrivateProfileInt(
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpApplicationName As String,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpKeyName As String,
-        ByVal lpDefault As Integer,
-        <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpFileName As String) _
-    As Integer
+
+    Private Shared Function GetPrivateProfileInt(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As Integer, ByVal lpFileName As String) As Integer
+        Dim szValue As String = IniRead(lpFileName, lpApplicationName, lpKeyName)
+        If szValue Is Nothing Then Return lpDefault
+        Dim szDigit As String = Text.RegularExpressions.Regex.Match(szValue, "^-?\d+").Value
+        Return If(szDigit = "", 0, CInt(szDigit))
+    End Function
+
+    Private Shared Function IniKey(ByVal szLine As String, ByVal szKey As String) As Boolean
+        Dim nPos As Integer = szLine.IndexOf("="c)
+        Return nPos > 0 AndAlso Not szLine.TrimStart.StartsWith(";") AndAlso String.Equals(szLine.Substring(0, nPos).Trim, szKey, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ' The trimmed value of the key in the section, or Nothing when the file, section or key is missing.
+    Private Shared Function IniRead(ByVal szFilePath As String, ByVal szSection As String, ByVal szKey As String) As String
+        If Not IO.File.Exists(szFilePath) Then Return Nothing
+        Dim bInSection As Boolean = False
+        For Each szLine As String In IO.File.ReadAllLines(szFilePath)
+            If szLine.TrimStart.StartsWith("[") Then
+                bInSection = String.Equals(szLine.Trim, "[" & szSection & "]", StringComparison.OrdinalIgnoreCase)
+            ElseIf bInSection AndAlso IniKey(szLine, szKey) Then
+                Return szLine.Substring(szLine.IndexOf("="c) + 1).Trim
+            End If
+        Next
+        Return Nothing
     End Function
     ''' <summary>
     ''' Returns nonzero on success and zero on failure. The section and key are created if they do
@@ -63,7 +91,7 @@ Public Class clsIniPf
 
     ''' <summary>
     ''' Returns nDefault only when the key is missing. Otherwise the stored text is converted to an
-    ''' integer by the API itself.
+    ''' integer by GetPrivateProfileInt.
     ''' </summary>
     Shared Function GetInt(ByVal szFilePath As String, ByVal szSection As String, ByVal szKey As String, Optional ByVal nDefault As Integer = 0) As Integer
         GetInt = GetPrivateProfileInt(szSection, szKey, nDefault, szFilePath)

@@ -127,7 +127,7 @@ Partial Public Class clsPrintESCPOS
             _szOrderNum = szOrderNum
             _szMachantCode = szMerchantCode
 
-            PrintDoc_Rcp(stDocref, False)
+            PrintDoc_Rcp(stDocref, False, False)
 
             PrintBill = True
         Catch ex As Exception
@@ -163,13 +163,13 @@ Partial Public Class clsPrintESCPOS
 
 
             Dim dsSales As DataSet
-            dsSales = clsPrintPOS.GetSalesItemTrans(1, nBatchNo, nBatchFrom, Nothing, Nothing, szMachineName, bEOD)
+            dsSales = clsPrintPOS.GetSalesItemTrans(1, nBatchNo, nBatchFrom, Nothing, Nothing, szMachineName, bEOD, False)
 
             _dtCompInfo = dsSales.Tables(0)
 
             _dsPnt = dsSales
 
-            PrintDoc_CashClose(szPntName, , bEOD)
+            PrintDoc_CashClose(szPntName, "", bEOD)
 
             PrintCashier_Close = True
         Catch ex As Exception
@@ -187,7 +187,7 @@ Partial Public Class clsPrintESCPOS
         Try
             mdSQLFillData(sSql, ds)
         Catch ex As Exception
-            LogException("PrintBill-SQL$", ex)
+            clsCommon.LogException("PrintBill-SQL$", ex)
         End Try
         If ds.Rows.Count = 0 Then Return ""
 

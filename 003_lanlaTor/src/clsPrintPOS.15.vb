@@ -357,4 +357,64 @@ Partial Public Class clsPrintPOS
     End Function
 
 
+    ''' <summary>
+    ''' Prints the rows handed to TrnWorkerPrint on one page like the sales item list: company
+    ''' name and title, a header of column names, then one line per row with the first column at
+    ''' the left and the others right-aligned in equal columns. Numbers print as amounts and
+    ''' dates in the short date-time format.
+    ''' </summary>
+    Private Sub PrintDoc_TrnWorker(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        Dim nPrntTop As Integer = e.MarginBounds.Top
+        Dim nColWidth As Integer
+        Dim nCol As Integer
+        Dim szText As String
+        Dim estimateSizeText As SizeF
+        If e.MarginBounds.Height < 0 Then
+            e.Cancel = True
+            MsgBox("Paper size error!", MsgBoxStyle.Exclamation)
+            Return
+        End If
+
+        Dim font As New System.Drawing.Font(_szFontRptName, 7, FontStyle.Regular)
+        Dim fontL As New System.Drawing.Font(_szFontRptName, 11, FontStyle.Regular)
+        _bDraw = True
+        DrawCentre(_dtCompInfo.Rows(0)("cmpName"), fontL, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, e, "")
+        nPrntTop += e.Graphics.MeasureString("A", fontL).Height + 10
+        DrawCentre(_szPrintTitle, fontL, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, e, "")
+        nPrntTop += e.Graphics.MeasureString("A", fontL).Height + 2
+        DrawLine(font, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, False)
+
+        nColWidth = (e.MarginBounds.Right - e.MarginBounds.Left) / Math.Max(_dtPnt.Columns.Count, 1)
+        ' Row -1 is the header of column names.
+        For nRow As Integer = -1 To _dtPnt.Rows.Count - 1
+            For nCol = 0 To _dtPnt.Columns.Count - 1
+                If nRow < 0 Then
+                    szText = _dtPnt.Columns(nCol).ColumnName
+                ElseIf IsDBNull(_dtPnt.Rows(nRow)(nCol)) Then
+                    szText = ""
+                ElseIf TypeOf _dtPnt.Rows(nRow)(nCol) Is Date Then
+                    szText = CDate(_dtPnt.Rows(nRow)(nCol)).ToString(gszDateTimeShortFormat)
+                ElseIf IsNumeric(_dtPnt.Rows(nRow)(nCol)) AndAlso Not TypeOf _dtPnt.Rows(nRow)(nCol) Is String Then
+                    szText = CDec(_dtPnt.Rows(nRow)(nCol)).ToString("#,##0.00;-#,##0.00")
+                Else
+                    szText = _dtPnt.Rows(nRow)(nCol).ToString
+                End If
+                estimateSizeText = e.Graphics.MeasureString(szText, font)
+                If nCol = 0 Then
+                    e.Graphics.DrawString(szText, font, Brushes.Black, e.MarginBounds.Left, nPrntTop)
+                Else
+                    e.Graphics.DrawString(szText, font, Brushes.Black, e.MarginBounds.Left + nColWidth * (nCol + 1) - estimateSizeText.Width, nPrntTop)
+                End If
+            Next
+            nPrntTop += e.Graphics.MeasureString("A", font).Height + 2
+            If nRow < 0 Then DrawLine(font, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, False)
+        Next
+        DrawLine(font, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, False)
+
+        font.Dispose()
+        fontL.Dispose()
+        e.HasMorePages = False
+    End Sub
+
+
 End Class

@@ -17,7 +17,7 @@ Partial Public Class clsPrintPOS
                                 ByVal fontL As System.Drawing.Font) As Boolean
 
         Dim sTxtM As String
-        Dim dRowPnt As DataRowPnt
+        Dim dRowPnt As DataRow
         Dim dt As DataTable
         Dim szPnt As SizeF
         Dim ri As DataRow
@@ -135,7 +135,7 @@ PageOut:
                                 ByVal fontL As System.Drawing.Font) As Boolean
 
         Dim sTxtM As String
-        Dim dRowPnt As DataRowPnt
+        Dim dRowPnt As DataRow
         Dim dt As DataTable
         Dim szPnt As SizeF
         Dim ri As DataRow

@@ -432,4 +432,103 @@ PrintExit:
         fontCompTitle.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The stock movement sheet with quantities only: the layout of the costed sheet without its
+    ''' cost line.
+    ''' </summary>
+    Private Sub PrintDoc_StockTransaction(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        PrintDoc_StockTransactionQty(e, False)
+    End Sub
+
+    ''' <summary>
+    ''' The quantity sheet with each item's total selling price (TransInvSumPrice) under its Out
+    ''' quantity, and the grand total of those prices at the end.
+    ''' </summary>
+    Private Sub PrintDoc_StockTransactionTotalSellingPrice(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        PrintDoc_StockTransactionQty(e, True)
+    End Sub
+
+    ''' <summary>
+    ''' One page, as the costed sheet: heading, column titles, then per item the name line and the
+    ''' quantity line with the same right-aligned columns 40 units apart.
+    ''' </summary>
+    Private Sub PrintDoc_StockTransactionQty(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal bSellingPrice As Boolean)
+        Dim szCols() As String = New String() {"CF", "TransRecvQty", "TransInvQty", "TransVoidQty", "TransferQty", "TransAdjQty", "BL"}
+        Dim szHeads() As String = New String() {"CF", "In", "Out", "Void", "TF", "Adj", "BL"}
+        Dim nPntTop As Integer = e.MarginBounds.Top
+        Dim szPrintStr As String
+        Dim sizStr As New SizeF
+        Dim nCtr, nCol As Integer
+        Dim decGrandTtl As Decimal = 0
+        If e.MarginBounds.Height < 0 Then
+            e.Cancel = True
+            MsgBox("Paper size error!", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+
+        Dim fontFooter As New Font(_szFontRptName, 6, FontStyle.Regular)
+        Dim fontStd As New Font(_szFontRptName, 8, FontStyle.Regular)
+        Dim fontCompName As New Font(_szFontRptName, 11, FontStyle.Regular)
+        Dim fontCompTitle As New Font(_szFontRptName, 13, FontStyle.Bold)
+
+        szPrintStr = _dtCompInfo.Rows(0).Item("cmpName")
+        DrawCentre(szPrintStr, fontCompName, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, e, "")
+        nPntTop = nPntTop + 10
+        For Each szPrintStr In New String() {"Stock Transaction", "Printing Date: " & Now.ToString(gszDateTimeShortFormat), _szPrintTitle}
+            Dim fontLine As Font = If(szPrintStr = "Stock Transaction", fontCompTitle, fontStd)
+            sizStr = e.Graphics.MeasureString(szPrintStr, fontLine)
+            e.Graphics.DrawString(szPrintStr, fontLine, Brushes.Black, (e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
+            nPntTop = nPntTop + sizStr.Height + 10
+        Next
+        _bDraw = True
+        DrawLine(fontFooter, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+        e.Graphics.DrawString("Item", fontFooter, Brushes.Black, e.MarginBounds.Left, nPntTop)
+        For nCol = 0 To szHeads.Length - 1
+            sizStr = e.Graphics.MeasureString(szHeads(nCol), fontFooter)
+            e.Graphics.DrawString(szHeads(nCol), fontFooter, Brushes.Black, e.MarginBounds.Right - sizStr.Width - (6 - nCol) * 40, nPntTop)
+        Next
+        nPntTop = nPntTop + sizStr.Height + 2
+        DrawLine(fontFooter, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+
+        For nCtr = 0 To _dtPnt.Rows.Count - 1
+            szPrintStr = _dtPnt.Rows(nCtr).Item("stoitmName")
+            sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
+            e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Left, nPntTop)
+            nPntTop = nPntTop + sizStr.Height + 2
+            For nCol = 0 To szCols.Length - 1
+                If IsDBNull(_dtPnt.Rows(nCtr).Item(szCols(nCol))) Then Continue For
+                szPrintStr = CDec(_dtPnt.Rows(nCtr).Item(szCols(nCol))).ToString("##0.#")
+                sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
+                e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Right - sizStr.Width - (6 - nCol) * 40, nPntTop)
+            Next
+            nPntTop = nPntTop + sizStr.Height + 2
+            If bSellingPrice AndAlso Not IsDBNull(_dtPnt.Rows(nCtr).Item("TransInvSumPrice")) Then
+                decGrandTtl += CDec(_dtPnt.Rows(nCtr).Item("TransInvSumPrice"))
+                szPrintStr = CDec(_dtPnt.Rows(nCtr).Item("TransInvSumPrice")).ToString("#,##0.00;-#,##0.00")
+                sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
+                e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Right - sizStr.Width - 160, nPntTop)
+                nPntTop = nPntTop + sizStr.Height + 2
+            End If
+            nPntTop = nPntTop + 4
+        Next
+        DrawLine(fontFooter, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+
+        If bSellingPrice Then
+            e.Graphics.DrawString("Total Selling Price", fontStd, Brushes.Black, e.MarginBounds.Left, nPntTop)
+            szPrintStr = decGrandTtl.ToString("#,##0.00;-#,##0.00")
+            sizStr = e.Graphics.MeasureString(szPrintStr, fontStd)
+            e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, e.MarginBounds.Right - sizStr.Width, nPntTop)
+            nPntTop = nPntTop + sizStr.Height + 2
+        End If
+        e.Graphics.DrawString(" " & vbCrLf & vbCrLf & vbCrLf & ".", fontCompName, Brushes.Black, e.MarginBounds.Left, nPntTop)
+
+        fontFooter.Dispose()
+        fontCompName.Dispose()
+        fontStd.Dispose()
+        fontCompTitle.Dispose()
+
+        e.HasMorePages = False
+    End Sub
+
+
 End Class

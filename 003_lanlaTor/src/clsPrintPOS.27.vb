@@ -443,4 +443,180 @@ isDONE:
 
 #End Region
 
+    ''' <summary>
+    ''' Body of the close-cash and end-of-day report below the cash section, the same report the
+    ''' ESC/POS printer prints: sales with expenses, rounding, service charge and tax; the cash
+    ''' sales and deposit audits; drawer movements with the till out and the cash over or short;
+    ''' knock-off payments; the audit trail and the sales totals. The listings that follow are
+    ''' printed when their tables hold rows. Returns False as soon as the page must stop.
+    ''' </summary>
+    Private Function PrintDetail(ByVal e As PrintPageEventArgs, ByRef nPntTop As Integer, ByVal fontS As Font, ByVal fontM As Font, ByVal fontL As Font,
+                                 ByVal szSvcName As String, ByVal szTaxName As String) As Boolean
+        Dim dt As DataTable
+        Dim dr As DataRow
+        Dim decSvc, decTax, decRnd, decTot, decDeposit, decTillOut As Decimal
+        Dim szLabel As String
+
+        DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+        dt = _dsPnt.Tables("TrnHdrSumAmount")
+        decSvc = dt.Rows(0)("TotaltrnhdrServiceFee")
+        decTax = dt.Rows(0)("TotaltrnhdrTaxFee")
+        decRnd = dt.Rows(0)("TotaltrnhdrRoundAmt") - dt.Rows(0)("TotaltrnhdrTotalAmt")
+        ' As in TextMsg, with tax included the gross is the total less tax and service charge.
+        If gbTaxInclusive Then
+            decTot = CDec(dt.Rows(0)("TotaltrnhdrTotalAmt")) - decTax - decSvc
+        Else
+            decTot = dt.Rows(0)("TotaltrnhdrGrossAmt")
+        End If
+        If PrintDtl_Line(e, nPntTop, fontS, "Gross Sales", CInt(dt.Rows(0)("Qty")), decTot) Then Return False
+        For Each dr In _dsPnt.Tables("VTrnPymGroup").Rows
+            If dr("pymtypeExpenses") Is DBNull.Value OrElse dr("pymtypeExpenses") = 0 Then Continue For
+            If PrintDtl_Line(e, nPntTop, fontS, "- " & dr("pymtypeName"), CInt(dr("Qty")), -dr("Amount")) Then Return False
+            decTot -= dr("Amount")
+        Next
+        If decRnd <> 0 Then
+            If PrintDtl_Line(e, nPntTop, fontS, "+ Rounding", "", decRnd) Then Return False
+            decTot += decRnd
+        End If
+        If decSvc <> 0 OrElse decTax <> 0 Then
+            If PrintDtl_Line(e, nPntTop, fontS, "= Nett Sales:", "", decTot) Then Return False
+            If decSvc <> 0 Then
+                If PrintDtl_Line(e, nPntTop, fontS, "+ " & szSvcName & ":", "", decSvc) Then Return False
+                decTot += decSvc
+            End If
+            If decTax <> 0 Then
+                If PrintDtl_Line(e, nPntTop, fontS, "+ " & szTaxName & ":", "", decTax) Then Return False
+                decTot += decTax
+            End If
+        End If
+        If PrintDtl_Line(e, nPntTop, fontS, "= Total Sales:", "", decTot) Then Return False
+        ' Invoices are not paid in cash, so they come off the total.
+        dt = _dsPnt.Tables("InvoiceTrnHdrSumAmount")
+        If dt.Rows(0)("TotaltrnhdrRoundAmt") <> 0 Then
+            If PrintDtl_Line(e, nPntTop, fontS, "- Invoice:", "", dt.Rows(0)("TotaltrnhdrRoundAmt")) Then Return False
+            decTot -= dt.Rows(0)("TotaltrnhdrRoundAmt")
+            If PrintDtl_Line(e, nPntTop, fontS, "= Total Cash Sales:", "", decTot) Then Return False
+        End If
+
+        ' Every payment type other than cash and expenses is taken off; knock-off cash is added.
+        If PrintDtl_Title(e, nPntTop, fontS, fontM, "Cash Sales Audit") Then Return False
+        If PrintDtl_Line(e, nPntTop, fontS, "Total Sales:", "", decTot) Then Return False
+        For Each dr In _dsPnt.Tables("VTrnPymGroup").Rows
+            If (dr("pymtypeExpenses") IsNot DBNull.Value AndAlso dr("pymtypeExpenses")) OrElse dr("pymtypeName") = "Cash" Then Continue For
+            If PrintDtl_Line(e, nPntTop, fontS, "- " & dr("pymtypeName"), CInt(dr("Qty")), -dr("Amount")) Then Return False
+            decTot -= dr("Amount")
+        Next
+        dt = _dsPnt.Tables("VKnkOffTotalCash")
+        If dt.Rows.Count > 0 AndAlso mdVal(dt.Rows(0)("TotalAmount")) <> 0 Then
+            If PrintDtl_Line(e, nPntTop, fontS, "+ Knock Off", "", dt.Rows(0)("TotalAmount")) Then Return False
+            decTot += dt.Rows(0)("TotalAmount")
+        End If
+        If PrintDtl_Line(e, nPntTop, fontS, "= Cash Sales:", "", decTot) Then Return False
+
+        dt = _dsPnt.Tables("DepositTrnHdrSumAmount")
+        decDeposit = dt.Rows(0)("TotaltrnhdrRoundAmt")
+        If decDeposit <> 0 Then
+            If PrintDtl_Title(e, nPntTop, fontS, fontM, "Cash Deposit Audit") Then Return False
+            If PrintDtl_Line(e, nPntTop, fontS, "Total Deposit:", CInt(dt.Rows(0)("Qty")), decDeposit) Then Return False
+            For Each dr In _dsPnt.Tables("DepositVTrnPymGroup").Rows
+                If (dr("pymtypeExpenses") IsNot DBNull.Value AndAlso dr("pymtypeExpenses")) OrElse dr("pymtypeName") = "Cash" Then Continue For
+                If PrintDtl_Line(e, nPntTop, fontS, "- " & dr("pymtypeName"), CInt(dr("Qty")), -dr("Amount")) Then Return False
+                decDeposit -= dr("Amount")
+            Next
+            If PrintDtl_Line(e, nPntTop, fontS, "= Cash Deposit:", "", decDeposit) Then Return False
+            DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+            decTot += decDeposit
+            If PrintDtl_Line(e, nPntTop, fontS, "= Total Cash:", "", decTot) Then Return False
+        End If
+
+        ' Drawer movements are added as stored; the close amount, stored negative, is the till out.
+        For Each dr In _dsPnt.Tables("ChrTrnGroupByType").Rows
+            If dr("chrtrnType") = mdConst.enumChrType.TypeEOD OrElse dr("chrtrnType") = mdConst.enumChrType.TypePendingClose Then Continue For
+            If dr("chrtrnType") = mdConst.enumChrType.TypeClose Then
+                decTillOut = dr("Amount")
+                Continue For
+            End If
+            szLabel = mdConst.mdGetChrType(dr("chrtrnType"))
+            If dr("chrtrnType") = mdConst.enumChrType.TypeOpen OrElse dr("chrtrnType") = mdConst.enumChrType.TypeAdditionalCash Then
+                szLabel = "+ " & szLabel
+            ElseIf dr("chrtrnType") = mdConst.enumChrType.TypeExpenses OrElse dr("chrtrnType") = mdConst.enumChrType.TypeBankIn Then
+                szLabel = "- " & szLabel
+            End If
+            If PrintDtl_Line(e, nPntTop, fontS, szLabel, CInt(dr("Qty")), dr("Amount")) Then Return False
+            decTot += dr("Amount")
+        Next
+        If PrintDtl_Line(e, nPntTop, fontS, "- Till Out", "", decTillOut) Then Return False
+        decTot += decTillOut
+        If PrintDtl_Line(e, nPntTop, fontS, "= Cash Over (+) / Short (-)", "", -decTot) Then Return False
+
+        dt = _dsPnt.Tables("VKnkOffPymOthers")
+        If dt.Rows.Count > 0 Then
+            If PrintDtl_Title(e, nPntTop, fontS, fontM, "Knock Off Payment") Then Return False
+            decTot = 0
+            For Each dr In dt.Rows
+                If PrintDtl_Line(e, nPntTop, fontS, dr("pymtypeName"), "", dr("amount")) Then Return False
+                decTot += dr("amount")
+            Next
+            DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+            If PrintDtl_Line(e, nPntTop, fontS, "Total Knock Off Payment", "", decTot) Then Return False
+        End If
+
+        DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+        If PrintDtl_Title(e, nPntTop, fontS, fontM, "Audit Trail") Then Return False
+        ' Log table suffix and label; the amount column is named Total plus the suffix.
+        For Each szLabel In New String() {"DeleteItem|Deleted Item", "ModifyItem|Modified Item", "DeleteTable|Deleted Table", "Void|Voided"}
+            dt = _dsPnt.Tables("LogTotal" & szLabel.Split("|"c)(0))
+            If dt.Rows(0)("TotalCount") = 0 Then Continue For
+            If PrintDtl_Line(e, nPntTop, fontS, szLabel.Split("|"c)(1), CDec(dt.Rows(0)("TotalCount")).ToString("##0.####"), dt.Rows(0)("Total" & szLabel.Split("|"c)(0))) Then Return False
+        Next
+
+        If PrintDtl_Title(e, nPntTop, fontS, fontM, "Sales") Then Return False
+        For Each szLabel In New String() {"TotalSalesByTranaction|Total Transaction", "TotalProperty|Total Property", "RoundAmount|Total Round"}
+            dt = _dsPnt.Tables(szLabel.Split("|"c)(0))
+            If dt.Rows.Count = 0 Then Continue For
+            If PrintDtl_Line(e, nPntTop, fontS, szLabel.Split("|"c)(1), CDec(dt.Rows(0)("Qty")).ToString("##0.####"), dt.Rows(0)("Amount")) Then Return False
+        Next
+        DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+
+        If Not PrintDtl_DiscountList(e, nPntTop, fontS, fontM, fontL) Then Return False
+        If Not PrintDtl_ExtraChargesList(e, nPntTop, fontS, fontM, fontL) Then Return False
+        If _dsPnt.Tables("DepositTransaction").Rows.Count > 0 AndAlso Not PrintDtl_DepositList(e, nPntTop, fontS, fontM, fontL) Then Return False
+        If Not PrintDtl_KnockOffList(e, nPntTop, fontS, fontM, fontL) Then Return False
+        If _dsPnt.Tables("Tranaction").Rows.Count > 0 AndAlso Not PrintDtl_TransactionList(e, nPntTop, fontS, fontM, fontL) Then Return False
+        If _dsPnt.Tables("OnHour").Rows.Count > 0 AndAlso Not PrintDtl_OnHours(e, nPntTop, fontS, fontM, fontL) Then Return False
+        ' The stock balance table is loaded only when RptShowStockBalance is on.
+        If _dsPnt.Tables.Contains("StockPhyWorksheet") AndAlso Not PrintDtl_StockBalance(e, nPntTop, fontS, fontM, fontL) Then Return False
+        Return PrintDtl_DirectorReport(e, nPntTop, fontS, fontM, fontL)
+    End Function
+
+    ''' <summary>
+    ''' One detail line: the label, the quantity when given, and the amount at the right edge.
+    ''' Returns True when the page must stop after it.
+    ''' </summary>
+    Private Function PrintDtl_Line(ByVal e As PrintPageEventArgs, ByRef nPntTop As Integer, ByVal fontS As Font,
+                                   ByVal szLabel As String, ByVal szQty As String, ByVal decAmt As Decimal) As Boolean
+        Dim nAmtWidth As Integer = e.Graphics.MeasureString("100,000.00", fontS).Width
+        Dim szAmt As String = decAmt.ToString("#,##0.00;-#,##0.00")
+        Dim sizStr As SizeF = e.Graphics.MeasureString(szAmt, fontS)
+        If DrawOut(szLabel, fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right - nAmtWidth * 2, e.Graphics, e, "fontS c31", True) Then Return True
+        If szQty <> "" Then
+            DrawOut(szQty, fontS, e.MarginBounds.Right - nAmtWidth - 10 - e.Graphics.MeasureString(szQty, fontS).Width, nPntTop, e.MarginBounds.Right, e.Graphics, e, "fontS c32", True)
+        End If
+        DrawOut(szAmt, fontS, e.MarginBounds.Right - sizStr.Width - 5, nPntTop, e.MarginBounds.Right, e.Graphics, e, "fontS c33", True)
+        nPntTop += sizStr.Height + 1
+        Return DoPage(nPntTop, _bDraw, e)
+    End Function
+
+    ''' <summary>
+    ''' A centred section heading with a rule under it. Returns True when the page must stop.
+    ''' </summary>
+    Private Function PrintDtl_Title(ByVal e As PrintPageEventArgs, ByRef nPntTop As Integer, ByVal fontS As Font, ByVal fontM As Font, ByVal szTitle As String) As Boolean
+        DrawCentre(szTitle, fontM, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, e, "fontM")
+        nPntTop += e.Graphics.MeasureString(szTitle, fontM).Height + 1
+        If DoPage(nPntTop, _bDraw, e) Then Return True
+        DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+        Return False
+    End Function
+
+
 End Class

@@ -52,7 +52,7 @@ Partial Public Class clsPrintPOS
     Dim _nKtnListFontSizePoint As Integer = 0
     Dim _Parent As mdConst.clsParent = Nothing
 
-    Dim _fRpt As frmRpt = Nothing
+    Public _fRpt As Object = Nothing
 
     Dim _szMachantCode As String = ""
 
@@ -526,7 +526,7 @@ select Count(*) as 'TotalCount', IsNull(SUM(LogAmount),0)  as 'TotalReprintDepar
             ' This is a foreground thread by default, so the process does not exit until
             ' SetPatchParameter finishes. Exceptions thrown on this thread are not caught by the
             ' Try below.
-            Dim trd As New System.Threading.Thread(Sub() SetPatchParameter())
+            Dim trd As New System.Threading.Thread(Sub() SetPatchParameter(szAll))
             trd.Start()
         Catch ex As Exception
             ' Errors are only logged, and the method returns normally to its caller.
@@ -534,6 +534,24 @@ select Count(*) as 'TotalCount', IsNull(SUM(LogAmount),0)  as 'TotalReprintDepar
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' Runs on the thread SendToPostchat starts. Fills the page shell's {0} with the stylesheet
+    ''' and {1} with the HTML drawn along with the print, and sends the page as an HTML message:
+    ''' receipts and bills with the receipt tokens, reports with the end-of-day tokens.
+    ''' </summary>
+    Private Sub SetPatchParameter(ByVal szAll As String)
+        Try
+            Dim szPage As String = String.Format(szAll, _szCss.ToString, _szHtml.ToString)
+            If _enumPntType = mdConst.enumPntDrw.RcpPnt OrElse _enumPntType = mdConst.enumPntDrw.BillPnt Then
+                clsCommon.SendToPostchat(_szChatAccTokenForRcp, _szSenderTokenForRcp, szPage, mdConst.enumPostchatMsgType.HTML)
+            Else
+                clsCommon.SendToPostchat(_szChatAccTokenForEOD, _szSenderTokenForEOD, szPage, mdConst.enumPostchatMsgType.HTML)
+            End If
+        Catch ex As Exception
+            clsCommon.LogException("clsPrintPOS.SetPatchParameter.Error : ", ex)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' This overload always uses thermal paper, an empty bitmap file name and Nothing for the first

@@ -34,11 +34,6 @@ Partial Public Class clsPrintPOS
     Public _szSenderTokenForRcp As String
     Dim _PrintDoc As PrintDocument
     Dim _nPntHdrid As Integer
-    ''' <summary>
-    ''' WithEvents makes any handler declared with Handles ppc follow this field. Reassigning it
-    ''' detaches the handlers from the old controller and attaches them to the new one.
-    ''' </summary>
-    Friend WithEvents ppc As System.Drawing.Printing.PreviewPrintController
 
 
     Dim _nCompAddrFontSize As Integer

@@ -7,6 +7,484 @@ Partial Public Class dsRpt
     Partial Public Class VTrnFullDataTable
         Inherits Global.System.Data.TypedTableBase(Of VTrnFullRow)
         
+        Private columntrnhdrid As Global.System.Data.DataColumn
+        Private columntrnhdrCreateDate As Global.System.Data.DataColumn
+        Private columnOrderNo As Global.System.Data.DataColumn
+        Private columntrnhdrTaxFee As Global.System.Data.DataColumn
+        Private columntrnhdrTotalAmt As Global.System.Data.DataColumn
+        Private columnCreatedUserName As Global.System.Data.DataColumn
+        Private columntrnhdrServiceFee As Global.System.Data.DataColumn
+        Private columntrnhdrPymType As Global.System.Data.DataColumn
+        Private columnPaymentNo As Global.System.Data.DataColumn
+        Private columntrnhdrRoundAmt As Global.System.Data.DataColumn
+        Private columntrnhdrPymRecvAmt As Global.System.Data.DataColumn
+        Private columntrnhdrPymChgAmt As Global.System.Data.DataColumn
+        Private columntrnhdrServicePercent As Global.System.Data.DataColumn
+        Private columntrnhdrTaxPercent As Global.System.Data.DataColumn
+        Private columntrnhdrGrossAmt As Global.System.Data.DataColumn
+        Private columntrnhdrCost As Global.System.Data.DataColumn
+        Private columntrndtlDesp1 As Global.System.Data.DataColumn
+        Private columntrndtlDesp2 As Global.System.Data.DataColumn
+        Private columntrndtlIndex As Global.System.Data.DataColumn
+        Private columntrndtlQty As Global.System.Data.DataColumn
+        Private columntrndtlPrice As Global.System.Data.DataColumn
+        Private columnodrdtlid As Global.System.Data.DataColumn
+        Private columntrndtlCost As Global.System.Data.DataColumn
+        Private columnodrhdrid As Global.System.Data.DataColumn
+        Private columntrndtlid As Global.System.Data.DataColumn
+        Private columnktnid As Global.System.Data.DataColumn
+        Private columntrndtlDesp2id As Global.System.Data.DataColumn
+        Private columntrndtlDesp1id As Global.System.Data.DataColumn
+        Private columntrndtlDesp3id As Global.System.Data.DataColumn
+        Private columntrndtlDesp3 As Global.System.Data.DataColumn
+        Private columntrndtlTakeAway As Global.System.Data.DataColumn
+        Private columntrndtlKtnNameid As Global.System.Data.DataColumn
+        Private columnKtnName As Global.System.Data.DataColumn
+        Private columntrnhdrVoidDate As Global.System.Data.DataColumn
+        Private columntrnhdrVoidUserDocid As Global.System.Data.DataColumn
+        Private columntrnhdrVoidUserName As Global.System.Data.DataColumn
+        Private columntrndtlRcpLineAmt As Global.System.Data.DataColumn
+        Private columntrndtlSpCat As Global.System.Data.DataColumn
+        Private columntrndtlRcpNameid As Global.System.Data.DataColumn
+        Private columntrndtlRcpName As Global.System.Data.DataColumn
+        Private columntrndtlInt1 As Global.System.Data.DataColumn
+        Private columntrndtlInt2 As Global.System.Data.DataColumn
+        Private columntrndtlInt3 As Global.System.Data.DataColumn
+        Private columntrndtlInt4 As Global.System.Data.DataColumn
+        Private columntrndtlStrid1 As Global.System.Data.DataColumn
+        Private columntrndtlStrid2 As Global.System.Data.DataColumn
+        Private columntrndtlDouble1 As Global.System.Data.DataColumn
+        Private columntrndtlDouble2 As Global.System.Data.DataColumn
+        Private columntrndtlMoney1 As Global.System.Data.DataColumn
+        Private columntrndtlMoney2 As Global.System.Data.DataColumn
+        Private columntrnhdrHide As Global.System.Data.DataColumn
+        Private columntrndtlCommission As Global.System.Data.DataColumn
+        Private columntrndtlPropAddAmt As Global.System.Data.DataColumn
+        Private columntrndtlPropMinusAmt As Global.System.Data.DataColumn
+        Private columntrndtlPropMinusPercent As Global.System.Data.DataColumn
+        Private columntrndtlLineAmt As Global.System.Data.DataColumn
+        Private columntrndtlGSTCode As Global.System.Data.DataColumn
+        Private columntrndtlGSTPercent As Global.System.Data.DataColumn
+        Private columntrndtlGSTAmt As Global.System.Data.DataColumn
+        Private columntrndtlGSTLineAmt As Global.System.Data.DataColumn
+        Private columntrndtlGSTInclusive As Global.System.Data.DataColumn
+        Private columntrndtlSvcAmt As Global.System.Data.DataColumn
+        Private columnLineTotal As Global.System.Data.DataColumn
+        Private columntrndtlPriceDiscAmt As Global.System.Data.DataColumn
+        Private columntrndtlPriceAfterDisc As Global.System.Data.DataColumn
+        Private columntrnhdrDvAddr As Global.System.Data.DataColumn
+        Private columntrnhdrDvMemo As Global.System.Data.DataColumn
+
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "VTrnFull"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+
+        Public ReadOnly Property trnhdridColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrid
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrCreateDateColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrCreateDate
+            End Get
+        End Property
+
+        Public ReadOnly Property OrderNoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnOrderNo
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrTaxFeeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrTaxFee
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrTotalAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrTotalAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property CreatedUserNameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnCreatedUserName
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrServiceFeeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrServiceFee
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrPymTypeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrPymType
+            End Get
+        End Property
+
+        Public ReadOnly Property PaymentNoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnPaymentNo
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrRoundAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrRoundAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrPymRecvAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrPymRecvAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrPymChgAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrPymChgAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrServicePercentColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrServicePercent
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrTaxPercentColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrTaxPercent
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrGrossAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrGrossAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrCostColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrCost
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp1Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp1
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp2Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp2
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlIndexColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlIndex
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlQtyColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlQty
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPriceColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPrice
+            End Get
+        End Property
+
+        Public ReadOnly Property odrdtlidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnodrdtlid
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlCostColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlCost
+            End Get
+        End Property
+
+        Public ReadOnly Property odrhdridColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnodrhdrid
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlid
+            End Get
+        End Property
+
+        Public ReadOnly Property ktnidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnktnid
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp2idColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp2id
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp1idColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp1id
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp3idColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp3id
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDesp3Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDesp3
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlTakeAwayColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlTakeAway
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlKtnNameidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlKtnNameid
+            End Get
+        End Property
+
+        Public ReadOnly Property KtnNameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnKtnName
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrVoidDateColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrVoidDate
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrVoidUserDocidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrVoidUserDocid
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrVoidUserNameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrVoidUserName
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlRcpLineAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlRcpLineAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlSpCatColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlSpCat
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlRcpNameidColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlRcpNameid
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlRcpNameColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlRcpName
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlInt1Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlInt1
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlInt2Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlInt2
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlInt3Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlInt3
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlInt4Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlInt4
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlStrid1Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlStrid1
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlStrid2Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlStrid2
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDouble1Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDouble1
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlDouble2Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlDouble2
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlMoney1Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlMoney1
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlMoney2Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlMoney2
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrHideColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrHide
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlCommissionColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlCommission
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPropAddAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPropAddAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPropMinusAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPropMinusAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPropMinusPercentColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPropMinusPercent
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlLineAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlLineAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlGSTCodeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlGSTCode
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlGSTPercentColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlGSTPercent
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlGSTAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlGSTAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlGSTLineAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlGSTLineAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlGSTInclusiveColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlGSTInclusive
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlSvcAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlSvcAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property LineTotalColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnLineTotal
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPriceDiscAmtColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPriceDiscAmt
+            End Get
+        End Property
+
+        Public ReadOnly Property trndtlPriceAfterDiscColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrndtlPriceAfterDisc
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrDvAddrColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrDvAddr
+            End Get
+        End Property
+
+        Public ReadOnly Property trnhdrDvMemoColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columntrnhdrDvMemo
+            End Get
+        End Property
+
         <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Event VTrnFullRowChanging As VTrnFullRowChangeEventHandler
         

@@ -556,6 +556,123 @@ Partial Public Class dsRpt
             End Set
         End Property
         
+        Public Property Str07() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str07Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str07' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str07Column) = value
+            End Set
+        End Property
+        
+        Public Property Str08() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str08Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str08' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str08Column) = value
+            End Set
+        End Property
+        
+        Public Property Str09() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str09Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str09' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str09Column) = value
+            End Set
+        End Property
+        
+        Public Property Str10() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str10Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str10' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str10Column) = value
+            End Set
+        End Property
+        
+        Public Property Str11() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str11Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str11' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str11Column) = value
+            End Set
+        End Property
+        
+        Public Property Str12() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str12Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str12' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str12Column) = value
+            End Set
+        End Property
+        
+        Public Property Str13() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str13Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str13' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str13Column) = value
+            End Set
+        End Property
+        
+        Public Property Str14() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str14Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str14' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str14Column) = value
+            End Set
+        End Property
+        
+        Public Property Str15() As String
+            Get
+                Try 
+                    Return CType(Me(Me.tableRptOther.Str15Column),String)
+                Catch e As Global.System.InvalidCastException
+                    Throw New Global.System.Data.StrongTypingException("The value for column 'Str15' in table 'RptOther' is DBNull.", e)
+                End Try
+            End Get
+            Set
+                Me(Me.tableRptOther.Str15Column) = value
+            End Set
+        End Property
+        
     End Class
     
 End Class

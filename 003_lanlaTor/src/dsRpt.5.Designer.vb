@@ -9,6 +9,11 @@ Partial Public Class dsRpt
         
         Private tableCompany As CompanyDataTable
         
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableCompany = CType(Me.Table,CompanyDataTable)
+        End Sub
+        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Public Function IscmpCountryNull() As Boolean

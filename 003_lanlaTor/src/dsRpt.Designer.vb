@@ -37,6 +37,112 @@ Partial Public Class dsRpt
         
         Private columnStr15 As Global.System.Data.DataColumn
         
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "RptOther"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+
+        Public ReadOnly Property Str01Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr01
+            End Get
+        End Property
+
+        Public ReadOnly Property Str02Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr02
+            End Get
+        End Property
+
+        Public ReadOnly Property Str03Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr03
+            End Get
+        End Property
+
+        Public ReadOnly Property Str04Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr04
+            End Get
+        End Property
+
+        Public ReadOnly Property Str05Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr05
+            End Get
+        End Property
+
+        Public ReadOnly Property Str06Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr06
+            End Get
+        End Property
+
+        Public ReadOnly Property Str07Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr07
+            End Get
+        End Property
+
+        Public ReadOnly Property Str08Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr08
+            End Get
+        End Property
+
+        Public ReadOnly Property Str09Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr09
+            End Get
+        End Property
+
+        Public ReadOnly Property Str10Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr10
+            End Get
+        End Property
+
+        Public ReadOnly Property Str11Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr11
+            End Get
+        End Property
+
+        Public ReadOnly Property Str12Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr12
+            End Get
+        End Property
+
+        Public ReadOnly Property Str13Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr13
+            End Get
+        End Property
+
+        Public ReadOnly Property Str14Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr14
+            End Get
+        End Property
+
+        Public ReadOnly Property Str15Column() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnStr15
+            End Get
+        End Property
+
+        Public Event RptOtherRowChanging As RptOtherRowChangeEventHandler
+
+        Public Event RptOtherRowChanged As RptOtherRowChangeEventHandler
+
+        Public Event RptOtherRowDeleting As RptOtherRowChangeEventHandler
+
+        Public Event RptOtherRowDeleted As RptOtherRowChangeEventHandler
+
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "4.0.0.0")>  _
         Private Sub InitClass()
@@ -549,6 +655,168 @@ Partial Public Class dsRpt
             Me.Rows.Remove(row)
         End Sub
         
+    End Class
+    
+    Partial Public Class VPntFullRow
+        Inherits Global.System.Data.DataRow
+        
+        Private tableVPntFull As VPntFullDataTable
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableVPntFull = CType(Me.Table,VPntFullDataTable)
+        End Sub
+    End Class
+    
+    Partial Public Class RptTrnPymRow
+        Inherits Global.System.Data.DataRow
+        
+        Private tableRptTrnPym As RptTrnPymDataTable
+        
+        Friend Sub New(ByVal rb As Global.System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableRptTrnPym = CType(Me.Table,RptTrnPymDataTable)
+        End Sub
+    End Class
+    
+    Public Delegate Sub RptOtherRowChangeEventHandler(ByVal sender As Object, ByVal e As RptOtherRowChangeEvent)
+    
+    Public Class RptOtherRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As RptOtherRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As RptOtherRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As RptOtherRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+    
+    Public Delegate Sub CompanyRowChangeEventHandler(ByVal sender As Object, ByVal e As CompanyRowChangeEvent)
+    
+    Public Class CompanyRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As CompanyRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As CompanyRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As CompanyRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+    
+    Public Delegate Sub VTrnFullRowChangeEventHandler(ByVal sender As Object, ByVal e As VTrnFullRowChangeEvent)
+    
+    Public Class VTrnFullRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As VTrnFullRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As VTrnFullRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As VTrnFullRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+    
+    Public Delegate Sub VPntFullRowChangeEventHandler(ByVal sender As Object, ByVal e As VPntFullRowChangeEvent)
+    
+    Public Class VPntFullRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As VPntFullRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As VPntFullRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As VPntFullRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
+    End Class
+    
+    Public Delegate Sub RptTrnPymRowChangeEventHandler(ByVal sender As Object, ByVal e As RptTrnPymRowChangeEvent)
+    
+    Public Class RptTrnPymRowChangeEvent
+        Inherits Global.System.EventArgs
+        
+        Private eventRow As RptTrnPymRow
+        
+        Private eventAction As Global.System.Data.DataRowAction
+        
+        Public Sub New(ByVal row As RptTrnPymRow, ByVal action As Global.System.Data.DataRowAction)
+            MyBase.New
+            Me.eventRow = row
+            Me.eventAction = action
+        End Sub
+        
+        Public ReadOnly Property Row() As RptTrnPymRow
+            Get
+                Return Me.eventRow
+            End Get
+        End Property
+        
+        Public ReadOnly Property Action() As Global.System.Data.DataRowAction
+            Get
+                Return Me.eventAction
+            End Get
+        End Property
     End Class
     
 End Class

@@ -3,6 +3,7 @@ Public Class clsChrCtrl
         ChrNotInit = 0
         ChrNotOpen = 1
         ChrAlreadyOpen = 2
+        ChrPendingClose = 3
     End Enum
 
     ''' <summary>

@@ -44,8 +44,8 @@ Select odrhdrStr1, odrhdrid, odrhdrOrderNo,CreateUserName,(CONVERT(VARCHAR, odrh
             </a>
         sSQL = x.Value
 
-        dirtyTableSQL = " select comInt32 from TCommon where comid=" & clsCommon.enumCommon.TableSortBy
-        dirtyTableSQL &= " select comInt32 from TCommon where comid=" & clsCommon.enumCommon.AlwaysSaveSST
+        dirtyTableSQL = " select comInt32 from TCommon where comid=" & mdConst.enumCommon.TableSortBy
+        dirtyTableSQL &= " select comInt32 from TCommon where comid=" & mdConst.enumCommon.AlwaysSaveSST
 
         Try
             mdSqlComm.mdSQLFillData(dirtyTableSQL, dsShowTakeAwayTbl)
@@ -217,10 +217,10 @@ ErrExit:
         ds = New DataSet
         szPasswordEncrypt = clsKeyCode.GetPasswordEncrypt(szPassword)
 
-        sSQL = "(Select CONVERT(VARCHAR, comDateTime, 120) as comDateTime from TCommon where comid=" & clsCommon.enumCommon.ModifiedAndroidMenu & ") as MenuLastModified "
-        sSQL &= ",(Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.TakeAwayHidden & ") as TakeAwayHidden "
-        sSQL &= ",(Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.TableCode & ") as TableCodeEnable "
-        sSQL &= ",(Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.PropPriceInGrid & ") as PropPriceInGrid "
+        sSQL = "(Select CONVERT(VARCHAR, comDateTime, 120) as comDateTime from TCommon where comid=" & mdConst.enumCommon.ModifiedAndroidMenu & ") as MenuLastModified "
+        sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.TakeAwayHidden & ") as TakeAwayHidden "
+        sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.TableCode & ") as TableCodeEnable "
+        sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.PropPriceInGrid & ") as PropPriceInGrid "
         sSQL = "Select usrLevel,usrName,'" & mdDBUtil.mdSQLMkStr(clsKeyCode.GetKeyCode) & "' as szKeyCode, " & sSQL & "  from TUser where usrActive<>0 and usrPassword=N'" & mdDBUtil.mdSQLMkStr(szPasswordEncrypt) & "' and ((usrLevel & " & mdConst.enumUsrLevel.LevelOrderInput & ")=" & mdConst.enumUsrLevel.LevelOrderInput & ")"
         mdSqlComm.mdSQLFillData(sSQL, ds)
         ds.Tables(0).TableName = "UserTable"
@@ -418,7 +418,7 @@ select * from @TransDtlTbl order by ItmIndex,Desp1
         getRootMenuItemTbl = x.Value
 
         showNoKtnTbl = New DataTable
-        sqlData = " Select comInt32  from TCommon where comid=" & clsCommon.enumCommon.ShowNoKtn & "; "
+        sqlData = " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.ShowNoKtn & "; "
 
         Try
             mdSqlComm.mdSQLFillData(sqlData, showNoKtnTbl)
@@ -910,7 +910,7 @@ select * from @TransDtlTbl order by ItmIndex,Desp1
         If (clsCommon.MustOpenCash = True) Then
             mnChrResponse = clsChrCtrl.GetCashierStatus(szUsrName)
 
-            If (mnChrResponse = clsChrCtrl.enumChrStatus.StatusClose Or mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose) Then
+            If (mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotOpen Or mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit) Then
                 Return "Error: Cash not yet open."
             End If
         End If
@@ -989,7 +989,7 @@ select * from @TransDtlTbl order by ItmIndex,Desp1
                 End If
 
 
-                sql = " SELECT comInt32 FROM TCommon WHERE comid=" & clsCommon.enumCommon.AlwayCheckKtnBeforePay
+                sql = " SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumCommon.AlwayCheckKtnBeforePay
 
                 dsPrintKtn = New DataSet
                 mdSqlComm.mdSQLFillData(sql, dsPrintKtn)
@@ -1173,7 +1173,7 @@ ErrorExit:
         If (clsCommon.MustOpenCash = True) Then
             mnChrResponse = clsChrCtrl.GetCashierStatus(szUsrName)
 
-            If (mnChrResponse = clsChrCtrl.enumChrStatus.StatusClose Or mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose) Then
+            If (mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotOpen Or mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit) Then
                 Return "Error: Cash not yet open."
 
             End If
@@ -2207,26 +2207,26 @@ quitSub:
         Dim szErr As String = ""
 
 
-        strSQL = " Select comFloat  from TCommon where comid=" & clsCommon.enumCommon.TaxFee & "; "
-        strSQL = strSQL & " Select comFloat  from TCommon where comid=" & clsCommon.enumCommon.SvcChgFee & "; "
-        strSQL = strSQL & " Select (CONVERT(VARCHAR, comDateTime, 120)) as comDateTime  from TCommon where comid=" & clsCommon.enumCommon.TimeDayShift & "; "
+        strSQL = " Select comFloat  from TCommon where comid=" & mdConst.enumCommon.TaxFee & "; "
+        strSQL = strSQL & " Select comFloat  from TCommon where comid=" & mdConst.enumCommon.SvcChgFee & "; "
+        strSQL = strSQL & " Select (CONVERT(VARCHAR, comDateTime, 120)) as comDateTime  from TCommon where comid=" & mdConst.enumCommon.TimeDayShift & "; "
         strSQL = strSQL & " Select COUNT(*)  from TKitchen where ktnActive=1; "
         strSQL = strSQL & " Select cmpName  from TCompany; "
         strSQL = strSQL & " Select comInt32  from TCommon where comid=0; "
-        strSQL = strSQL & " Select (CONVERT(VARCHAR, comDateTime, 120))  as comDateTime from TCommon where comid=" & clsCommon.enumCommon.ModifiedAndroidMenu & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.MobileDontShowTrans & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.AutoSvcFee & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.SwapMenuMobile & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.MoveToRootMenuAfterOrder & "; "
+        strSQL = strSQL & " Select (CONVERT(VARCHAR, comDateTime, 120))  as comDateTime from TCommon where comid=" & mdConst.enumCommon.ModifiedAndroidMenu & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.MobileDontShowTrans & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.AutoSvcFee & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.SwapMenuMobile & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.MoveToRootMenuAfterOrder & "; "
 
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.RoundAmtType & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.MustEnterPax & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.UseSSTCode & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.RoundAmtType & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.MustEnterPax & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.UseSSTCode & "; "
         strSQL = strSQL & " Select pymtypeid,pymtypeName from TPymType where [pymtypeActive]<>0 AND pymtypeInternalUse=0 ORDER BY pymtypeIndex ;  "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.PrintTblOrderList & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.PrintTblOrderList & "; "
 
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.UseMultiCashier & "; "
-        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & clsCommon.enumCommon.MultiCashierType & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.UseMultiCashier & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.MultiCashierType & "; "
 
         Try
             mdSqlComm.mdSQLFillData(strSQL, dtot)
@@ -2505,7 +2505,7 @@ quitSub:
         dataT = New DataTable
         ds = New DataSet
 
-        strSQL = " Select (CONVERT(VARCHAR, comDateTime, 120)) as comDateTime  from TCommon where comid=" & clsCommon.enumCommon.TimeDayShift & "; "
+        strSQL = " Select (CONVERT(VARCHAR, comDateTime, 120)) as comDateTime  from TCommon where comid=" & mdConst.enumCommon.TimeDayShift & "; "
         strSQL = strSQL & " Select usrLevel2  from VUser where usrName=N'" & mdDBUtil.mdSQLMkStr(szUsrName) & "'; "
 
         Try
@@ -2599,10 +2599,10 @@ ErrExit:
         dtot = New DataSet
 
 
-        strSQL = " Select comFloat  from TCommon where comid=" & clsCommon.enumCommon.TaxFee & "; "
-        strSQL = strSQL & " Select comFloat,comString  from TCommon where comid=" & clsCommon.enumCommon.SvcChgFee & "; "
-        strSQL = strSQL & " Select comDateTime  from TCommon where comid=" & clsCommon.enumCommon.TimeDayShift & "; "
-        strSQL = strSQL & " Select comInt32  from TCommon where comid=" & clsCommon.enumCommon.AutoSvcFee & "; "
+        strSQL = " Select comFloat  from TCommon where comid=" & mdConst.enumCommon.TaxFee & "; "
+        strSQL = strSQL & " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.SvcChgFee & "; "
+        strSQL = strSQL & " Select comDateTime  from TCommon where comid=" & mdConst.enumCommon.TimeDayShift & "; "
+        strSQL = strSQL & " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.AutoSvcFee & "; "
         strSQL = strSQL & " Select COUNT(*)  from TKitchen where ktnActive=1; "
         strSQL = strSQL & " Select cmpName  from TCompany; "
 
@@ -2717,9 +2717,9 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         mnChrResponse = clsChrCtrl.GetCashierStatus(szUserName)
         If ChrType = enumChrType.TypeOpen Then
-            If mnChrResponse = clsChrCtrl.enumChrStatus.StatusOpen Then
+            If mnChrResponse = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
-            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusPendingClose Then
+            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                 If (gbAllowChrPendingClose = True) Then
                 Else
                     Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
@@ -2727,10 +2727,10 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
             End If
         ElseIf ChrType = enumChrType.TypeClose Then
-            If mnChrResponse = clsChrCtrl.enumChrStatus.StatusClose Then
+            If mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotOpen Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
 
-            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
+            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
             Else
                 cc = New clsChrCtrl
@@ -2738,7 +2738,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
             End If
         ElseIf ChrType = enumChrType.TypeExpenses Or ChrType = enumChrType.TypeBankIn Or
         ChrType = enumChrType.TypeAdditionalCash Then
-            If mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
+            If mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashNotYetOpen", "")
             End If
         Else
@@ -2761,9 +2761,9 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         mnChrResponse = clsChrCtrl.GetCashierStatus(szUserName)
         If ChrType = enumChrType.TypeOpen Then
-            If mnChrResponse = clsChrCtrl.enumChrStatus.StatusOpen Then
+            If mnChrResponse = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyOpen", "")
-            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.StatusPendingClose Then
+            ElseIf mnChrResponse = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                 If (gbAllowChrPendingClose = True) Then
                     ChrType = enumChrType.TypePendingClose
                 Else
@@ -2773,7 +2773,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
             End If
         ElseIf ChrType = enumChrType.TypeExpenses Or ChrType = enumChrType.TypeBankIn Or
         ChrType = enumChrType.TypeAdditionalCash Then
-            If mnChrResponse = clsChrCtrl.enumChrStatus.StatusEODClose Then
+            If mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit Then
                 Return "Error: " + mdTools.mdGetLangString("Global", "CashNotYetOpen", "")
 
             End If
@@ -2810,13 +2810,13 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         clsChrCtrl.GetCashierStatus(eChrResponse, nCashierClose, szUserName)
         nCashAlreadyClose = eChrResponse
-        If nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusClose Then
+        If nCashAlreadyClose = clsChrCtrl.enumChrStatus.ChrNotOpen Then
             Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
 
-        ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusEODClose Then
+        ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.ChrNotInit Then
 
             Return "Error: " + mdTools.mdGetLangString("Global", "CashAlreadyClose", "")
-        ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.StatusOpen Then
+        ElseIf nCashAlreadyClose = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
             bMultiClose = True
         End If
         strErr = ""
@@ -3020,7 +3020,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
         ds = New DataSet
 
         strSQL = ""
-        strSQL = strSQL & " Select  comInt32 From TCommon Where comid=" & clsCommon.enumCommon.OpenCheckNoBatch & "; "
+        strSQL = strSQL & " Select  comInt32 From TCommon Where comid=" & mdConst.enumCommon.OpenCheckNoBatch & "; "
         mdSqlComm.mdSQLFillData(strSQL, ds)
 
         gbAllowChrPendingClose = If(ds.Tables(0)(0)(0) = 0, 0, 1)
@@ -3179,7 +3179,7 @@ Select odrhdrStr1,odrhdrid, odrhdrOrderNo,CreateUserName,(CONVERT(VARCHAR, odrhd
             </a>
         sqlConditionDefault = x.Value
 
-        sSQL = " select comInt32 from TCommon where comid=" & clsCommon.enumCommon.TableSortBy
+        sSQL = " select comInt32 from TCommon where comid=" & mdConst.enumCommon.TableSortBy
         sErr = "ok"
         Try
             mdSqlComm.mdSQLFillData(sSQL, dt)

@@ -457,11 +457,6 @@ Module mdDBUtil
 
     End Function
 
-    Public Function mdConvertExcelDateToLong(ByVal excelDate As Object) As Long
-        ' Excel keeps a date as its OLE Automation serial number.
-        Return mdConvertDateToLong(Date.FromOADate(CDbl(excelDate)))
-    End Function
-
     Public Function mdConvertLongToDate(ByVal timestamp As Long, Optional bToLocalTime As Boolean = False) As Object
         'JavaScript UTC base: 12:00 A.M. January 1, 1970
 

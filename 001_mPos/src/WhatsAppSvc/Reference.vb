@@ -167,4 +167,10 @@ Namespace WhatsAppSvc
         End Property
     End Class
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.18408")>  _
+    Public Delegate Sub HelloWorldCompletedEventHandler(ByVal sender As Object, ByVal e As HelloWorldCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.18408")>  _
+    Public Delegate Sub RunWhatsAppCompletedEventHandler(ByVal sender As Object, ByVal e As RunWhatsAppCompletedEventArgs)
+    
 End Namespace

@@ -172,4 +172,7 @@ Namespace MemberWebSvc
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.18408")>  _
     Public Delegate Sub TestingCompletedEventHandler(ByVal sender As Object, ByVal e As TestingCompletedEventArgs)
     
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.18408")>  _
+    Public Delegate Sub HelloWorldCompletedEventHandler(ByVal sender As Object, ByVal e As HelloWorldCompletedEventArgs)
+    
 End Namespace

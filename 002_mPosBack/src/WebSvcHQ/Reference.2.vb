@@ -69,6 +69,9 @@ Namespace WebSvcHQ
     Public Delegate Sub GetSoftwareVersionCompletedEventHandler(ByVal sender As Object, ByVal e As GetSoftwareVersionCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
+    Public Delegate Sub HelloWorldCompletedEventHandler(ByVal sender As Object, ByVal e As HelloWorldCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
     Public Delegate Sub LastSyncDateCompletedEventHandler(ByVal sender As Object, ByVal e As LastSyncDateCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
@@ -109,6 +112,9 @@ Namespace WebSvcHQ
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
     Public Delegate Sub SyncTransDOCompletedEventHandler(ByVal sender As Object, ByVal e As SyncTransDOCompletedEventArgs)
+    
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
+    Public Delegate Sub TestCompletedEventHandler(ByVal sender As Object, ByVal e As TestCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0")>  _
     Public Delegate Sub TestTimeCompletedEventHandler(ByVal sender As Object, ByVal e As TestTimeCompletedEventArgs)

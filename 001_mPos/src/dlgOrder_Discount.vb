@@ -1,0 +1,84 @@
+''' <summary>
+''' Price override for the selected line or the whole bill. The caller reads _DiscountType (the line,
+''' a bill discount or extra charges), _bModeAmount (amount or percent) and the value in txtAmt; for
+''' a line a leading "+" raises the price instead of lowering it.
+''' </summary>
+Public Class dlgOrder_Discount
+    Public _DiscountType As enumDiscountType = enumDiscountType.OneItem
+    Public _bModeAmount As Boolean = False
+
+    Private Sub dlgOrder_Discount_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        CtlPadNum1.TextBoxControl() = txtAmt
+        ShowSel()
+    End Sub
+
+    Private Sub dlgOrder_Discount_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        txtAmt.Focus()
+        txtAmt.SelectAll()
+    End Sub
+
+    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        Call clsForm.DoPaint(Me, sender, e)
+    End Sub
+
+    ''' <summary>The chosen type and mode buttons are drawn in orange.</summary>
+    Private Sub ShowSel()
+        For Each bt As CButtonLib.CButton In New CButtonLib.CButton() {btOneItem, btExtraDiscount, btExtraCharges, btAmount, btPercent}
+            Dim bSel As Boolean = (bt Is btOneItem AndAlso _DiscountType = enumDiscountType.OneItem) _
+                OrElse (bt Is btExtraDiscount AndAlso _DiscountType = enumDiscountType.Discount) _
+                OrElse (bt Is btExtraCharges AndAlso _DiscountType = enumDiscountType.ExtraCharges) _
+                OrElse (bt Is btAmount AndAlso _bModeAmount) OrElse (bt Is btPercent AndAlso Not _bModeAmount)
+            bt.ColorFillBlend.iColor = If(bSel, New Color() {Color.Orange, Color.DarkOrange}, New Color() {Color.SteelBlue, Color.MidnightBlue})
+            bt.Invalidate()
+        Next
+        btPlus.Enabled = (_DiscountType = enumDiscountType.OneItem)
+    End Sub
+
+    Private Sub btType_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOneItem.ClickButtonArea, btExtraDiscount.ClickButtonArea, btExtraCharges.ClickButtonArea
+        If Sender Is btOneItem Then
+            _DiscountType = enumDiscountType.OneItem
+        ElseIf Sender Is btExtraDiscount Then
+            _DiscountType = enumDiscountType.Discount
+        Else
+            _DiscountType = enumDiscountType.ExtraCharges
+        End If
+        ' Bill discounts and charges are entered unsigned.
+        If _DiscountType <> enumDiscountType.OneItem Then txtAmt.Text = txtAmt.Text.TrimStart("+"c)
+        ShowSel()
+    End Sub
+
+    Private Sub btMode_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btAmount.ClickButtonArea, btPercent.ClickButtonArea
+        _bModeAmount = (Sender Is btAmount)
+        ShowSel()
+    End Sub
+
+    ''' <summary>Toggles the "+" that turns a line discount into a price increase.</summary>
+    Private Sub btPlus_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btPlus.ClickButtonArea
+        txtAmt.Text = If(txtAmt.Text.StartsWith("+"), txtAmt.Text.Substring(1), "+" & txtAmt.Text)
+    End Sub
+
+    Private Sub CtlPadNum1_NumClick(ByVal sender As Object, ByVal szNum As String) Handles CtlPadNum1.NumClick
+        If szNum = "enter" Then
+            btOK.PerformClick()
+        ElseIf szNum = "clear" Then
+            txtAmt.Text = ""
+        ElseIf szNum = "back" Then
+            If txtAmt.Text.Length > 0 Then txtAmt.Text = txtAmt.Text.Substring(0, txtAmt.Text.Length - 1)
+        Else
+            txtAmt.SelectedText = ""
+            txtAmt.Text += szNum
+        End If
+    End Sub
+
+    Private Sub btCancel_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btCancel.ClickButtonArea
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+    Private Sub btOK_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
+        ' A percentage above 100 would turn the line or bill negative.
+        If Not _bModeAmount AndAlso mdUtil.mdVal(txtAmt.Text) > 100 AndAlso Not txtAmt.Text.StartsWith("+") Then Exit Sub
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+End Class

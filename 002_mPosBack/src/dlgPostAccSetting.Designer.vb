@@ -1,0 +1,157 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgPostAccSetting
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+        Me.ckPrefixSO = New System.Windows.Forms.CheckBox()
+        Me.txtPrefixSO = New System.Windows.Forms.TextBox()
+        Me.ckPrefixOR = New System.Windows.Forms.CheckBox()
+        Me.txtPrefixOR = New System.Windows.Forms.TextBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.cbCashierDate = New System.Windows.Forms.ComboBox()
+        Me.OK_Button = New System.Windows.Forms.Button()
+        Me.Cancel_Button = New System.Windows.Forms.Button()
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.OK_Button, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Cancel_Button, 1, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(176, 105)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(146, 29)
+        Me.TableLayoutPanel1.TabIndex = 90
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(3, 3)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(67, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'ckPrefixSO
+        '
+        Me.ckPrefixSO.AutoSize = True
+        Me.ckPrefixSO.Location = New System.Drawing.Point(12, 14)
+        Me.ckPrefixSO.Name = "ckPrefixSO"
+        Me.ckPrefixSO.Size = New System.Drawing.Size(150, 17)
+        Me.ckPrefixSO.TabIndex = 1
+        Me.ckPrefixSO.Text = "Sales Order Prefix"
+        '
+        'txtPrefixSO
+        '
+        Me.txtPrefixSO.Location = New System.Drawing.Point(180, 12)
+        Me.txtPrefixSO.Name = "txtPrefixSO"
+        Me.txtPrefixSO.Size = New System.Drawing.Size(140, 20)
+        Me.txtPrefixSO.TabIndex = 2
+        '
+        'ckPrefixOR
+        '
+        Me.ckPrefixOR.AutoSize = True
+        Me.ckPrefixOR.Location = New System.Drawing.Point(12, 42)
+        Me.ckPrefixOR.Name = "ckPrefixOR"
+        Me.ckPrefixOR.Size = New System.Drawing.Size(150, 17)
+        Me.ckPrefixOR.TabIndex = 3
+        Me.ckPrefixOR.Text = "Official Receipt Prefix"
+        '
+        'txtPrefixOR
+        '
+        Me.txtPrefixOR.Location = New System.Drawing.Point(180, 40)
+        Me.txtPrefixOR.Name = "txtPrefixOR"
+        Me.txtPrefixOR.Size = New System.Drawing.Size(140, 20)
+        Me.txtPrefixOR.TabIndex = 4
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(12, 73)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(100, 13)
+        Me.Label1.TabIndex = 5
+        Me.Label1.Text = "Cashier Date"
+        '
+        'cbCashierDate
+        '
+        Me.cbCashierDate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbCashierDate.FormattingEnabled = True
+        Me.cbCashierDate.Location = New System.Drawing.Point(180, 69)
+        Me.cbCashierDate.Name = "cbCashierDate"
+        Me.cbCashierDate.Size = New System.Drawing.Size(140, 21)
+        Me.cbCashierDate.TabIndex = 6
+        '
+        'dlgPostAccSetting
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(334, 146)
+        Me.Controls.Add(Me.cbCashierDate)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.txtPrefixOR)
+        Me.Controls.Add(Me.ckPrefixOR)
+        Me.Controls.Add(Me.txtPrefixSO)
+        Me.Controls.Add(Me.ckPrefixSO)
+        Me.Controls.Add(Me.TableLayoutPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Name = "dlgPostAccSetting"
+        Me.Text = "Export To Account Setting"
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents ckPrefixSO As System.Windows.Forms.CheckBox
+    Friend WithEvents txtPrefixSO As System.Windows.Forms.TextBox
+    Friend WithEvents ckPrefixOR As System.Windows.Forms.CheckBox
+    Friend WithEvents txtPrefixOR As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cbCashierDate As System.Windows.Forms.ComboBox
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+
+End Class

@@ -1,0 +1,147 @@
+' Stand-in for Microsoft SQL Server (see Program.vb): the DDL that schema scripts and the program use:
+' databases (PostgreSQL schemas), tables, views, indexes, ALTER TABLE and DROP.
+Imports Microsoft.SqlServer.TransactSql.ScriptDom
+Imports Npgsql
+
+Friend Module Ddl
+    Public Sub Run(s As Session, st As TSqlStatement, tr As Translator)
+        Select Case True
+            Case TypeOf st Is CreateTableStatement
+                Dim c = DirectCast(st, CreateTableStatement)
+                Dim temp = c.SchemaObjectName.BaseIdentifier.Value.StartsWith("#")
+                s.ExecAll(tr.CreateTable(tr.ObjectName(c.SchemaObjectName), c.SchemaObjectName.BaseIdentifier.Value, c.Definition, temp))
+                If Not temp Then Catalog.Invalidate()
+            Case TypeOf st Is AlterTableAddTableElementStatement
+                Dim a = DirectCast(st, AlterTableAddTableElementStatement)
+                Dim t = tr.ObjectName(a.SchemaObjectName)
+                Dim after As New List(Of String)
+                For Each c In a.Definition.ColumnDefinitions
+                    s.Exec($"ALTER TABLE {t} ADD COLUMN {tr.ColumnSql(t, c, after)}")
+                Next
+                For Each k In a.Definition.TableConstraints
+                    Dim d = TryCast(k, DefaultConstraintDefinition)
+                    If d IsNot Nothing AndAlso d.Column IsNot Nothing Then
+                        s.Exec($"ALTER TABLE {t} ALTER COLUMN {Translator.Q(d.Column.Value)} SET DEFAULT {tr.Expr(d.Expression)}")
+                    Else
+                        s.Exec($"ALTER TABLE {t} ADD {tr.ConstraintSql(k, Nothing)}")
+                    End If
+                Next
+                If after.Count > 0 Then s.ExecAll(after)
+                Catalog.Invalidate()
+            Case TypeOf st Is AlterTableAlterColumnStatement
+                Dim a = DirectCast(st, AlterTableAlterColumnStatement)
+                Dim t = tr.ObjectName(a.SchemaObjectName)
+                Dim col = Translator.Q(a.ColumnIdentifier.Value)
+                If a.DataType IsNot Nothing Then
+                    Dim newType = SqlType.FromRef(a.DataType, False)
+                    Dim info = Catalog.ByName(s, t)
+                    Dim old = info?.Columns.Values.FirstOrDefault(Function(x) x.PgName.Equals(a.ColumnIdentifier.Value, StringComparison.OrdinalIgnoreCase))
+                    If old Is Nothing Then Throw New SqlError(4924, $"ALTER TABLE ALTER COLUMN failed because column '{a.ColumnIdentifier.Value}' does not exist in table '{a.SchemaObjectName.BaseIdentifier.Value}'.")
+                    If old.Type.PgType() <> newType.PgType() Then s.Exec($"ALTER TABLE {t} ALTER COLUMN {col} TYPE {newType.PgType()} USING {col}::{newType.PgType()}")
+                    s.Exec($"COMMENT ON COLUMN {t}.{col} IS {Translator.Lit(old.Name & ":" & newType.ToString())}")
+                End If
+                If a.AlterTableAlterColumnOption = AlterTableAlterColumnOption.NotNull Then s.Exec($"ALTER TABLE {t} ALTER COLUMN {col} SET NOT NULL")
+                If a.AlterTableAlterColumnOption = AlterTableAlterColumnOption.Null Then s.Exec($"ALTER TABLE {t} ALTER COLUMN {col} DROP NOT NULL")
+                Catalog.Invalidate()
+            Case TypeOf st Is AlterTableDropTableElementStatement
+                Dim a = DirectCast(st, AlterTableDropTableElementStatement)
+                Dim t = tr.ObjectName(a.SchemaObjectName)
+                For Each e In a.AlterTableDropTableElements
+                    If e.TableElementType = TableElementType.Column Then
+                        s.Exec($"ALTER TABLE {t} DROP COLUMN {If(e.IsIfExists, "IF EXISTS ", "")}{Translator.Q(e.Name.Value)}")
+                    Else
+                        ' SQL Server names its DEFAULT constraints; here a default is no constraint, so a missing one is no error
+                        s.Exec($"ALTER TABLE {t} DROP CONSTRAINT IF EXISTS {Translator.Q(e.Name.Value)}")
+                    End If
+                Next
+                Catalog.Invalidate()
+            Case TypeOf st Is AlterTableConstraintModificationStatement, TypeOf st Is AlterTableTriggerModificationStatement
+            Case TypeOf st Is ViewStatementBody
+                CreateView(s, DirectCast(st, ViewStatementBody), tr)
+            Case TypeOf st Is CreateIndexStatement
+                Dim c = DirectCast(st, CreateIndexStatement)
+                Dim t = tr.ObjectName(c.OnName)
+                Dim cols = String.Join(", ", c.Columns.Select(Function(x) Translator.Q(x.Column.MultiPartIdentifier.Identifiers.Last().Value) & If(x.SortOrder = SortOrder.Descending, " DESC", "")))
+                Dim incl = If(c.IncludeColumns.Count > 0, " INCLUDE (" & String.Join(", ", c.IncludeColumns.Select(Function(x) Translator.Q(x.MultiPartIdentifier.Identifiers.Last().Value))) & ")", "")
+                Dim where = If(c.FilterPredicate IsNot Nothing, " WHERE " & tr.Cond(c.FilterPredicate), "")
+                s.Exec($"CREATE {If(c.Unique, "UNIQUE ", "")}INDEX {IndexName(c.OnName.BaseIdentifier.Value, c.Name.Value)} ON {t} ({cols}){incl}{where}")
+            Case TypeOf st Is DropIndexStatement
+                For Each clause In DirectCast(st, DropIndexStatement).DropIndexClauses
+                    Dim c = TryCast(clause, DropIndexClause)
+                    If c IsNot Nothing Then s.Exec($"DROP INDEX IF EXISTS {IndexName(c.Object.BaseIdentifier.Value, c.Index.Value)}")
+                Next
+            Case TypeOf st Is DropTableStatement, TypeOf st Is DropViewStatement
+                Dim d = DirectCast(st, DropObjectsStatement)
+                Dim kind = If(TypeOf st Is DropTableStatement, "TABLE", "VIEW")
+                For Each o In d.Objects
+                    Dim name = tr.ObjectName(o)
+                    If Not d.IsIfExists AndAlso Not CBool(s.Exec($"SELECT to_regclass($1) IS NOT NULL", New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name}}).Rows(0)(0)) Then
+                        Throw New SqlError(3701, $"Cannot drop the {kind.ToLowerInvariant()} '{o.BaseIdentifier.Value}', because it does not exist or you do not have permission.", False, 11)
+                    End If
+                    s.Exec($"DROP {kind} IF EXISTS {name}")
+                Next
+                Catalog.Invalidate()
+            Case TypeOf st Is CreateDatabaseStatement
+                CreateDatabase(s, DirectCast(st, CreateDatabaseStatement).DatabaseName.Value)
+            Case TypeOf st Is DropDatabaseStatement
+                For Each n In DirectCast(st, DropDatabaseStatement).Databases
+                    Dim name = n.Value
+                    If name.Equals("master", StringComparison.OrdinalIgnoreCase) OrElse name.Equals("tempdb", StringComparison.OrdinalIgnoreCase) Then
+                        Throw New SqlError(3708, $"Cannot drop the database '{name}' because it is a system database.", False)
+                    End If
+                    If name.Equals(s.Db, StringComparison.OrdinalIgnoreCase) Then Throw New SqlError(3702, $"Cannot drop database ""{name}"" because it is currently in use.", False)
+                    Dim r = s.Exec("DELETE FROM master.sysdatabases WHERE name = $1", New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}})
+                    If r.Affected = 0 Then Throw New SqlError(3701, $"Cannot drop the database '{name}', because it does not exist or you do not have permission.", False, 11)
+                    s.Exec($"DROP SCHEMA {Translator.Q(name)} CASCADE")
+                Next
+                Catalog.Invalidate()
+            Case Else
+                Throw New SqlError(40000, $"The SQL Server stand-in does not support {st.GetType().Name}.")
+        End Select
+    End Sub
+
+    ''' <summary>SQL Server names indexes per table, PostgreSQL per schema.</summary>
+    Private Function IndexName(table As String, index As String) As String
+        Return Translator.Q(table & "." & index)
+    End Function
+
+    Public Sub CreateDatabase(s As Session, name As String)
+        Dim p = New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}}
+        If s.Exec("SELECT 1 FROM master.sysdatabases WHERE name = $1", p).Rows.Count > 0 Then
+            Throw New SqlError(1801, $"Database '{name}' already exists. Choose a different database name.", False)
+        End If
+        Dim sch = Translator.Q(name)
+        s.Exec($"CREATE SCHEMA {sch}")
+        s.Exec($"CREATE SEQUENCE {sch}.rowversion_seq MINVALUE 1")
+        s.Exec("INSERT INTO master.sysdatabases(name, filename) VALUES ($1, $2)",
+               New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext},
+                                                  New NpgsqlParameter With {.Value = name & ".mdf", .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}})
+    End Sub
+
+    ''' <summary>CREATE/ALTER VIEW: the view itself, then comments with the names and types of its columns.</summary>
+    Private Sub CreateView(s As Session, v As ViewStatementBody, tr As Translator)
+        Dim name = tr.ObjectName(v.SchemaObjectName)
+        Dim sel = v.SelectStatement
+        Dim sql = tr.Ctes(sel.WithCtesAndXmlNamespaces) & tr.TopQuery(sel.QueryExpression)
+        Dim colList = If(v.Columns.Count > 0, " (" & String.Join(", ", v.Columns.Select(Function(c) Translator.Q(c.Value))) & ")", "")
+        Dim cols = s.Describe(s.Exec(sql, Nothing, True).Columns, tr)
+        If TypeOf v Is CreateViewStatement Then
+            s.Exec($"CREATE VIEW {name}{colList} AS {sql}")
+        Else
+            Try
+                s.Exec($"CREATE OR REPLACE VIEW {name}{colList} AS {sql}")
+            Catch ex As SqlError
+                s.Exec($"DROP VIEW IF EXISTS {name}")
+                s.Exec($"CREATE VIEW {name}{colList} AS {sql}")
+            End Try
+        End If
+        Dim pgCols = s.Exec($"SELECT * FROM {name}", Nothing, True).Columns
+        Dim comments As New List(Of String) From {$"COMMENT ON VIEW {name} IS {Translator.Lit(v.SchemaObjectName.BaseIdentifier.Value)}"}
+        For i = 0 To Math.Min(cols.Count, pgCols.Count) - 1
+            Dim colName = If(v.Columns.Count > i, v.Columns(i).Value, cols(i).Name)
+            comments.Add($"COMMENT ON COLUMN {name}.{Translator.Q(pgCols(i).ColumnName)} IS {Translator.Lit(colName & ":" & cols(i).Type.ToString())}")
+        Next
+        s.ExecAll(comments)
+        Catalog.Invalidate()
+    End Sub
+End Module
