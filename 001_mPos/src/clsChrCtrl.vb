@@ -648,7 +648,7 @@ DROP TABLE #temptable;
             AndAlso dsData.Tables(4).Rows(0)(0) > 0 Then
             Dim cPrintPOS As New clsPrintPOS(mdConst.enumSendPostchatType.PostchatOnly)
             If cPrintPOS._szChatAccTokenForEOD <> "" Then
-                Call cPrintPOS.Rpt_SalesItemTrans_Chr(dsData.Tables(4).Rows(0)(0), "", _nWorkBatchNo, -1, clsCommon.GetCashierMachineName(""))
+                Call cPrintPOS.Rpt_SalesItemTrans_Chr(dsData.Tables(4).Rows(0)(0), "", _nWorkBatchNo, -1, clsCommon.GetCashierMachineName(""), False)
             End If
         End If
 

@@ -99,7 +99,7 @@ select * from @HdridTbl
     ''' <summary>
     ''' Single-order wrapper; subMultipleBill still expands the id to its table group.
     ''' </summary>
-    Public Shared Function PrintBill(ByVal odrhdrid As Integer, ByVal szUsrName As String, ByVal fParent As Object, ByVal dtOdrHdr As DataTable, ByVal nReceiptType As mdConst.enumReceiptPaperType, ByVal szBmpFile As String, ByVal szMerchantCode As String, ByVal decDepositAmt As Decimal) As String
+    Public Shared Function PrintBill(ByVal odrhdrid As Integer, ByVal szUsrName As String, ByVal fParent As Object, ByVal dtOdrHdr As DataTable, Optional ByVal nReceiptType As mdConst.enumReceiptPaperType = mdConst.enumReceiptPaperType.UseDefault, Optional ByVal szBmpFile As String = "", Optional ByVal szMerchantCode As String = "", Optional ByVal decDepositAmt As Decimal = 0) As String
         Dim lstOdrhdrid As New List(Of Integer)(1)
         lstOdrhdrid.Add(odrhdrid)
         Return PrintMultipleBill(lstOdrhdrid, szUsrName, fParent, dtOdrHdr, nReceiptType, szBmpFile, szMerchantCode, decDepositAmt)

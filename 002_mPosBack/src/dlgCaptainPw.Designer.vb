@@ -24,7 +24,7 @@ Partial Class dlgCaptainPw
     Private Sub InitializeComponent()
         Me.txtPw = New System.Windows.Forms.TextBox()
         Me.lbTitle = New System.Windows.Forms.Label()
-        Me.CtlPadNum1 = New mPosBack.ctlPadNum()
+        Me.CtlPadNum1 = New ctlPadNum()
         Me.SuspendLayout()
         '
         'txtPw
@@ -82,5 +82,5 @@ Partial Class dlgCaptainPw
     End Sub
     Friend WithEvents txtPw As System.Windows.Forms.TextBox
     Friend WithEvents lbTitle As System.Windows.Forms.Label
-    Friend WithEvents CtlPadNum1 As mPosBack.ctlPadNum
+    Friend WithEvents CtlPadNum1 As ctlPadNum
 End Class

@@ -25,7 +25,7 @@ Partial Class dlgCstInfo
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.OK_Button = New System.Windows.Forms.Button()
         Me.Cancel_Button = New System.Windows.Forms.Button()
-        Me.CtrlCustInfo1 = New mPosBack.ctrlCustInfo()
+        Me.CtrlCustInfo1 = New ctrlCustInfo()
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -100,5 +100,5 @@ Partial Class dlgCstInfo
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents OK_Button As System.Windows.Forms.Button
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button
-    Friend WithEvents CtrlCustInfo1 As mPosBack.ctrlCustInfo
+    Friend WithEvents CtrlCustInfo1 As ctrlCustInfo
 End Class

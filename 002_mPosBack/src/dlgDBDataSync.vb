@@ -210,7 +210,7 @@ Public Class dlgDBDataSync
 
         Dim nLastVer As Long = mdSqlComm.mdSQLTransEndRet("SELECT comInt64 FROM TCommon WHERE comid=139")
 
-        Dim oHQ As New mPosBack.WebSvcHQ.Service1
+        Dim oHQ As New WebSvcHQ.Service1
         Dim oRet As Object
         Dim nNewVer As Long = 0L
         oHQ.Timeout = 3600000
@@ -445,7 +445,7 @@ DownloadImage:
 
     Private Function DoSyncDownloadImage(ByRef nLastVer As Long, ByRef nNewVer As Long, ByRef bHasUpdate As Boolean) As Boolean
         DoSyncDownloadImage = False
-        Dim oHQ As New mPosBack.WebSvcHQ.Service1
+        Dim oHQ As New WebSvcHQ.Service1
         oHQ.Timeout = 3600000
         oHQ.Url = mdConst.mdGetHQWebSvcURL("")
         Dim szErrMsg As String = ""
@@ -704,7 +704,7 @@ EndComplete:
             End Using
             If bHasTable = True Then
                 Try
-                    Dim oHQ As New mPosBack.WebSvcHQ.Service1
+                    Dim oHQ As New WebSvcHQ.Service1
                     oHQ.Timeout = 3600000
                     oHQ.Url = mdConst.mdGetHQWebSvcURL("")
 
@@ -890,7 +890,7 @@ EndComplete:
                 End If
 
                 Try
-                    Dim oHQ As New mPosBack.WebSvcHQ.Service1
+                    Dim oHQ As New WebSvcHQ.Service1
                     oHQ.Timeout = 3600000
                     oHQ.Url = mdConst.mdGetHQWebSvcURL("")
 
@@ -944,7 +944,7 @@ EndComplete:
     End Function
 
     Private Function DoSyncUploadWholeTable() As Boolean
-        Dim oHQ As New mPosBack.WebSvcHQ.Service1
+        Dim oHQ As New WebSvcHQ.Service1
         oHQ.Timeout = 3600000
 
         oHQ.Url = mdConst.mdGetHQWebSvcURL("")
@@ -1036,7 +1036,7 @@ EndComplete:
 
         End Try
 
-        oHQ = New mPosBack.WebSvcHQ.Service1
+        oHQ = New WebSvcHQ.Service1
         oHQ.Timeout = 120000
         oHQ.Url = mdGetHQWebSvcURL("")
 
@@ -1134,8 +1134,8 @@ EndComplete:
         Dim szVersion As String = ""
         'Check Version
         Try
-            Dim oHQ As mPosBack.WebSvcHQ.Service1
-            oHQ = New mPosBack.WebSvcHQ.Service1
+            Dim oHQ As WebSvcHQ.Service1
+            oHQ = New WebSvcHQ.Service1
             oHQ.Timeout = 10000
 
             oHQ.Url = mdConst.mdGetHQWebSvcURL("")
@@ -1627,7 +1627,7 @@ EndComplete:
 
         End Try
 
-        oHQ = New mPosBack.WebSvcHQ.Service1
+        oHQ = New WebSvcHQ.Service1
         oHQ.Timeout = 120000
         oHQ.Url = mdGetHQWebSvcURL("")
 

@@ -57,7 +57,7 @@ Partial Class dlgGdRcvInfo
         Me.sluBchView = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.lbBch = New DevExpress.XtraEditors.LabelControl()
         Me.btDelete = New System.Windows.Forms.Button()
-        Me.CtrlItemScan1 = New mPosBack.ctrlItemScan()
+        Me.CtrlItemScan1 = New ctrlItemScan()
         Me.TableLayoutPanel1.SuspendLayout()
         CType(Me.dgLV, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.cmsTools.SuspendLayout()

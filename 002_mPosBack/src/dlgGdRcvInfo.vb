@@ -114,6 +114,6 @@ Partial Public Class dlgGdRcvInfo
     Friend WithEvents sluBchView As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents lbBch As DevExpress.XtraEditors.LabelControl
     Friend WithEvents btDelete As System.Windows.Forms.Button
-    Friend WithEvents CtrlItemScan1 As mPosBack.ctrlItemScan
+    Friend WithEvents CtrlItemScan1 As ctrlItemScan
 
 End Class

@@ -941,4 +941,29 @@ Public Class clsApiSvc
         Return bRetVal
     End Function
 
+    ''' <summary>
+    ''' The order and item screens make a call on an instance and then read its result here.
+    ''' </summary>
+    Public _objRet As Object = Nothing
+
+    ''' <summary>
+    ''' GetOrderList for the order screen; a cancelled token (the screen is closing) leaves
+    ''' _objRet Nothing, which the screen takes as no result.
+    ''' </summary>
+    Public Sub DoOrderList(ByVal OdrTrnHdrID As Long, ByVal TimeFrom As Long, ByVal TimeTo As Long, ByVal Type As enumEOrder_TranHdrSchType,
+                           ByVal SchdType As enumEOrder_SchdType, ByVal token As System.Threading.CancellationToken)
+        _objRet = Nothing
+        If token.IsCancellationRequested Then Exit Sub
+        _objRet = GetOrderList(OdrTrnHdrID, TimeFrom, TimeTo, Type, SchdType)
+    End Sub
+
+    Public Sub DoItemList(ByVal nType As Integer)
+        _objRet = GetItemList(nType)
+    End Sub
+
+    Public Sub DoImageList(ByVal szChatAccHdrToken As String)
+        _objRet = GetImageList(szChatAccHdrToken)
+    End Sub
+
+
 End Class

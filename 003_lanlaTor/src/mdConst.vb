@@ -799,7 +799,7 @@ Public Module mdConst
     End Enum
 
     Public Enum enumRpt
-        RptTotalSalesSummary
+        RptTotalSalesSummary = 11
         RptSalesItemGroupByTransDate
         RptSalesItemGroupByCategory
         RptSalesItemGroupByCategoryNoPrice

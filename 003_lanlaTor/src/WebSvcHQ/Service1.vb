@@ -298,6 +298,46 @@ Namespace WebSvcHQ
         End Sub
         
         ''' <summary>
+        ''' The operations below are those of the newer head-office service that the sync dialog
+        ''' calls; they are written like the operations above, in their blocking form only.
+        ''' </summary>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncMemberOnly", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncMemberOnly(ByVal szVersion As String, ByVal szCompany As String, ByVal nBranchID As Integer, ByVal nLastVer As Long, ByRef nNewVer As Long) As Object
+            Dim results() As Object = Me.Invoke("SyncMemberOnly", New Object() {szVersion, szCompany, nBranchID, nLastVer, nNewVer})
+            nNewVer = CType(results(1),Long)
+            Return CType(results(0),Object)
+        End Function
+        
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncDataDownloadImg", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncDataDownloadImg(ByVal szVersion As String, ByVal szCompany As String, ByVal nBranchID As Integer, ByVal nLastVer As Long, ByRef nEndVer As Long, ByRef nNewVer As Long, ByRef nTotalCount As Integer, ByRef nCurrentCount As Integer) As Object
+            Dim results() As Object = Me.Invoke("SyncDataDownloadImg", New Object() {szVersion, szCompany, nBranchID, nLastVer, nEndVer, nNewVer, nTotalCount, nCurrentCount})
+            nEndVer = CType(results(1),Long)
+            nNewVer = CType(results(2),Long)
+            nTotalCount = CType(results(3),Integer)
+            nCurrentCount = CType(results(4),Integer)
+            Return CType(results(0),Object)
+        End Function
+        
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncDataUploadAll", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncDataUploadAll(ByVal szVersion As String, ByVal szCompany As String, ByVal nBranchID As Integer, <System.Xml.Serialization.XmlElementAttribute(DataType:="base64Binary")> ByVal bytesData() As Byte, ByVal bWholeTable As Boolean) As String
+            Dim results() As Object = Me.Invoke("SyncDataUploadAll", New Object() {szVersion, szCompany, nBranchID, bytesData, bWholeTable})
+            Return CType(results(0),String)
+        End Function
+        
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetBranchesPurchaseInOut", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetBranchesPurchaseInOut(ByVal szVersion As String, ByVal szCompany As String, ByVal nBranchID As Integer, ByRef dsData As System.Data.DataSet) As Object
+            Dim results() As Object = Me.Invoke("GetBranchesPurchaseInOut", New Object() {szVersion, szCompany, nBranchID, dsData})
+            dsData = CType(results(1),System.Data.DataSet)
+            Return CType(results(0),Object)
+        End Function
+        
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/DeleteBranchesPurchaseInOut", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function DeleteBranchesPurchaseInOut(ByVal szVersion As String, ByVal szCompany As String, ByVal nBranchID As Integer, ByVal aryHdrid() As Integer) As Object
+            Dim results() As Object = Me.Invoke("DeleteBranchesPurchaseInOut", New Object() {szVersion, szCompany, nBranchID, aryHdrid})
+            Return CType(results(0),Object)
+        End Function
+        
+        ''' <summary>
         ''' The branch id is a String here but an Integer in SyncDataDownload and SyncDataUpload.
         ''' Callers convert it per operation.
         ''' </summary>
