@@ -951,4 +951,22 @@ WHERE trnhdrType=2 and trnhdrDpstRefid is null
             rpt.DevReportPrint(fParent, ds, clsXmlSto.enumXmlStoType.TypeRptDailyClosing, True, True, "")
         End If
     End Sub
+
+    ''' <summary>
+    ''' Asks for the report day or range with dlgRptDateSel, opened on the last range chosen here
+    ''' (today the first time). Cancel returns False; without the TO toggle the range is one day.
+    ''' </summary>
+    Private Function SelectDate(ByVal fParent As Form, ByRef dtFromTmp As Date, ByRef dtToTmp As Date) As Boolean
+        Dim f As New dlgRptDateSel
+        f._dtFrom = If(_dtFrom = Nothing, Now, _dtFrom)
+        f._dtTo = If(_dtTo = Nothing, Now, _dtTo)
+        f._bTo = _bTo
+        If f.ShowDialog(fParent) = DialogResult.Cancel Then Return False
+        _dtFrom = f._dtFrom
+        _dtTo = f._dtTo
+        _bTo = f._bTo
+        dtFromTmp = _dtFrom
+        dtToTmp = If(_bTo, _dtTo, _dtFrom)
+        Return True
+    End Function
 End Class

@@ -7,6 +7,8 @@ Imports System.Net.Mail
 Imports DevExpress.Office.History
 
 Public Class clsEOrder
+    ' The property code the e-order app puts in a line's remark ("lm") when that line is taken away.
+    Private Const EOrderPropTakeAwayName As String = "Take Away"
 
     ''' <summary>
     ''' Returns one more than the highest odrdtlCmbGp in the table, so a new combo never reuses an

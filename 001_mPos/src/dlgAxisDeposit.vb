@@ -68,12 +68,21 @@ Partial Public Class dlgAxisDeposit
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
+    Public _nBchid As Integer ' set by the deposit list (frmAxisDpstList); this screen reads the log-in branch, gnBchid
+    Private _nRefundPymType As Integer
+
+    Private Function Save() As Boolean
+
+        Return True
+
+    End Function
+
 
     ''' <summary>
     ''' Any close while DialogResult is Cancel asks first; answering No keeps the form open. OK sets
     ''' DialogResult to OK before closing, so a save never prompts.
     ''' </summary>
-    Private Sub dlgAxisDeposit_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub dlgAxisDeposit_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.DialogResult = System.Windows.Forms.DialogResult.Cancel Then
             If MsgBox("Are You Sure to Cancel? ", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                 e.Cancel = True
@@ -84,7 +93,7 @@ Partial Public Class dlgAxisDeposit
 #End Region
 
 
-    Private Sub dlgBchDOInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlgBchDOInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If clsKeyCode.GetKeyCode() = "pKhG54" Then
             btRefund.Text = "HQ Issue Cheque"

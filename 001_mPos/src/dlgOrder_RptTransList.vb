@@ -1127,7 +1127,8 @@ Public Class dlgOrder_RptTransList
     Private Function CheckIsRevPay(ByVal trnhdrid As Integer, ByRef InvNo As String, ByRef RevPayPort As String) As Boolean
         Dim szSQL As String = ""
         szSQL = szSQL & " SELECT * FROM TTrnPym WHERE trnhdrid=" & trnhdrid & vbNewLine
-        szSQL = szSQL & " SELECT * FROM TPntInfo WHERE piType=" & PntEnumType.RevPay & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(System.Environment.MachineName) & "' ; " & vbNewLine
+        ' The card terminal port, piCCPort, stands on the receipt printer row, where dlgOrder_RevPay reads it too.
+        szSQL = szSQL & " SELECT * FROM TPntInfo WHERE piType=" & enumPntDrw.RcpPnt & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(System.Environment.MachineName) & "' ; " & vbNewLine
 
         Dim dsCheck As New DataSet
         Call mdSQLFillData(szSQL, dsCheck, Nothing)

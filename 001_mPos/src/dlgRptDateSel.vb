@@ -74,6 +74,17 @@ Public Class dlgRptDateSel
             tmTo.Visible = False
         End If
     End Sub
+    Private Sub btOK_ClickButtonArea(Sender As Object, e As MouseEventArgs)
+        ' The days come from the calendars; the times are added only when TIME is on.
+        _dtFrom = mnFrom.SelectionStart.Date
+        _dtTo = mnTo.SelectionStart.Date
+        If _bSchTime Then
+            _dtFrom = _dtFrom.Add(tmFrom.Time.TimeOfDay)
+            _dtTo = _dtTo.Add(tmTo.Time.TimeOfDay)
+        End If
+        Me.DialogResult = DialogResult.OK
+        Me.Close()
+    End Sub
     Private Sub btCancel_ClickButtonArea(Sender As Object, e As MouseEventArgs) Handles btCancel.ClickButtonArea
         Me.DialogResult = DialogResult.Cancel
         Me.Close()

@@ -143,7 +143,7 @@ Partial Public Class frmMainRetail
             Dim ds As New DataSet
             Dim sSQL As String = "select top 1 cstid,cstDispName from TCst  where cstDispName=N'" & "CASH" & "'"
 
-            mdSQLFillData(sSQL, ds, Nothing)
+            mdSQLFillData(sSQL, CObj(ds), Nothing) ' Option Strict On: a value, as the ByRef Object parameter may not copy back into a DataSet
 
             ' If no customer named CASH exists, the header and _nCashCstid keep their old values,
             ' but the list is still refreshed.

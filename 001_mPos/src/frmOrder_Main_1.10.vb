@@ -51,8 +51,8 @@ Partial Public Class frmOrder_Main_1
         Dim dtDtl As New DataTable
         dtHdr = New DataTable
 
-        Dim dtGrpID As DataTable
-        dtGrpID = clsPrintShare.GetGrpID(lstHdrid)
+        ' Widens the list in place to every order grouped with those tables.
+        clsPrintShare.GetGrpID(lstHdrid)
 
         Dim szSQL As String
         Dim szColumn As String = ""

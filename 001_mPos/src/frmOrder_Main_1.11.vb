@@ -94,7 +94,7 @@ Partial Public Class frmOrder_Main_1
             dlg._nType = If(BillType = enumBillType.IBPay, 0, 1)
             dlg._decTotalAmt = _decGrossAfterTaxAmount - decTotalPayAmt
         ElseIf bByPassSMSPayment = True Then
-            dlg = New dlgPym_SmsPay
+            dlg = New brasaLix.dlgPym_SmsPay
             decExtraPayToUr88 = _decGrossAmount - decTotalPayAmt
             dlg._nCstid = _dtOdrHdr(0)("cstid")
             dlg._nType = 0

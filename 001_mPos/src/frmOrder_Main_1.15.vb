@@ -379,7 +379,7 @@ Partial Public Class frmOrder_Main_1
     ''' </summary>
     Public Sub HoldBillClear()
         Dim _pathHold As String
-        Dim szTempPath As String = mdRegistry.mdRegGetLocalMachineString("WorkFolder")
+        Dim szTempPath As String = mdRegistry.mdRegGetLocalMachineString("WorkFolder", "")
         If szTempPath = "" Then Return
         _pathHold = szTempPath & "\Hold_dtOdrDtl.txt"
 
@@ -399,7 +399,7 @@ Partial Public Class frmOrder_Main_1
     ''' </summary>
     Public Sub DoHoldBill()
         Dim _pathHold As String
-        Dim szTempPath As String = mdRegistry.mdRegGetLocalMachineString("WorkFolder")
+        Dim szTempPath As String = mdRegistry.mdRegGetLocalMachineString("WorkFolder", "")
         If szTempPath = "" Then Return
         _pathHold = szTempPath & "\Hold_dtOdrDtl.txt"
 

@@ -518,4 +518,16 @@ Partial Public Class frmOrder_Main_1
             MnItmSel(btm._nID, 0, btm._nSpCatid, "", False, 0, 0)
         End If
     End Sub
+
+    ''' <summary>
+    ''' One more than the highest odrdtlCmbGp in the order, as in frmEOrder_AutoSend, so a new combo
+    ''' never shares a group; 1 on an empty order.
+    ''' </summary>
+    Private Function GetNextMnCmbGpID() As Integer
+        Dim nCmbGpID As Integer = 0
+        For i As Integer = 0 To _dtOdrDtl.Rows.Count - 1
+            If _dtOdrDtl.Rows(i).Item("odrdtlCmbGp") > nCmbGpID Then nCmbGpID = _dtOdrDtl.Rows(i).Item("odrdtlCmbGp")
+        Next
+        Return nCmbGpID + 1
+    End Function
 End Class

@@ -27,8 +27,7 @@ Partial Public Class frmOrder_Main_1
     End Sub
 
     Private Sub DoPromotion(ByVal stoitmid As Integer, ByVal mnitmid As Integer, ByVal szPriceName As String, ByVal drRef As DataRow, ByVal drDtl As DataRow, ByVal bIsMmrPmt As Boolean, ByVal bReversePrice As Boolean)
-        Dim szRetMsg As String
-        szRetMsg = clsMain.DoPromotion(Me, _dtPmt, stoitmid, mnitmid, szPriceName, drRef, drDtl, bIsMmrPmt, bReversePrice, _dtOdrHdr.Rows(0)("cstid"))
+        clsMain.DoPromotion(Me, _dtPmt, stoitmid, mnitmid, szPriceName, drRef, drDtl, bIsMmrPmt, bReversePrice, _dtOdrHdr.Rows(0)("cstid"))
     End Sub
 
     Private Function GetStoItmPrice(ByVal stoitmid As Integer, ByVal Qty As Decimal) As Decimal

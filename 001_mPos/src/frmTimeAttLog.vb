@@ -13,6 +13,18 @@ Public Class frmTimeAttLog
     Public _enumType As clsTimeAtt.enumType
     Private _dtFingerPnt As DataTable = Nothing
 
+    ''' <summary>
+    ''' Reads the attendance start and end times set in mPosBack (TCommon AttendanceTimeIn and
+    ''' AttendanceTimeOut); a missing or empty value leaves the field as it was.
+    ''' </summary>
+    Private Sub InitAttendanceTime()
+        Dim ds As New DataSet
+        mdSQLFillData(" SELECT comDateTime FROM TCommon where comid=" & enumTCommon.AttendanceTimeIn & vbCrLf & _
+                      " SELECT comDateTime FROM TCommon where comid=" & enumTCommon.AttendanceTimeOut & vbCrLf, ds, Nothing)
+        If ds.Tables(0).Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables(0)(0)(0)) Then _dtAttendanceTimeIn = ds.Tables(0)(0)(0)
+        If ds.Tables(1).Rows.Count > 0 AndAlso Not IsDBNull(ds.Tables(1)(0)(0)) Then _dtAttendanceTimeOut = ds.Tables(1)(0)(0)
+    End Sub
+
     Private Sub frmTimeAttLog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call mdChgCulture(Me, GetType(frmTimeAttLog))
         lbTime.Text = ""

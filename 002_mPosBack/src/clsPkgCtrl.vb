@@ -130,43 +130,43 @@ Public Class clsPkgCtrl
                 ' offline, joined by "/". For example, Debtor gives "Cloud Standard/Cloud
                 ' Pro/Offline Standard/Offline Pro".
                 Dim bTemp As Object = vTemp(GetPkgValExtracted(enumModuleType.PkgCloudStarter))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgCloudStarter)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgCloudLite))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgCloudLite)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgCloudStandard))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgCloudStandard)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgCloudPro))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgCloudPro)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgOfflineLite))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgOfflineLite)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgOfflineStandard))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgOfflineStandard)
                 End If
 
                 bTemp = vTemp(GetPkgValExtracted(enumModuleType.PkgOfflinePro))
-                If [If]((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
+                If If((Not (bTemp Is Nothing)) AndAlso CBool(bTemp), True, False) Then
                     If oStr2 <> "" Then oStr2 += "/"
                     oStr2 += GetPkgName(enumModuleType.PkgOfflinePro)
                 End If

@@ -31,7 +31,7 @@ Public Class clsPrintDevRpt
     ''' <summary>
     ''' Called without bPreview (clsAxis's daily closing report), the report opens in a preview.
     ''' </summary>
-    Public Sub DevReportPrint(fParent As Object, ds As DataSet, RptType As clsXmlSto.enumXmlStoType, Optional bPreview As Boolean = True, Optional bShowDialog As Boolean = False)
+    Public Sub DevReportPrint(fParent As Object, ds As DataSet, RptType As clsXmlSto.enumXmlStoType, Optional bPreview As Boolean = True, Optional bShowDialog As Boolean = False, Optional szPrinterName As String = "")
         Dim oRpt = New clsRptDesigner(CType(fParent, Form), RptType, 0)
 
         If Not oRpt.SelectReportid(dlgRptSelect.enumAction.Print) Then
@@ -50,6 +50,8 @@ Public Class clsPrintDevRpt
             Else
                 rpt.ShowPreview()
             End If
+        ElseIf szPrinterName <> "" Then
+            rpt.Print(szPrinterName)
         Else
             Dim printTool1 As New ReportPrintTool(rpt)
             printTool1.Print()

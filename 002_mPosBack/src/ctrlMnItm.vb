@@ -266,7 +266,7 @@ Public Class ctrlMnItm
         ' CurrentRow is Nothing when the grid is empty. _fParent must provide a CallBack_Select
         ' that takes the item id and name.
         If dgLV.CurrentRow IsNot Nothing Then
-            Dim callback As New CallBack_Select(AddressOf _fParent.CallBack_Select)
+            Dim callback As New CallBack_Select(AddressOf CType(_fParent, dlgMnCmbInfo).CallBack_Select)
             callback.Invoke(dgLV.CurrentRow.Cells("mnitmid").Value, dgLV.CurrentRow.Cells("mnitmName").Value)
         End If
     End Sub

@@ -64,4 +64,23 @@ CloseForm:
         Cancel_Button.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Writes the picked date as the order's schedule date, on the server the dialog read it from,
+    ''' and keeps it in _dateNewSchd for the caller. A failure is shown and gives False.
+    ''' </summary>
+    Private Function Save() As Boolean
+        Try
+            _dateNewSchd = dpNewSchd.DateTime
+            Dim cmd As New SqlClient.SqlCommand("UPDATE TOdrTrnHdr SET odrtrnhdrSchdDate=@odrtrnhdrSchdDate WHERE odrtrnhdrid=@odrtrnhdrid")
+            cmd.Parameters.AddWithValue("@odrtrnhdrSchdDate", _dateNewSchd)
+            cmd.Parameters.AddWithValue("@odrtrnhdrid", _lID)
+            Using SQLConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sqlserver.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+                Return SQLConn.ExecuteCommand(cmd)
+            End Using
+        Catch ex As Exception
+            clsCommon.LogException("dlgEOrder_ScheduleEdit.Save ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Return False
+        End Try
+    End Function
 End Class

@@ -332,4 +332,148 @@ Partial Public Class dlgStoItmInfo
         cbCat.Text = ""
     End Sub
 
+    ''' <summary>
+    ''' Shows what fits the item: the type combo for a new item and the type text for an existing
+    ''' one, stock fields by type, cost fields by the user's rights, and the group-edit list only for
+    ''' a new item saved to a group. Heights start from the designer's, so it can run again.
+    ''' </summary>
+    Private Sub InitFormLayout()
+        If _nId = 0 Then
+            Me.txtMvAvg.Visible = False
+            Me.lbMvAvg.Visible = False
+            Me.txtStoItmType.Visible = False
+            Me.cbStoItmType.Visible = True
+        Else
+            Me.txtQtyInStore.ReadOnly = True
+            Me.txtStoItmType.Visible = True
+            Me.cbStoItmType.Visible = False
+        End If
+
+        If cbStoItmType.Visible Then
+            If cbStoItmType.Text = "Stock Item" Then
+                Me.txtQtyInStore.Visible = True
+                Me.lbQtyInStore.Visible = True
+                Me.lbMvAvg.Visible = True
+                Me.txtMvAvg.Visible = True
+            ElseIf cbStoItmType.Text = "Service" OrElse cbStoItmType.Text = "Expenses" Then
+                Me.txtQtyInStore.Visible = False
+                Me.lbQtyInStore.Visible = False
+                Me.lbMvAvg.Visible = False
+                Me.txtMvAvg.Visible = False
+            End If
+        End If
+
+        If (glUsrLevel And enumUsrLevel.LevelCanViewPurchaseCost) = 0 Then
+            Me.txtMvAvg.Visible = False
+            Me.lbMvAvg.Visible = False
+        End If
+
+        If gStartUpType = enumStartUpType.POS_RetailBarcode OrElse gStartUpType = enumStartUpType.POS_Eyewear Then
+            Me.ckCanPrint.Visible = False
+            Me.ckCanSell.Visible = False
+            Me.ckHide.Visible = False
+        Else
+            Me.txtMinSellPrice.Visible = False
+            Me.lbMinSellPrice.Visible = False
+        End If
+
+        SplitContainer1.Panel1Collapsed = (_nId <> 0 OrElse _szGrpEditName = "")
+        Dim nShrink As Integer = If(SplitContainer1.Panel1Collapsed, 45, 0)
+        SplitContainer1.Height = _nPanelHeight - nShrink
+        Me.Height = _nFormHeight - nShrink
+    End Sub
+
+    ''' <summary>
+    ''' Fills the form from VStoItmAcc, with the on-hand quantity summed from TStoTrans, or sets the
+    ''' defaults of a new item (point price from TCommon 171, read by InitVal).
+    ''' </summary>
+    Private Function DispDetail() As Boolean
+        If _nId = 0 Then
+            txtQtyInStore.Text = 0
+            ckActive.Checked = True
+            ckGovTax.Checked = True
+            cbTypeCommissionPercent.SelectedIndex = 1
+            cbTypePmtCommPercent.SelectedIndex = 1
+            txtPointPrice.Text = Format(_decDefaultPointAmt, "##0.####")
+            cbTypePointPricePercent.SelectedIndex = If(_szDefaultPointType = "%", 0, 1)
+            ckCanPrint.Checked = False
+            ckCanSell.Checked = True
+            cbStoItmType.SelectedIndex = 0
+            Return True
+        End If
+
+        Dim ds As New DataSet
+        Dim szSQL As String = " Select *,  CAST(stoitmRowVer AS bigint) as stoitmRowVer64  from VStoItmAcc where stoitmid=" & _nId & " and bchid=" & _nRefBchid & " ; "
+        szSQL &= " Select SUM(StoTransQty) From TStoTrans Where stoitmid=" & _nId & " and bchid=" & gnBchid & " ; "
+        mdSQLFillData(szSQL, ds)
+        Dim dRow As DataRow = ds.Tables(0).Rows(0)
+        ' Money shows two decimals and quantities up to four; a null shows as an empty box, which
+        ' Save writes back as null.
+        Dim fmt = Function(o As Object, szFmt As String) If(IsDBNull(o), "", CDec(o).ToString(szFmt))
+
+        cbDept.SelectedValue = dRow("ktnid")
+        _nRowVer = dRow("stoitmRowVer64")
+        txtName.Text = dRow("stoitmName").ToString
+        txtRcpName.Text = dRow("stoitmRcpName").ToString
+        txtKtnName.Text = dRow("stoitmKtnName").ToString
+        txtCode.Text = dRow("stoitmCode").ToString
+        txtBarcode1.Text = dRow("stoitmBarCode").ToString
+        txtPLU.Text = dRow("stoitmPLU").ToString
+        cbCat.Text = dRow("stoitmCatName").ToString
+        cbGroup.Text = dRow("itmgrpName").ToString
+        cbType.Text = dRow("itmtypeName").ToString
+        cbSpr.Text = dRow("cstsprName").ToString
+        txtMemo.Text = dRow("stoitmMemo").ToString
+        txtMemo1.Text = dRow("stoitmMemo1").ToString
+        If Not IsDBNull(dRow("stoitmUnitID")) Then cbUnit.SelectedValue = dRow("stoitmUnitID")
+
+        txtCostPrice.Text = fmt(dRow("stoitmCostPrice"), "#,##0.00;-#,##0.00")
+        txtSellPrice.Text = fmt(dRow("stoitmPrice"), "#,##0.00;-#,##0.00")
+        txtSellPrice1.Text = fmt(dRow("stoitmPrice1"), "#,##0.00;-#,##0.00")
+        txtSellPrice2.Text = fmt(dRow("stoitmPrice2"), "#,##0.00;-#,##0.00")
+        txtSellPrice3.Text = fmt(dRow("stoitmPrice3"), "#,##0.00;-#,##0.00")
+        txtSellPrice4.Text = fmt(dRow("stoitmPrice4"), "#,##0.00;-#,##0.00")
+        txtMinSellPrice.Text = fmt(dRow("stoitmMinPrice"), "#,##0.00;-#,##0.00")
+        txtMvAvg.Text = fmt(dRow("stoitmMvAvg"), "#,##0.00;-#,##0.00")
+        txtOrderQty.Text = fmt(dRow("stoitmOrderQty"), "##0.####")
+        txtReOrder.Text = fmt(dRow("stoitmReOrder"), "##0.####")
+        txtQtyInStore.Text = If(IsDBNull(ds.Tables(1)(0)(0)), "0", CDec(ds.Tables(1)(0)(0)).ToString("##0.####"))
+
+        txtCommission.Text = fmt(dRow("stoitmCommission"), "#,##0.00;-#,##0.00")
+        txtPmtComm.Text = fmt(dRow("stoitmPmtCommission"), "#,##0.00;-#,##0.00")
+        txtPointPrice.Text = fmt(dRow("stoitmPointPrice"), "#,##0.00;-#,##0.00")
+        ' A null or non-zero flag is the percent form at index 0, as Save stores it.
+        cbTypeCommissionPercent.SelectedIndex = If(IsDBNull(dRow("stoitmTypeCommissionPercent")) OrElse CBool(dRow("stoitmTypeCommissionPercent")), 0, 1)
+        cbTypePmtCommPercent.SelectedIndex = If(IsDBNull(dRow("stoitmTypePmtCommPercent")) OrElse CBool(dRow("stoitmTypePmtCommPercent")), 0, 1)
+        cbTypePointPricePercent.SelectedIndex = If(IsDBNull(dRow("stoitmTypePointPricePercent")) OrElse CBool(dRow("stoitmTypePointPricePercent")), 0, 1)
+
+        ckCanSell.Checked = CBool(mdVal(dRow("stoitmCanSell")))
+        ckCanPrint.Checked = CBool(mdVal(dRow("stoitmCanPrint")))
+        ckActive.Checked = CBool(mdVal(dRow("stoitmActive")))
+        ckHide.Checked = CBool(mdVal(dRow("stoitmHide")))
+        ckSvcChg.Checked = CBool(mdVal(dRow("stoitmSvcChg")))
+        ckGovTax.Checked = CBool(mdVal(dRow("stoitmGovTax")))
+
+        If gbUseGST Then
+            sluGSTPchCode.EditValue = If(IsDBNull(dRow("stoitmGSTPchid")), Nothing, dRow("stoitmGSTPchid"))
+            sluGSTSalesCode.EditValue = If(IsDBNull(dRow("stoitmGSTSpyid")), Nothing, dRow("stoitmGSTSpyid"))
+        End If
+        If gbUseSST AndAlso Not IsDBNull(dRow("sstaccid")) Then cbSSTCode.EditValue = dRow("sstaccid")
+
+        ' A stored back colour of 0 keeps the button's own colours, as Save stores them.
+        If mdVal(dRow("stoitmBackColor")) <> 0 Then
+            btColor.BackColor = Color.FromArgb(dRow("stoitmBackColor"))
+            btColor.ForeColor = Color.FromArgb(dRow("stoitmForeColor"))
+        End If
+
+        Select Case mdVal(dRow("stoitmType"))
+            Case enumStoItmType.StoItmSvc : txtStoItmType.Text = "Service"
+            Case enumStoItmType.StoItmExp : txtStoItmType.Text = "Expenses"
+            Case enumStoItmType.StoItmBOM : txtStoItmType.Text = "BOM"
+            Case Else : txtStoItmType.Text = "Stock Item"
+        End Select
+        cbStoItmType.Text = txtStoItmType.Text
+        Return True
+    End Function
+
 End Class

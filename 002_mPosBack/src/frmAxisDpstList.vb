@@ -4,6 +4,7 @@ Public Class frmAxisDpstList
     Dim _dtList As DataTable
     Dim _gcClass As clsGcClass
     Public _dtSpr As New DataTable
+    Public _trnhdrid As Int32 ' the deposit confirmed in dlgAxisDeposit, for the POS screens that open this list as a dialog
 
     Private Sub frmSalesReport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' _gcClass is created in Load through InitList, and cleared here after disposal so it is
@@ -363,6 +364,8 @@ Public Class frmAxisDpstList
         f._nBchid = bchid
 
         If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            _trnhdrid = trnhdrid
+            If Me.Modal Then Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 

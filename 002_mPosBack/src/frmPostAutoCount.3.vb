@@ -237,4 +237,148 @@ EndGenerate:
 
         End If
     End Sub
+
+    ''' <summary>
+    ''' Builds the AutoCount documents of one branch and day from the batch result sets (enumDsAC):
+    ''' the cash sales invoice, one line per tax code plus rounding, with its receipt and knock-off;
+    ''' a credit note per return, whose refunds are netted off the receipt; and cash book entries
+    ''' for deposits received and refunded. Numbers are prefix, branch id and yyMMdd, so a rerun
+    ''' of the same day updates the same documents (AddUpdate).
+    ''' </summary>
+    Private Sub GenDataForAutoCount(ByVal ds As DataSet, ByVal dDate As Date, ByVal nBchid As Integer)
+        Dim drBch As DataRow = ds.Tables(enumDsAC.BranchInfo)(0)
+        Dim szDocNo As String = nBchid.ToString & dDate.ToString("yyMMdd")
+        Dim szAccNo As String = drBch("bchinfoDebtorCode").ToString
+        Dim szProjNo As String = If(drBch("bchinfoProjNo").ToString = "0", "", drBch("bchinfoProjNo").ToString)
+        Dim szDesp As String = dDate.ToString("dd/MM/yyyy") & " " & szProjNo
+
+        ' Payment method lines of the branch: 1 cash, 2 card, 3 deposit. Without all three the
+        ' day is skipped.
+        Dim szPymMth(3) As String
+        For nType As Integer = 1 To 3
+            Dim drs() As DataRow = _dtPymMth.Select("Bchid=" & nBchid & " and Type=" & nType)
+            If drs.Length = 0 Then
+                MsgBox("Cannot find " & Choose(nType, "Cash", "Card", "Deposit") & " Payment Method Acc No for " & nBchid, MsgBoxStyle.Exclamation)
+                Return
+            End If
+            szPymMth(nType) = drs(0)("PymMth")
+        Next
+
+        Dim nPaymentHdrid As Integer = 0
+        Try
+            Dim dtSales As DataTable = ds.Tables(enumDsAC.TotalSalesbyDtl)
+            If dtSales.Rows.Count > 0 Then
+                Dim nInvid As Integer = AddACRow("ARInvoice", "DocNo", _szPrefixSO & szDocNo, "ImportAction", "AddUpdate", "DebtorCode", szAccNo, "DocDate", dDate,
+                                                 "JournalType", "SALES", "DisplayTerm", "C.O.D.", "Description", "Cash Sales " & szDesp, "zAutoCountz_id", _nAutoCountId)
+                For Each dr As DataRow In dtSales.Rows
+                    AddACDetail(dr, "ARInvoice_Id", nInvid, drBch("bchinfoAccNo").ToString, "Cash Sales " & szDesp, szProjNo, False)
+                Next
+                If mdVal(ds.Tables(enumDsAC.TotalSalesbyHdr)(0)("TtlRounding")) <> 0 Then
+                    AddACRow("Detail", "AccNo", "8134/000", "Description", "Rounding " & szDesp, "TaxableAmt", CDec(ds.Tables(enumDsAC.TotalSalesbyHdr)(0)("TtlRounding")),
+                             "ProjNo", szProjNo, "Amount", CDec(ds.Tables(enumDsAC.TotalSalesbyHdr)(0)("TtlRounding")), "ARInvoice_Id", nInvid)
+                End If
+
+                nPaymentHdrid = AddACRow("ARPayment", "DocNo", _szPrefixOR & szDocNo, "ImportAction", "AddUpdate", "DebtorCode", szAccNo, "Description", "SALES",
+                                         "ProjNo", szProjNo, "DocDate", dDate, "CurrencyCode", "MYR", "zAutoCountz_id", _nAutoCountId)
+                For Each dr As DataRow In ds.Tables(enumDsAC.TotalSalesPymByCash).Rows
+                    If mdVal(dr(0)) > 0 Then AddACRow("ARPaymentDetail", "PaymentMethod", szPymMth(1), "PaymentAmt", CDec(dr(0)), "ARPayment_Id", nPaymentHdrid)
+                Next
+                For Each dr As DataRow In ds.Tables(enumDsAC.TotalSalesPymByDeposit).Rows
+                    If mdVal(dr(0)) > 0 Then AddACRow("ARPaymentDetail", "PaymentMethod", szPymMth(3), "PaymentAmt", CDec(dr(0)), "ARPayment_Id", nPaymentHdrid)
+                Next
+                ' Every other payment is its own line under the card method, its number as the
+                ' cheque number.
+                For Each dr As DataRow In ds.Tables(enumDsAC.TotalSalesPymByCard).Rows
+                    AddACRow("ARPaymentDetail", "PaymentMethod", szPymMth(2), "PaymentAmt", CDec(dr("trnpymAmt")), "ChequeNo", dr("trnpymNo"), "ARPayment_Id", nPaymentHdrid)
+                Next
+                AddACRow("KnockOffDetail", "KnockOffDocNo", _szPrefixSO & szDocNo, "KnockOffDocType", "AR Invoice", "DiscountAmt", 0, "ARPayment_Id", nPaymentHdrid,
+                         "Amount", mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid)))
+            End If
+
+            ' Returns: the amount is posted positive, whatever its sign in the source.
+            Dim nCNid As Integer = 0
+            For ndx As Integer = 0 To ds.Tables(enumDsAC.CNRecordbyHdr).Rows.Count - 1
+                Dim drCN As DataRow = ds.Tables(enumDsAC.CNRecordbyHdr)(ndx)
+                nCNid = AddACRow("ARCN", "DocNo", "CN" & szDocNo & (ndx + 1), "ImportAction", "AddUpdate", "DebtorCode", szAccNo, "DocDate", dDate, "JournalType", "SALES",
+                                 "CNType", "RETURN", "Description", "RETURN " & szDesp, "OurInvoiceNo", drCN("trnhdrRcpStr"), "Reason", drCN("trnhdrVoidReasonStr"), "zAutoCountz_id", _nAutoCountId)
+                For Each dr As DataRow In ds.Tables(enumDsAC.CNRecordbyDtl).Select("trnhdrid=" & drCN("trnhdrid"))
+                    AddACDetail(dr, "ARCN_Id", nCNid, drBch("bchinfoAccNo").ToString, "Return " & szDesp, szProjNo, True)
+                Next
+                If mdVal(drCN("trnhdrRounding")) <> 0 Then
+                    AddACRow("Detail", "AccNo", "8134/000", "Description", "Rounding " & szDesp, "TaxableAmt", CDec(drCN("trnhdrRounding")), "ProjNo", szProjNo,
+                             "Amount", CDec(drCN("trnhdrRounding")), "ARCN_Id", nCNid)
+                End If
+            Next
+
+            ' Refunds come back negative and are netted off the day's receipt line of the same
+            ' method (1 cash, 18 deposit, any other card). If one method refunds more than it took,
+            ' the receipt stays as it is and no knock-off is written for the returns.
+            Dim dtCNPym As DataTable = ds.Tables(enumDsAC.CNPayment)
+            If dtCNPym.Rows.Count > 0 AndAlso nCNid <> 0 Then
+                Dim aryCond() As String = {"pymtypeid=1", "pymtypeid<>1 And pymtypeid<>18", "pymtypeid=18"}
+                Dim aryNet(2) As Decimal
+                Dim decUsed As Decimal = 0
+                Dim bOverRefund As Boolean = False
+                For i As Integer = 0 To 2
+                    Dim decCN As Decimal = mdVal(dtCNPym.Compute("SUM(trnpymAmt)", aryCond(i)))
+                    If decCN = 0 Then Continue For
+                    aryNet(i) = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & szPymMth(i + 1) & "'")) + decCN
+                    If aryNet(i) < 0 Then bOverRefund = True Else decUsed += decCN
+                Next
+                If Not bOverRefund Then
+                    For i As Integer = 0 To 2
+                        If aryNet(i) <= 0 Then Continue For
+                        _dsAC.Tables("ARPaymentDetail").Select("ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & szPymMth(i + 1) & "'")(0)("PaymentAmt") = aryNet(i)
+                    Next
+                    AddACRow("KnockOffDetail", "KnockOffDocNo", _szPrefixSO & szDocNo, "KnockOffDocType", "AR Invoice", "Amount", Math.Abs(decUsed), "DiscountAmt", 0, "ARCN_Id", nCNid)
+                End If
+            End If
+
+            ' Deposits received and refunded go to the cash book, on the branch's deposit account.
+            For Each nSet As Integer In New Integer() {enumDsAC.TotalDepositReceive, enumDsAC.TotalDepositRefund}
+                Dim decAmt As Decimal = mdVal(ds.Tables(nSet)(0)(0))
+                If decAmt <= 0 Then Continue For
+                Dim bRcv As Boolean = (nSet = enumDsAC.TotalDepositReceive)
+                Dim szName As String = If(bRcv, "Deposit", "Deposit Refund")
+                Dim nBookid As Integer = AddACRow("CashBook", "DocNo", If(bRcv, "DRC", "DRF") & szDocNo, "ImportAction", "AddUpdate", "DocDate", dDate,
+                                                  "DocType", If(bRcv, "Cash Receipt", "Cash Payment"), "DealWith", szName & "-" & szProjNo, "CurrencyCode", "MYR",
+                                                  "Description", szName & " " & szDesp, "zAutoCountz_id", _nAutoCountId)
+                AddACRow("CashBookDetail", "AccNo", drBch("bchinfoDepositCode").ToString, "Description", szName & " " & szDesp, "ProjNo", szProjNo, "TaxType", "null",
+                         "Amount", decAmt, "CashBook_Id", nBookid)
+                Dim decCash As Decimal = mdVal(ds.Tables(nSet + 1)(0)(0))
+                Dim decCard As Decimal = mdVal(ds.Tables(nSet + 2)(0)(0))
+                If decCash > 0 Then AddACRow("CashBookPaymentDetailInfo", "PaymentMethod", szPymMth(1), "PaymentAmt", decCash, "PaymentBy", "CASH", "CashBook_Id", nBookid)
+                If decCard > 0 Then AddACRow("CashBookPaymentDetailInfo", "PaymentMethod", szPymMth(2), "PaymentAmt", decCard, "PaymentBy", "CARD", "CashBook_Id", nBookid)
+            Next
+        Catch ex As Exception
+            mdExceptionHandler.mdLogException(ex, True, True, "GenDataForAutoCount")
+        End Try
+    End Sub
+
+    ''' <summary>Adds a row of name and value pairs to an _dsAC table and gives back its id.</summary>
+    Private Function AddACRow(ByVal szTable As String, ByVal ParamArray aryNameVal() As Object) As Integer
+        Dim dr As DataRow = _dsAC.Tables(szTable).NewRow
+        For i As Integer = 0 To aryNameVal.Length - 2 Step 2
+            dr(aryNameVal(i)) = aryNameVal(i + 1)
+        Next
+        _dsAC.Tables(szTable).Rows.Add(dr)
+        Return If(_dsAC.Tables(szTable).Columns.Contains(szTable & "_Id"), CInt(dr(szTable & "_Id")), 0)
+    End Function
+
+    ''' <summary>
+    ''' Adds an invoice or credit note line for one tax group of the batch: the line amount with
+    ''' service charge, tax taken out when prices include it, made positive for a return (bAbs).
+    ''' </summary>
+    Private Sub AddACDetail(ByVal drGrp As DataRow, ByVal szParentCol As String, ByVal nParentid As Integer, ByVal szAccNo As String,
+                            ByVal szDesp As String, ByVal szProjNo As String, ByVal bAbs As Boolean)
+        If mdVal(drGrp("TotalLineAmt")) = 0 Then Exit Sub
+        Dim decTax As Decimal = Math.Round(CDec(mdVal(drGrp("TotalGSTAmt"))), 2, MidpointRounding.AwayFromZero)
+        Dim decTotal As Decimal = Math.Round(CDec(mdVal(drGrp(If(gbTaxInclusive, "TotalGSTLineAmt", "TotalLineAmt"))) + mdVal(drGrp("TotalSvcAmt"))), 2, MidpointRounding.AwayFromZero)
+        Dim decAmt As Decimal = decTotal - If(gbTaxInclusive, decTax, 0)
+        Dim bTax As Boolean = (gbUseGST OrElse gbUseSST) AndAlso Not IsDBNull(drGrp("trndtlGSTCode"))
+        AddACRow("Detail", "AccNo", szAccNo, "Description", szDesp, "ProjNo", szProjNo, szParentCol, nParentid,
+                 "TaxableAmt", If(bAbs, Math.Abs(decTotal), decTotal), "Amount", If(bAbs, Math.Abs(decAmt), decAmt),
+                 "TaxType", If(bTax, CObj(GetAutoCountGSTCode(drGrp("trndtlGSTCode").ToString, CDec(mdVal(drGrp("trndtlGSTPercent"))))), DBNull.Value),
+                 "TaxRate", If(bTax, drGrp("trndtlGSTPercent"), DBNull.Value))
+    End Sub
 End Class

@@ -71,7 +71,7 @@ Public Class frmSalesClosingReport
 
         sqlstr = ""
         ' Doubling quotes keeps a quote in the user name from ending the SQL string literal.
-        sqlstr = sqlstr + " Select *, GETDATE() as Now, '" & Replace(glUsrName, "'", "''") & "' as UserLogon from TCompany ; " & vbNewLine
+        sqlstr = sqlstr + " Select *, GETDATE() as Now, '" & Strings.Replace(glUsrName, "'", "''") & "' as UserLogon from TCompany ; " & vbNewLine
 
         mdSQLFillData(sqlstr, ds, Nothing)
 

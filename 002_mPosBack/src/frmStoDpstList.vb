@@ -62,7 +62,7 @@ Public Class frmStoDpstList
             sluBch.Properties.DataSource = ds.Tables(0)
             sluBch.Properties.ValueMember = "bchinfoid"
             sluBch.Properties.DisplayMember = "bchinfoCode"
-            sluBch.Properties.TextEditStyle = TextEditStyles.HideTextEditor
+            sluBch.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor
             sluBch.EditValue = gnBchid
 
             Call clsDevEx.SearchlookupeditAddColumn(Me.sluBchView, "bchinfoCode", mdTools.mdGetLangString("Global", "Code", ""), True, False)
@@ -250,7 +250,7 @@ Public Class frmStoDpstList
         cbExport.Properties.Items.Add("Text")
         cbExport.Properties.Items.Add("XLS")
         cbExport.Properties.Items.Add("XLSX")
-        cbExport.Properties.TextEditStyle = TextEditStyles.HideTextEditor
+        cbExport.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.HideTextEditor
 
         Dim dateFrom As DateTime
         ' This gives the first day of the current month one year back. For example, on the 15th of

@@ -130,7 +130,7 @@ Public Class frmStoIssDtlList
         ds.Tables("ReportInfo").Columns.Add("SearchingDate")
 
         dr = ds.Tables("ReportInfo").NewRow
-        dr("SearchingDate") = "From Date " & Format(dpFrom.Value, "dd/MM/yyyy") & " To " & Format(dpTo.Value, "dd/MM/yyyy")
+        dr("SearchingDate") = "From Date " & Strings.Format(dpFrom.Value, "dd/MM/yyyy") & " To " & Strings.Format(dpTo.Value, "dd/MM/yyyy")
         ds.Tables("ReportInfo").Rows.Add(dr)
 
         Return ds

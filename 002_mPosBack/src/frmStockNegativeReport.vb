@@ -54,7 +54,7 @@ Public Class frmStockNegativeReport
 
         ' Design and print both pass the data set name "StockItemsList". Saved layouts bind to
         ' that name, so it must stay the same in both places.
-        Dim oClsRptDesign = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptNegativeStock)
+        Dim oClsRptDesign = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptNegativeStock, 0)
         If Not oClsRptDesign.SelectReportid(dlgRptSelect.enumAction.Design) Then Exit Sub
 
         oClsRptDesign.Run(clsRptDesigner.CreateDataSet(_dtList, "StockItemsList", True))
@@ -66,7 +66,7 @@ Public Class frmStockNegativeReport
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Dim oClsRptDesign = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptNegativeStock)
+        Dim oClsRptDesign = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptNegativeStock, 0)
         If Not oClsRptDesign.SelectReportid(dlgRptSelect.enumAction.Print) Then Exit Sub
         Dim oRpt = oClsRptDesign.LoadRpt()
         oRpt.DataSource = clsRptDesigner.CreateDataSet(_dtList, "StockItemsList", True)
@@ -102,7 +102,7 @@ Public Class frmStockNegativeReport
         gcList.DataSource = _dtList
         _dtList.Columns.Add("QtyStock", Type.GetType("System.Decimal"))
 
-        _gcClass = New clsGcClass(gcList, Me.Name, "VStoItmAcc")
+        _gcClass = New clsGcClass(gcList, Me.Name, "VStoItmAcc", "", "")
 
         Dim oGVColumn As DevExpress.XtraGrid.Columns.GridColumn
         oGVColumn = gvList.Columns.AddField("QtyStock")

@@ -1167,6 +1167,12 @@ Public Module mdConst
         PointRate = 6
     End Enum
 
+    ' gnDepositTopUpPaymentVerify (TCommon 190): the index in mPosBack's list "Non", "By SMS"
+    Public Enum DepositTopUpPaymentVerify
+        Non = 0
+        BySMS = 1
+    End Enum
+
 #End Region
 
 #Region "Globals"

@@ -3087,7 +3087,17 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
     End Function
 
     Public Shared Function GetCashierSalesTotal(szKeyCode As String, szMerchantCode As String, szUsrName As String) As String
-        Return "Error: Not Implement"
+        If (clsKeyCode.IsKeyCodeValid(szKeyCode, szMerchantCode) = False) Then
+            Return "Error: Server Code"
+        End If
+
+        Dim mnChrResponse As clsChrCtrl.enumChrStatus = clsChrCtrl.GetCashierStatus(szUsrName)
+        If mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotInit Or mnChrResponse = clsChrCtrl.enumChrStatus.ChrNotOpen Then
+            Return "Error: " + mdTools.mdGetLangString("Global", "CashNotYetOpen", "")
+        End If
+
+        Dim cc As New clsChrCtrl
+        Return CStr(cc.GetCashierSales(szUsrName))
     End Function
 
     Public Shared Function OpenDrawer(szKeyCode As String, szMerchantCode As String, szUsrName As String) As String

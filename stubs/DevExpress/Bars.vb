@@ -27,6 +27,7 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Property Image As Image
         Public Property Tag As Object
         Public Property Value As Object
+        Public Property Checked As Boolean
     End Class
 
     ''' <summary>A collection that tells its gallery to show the items again when it changes.</summary>
@@ -66,6 +67,10 @@ Namespace DevExpress.XtraBars.Ribbon
         Public Property ItemAutoSizeMode As GalleryItemAutoSizeMode
         Public Property ShowItemText As Boolean
         Public Property AllowFilter As Boolean = True
+
+        Public Function GetCheckedItems() As List(Of GalleryItem)
+            Return Groups.SelectMany(Function(g) g.Items).Where(Function(i) i.Checked).ToList()
+        End Function
     End Class
 
     ''' <summary>The panel a gallery shows its items in.</summary>
@@ -126,11 +131,25 @@ Namespace DevExpress.XtraBars.Ribbon
             _Client.Controls.Clear()
             For Each item As GalleryItem In Gallery.Groups.SelectMany(Function(g) g.Items)
                 Dim cell As New Panel With {.Size = New Size(Gallery.ImageSize.Width + 8, Gallery.ImageSize.Height + If(Gallery.ShowItemText, 24, 8))}
-                cell.Controls.Add(New PictureBox With {.Image = item.Image, .SizeMode = PictureBoxSizeMode.Zoom, .Bounds = New Rectangle(4, 4, Gallery.ImageSize.Width, Gallery.ImageSize.Height)})
+                Dim pic As New PictureBox With {.Image = item.Image, .SizeMode = PictureBoxSizeMode.Zoom, .Bounds = New Rectangle(4, 4, Gallery.ImageSize.Width, Gallery.ImageSize.Height), .Tag = item}
+                AddHandler pic.Click, AddressOf OnItemClick
+                If item.Checked Then cell.BackColor = SystemColors.Highlight
+                cell.Controls.Add(pic)
                 If Gallery.ShowItemText Then cell.Controls.Add(New Label With {.Text = item.Caption, .TextAlign = ContentAlignment.MiddleCenter, .Bounds = New Rectangle(0, Gallery.ImageSize.Height + 6, cell.Width, 18)})
                 _Client.Controls.Add(cell)
             Next
             _Client.ResumeLayout()
+        End Sub
+
+        ''' <summary>Checks the clicked item, the only one in SingleCheck mode.</summary>
+        Private Sub OnItemClick(sender As Object, e As EventArgs)
+            If Gallery.ItemCheckMode = ItemCheckMode.None Then Return
+            Dim item As GalleryItem = CType(sender, PictureBox).Tag
+            For Each other As GalleryItem In Gallery.Groups.SelectMany(Function(g) g.Items)
+                other.Checked = False
+            Next
+            item.Checked = True
+            ShowItems(sender, e)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

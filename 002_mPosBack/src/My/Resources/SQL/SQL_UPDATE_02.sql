@@ -1,7 +1,7 @@
 -- SQL_UPDATE_02: the rows a first start, the login and the jobs read
 IF NOT EXISTS(SELECT * FROM TCommon) BEGIN
 DECLARE @i int
-SET @i=1
+SET @i=0
 WHILE @i<=250 BEGIN
 INSERT INTO TCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) VALUES(@i,0,0,0,0,N'',0)
 SET @i=@i+1

@@ -1,0 +1,1 @@
+<%@ WebService Language="VB" CodeBehind="Service2.asmx.vb" Class="torvaBex.Service1" %>
