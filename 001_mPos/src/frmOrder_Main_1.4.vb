@@ -353,7 +353,7 @@ Partial Public Class frmOrder_Main_1
         dgOrder.Columns("odrdtlIsGovTax").Visible = False
         dgOrder.Columns("odrdtlCmbParent").Visible = False
         dgOrder.Columns("odrdtlCmbGp").Visible = False
-        dgOrder.Columns("OdrDtlPKWeb").Visible = False
+        dgOrder.Columns("odrDtlPKWeb").Visible = False
         dgOrder.Columns("odrdtlRdmPoint").Visible = False
         dgOrder.Columns("odrdtlRdmPhoneNumber").Visible = False
         dgOrder.Columns("odrdtlRdmMbinfid").Visible = False

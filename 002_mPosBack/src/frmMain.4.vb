@@ -1275,7 +1275,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ExportToAutoCountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToAutoCountToolStripMenuItem.Click
-        DoShowMdi("Export To Auto Count", Function() New frmPostAutoCount)
+        DoShowMdi("Export To Auto Count", Function() New frmPostAutoCount With {._nFormType = frmPostAutoCount.enumFormType.AutoCount})
     End Sub
 
     Private Sub ExportToSQLAccountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToSQLAccountToolStripMenuItem.Click

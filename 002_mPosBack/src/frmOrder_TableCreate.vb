@@ -796,4 +796,123 @@ OpenTable1:
         tmEorder.Start()
 
     End Sub
+
+#Region "Table plan"
+    ''' <summary>
+    ''' Loads the plan: each TTblPos table into the slot of its id (Save numbers them by slot) and,
+    ''' outside design mode, the take-away (id 100000) and special-table (id 100001) buttons at the
+    ''' top right. The background picture (TCommon 187) is read on the first load only.
+    ''' </summary>
+    Private Sub DispDetail()
+        Dim ds As New DataSet
+        mdSqlComm.mdSQLFillData(" SELECT * FROM TTblPos ORDER BY tblposid; SELECT comImg FROM TCommon WHERE comid=" & 187 & "; ", ds, Nothing)
+        Array.Clear(_TblData, 0, _TblData.Length)
+        LoadPos(ds.Tables(0))
+        If Not _Init AndAlso ds.Tables(1).Rows.Count > 0 AndAlso ds.Tables(1).Rows(0)(0) IsNot DBNull.Value AndAlso ds.Tables(1).Rows(0)(0).ToString <> "" Then
+            _Picture = clsCommon.ConvertBase64ToImage(ds.Tables(1).Rows(0)(0).ToString)
+        End If
+        _bPaintBackground = _Picture IsNot Nothing
+        If _bCreate Then Exit Sub
+        Dim nLeft As Integer = Me.ClientSize.Width - 120
+        For Each nID As Integer In New Integer() {100000, 100001}
+            Dim n As Integer = GetDirtyArray()
+            _TblData(n) = New clsTableData(nID)
+            _TblData(n)._szTableNum = If(nID = 100000, "", "*")
+            _TblData(n)._nType = enumTableShape.ShapeRectangle
+            _TblData(n)._rectPos = New Rectangle(nLeft, If(nID = 100000, 10, 75), 109, 58)
+        Next
+    End Sub
+
+    ''' <summary>Fills the table slots from TTblPos rows or a template's Position rows.</summary>
+    Private Sub LoadPos(ByVal dtPos As DataTable)
+        For Each dr As DataRow In dtPos.Rows
+            Dim n As Integer = CInt(dr("tblposid")) - 1
+            If n < 0 OrElse n >= _TblData.Length - 2 Then Continue For
+            _TblData(n) = New clsTableData(n + 1)
+            _TblData(n)._szTableNum = dr("tblposNum").ToString
+            _TblData(n)._rectPos = New Rectangle(mdVal(dr("tblposidX")), mdVal(dr("tblposidY")), mdVal(dr("tblposidW")), mdVal(dr("tblposidH")))
+            _TblData(n)._nType = mdVal(dr("tblposidType"))
+            _TblData(n)._nAngle = mdVal(dr("tblposAngle"))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Draws the background picture and every table: its shape turned by its angle, coloured by
+    ''' state (free, open, bill printed, picked), with its number.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        If _Init = False Then Exit Sub
+        If _Picture IsNot Nothing Then e.Graphics.DrawImage(_Picture, Me.ClientRectangle)
+        e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        Using fnt As New Font(gszFontName, If(_nFontSize > 0, _nFontSize, 12), FontStyle.Bold), sf As New StringFormat
+            sf.Alignment = StringAlignment.Center
+            sf.LineAlignment = StringAlignment.Center
+            For Each tbl As clsTableData In _TblData
+                If tbl Is Nothing OrElse Not tbl._rectPos.IntersectsWith(e.ClipRectangle) Then Continue For
+                Dim clr As Color = Color.SeaGreen
+                If tbl._nID >= 100000 Then
+                    clr = Color.SlateBlue
+                ElseIf tbl._nSel = 2 Then
+                    clr = Color.RoyalBlue
+                ElseIf tbl._nOdrHdrid <> 0 Then
+                    clr = If(tbl._nOdrhdrPntBill, Color.DarkOrange, Color.Firebrick)
+                End If
+                Dim rc As Rectangle = tbl._rectPos
+                Dim state As Drawing2D.GraphicsState = e.Graphics.Save()
+                e.Graphics.TranslateTransform(rc.X + rc.Width / 2.0F, rc.Y + rc.Height / 2.0F)
+                e.Graphics.RotateTransform(tbl._nAngle)
+                Dim rcShape As New Rectangle(-rc.Width \ 2, -rc.Height \ 2, rc.Width, rc.Height)
+                Using br As New SolidBrush(clr)
+                    If tbl._nType = enumTableShape.ShapeRound Then e.Graphics.FillEllipse(br, rcShape) Else e.Graphics.FillRectangle(br, rcShape)
+                End Using
+                e.Graphics.Restore(state)
+                e.Graphics.DrawString(If(tbl._nID = 100000, "Take Away", If(tbl._nID = 100001, "Special", tbl._szTableNum)), fnt, Brushes.White, rc, sf)
+            Next
+        End Using
+        MyBase.OnPaint(e)
+    End Sub
+
+    ''' <summary>
+    ''' Design mode: adds a round, square or rectangular table, by the menu item used, where the
+    ''' context menu was opened, numbered after the highest number in use.
+    ''' </summary>
+    Private Sub NewRoundTableToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim nNum As Integer = 0
+        For Each tbl As clsTableData In _TblData
+            If tbl IsNot Nothing Then nNum = Math.Max(nNum, CInt(mdVal(tbl._szTableNum)))
+        Next
+        Dim n As Integer = GetDirtyArray()
+        _TblData(n) = New clsTableData(n + 1)
+        _TblData(n)._szTableNum = (nNum + 1).ToString
+        If sender Is NewRoundTableToolStripMenuItem Then
+            _TblData(n)._nType = enumTableShape.ShapeRound
+        ElseIf sender Is NewSqualTableToolStripMenuItem Then
+            _TblData(n)._nType = enumTableShape.ShapeSquare
+        Else
+            _TblData(n)._nType = enumTableShape.ShapeRectangle
+        End If
+        _TblData(n)._rectPos = New Rectangle(_ptCursor.X, _ptCursor.Y, If(_TblData(n)._nType = enumTableShape.ShapeRectangle, 140, 80), 80)
+        Me.Invalidate()
+    End Sub
+
+    ''' <summary>Design mode: replaces the plan with a template saved by btSave.</summary>
+    Private Sub btLoad_Click(ByVal sender As Object, ByVal e As EventArgs)
+        pnlTemplete.Visible = False
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = "XML file| *.xml"
+        ofd.InitialDirectory = _szTempleteFolder
+        If ofd.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim objDS As New DataSet
+        objDS.ReadXml(ofd.FileName)
+        If Not objDS.Tables.Contains("Position") Then Exit Sub
+        Array.Clear(_TblData, 0, _TblData.Length)
+        LoadPos(objDS.Tables("Position"))
+        _Picture = Nothing
+        If objDS.Tables.Contains("Image") AndAlso objDS.Tables("Image").Rows.Count > 0 AndAlso objDS.Tables("Image").Rows(0)("comImg").ToString <> "" Then
+            _Picture = clsCommon.ConvertBase64ToImage(objDS.Tables("Image").Rows(0)("comImg").ToString)
+        End If
+        Me.Invalidate()
+    End Sub
+#End Region
+
 End Class

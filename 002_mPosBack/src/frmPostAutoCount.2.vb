@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmPostAutoCount
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmPostAcc_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frmPostAcc_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim dsSet As New DataSet
         Dim sSQL As String
         Dim dr As DataRow

@@ -53,6 +53,8 @@ CREATE OR REPLACE FUNCTION tsql.to_int(v bigint) RETURNS integer LANGUAGE sql IM
 CREATE OR REPLACE FUNCTION tsql.to_int(v integer) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT v';
 CREATE OR REPLACE FUNCTION tsql.to_int(v text) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN btrim(v) = '''' THEN 0 ELSE btrim(v)::integer END';
 CREATE OR REPLACE FUNCTION tsql.to_int(v timestamp) RETURNS integer LANGUAGE sql IMMUTABLE AS 'SELECT pg_catalog.round(extract(epoch from v - timestamp ''1900-01-01'') / 86400)::integer';
+CREATE OR REPLACE FUNCTION tsql.to_int(v bytea) RETURNS integer LANGUAGE sql IMMUTABLE AS $$
+  SELECT ('x' || right(lpad(encode(v, 'hex'), 8, '0'), 8))::bit(32)::integer $$;
 CREATE OR REPLACE FUNCTION tsql.to_bigint(v numeric) RETURNS bigint LANGUAGE sql IMMUTABLE AS 'SELECT trunc(v)::bigint';
 CREATE OR REPLACE FUNCTION tsql.to_bigint(v double precision) RETURNS bigint LANGUAGE sql IMMUTABLE AS 'SELECT trunc(v)::bigint';
 CREATE OR REPLACE FUNCTION tsql.to_bigint(v bigint) RETURNS bigint LANGUAGE sql IMMUTABLE AS 'SELECT v';
