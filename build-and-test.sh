@@ -7,5 +7,5 @@ dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 for t in tests/*/bin/Debug/*.Tests.dll; do
-    mono "$runner" "$t" -noshadow -parallel none
+    xvfb-run -a mono "$runner" "$t" -noshadow -parallel none  # forms need a display
 done

@@ -9,6 +9,14 @@ END
 UPDATE TCommon SET comInt32=1 WHERE comid=177
 UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid=4
 END
+IF NOT EXISTS(SELECT * FROM TSyncCommon) BEGIN
+DECLARE @c int
+SET @c=0
+WHILE @c<=20 BEGIN
+INSERT INTO TSyncCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) VALUES(@c,0,0,0,0,N'',0)
+SET @c=@c+1
+END
+END
 IF NOT EXISTS(SELECT * FROM TCompany) INSERT INTO TCompany(cmpid,cmpName,cmpBchName,cmpFullAddr,cmpActComName,cmpMchtId,cmpEOrderMchtCode,cmpRegNo,cmpGSTNo,cmpSSTNo,bchid) VALUES(1,N'My Company',N'',N'',N'',N'',N'',N'',N'',N'',0)
 IF NOT EXISTS(SELECT * FROM TUser) INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrMegnaticCard,usrCardNumber,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,usrCommLevel,usrPrinterName,bchid) VALUES(1,N'admin',N'Administrator',N'H8JHKBL7',N'',N'',1,-1,-1,-1,-1,0,N'',0)
 IF NOT EXISTS(SELECT * FROM TPymType) INSERT INTO TPymType(pymtypeid,pymtypeName,pymtypeIndex,pymtypeActive,pymtypeCash,pymtypeOpenDrw,pymtypeGovTax,pymtypeSvcTax,pymtypeAllowMultipym,pymtypeInternalUse,pymtypeIsSystemCtrl,pymtypeSignBill,pymtypeShowCardName,pymtypeExpenses,pymtypeValue,pymtypeExFee,pymtypeAccCode,pymtypeOthersText,pymtypeCardPrefixNo,pymtypeSyncFlag,cmpid,bchid) VALUES

@@ -1,0 +1,54 @@
+Imports System.Data.SqlClient
+Imports Xunit
+Imports mPosBack
+
+' The schema: a database made the way -newdb makes it (dlgProgramModule) is brought to the current
+' version by clsUpdateSQL's update pass. The windows run under Xvfb; a timer answers the message box
+' that asks whether to update (Mono shows MsgBox as a MessageBoxForm).
+Public Class NewDatabaseTests
+
+    Private Const DBName As String = "mPosBackNewDBTest"
+
+    Private Shared Function CheckVersion() As Integer
+        Dim dt As New DataTable
+        Assert.True(mdSqlComm.mdSQLFillData(String.Format(mPosBack.My.Resources.SQL_UPDATE_REQ, 1437), dt))
+        Return CInt(dt.Rows(0)(0))
+    End Function
+
+    <Fact>
+    Public Sub NewDatabaseIsCurrentAfterTheUpdatePass()
+        Dim cmd As New SqlCommand(" IF EXISTS(SELECT * FROM master.dbo.sysdatabases WHERE name=@name) DROP DATABASE " & DBName & " ")
+        cmd.Parameters.AddWithValue("@name", DBName)
+        Using oSC As New clsSQLConn(mdConst.mdGetMasterSQLConnectString())
+            oSC.ExecuteCommand(cmd)
+        End Using
+        mdConst.gszDBName = DBName
+
+        Dim dlg As New dlgProgramModule()
+        dlg._bGenNewDB = True
+        dlg._bCheckDB = True
+        AddHandler dlg.Shown, Sub() dlg.OK_Button.PerformClick()
+        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+        Assert.Equal(1, CheckVersion())
+
+        Dim nAsked As Integer = 0
+        Using tmrAnswer As New Timer With {.Interval = 200}
+            AddHandler tmrAnswer.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                               If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                   nAsked += 1
+                                                   f.DialogResult = DialogResult.OK
+                                               End If
+                                           Next
+                                       End Sub
+            tmrAnswer.Start()
+            Using oUpdateSQL As New clsUpdateSQL
+                Assert.True(oUpdateSQL.Run())
+                Assert.Equal("", oUpdateSQL.szError)
+            End Using
+        End Using
+        Assert.Equal(1, nAsked)
+        Assert.Equal(0, CheckVersion())
+    End Sub
+
+End Class
