@@ -3,8 +3,8 @@ Imports Xunit
 Imports mPosBack
 
 ' The schema: a database made the way -newdb makes it (dlgProgramModule) is brought to the current
-' version by clsUpdateSQL's update pass. The windows run under Xvfb; a timer answers the message box
-' that asks whether to update (Mono shows MsgBox as a MessageBoxForm).
+' version by clsUpdateSQL's update pass. The windows run under Xvfb; a timer answers the message boxes
+' (Mono shows MsgBox as a MessageBoxForm): the question whether to update, and any error, which then fails.
 Public Class NewDatabaseTests
 
     Private Const DBName As String = "mPosBackNewDBTest"
@@ -24,13 +24,7 @@ Public Class NewDatabaseTests
         End Using
         mdConst.gszDBName = DBName
 
-        Dim dlg As New dlgProgramModule()
-        dlg._bGenNewDB = True
-        dlg._bCheckDB = True
-        AddHandler dlg.Shown, Sub() dlg.OK_Button.PerformClick()
-        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
-        Assert.Equal(1, CheckVersion())
-
+        ' Every message box is answered OK, so a failure ends the test instead of waiting for a click.
         Dim nAsked As Integer = 0
         Using tmrAnswer As New Timer With {.Interval = 200}
             AddHandler tmrAnswer.Tick, Sub()
@@ -42,13 +36,25 @@ Public Class NewDatabaseTests
                                            Next
                                        End Sub
             tmrAnswer.Start()
+
+            Dim dlg As New dlgProgramModule()
+            dlg._bGenNewDB = True
+            dlg._bCheckDB = True
+            ' A failed creation leaves the dialog open; it is closed then, and gives Cancel.
+            AddHandler dlg.Shown, Sub()
+                                      dlg.OK_Button.PerformClick()
+                                      dlg.Close()
+                                  End Sub
+            Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+            Assert.Equal(0, nAsked)
+            Assert.Equal(1, CheckVersion())
+
             Using oUpdateSQL As New clsUpdateSQL
                 Assert.True(oUpdateSQL.Run())
-                Assert.Equal("", oUpdateSQL.szError)
             End Using
+            Assert.Equal(1, nAsked)
+            Assert.Equal(0, CheckVersion())
         End Using
-        Assert.Equal(1, nAsked)
-        Assert.Equal(0, CheckVersion())
     End Sub
 
 End Class
