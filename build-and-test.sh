@@ -6,6 +6,8 @@ export MONO_IOMAP=all
 dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
-    xvfb-run -a mono "$runner" "$t" -noshadow -parallel none  # forms need a display
+    xvfb-run -a mono "$runner" "$t" -noshadow -parallel none || failed=1  # forms need a display
 done
+exit $failed

@@ -4,7 +4,7 @@ Imports mPosBack
 
 ' The schema: a database made the way -newdb makes it (dlgProgramModule) is brought to the current
 ' version by clsUpdateSQL's update pass. The windows run under Xvfb; a timer answers the message boxes
-' (Mono shows MsgBox as a MessageBoxForm): the question whether to update, and any error, which then fails.
+' (TestDatabase.AnswerMessageBoxes): the question whether to update, and any error, which then fails.
 Public Class NewDatabaseTests
 
     Private Const DBName As String = "mPosBackNewDBTest"
@@ -24,37 +24,27 @@ Public Class NewDatabaseTests
         End Using
         mdConst.gszDBName = DBName
 
-        ' Every message box is answered OK, so a failure ends the test instead of waiting for a click.
-        Dim nAsked As Integer = 0
-        Using tmrAnswer As New Timer With {.Interval = 200}
-            AddHandler tmrAnswer.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                               If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                                                   nAsked += 1
-                                                   f.DialogResult = DialogResult.OK
-                                               End If
-                                           Next
-                                       End Sub
-            tmrAnswer.Start()
+        Dim nAsked As Integer = AnswerMessageBoxes(Sub()
+                                                       Dim dlg As New dlgProgramModule()
+                                                       dlg._bGenNewDB = True
+                                                       dlg._bCheckDB = True
+                                                       ' A failed creation leaves the dialog open; it is closed then, and gives Cancel.
+                                                       AddHandler dlg.Shown, Sub()
+                                                                                 dlg.OK_Button.PerformClick()
+                                                                                 dlg.Close()
+                                                                             End Sub
+                                                       Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+                                                   End Sub)
+        Assert.Equal(0, nAsked)
+        Assert.Equal(1, CheckVersion())
 
-            Dim dlg As New dlgProgramModule()
-            dlg._bGenNewDB = True
-            dlg._bCheckDB = True
-            ' A failed creation leaves the dialog open; it is closed then, and gives Cancel.
-            AddHandler dlg.Shown, Sub()
-                                      dlg.OK_Button.PerformClick()
-                                      dlg.Close()
-                                  End Sub
-            Assert.Equal(DialogResult.OK, dlg.ShowDialog())
-            Assert.Equal(0, nAsked)
-            Assert.Equal(1, CheckVersion())
-
-            Using oUpdateSQL As New clsUpdateSQL
-                Assert.True(oUpdateSQL.Run())
-            End Using
-            Assert.Equal(1, nAsked)
-            Assert.Equal(0, CheckVersion())
-        End Using
+        nAsked = AnswerMessageBoxes(Sub()
+                                        Using oUpdateSQL As New clsUpdateSQL
+                                            Assert.True(oUpdateSQL.Run())
+                                        End Using
+                                    End Sub)
+        Assert.Equal(1, nAsked)
+        Assert.Equal(0, CheckVersion())
     End Sub
 
 End Class

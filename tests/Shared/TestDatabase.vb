@@ -1,0 +1,48 @@
+Imports System.Data.SqlClient
+
+' Test helper shared by the test projects of mPos and mPosBack (linked into each): a database of the
+' test's own, made by the program's own new-database path (dlgProgramModule, as -newdb does) and update
+' pass (clsUpdateSQL), with the seed user logged in through mdLogon as the login forms do. Message boxes
+' are answered OK by a timer, so a failure ends the test instead of waiting for a click.
+Public Module TestDatabase
+
+    Public Sub UseNewDatabase(ByVal szDBName As String)
+        Dim cmd As New SqlCommand(" IF EXISTS(SELECT * FROM master.dbo.sysdatabases WHERE name=@name) DROP DATABASE " & szDBName & " ")
+        cmd.Parameters.AddWithValue("@name", szDBName)
+        Using oSC As New clsSQLConn(mdConst.mdGetMasterSQLConnectString())
+            oSC.ExecuteCommand(cmd)
+        End Using
+        mdConst.gszDBName = szDBName
+        AnswerMessageBoxes(Sub()
+                               Dim dlg As New dlgProgramModule() With {._bGenNewDB = True, ._bCheckDB = True}
+                               AddHandler dlg.Shown, Sub()
+                                                         dlg.OK_Button.PerformClick()
+                                                         dlg.Close()
+                                                     End Sub
+                               Xunit.Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+                               Using oUpdateSQL As New clsUpdateSQL
+                                   Xunit.Assert.True(oUpdateSQL.Run())
+                               End Using
+                           End Sub)
+        Xunit.Assert.True(mdLogon.DoLogon("1234"))
+    End Sub
+
+    ' Runs the job while a timer answers every message box with OK; returns how many were shown.
+    Public Function AnswerMessageBoxes(ByVal job As Action) As Integer
+        Dim nAsked As Integer = 0
+        Using tmrAnswer As New Timer With {.Interval = 200}
+            AddHandler tmrAnswer.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                               If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                   nAsked += 1
+                                                   f.DialogResult = DialogResult.OK
+                                               End If
+                                           Next
+                                       End Sub
+            tmrAnswer.Start()
+            job()
+        End Using
+        Return nAsked
+    End Function
+
+End Module
