@@ -8,6 +8,6 @@ bash stubs/SqlServer/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
-    xvfb-run -a mono "$runner" "$t" -noshadow -parallel none || failed=1  # forms need a display
+    timeout 1200 xvfb-run -a mono "$runner" "$t" -noshadow -parallel none || failed=1  # forms need a display; a hung dialog fails the run
 done
 exit $failed

@@ -20,7 +20,7 @@ Partial Public Class dlgAxisDeposit
         If _nTrnhdrid = 0 Then Return
 
         If clsKeyCode.GetKeyCode = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear Then
-            clsPrintShare.PrintDepositReceipt(Me, _nTrnhdrid, 0)
+            clsPrintShare.PrintDepositReceipt(Me, _nTrnhdrid, _nBchid)
         Else
             clsPrintShare.PrintRcp(Me, _nTrnhdrid, _
                      glUsrName, enumReceiptPaperType.UseDefault, 0, _

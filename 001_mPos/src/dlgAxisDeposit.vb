@@ -68,7 +68,7 @@ Partial Public Class dlgAxisDeposit
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
-    Public _nBchid As Integer ' set by the deposit list (frmAxisDpstList); this screen reads the log-in branch, gnBchid
+    Public _nBchid As Integer ' the deposit's branch, set by the deposit list (frmAxisDpstList); 0 is the log-in branch, gnBchid
     Private _nRefundPymType As Integer
 
     Private Function Save() As Boolean
@@ -105,7 +105,7 @@ Partial Public Class dlgAxisDeposit
         Dim ds As New DataSet
         'Cst
 
-        Dim strSQL = " Select cstid,cstDispName,cstIC,cstTel,cstSMS from TCst where cstActive=1 and bchid=" & gnBchid & "; "
+        Dim strSQL = " Select cstid,cstDispName,cstIC,cstTel,cstSMS from TCst where cstActive=1 and bchid=" & If(_nBchid = 0, gnBchid, _nBchid) & "; "
         strSQL &= " Select gstaccPercent from TGSTAcc where  gstaccCode='SR' ; "
         strSQL &= " Select comString from TSyncCommon where comid=" & 5 & " and bchid=" & gnBchid & " ; "
         strSQL &= " Select comInt32 from TCommon where comid=" & 133 & " ; "
@@ -223,8 +223,9 @@ Partial Public Class dlgAxisDeposit
 
         Dim dr As DataRow
         Dim strSQL As String
-        strSQL = " Select * from VTrnHdr where trnhdrid=" & _nTrnhdrid & "; "
-        strSQL &= " Select * from VTrnDtl where trnhdrid=" & _nTrnhdrid & " order by trndtlIndex; "
+        Dim szBch As String = If(_nBchid = 0, "", " and bchid=" & _nBchid)
+        strSQL = " Select * from VTrnHdr where trnhdrid=" & _nTrnhdrid & szBch & "; "
+        strSQL &= " Select * from VTrnDtl where trnhdrid=" & _nTrnhdrid & szBch & " order by trndtlIndex; "
         strSQL &= " Select axiscsteyeid from TAxisCstEye where dpsthdrid=" & _nTrnhdrid & "; "
         mdSQLFillData(strSQL, ds, Nothing)
 

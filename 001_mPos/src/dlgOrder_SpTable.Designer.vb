@@ -26,7 +26,7 @@ Partial Class dlgOrder_SpTable
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Cancel_Button = New System.Windows.Forms.Button()
         Me.btOK = New System.Windows.Forms.Button()
-        Me.CtlPadNum1 = New mPos.ctlPadNum()
+        Me.CtlPadNum1 = New ctlPadNum()
         Me.SuspendLayout()
         '
         'txtTblNum
@@ -115,7 +115,7 @@ Partial Class dlgOrder_SpTable
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents CtlPadNum1 As mPos.ctlPadNum
+    Friend WithEvents CtlPadNum1 As ctlPadNum
     Friend WithEvents txtTblNum As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Cancel_Button As System.Windows.Forms.Button

@@ -155,10 +155,10 @@ Partial Public Class dlgPopupMain
                 dlgMsgBox.ShowMsg(fParent, mdGetLangString("Global", "CashAlreadyClose", ""), MsgBoxStyle.Information)
 
             Case Else
-                ' An open cashier cannot be closed as part of the end-of-day close. Outside the
-                ' end-of-day close it is closed in multi-cashier mode. Any other status is closed
-                ' with bMultiCashier False.
-                If ChrSts = clsChrCtrl.enumChrStatus.ChrAlreadyOpen Then
+                ' A first cash still pending close (a second cash runs on) cannot be closed as
+                ' part of the end-of-day close; outside it, that first cash is the one closed. An
+                ' open cash is closed with bMultiCashier False.
+                If ChrSts = clsChrCtrl.enumChrStatus.ChrPendingClose Then
                     If bEOD = True Then
                         dlgMsgBox.ShowMsg(fParent, mdGetLangString("Global", "PleaseCloseFirstCashier", ""), MsgBoxStyle.Information)
                         Exit Function

@@ -24,6 +24,7 @@ Public Class frmOrder_Login
             Me.Close()
             Exit Sub
         End If
+        InitVal()
         lbMsg.Text = If(szErr = "TrialVersion", "Trial Version", "")
         lbTitle.Text = gszProjName & " " & Application.ProductVersion
         lbUser.Text = gszInitUsrName
@@ -45,6 +46,23 @@ Public Class frmOrder_Login
                 Exit For
             Next
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The POS settings that the back office's Advanced Setting keeps in TCommon, into the globals
+    ''' the sale screens read, as mPosBack's frmMain loads its own: must open cash (41), salesperson
+    ''' entry (69), combine order items (70), repayment (99), auto-logout seconds (120) and combine
+    ''' items after payment (128).
+    ''' </summary>
+    Private Sub InitVal()
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT comid, comInt32 FROM TCommon WHERE comid IN (41,69,70,99,120,128) ").Tables(0)
+        Dim nVal = Function(nComid As Integer) CInt(mdUtil.mdVal(dt.Select("comid=" & nComid).Select(Function(r) r("comInt32")).FirstOrDefault()))
+        gbMustOpenCash = nVal(41) <> 0
+        gnMustEnterCaptain = nVal(69)
+        gbCombineOrderItem = nVal(70) <> 0
+        gbAllowRepayment = nVal(99) <> 0
+        gnAutoLogoutInterval = nVal(120)
+        gbCombineItemAfterCash = nVal(128) <> 0
     End Sub
 
     Private Sub frmOrder_Login_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

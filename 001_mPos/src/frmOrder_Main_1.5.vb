@@ -433,7 +433,7 @@ Partial Public Class frmOrder_Main_1
     End Function
 
     ''' <summary>
-    ''' Caches the menu and store categories and the payment types, and shows the top-level menu
+    ''' Caches the menu and store categories and the promotion schedule, and shows the top-level menu
     ''' categories as buttons; a category opens its items (MnCatClick), an item goes into the order
     ''' (MnItmClick).
     ''' </summary>
@@ -441,7 +441,7 @@ Partial Public Class frmOrder_Main_1
         Dim ds As New DataSet
         mdSQLFillData(" Select * from VMnCatOrder where mncatActive<>0 Order by mncatIndex; " & _
                       " SELECT *, N'' AS mncatPrefix FROM VStoItmCat WHERE stoitmCatActive=1 ORDER BY stoitmCatIndex; " & _
-                      " SELECT * FROM TPymType WHERE pymtypeActive=1 ORDER BY pymtypeIndex; ", ds, Nothing)
+                      " Select * from VPmtSchdDtl where pmtschdhdrActive=1 and pmtschdhdrDateFrom<Getdate(); ", ds, Nothing)
         _dtMnCat.Merge(ds.Tables(0), False, MissingSchemaAction.Ignore)
         _dtStoCat.Merge(ds.Tables(1), False, MissingSchemaAction.Ignore)
         _dtPmt.Merge(ds.Tables(2), False, MissingSchemaAction.Add)

@@ -37,7 +37,7 @@ Partial Class frmTimeAttLog
         Me.txtPsw = New System.Windows.Forms.TextBox()
         Me.gpPassword = New System.Windows.Forms.GroupBox()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.CtlPadNum1 = New mPos.ctlPadNum()
+        Me.CtlPadNum1 = New ctlPadNum()
         Me.gpFingerPnt = New System.Windows.Forms.GroupBox()
         Me.btClose = New CButtonLib.CButton()
         Me.btMode = New CButtonLib.CButton()
@@ -278,7 +278,7 @@ Partial Class frmTimeAttLog
     Friend WithEvents btClose As CButtonLib.CButton
     Friend WithEvents btMode As CButtonLib.CButton
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents CtlPadNum1 As mPos.ctlPadNum
+    Friend WithEvents CtlPadNum1 As ctlPadNum
     Friend WithEvents lbTime As System.Windows.Forms.Label
     Friend WithEvents tmClock As System.Windows.Forms.Timer
 End Class

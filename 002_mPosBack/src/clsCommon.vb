@@ -379,15 +379,15 @@ nextInst:
     End Function
 
     ''' <summary>
-    ''' Returns "" without multi-cashier. Otherwise it returns the machine name or glUsrName,
-    ''' depending on MultiCashierType.
+    ''' Returns "" without multi-cashier. Otherwise it returns the machine name or the user
+    ''' (szUserName, or glUsrName when none is given), depending on MultiCashierType.
     ''' </summary>
     Public Shared Function GetCashierMachineName(Optional ByVal szUserName As String = "") As String
         If IsMultiCashier() Then
             If MultiCashierType() = mdConst.enumMultiCashierType.MachineName Then
                 Return Environment.MachineName
             End If
-            Return mdConst.glUsrName
+            Return If(szUserName = "", mdConst.glUsrName, szUserName)
         End If
         Return ""
     End Function

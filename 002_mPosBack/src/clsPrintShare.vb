@@ -1485,18 +1485,18 @@ PrintKtnEnd:
             ' header of the job, 12 comid 174, 13 comid 43.
             szSQL = String.Concat(" Select * from VPntFull where pnthdrid=", PntHdrid, " order by pntdtlIndex")
             szSQL = String.Concat(szSQL, " Select * from TCompany")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 7, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 16, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 18, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 17, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 61, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 132, "; ")
-            szSQL = String.Concat(szSQL, " Select comString  from TCommon where comid=", 134, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 138, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 158, "; ")
-            szSQL = String.Concat(szSQL, " Select TOP 1 * from TOdrHdr WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrDtl WHERE pnthdrid=", PntHdrid, ") order by odrhdrid desc; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 174, "; ")
-            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", 43, "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(7), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(16), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(18), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(17), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(61), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(132), "; ")
+            szSQL = String.Concat(szSQL, " Select comString  from TCommon where comid=", CStr(134), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(138), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(158), "; ")
+            szSQL = String.Concat(szSQL, " Select TOP 1 * from TOdrHdr WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrDtl WHERE pnthdrid=", CStr(PntHdrid), ") order by odrhdrid desc; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(174), "; ")
+            szSQL = String.Concat(szSQL, " Select comInt32  from TCommon where comid=", CStr(43), "; ")
 
             mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
             If ds.Tables(0).Rows.Count = 0 Then
@@ -2011,11 +2011,11 @@ PrinterMappingEnd:
 
             ds2 = New DataSet
 
-            szSQL = String.Concat(szSQL, " select comString from TCommon where comid=", 180, "; ")
-            szSQL = String.Concat(szSQL, " select comString from TCommon where comid=", 181, "; ")
-            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", 182, "; ")
-            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", 183, "; ")
-            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", 184, "; ")
+            szSQL = String.Concat(szSQL, " select comString from TCommon where comid=", CStr(180), "; ")
+            szSQL = String.Concat(szSQL, " select comString from TCommon where comid=", CStr(181), "; ")
+            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", CStr(182), "; ")
+            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", CStr(183), "; ")
+            szSQL = String.Concat(szSQL, " select comInt32 from TCommon where comid=", CStr(184), "; ")
 
             mdSqlComm.mdSQLFillData(szSQL, ds2, Nothing)
 

@@ -880,7 +880,8 @@ ExitSub:
     End Sub
 
     Private Sub dgLV_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.SelectionChanged
-        If _bDataLoading = True Then Exit Sub
+        ' Mono's grid clears its selection as it is disposed, when the control has left its form.
+        If _bDataLoading = True OrElse Disposing Then Exit Sub
         SelChange()
     End Sub
 

@@ -42,12 +42,21 @@ Partial Public Class dlgAdvSetting
     End Function
 
     ''' <summary>
-    ''' The stored value of TCommon row nKey as loaded (table 6 of _dsPrev): szField, or comInt32 when
-    ''' szField is "". It may be DBNull; Nothing means the row does not exist.
+    ''' The stored value of TCommon row nKey as loaded (table 6 of _dsPrev): szField, or when szField
+    ''' is "" the value Save writes for that key (text, the mail server with its port, the lock date,
+    ''' the daily amount, otherwise comInt32). It may be DBNull; Nothing means the row does not exist.
     ''' </summary>
     Private Function GetPrevVal(nKey As Integer, szField As String) As Object
         For Each drCur As DataRow In _dsPrev.Tables(6).Rows
-            If drCur.Item("comid") = nKey Then Return drCur.Item(If(szField = "", "comInt32", szField))
+            If drCur.Item("comid") <> nKey Then Continue For
+            If szField <> "" Then Return drCur.Item(szField)
+            Select Case nKey
+                Case 48, 56, 59, 60, 118, 134, 163, 164, 166, 180, 181 : Return drCur.Item("comString").ToString
+                Case 57, 58 : Return drCur.Item("comString").ToString & drCur.Item("comInt32").ToString
+                Case 141 : Return drCur.Item("comDateTime")
+                Case 149 : Return drCur.Item("comMoney")
+            End Select
+            Return drCur.Item("comInt32")
         Next
         Return Nothing
     End Function

@@ -194,12 +194,12 @@ Partial Class frmMain
             gbUseGST = (dsTmp.Tables(1).Rows(0).Item(0) Is DBNull.Value OrElse dsTmp.Tables(1).Rows(0).Item(0) = 0) = False
         End If
 
-        If dsTmp.Tables(3).Rows.Count > 0 Then
-            gbAllowRepayment = (dsTmp.Tables(3).Rows(0).Item(0) Is DBNull.Value OrElse dsTmp.Tables(3).Rows(0).Item(0) = 0) = False
+        If dsTmp.Tables(2).Rows.Count > 0 Then
+            gbAllowRepayment = (dsTmp.Tables(2).Rows(0).Item(0) Is DBNull.Value OrElse dsTmp.Tables(2).Rows(0).Item(0) = 0) = False
         End If
 
-        If dsTmp.Tables(4).Rows.Count > 0 Then
-            gCalCostType = mdVal(dsTmp.Tables(4).Rows(0).Item(0))
+        If dsTmp.Tables(3).Rows.Count > 0 Then
+            gCalCostType = mdVal(dsTmp.Tables(3).Rows(0).Item(0))
 
         End If
 

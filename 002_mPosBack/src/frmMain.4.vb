@@ -1331,6 +1331,17 @@ Partial Public Class frmMain
         dlg.ShowDialog(Me)
     End Sub
 
+    Private Sub MnMainCustomerEyeRecord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainCustomerEyeRecord.Click
+        ' The same list the eyewear POS opens for its customer records.
+        Dim frm As New frmAxisCustEyeList
+        frm.Text = "Customer Prescription Record"
+        frm.ShowDialog(Me)
+    End Sub
+
+    Private Sub mnMainHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainHelpAbout.Click
+        MsgBox(gszProjName & " " & mdTools.mdGetVersion(), MsgBoxStyle.Information)
+    End Sub
+
 #End Region
 
 End Class

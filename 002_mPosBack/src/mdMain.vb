@@ -5,6 +5,7 @@ Module mdMain
 
 
     Public fMain As Form = Nothing
+    Public _gcVFD As clsVFD = Nothing ' the customer display, which the POS opens; the back office has none (001's dlgAxisDeposit reads it)
 
     <STAThread()>
     Sub Main()

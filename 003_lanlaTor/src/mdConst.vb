@@ -220,7 +220,8 @@ Public Module mdConst
     Public Enum enumTrnHdrLineType
         HdrLineSales = 1
         HdrLineDpstRecv = 2
-        HdrLineSalesVoid = 3
+        ' A void is written as a refund receipt: its number runs in the type-7 sequence (RefundVoidTrans).
+        HdrLineSalesVoid = 7
         HdrLineInvoice = 4
         HdrLineOutstanding = 5
         HdrLineDpstRefund = 6
@@ -806,11 +807,15 @@ Public Module mdConst
         RptSalesItemGroupByCategoryNoPriceGrp
     End Enum
 
+    ''' <summary>
+    ''' trnhdrType values that the reports keep apart from sales, as the cashier totals leave out
+    ''' types 4 (invoice, paid later) and 8.
+    ''' </summary>
     Public Enum enumTrnhdrTerminateOrder
-        TypeUnBilled
-        TypeTerminate
-        TypeMixed
-        TypeOthers
+        TypeUnBilled = 4
+        TypeTerminate = 8
+        TypeMixed = 2
+        TypeOthers = 3
     End Enum
 
     <Flags()> Public Enum enumBrowse

@@ -2227,6 +2227,7 @@ quitSub:
 
         strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.UseMultiCashier & "; "
         strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.MultiCashierType & "; "
+        strSQL = strSQL & " Select comInt32 from TCommon where comid=" & mdConst.enumTCommon.MustEnterTableRefNo & "; "
 
         Try
             mdSqlComm.mdSQLFillData(strSQL, dtot)
@@ -2247,11 +2248,11 @@ quitSub:
             row("OrderMnStoLastDate") = dtot.Tables(6)(0)(0)
             row("MobileDontShowTrans") = dtot.Tables(7)(0)(0)
             row("AutoSvcFee") = dtot.Tables(8)(0)(0)
-            row("MobileMenuGotoRootAfterOrder") = dtot.Tables(9)(0)(0)
-            row("RoundAmtType") = dtot.Tables(10)(0)(0)
-            row("MustEnterPax") = If(dtot.Tables(11).Rows.Count = 0, False, dtot.Tables(11)(0)(0))
-            row("UseSSTCode") = If(dtot.Tables(12).Rows.Count = 0, False, dtot.Tables(12)(0)(0))
-            row("MustEnterTableRefNo") = If(dtot.Tables(13).Rows.Count = 0, False, dtot.Tables(13)(0)(0))
+            row("MobileMenuGotoRootAfterOrder") = dtot.Tables(10)(0)(0)
+            row("RoundAmtType") = dtot.Tables(11)(0)(0)
+            row("MustEnterPax") = If(dtot.Tables(12).Rows.Count = 0, False, dtot.Tables(12)(0)(0))
+            row("UseSSTCode") = If(dtot.Tables(13).Rows.Count = 0, False, dtot.Tables(13)(0)(0))
+            row("MustEnterTableRefNo") = If(dtot.Tables(18).Rows.Count = 0, False, dtot.Tables(18)(0)(0))
             row("PrintTblOrderList") = If(dtot.Tables(15).Rows.Count = 0, False, dtot.Tables(15)(0)(0))
             row("UseMultiCashier") = If(dtot.Tables(16).Rows.Count = 0, False, dtot.Tables(16)(0)(0))
             row("MultiCashierType") = If(dtot.Tables(17).Rows.Count = 0, False, dtot.Tables(17)(0)(0))

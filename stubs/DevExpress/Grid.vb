@@ -881,6 +881,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Catch ex As ArgumentException
                     e.Value = Nothing
                 End Try
+                e.FormattingApplied = True ' bytes that are no image, a rowversion say, show blank
             End If
         End Sub
 

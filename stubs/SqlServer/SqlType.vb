@@ -67,7 +67,7 @@ Public Class SqlType
             Case TKind.Int : Return "integer"
             Case TKind.BigInt, TKind.RowVersion : Return "bigint"
             Case TKind.SmallInt, TKind.TinyInt, TKind.Bit : Return "smallint"
-            Case TKind.Decimal : Return $"numeric({Precision},{Scale})"
+            Case TKind.Decimal : Return If(Scale < 0, "numeric", $"numeric({Precision},{Scale})") ' scale -1: as the values come
             Case TKind.Money : Return "tsql.money"
             Case TKind.SmallMoney : Return "tsql.smallmoney"
             Case TKind.Float : Return "double precision"

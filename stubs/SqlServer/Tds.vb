@@ -248,7 +248,7 @@ Public Class TdsWriter
             Case &H6E
                 If v Is Nothing Then _buf.B(0) : Return
                 Dim m = CLng(Math.Round(Convert.ToDecimal(v) * 10000D))
-                _buf.B(8) : _buf.I32(CInt(m >> 32)) : _buf.I32(CInt(m And &HFFFFFFFFL))
+                _buf.B(8) : _buf.I32(CInt(m >> 32)) : _buf.I32(CInt((m << 32) >> 32)) ' the low half, as the signed int that holds its bits
             Case &H6A
                 If v Is Nothing Then _buf.B(0) : Return
                 Dim d = Math.Round(Convert.ToDecimal(v), w.Scale, MidpointRounding.AwayFromZero)

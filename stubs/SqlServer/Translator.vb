@@ -138,7 +138,7 @@ Public Class Translator
             Case TypeOf e Is NullLiteral : Return "NULL"
             Case TypeOf e Is IntegerLiteral, TypeOf e Is NumericLiteral, TypeOf e Is RealLiteral : Return DirectCast(e, Literal).Value
             Case TypeOf e Is MoneyLiteral : Return DirectCast(e, Literal).Value.TrimStart("$"c, "£"c, "€"c)
-            Case TypeOf e Is BinaryLiteral : Return $"'\x{DirectCast(e, Literal).Value.Substring(2)}'::bytea"
+            Case TypeOf e Is BinaryLiteral : Return $"'\x{If(DirectCast(e, Literal).Value.Length Mod 2 = 1, "0", "")}{DirectCast(e, Literal).Value.Substring(2)}'::bytea"
             Case TypeOf e Is DefaultLiteral : Return "DEFAULT"
             Case TypeOf e Is ParenthesisExpression : Return "(" & Expr(DirectCast(e, ParenthesisExpression).Expression) & ")"
             Case TypeOf e Is UnaryExpression
@@ -162,7 +162,9 @@ Public Class Translator
                     Case BinaryExpressionType.BitwiseXor : op = " # "
                     Case Else : Throw Unsupported(e)
                 End Select
-                Return "(" & Expr(b.FirstExpression) & op & Expr(b.SecondExpression) & ")"
+                ' A binary literal beside an operator takes the other side's integer type: 0x10 is 16.
+                Dim side = Function(x As ScalarExpression) If(TypeOf x Is BinaryLiteral, System.Convert.ToInt64(DirectCast(x, Literal).Value.Substring(2).PadLeft(1, "0"c), 16).ToString(), Expr(x))
+                Return "(" & side(b.FirstExpression) & op & side(b.SecondExpression) & ")"
             Case TypeOf e Is FunctionCall : Return Func(DirectCast(e, FunctionCall))
             Case TypeOf e Is LeftFunctionCall
                 Dim l = DirectCast(e, LeftFunctionCall)
@@ -289,6 +291,7 @@ Public Class Translator
                     Dim x = Expr(a(0))
                     Return $"COALESCE({x}, tsql.blank_of({x}))"
                 End If
+                If TypeOf a(1) Is IntegerLiteral AndAlso Not TypeOf a(0) Is Literal Then Return $"tsql.isnull({args()})"
                 Return $"COALESCE({args()})"
             Case "GETDATE", "SYSDATETIME", "GETUTCDATE", "SYSUTCDATETIME" : Return "tsql.getdate()"
             Case "DATEADD" : Return $"tsql.dateadd({DatePart(a(0))}, {Expr(a(1))}, tsql.to_dt({Expr(a(2))}))"
@@ -619,7 +622,14 @@ Public Class Translator
                 If v.IsDefaultValues Then
                     sb.Append(" DEFAULT VALUES")
                 Else
-                    sb.Append(" VALUES ").Append(String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(AddressOf Expr)) & ")")))
+                    ' A string literal in a column of another type converts as SQL Server converts it: '' is 0 in an int column.
+                    Dim info = If(ins.Columns.Count > 0, Catalog.ByName(S, TargetName(ins.Target)), Nothing)
+                    Dim value = Function(x As ScalarExpression, i As Integer)
+                                    Dim col = If(info Is Nothing OrElse Not TypeOf x Is StringLiteral OrElse i >= ins.Columns.Count, Nothing,
+                                        info.Columns.Values.FirstOrDefault(Function(c) c.Name.Equals(ins.Columns(i).MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)))
+                                    Return If(col IsNot Nothing AndAlso Not col.Type.IsString AndAlso Not col.Type.IsBinary, Cast(Expr(x), col.Type), Expr(x))
+                                End Function
+                    sb.Append(" VALUES ").Append(String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(value)) & ")")))
                 End If
             Case TypeOf ins.InsertSource Is SelectInsertSource
                 sb.Append(" ").Append(SubQuery(DirectCast(ins.InsertSource, SelectInsertSource).Select))

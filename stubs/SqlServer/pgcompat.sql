@@ -128,7 +128,7 @@ CREATE OR REPLACE FUNCTION tsql.str_to_dt(v text, style integer) RETURNS timesta
 -- a string compared with a number is read as a number, as SQL Server converts it
 CREATE OR REPLACE FUNCTION tsql.num(a text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN btrim(a) = '''' THEN 0 ELSE btrim(a)::numeric END';
 DO $$ DECLARE op text; t text; f text; conv text; BEGIN
-  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'timestamp'] LOOP
+  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'double precision', 'timestamp'] LOOP
     conv := CASE t WHEN 'timestamp' THEN 'tsql.to_dt' ELSE 'tsql.num' END;
     FOREACH op IN ARRAY ARRAY['=', '<>', '<', '>', '<=', '>='] LOOP
       f := 'cmp_' || md5(op || t);
@@ -253,6 +253,10 @@ CREATE OR REPLACE FUNCTION tsql.blank_of(v anyelement) RETURNS anyelement LANGUA
     END;
     RETURN r;
   END $$;
+
+-- ISNULL(x, 0) takes the type of x, as SQL Server converts the replacement: on a date 0 is 1900-01-01
+CREATE OR REPLACE FUNCTION tsql.isnull(v anycompatible, d anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT coalesce(v, d)';
+CREATE OR REPLACE FUNCTION tsql.isnull(v timestamp, d integer) RETURNS timestamp LANGUAGE sql IMMUTABLE AS 'SELECT coalesce(v, tsql.to_dt(d))';
 
 -- rowversion columns take the next value of their database's counter on every update
 CREATE OR REPLACE FUNCTION tsql.rowversion_trg() RETURNS trigger LANGUAGE plpgsql AS $$

@@ -6,8 +6,8 @@ WHILE @i<=250 BEGIN
 INSERT INTO TCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) VALUES(@i,0,0,0,0,N'',0)
 SET @i=@i+1
 END
-UPDATE TCommon SET comInt32=1 WHERE comid=177
-UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid=4
+UPDATE TCommon SET comInt32=1 WHERE comid IN (44,127,177) -- 44, 127: the close-cash and EOD slips print the first report type
+UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid IN (4,90,91,141) -- 90, 91, 141: Advance Setting shows the attendance times and the transaction date lock
 END
 IF NOT EXISTS(SELECT * FROM TSyncCommon) BEGIN
 DECLARE @c int
@@ -28,3 +28,4 @@ IF NOT EXISTS(SELECT * FROM TPymType) INSERT INTO TPymType(pymtypeid,pymtypeName
 (20,N'Member Card',20,1,0,0,1,1,1,1,1,0,0,0,0,0,N'',N'',N'',0,1,0)
 IF NOT EXISTS(SELECT * FROM TDocName) INSERT INTO TDocName(docnameid,docName,bchid) VALUES(1,N'',0)
 IF NOT EXISTS(SELECT * FROM TUnit) INSERT INTO TUnit(unitID,unitName,unitIndex,bchid) VALUES(1,N'Unit',1,0)
+IF NOT EXISTS(SELECT * FROM TKitchen) INSERT INTO TKitchen(ktnid,ktnName,ktnIndex,ktnActive,ktnOpenItem,bchid) VALUES(1,N'Kitchen',1,1,0,0) -- the department lists select the first department

@@ -1,0 +1,64 @@
+Imports Xunit
+
+' J3: price override and discounts from the retail screen's discount button (dlgOrder_Discount).
+Public Class DiscountTests
+
+    Private Shared _bStarted As Boolean = False
+
+    ' The retail screen with one item at 10.00 (least price 9.00) on a new sale.
+    Private Shared Function SaleOfOne() As frmMainRetail
+        If Not _bStarted Then
+            StartPos("mPosDiscountTest", enumStartUpType.POS_RetailBarcode)
+            Dim nid As Integer = AddStockItem("9555005", "Mee Goreng", 10D)
+            mdSqlComm.mdSQLFillParam(" UPDATE TStoItmAcc SET stoitmMinPrice=9 WHERE stoitmid=@p0 ", nid)
+            LogIn("1234")
+            _bStarted = True
+        End If
+        Dim f As frmMainRetail = _fOrder_Retail
+        RunJob(Sub() f.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
+        f.txtBarcode.Text = "9555005"
+        f.btFormReturn.PerformClick()
+        Assert.Equal(10D, f._decRoundAmount)
+        Return f
+    End Function
+
+    Private Shared Function Discount(ByVal f As frmMainRetail, ByVal bt As Func(Of dlgOrder_Discount, Control), ByVal bAmount As Boolean, ByVal szAmt As String) As List(Of String)
+        Return RunJob(Sub() f.btAddDiscount.PerformClick(),
+                      Answer(Sub(d As dlgOrder_Discount)
+                                 CType(bt(d), CButtonLib.CButton).PerformClick()
+                                 If bAmount Then d.btAmount.PerformClick() Else d.btPercent.PerformClick()
+                                 d.txtAmt.Text = szAmt
+                                 d.btOK.PerformClick()
+                             End Sub))
+    End Function
+
+    <Fact>
+    Public Sub LineDiscountLowersTheTotal()
+        Dim f As frmMainRetail = SaleOfOne()
+        Dim lstMsg = Discount(f, Function(d) d.btOneItem, True, "1")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(-1D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPropMinusAmt")))
+        Assert.Equal(9D, f._decRoundAmount)
+    End Sub
+
+    <Fact>
+    Public Sub LinePriceBelowTheLeastPriceIsRefused()
+        Dim f As frmMainRetail = SaleOfOne()
+        Dim lstMsg = Discount(f, Function(d) d.btOneItem, True, "2")
+        Assert.Equal({mdTools.mdGetLangString("Global", "ErrorPriceTooLow", "")}, lstMsg)
+        Assert.Equal(0D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPropMinusAmt")))
+        Assert.Equal(10D, f._decRoundAmount)
+    End Sub
+
+    <Fact>
+    Public Sub BillDiscountInPercentAddsADiscountLine()
+        Dim f As frmMainRetail = SaleOfOne()
+        Dim lstMsg = Discount(f, Function(d) d.btExtraDiscount, False, "15")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(2, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(CInt(enumTrnDtlLineType.LineDiscount), CInt(f._dtOdrDtl.Rows(1)("odrdtlLineType")))
+        Assert.Equal(-1.5D, CDec(f._dtOdrDtl.Rows(1)("odrdtlPrice")))
+        Assert.Equal(8.5D, f._decRoundAmount)
+    End Sub
+
+End Class

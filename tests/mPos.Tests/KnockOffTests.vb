@@ -1,0 +1,44 @@
+Imports Xunit
+Imports mPos
+
+' Credit sales are knocked off at the POS (Knock Off, frmKnockOffList → Add): dlgKnockoffInv lists the
+' customer's open invoices and spreads the payment over them, oldest first.
+Public Class KnockOffTests
+
+    <Fact>
+    Public Sub PaymentIsSpreadOverTheOpenInvoicesOldestFirst()
+        UseNewDatabase("KnockOffTests")
+        Sql("INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(2,N'Bob',N'Bob',1,0)")
+        Dim szHdr As String = "INSERT INTO TTrnHdr(trnhdrid,trnhdrType,cstid,trnhdrRoundAmt,trnhdrRcpStr,trnhdrCreateDate,bchid) VALUES(@p0,4,2,@p1,@p2,@p3,0)"
+        Sql(szHdr, 1, 100D, "INV1", Now.AddDays(-2))
+        Sql(szHdr, 2, 50D, "INV2", Now.AddDays(-1))
+        Sql("INSERT INTO TTrnPym(trnhdrid,pymtypeid,trnpymType,trnpymAmt,bchid) VALUES(1,1,1,30,0)")
+
+        Dim dlg As New dlgKnockoffInv
+        Answering(Function(f)
+                      If f Is dlg Then
+                          Return Sub()
+                                     dlg.btCustomer.PerformClick()
+                                     dlg.txtPayAmt.Text = "100"
+                                     dlg.OK_Button.PerformClick()
+                                     If dlg.Visible Then dlg.Cancel_Button.PerformClick()
+                                 End Sub
+                      ElseIf TypeOf f Is dlgCstListSel Then
+                          Return Sub()
+                                     Dim dlgCst As dlgCstListSel = f
+                                     dlgCst.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cstid").Value) = 2).Selected = True
+                                     dlgCst.OK_Button.PerformClick()
+                                 End Sub
+                      End If
+                      Return Nothing
+                  End Function,
+                  Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()))
+
+        Dim drKnk As DataRow = Sql("SELECT trnknkoffid, cstid, trnknkoffTotalAmt FROM TTrnKnkOff").Rows.Cast(Of DataRow).Single()
+        Assert.Equal(2, CInt(drKnk("cstid")))
+        Assert.Equal(100D, CDec(drKnk("trnknkoffTotalAmt")))
+        Dim dtPym As DataTable = Sql("SELECT trnhdrid, trnpymAmt FROM TTrnPym WHERE trnknkoffid=@p0 ORDER BY trnhdrid", drKnk("trnknkoffid"))
+        Assert.Equal({70D, 30D}, dtPym.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("trnpymAmt"))).ToArray())
+    End Sub
+
+End Class

@@ -1,0 +1,133 @@
+Imports Xunit
+
+' Helpers of the POS job tests (J1-J8): a database of the test class's own with the shop's start-up
+' type, the start that mdMain makes before its log-in form, stock items made with parameterised SQL
+' (the new database has none), and a watcher that drives the dialogs the POS screens open with
+' ShowDialog and answers their message boxes, so a job runs as the cashier's clicks run it.
+Public Module PosTestKit
+
+    ''' <summary>
+    ''' A new database whose start-up type (TCommon 43, kept by the back office's Program Control)
+    ''' is nStartUpType, then what mdMain does before frmOrder_Login: SetModuleStartupType and the
+    ''' tax settings. POS screens of an earlier database are dropped, as a new start has none.
+    ''' </summary>
+    Public Sub StartPos(ByVal szDBName As String, ByVal nStartUpType As enumStartUpType)
+        ' mdMain stops without a work folder; where none is set, the one start.sh writes.
+        If mdRegistry.mdRegGetLocalMachineString("WorkFolder", "") = "" Then
+            Dim szWork As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "mPosWork")
+            IO.Directory.CreateDirectory(szWork)
+            mdRegistry.mdRegSetLocalMachineString("WorkFolder", szWork)
+        End If
+        UseNewDatabase(szDBName)
+        mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
+        clsPkgCtrl.SetModuleStartupType()
+        clsCommon.GetSSTTax()
+        For Each f As Form In New Form() {_fOrder_Main, _fOrder_Retail, _fOrder_RtlTouch, fMain}
+            If f IsNot Nothing Then f.Dispose()
+        Next
+        _fOrder_Main = Nothing : _fOrder_Retail = Nothing : _fOrder_RtlTouch = Nothing : fMain = Nothing
+    End Sub
+
+    ''' <summary>Logs in at frmOrder_Login with the password, as the cashier does; the form is fMain.</summary>
+    Public Function LogIn(ByVal szPassword As String) As frmOrder_Login
+        ' Closing the log-in ends a run and its screens; the next log-in is a new run.
+        If _fOrder_Retail IsNot Nothing AndAlso _fOrder_Retail.IsDisposed Then _fOrder_Retail = Nothing
+        If _fOrder_RtlTouch IsNot Nothing AndAlso _fOrder_RtlTouch.IsDisposed Then _fOrder_RtlTouch = Nothing
+        If _fOrder_Main IsNot Nothing AndAlso _fOrder_Main.IsDisposed Then _fOrder_Main = Nothing
+        Dim fLogin As New frmOrder_Login
+        fMain = fLogin
+        fLogin.Show()
+        Application.DoEvents()
+        fLogin.txtPassword.Text = szPassword
+        fLogin.btLogin.PerformClick()
+        Application.DoEvents()
+        Return fLogin
+    End Function
+
+    ''' <summary>A sellable stock item in department 1, which is opened; returns its stoitmid.</summary>
+    Public Function AddStockItem(ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As Integer
+        Dim ds As DataSet = mdSqlComm.mdSQLFillParam( _
+            " IF NOT EXISTS(SELECT * FROM TKitchen WHERE ktnid=1) INSERT INTO TKitchen(ktnid,ktnActive,ktnIndex,ktnName,ktnPrinter,ktnPrinter2,bchid) VALUES(1,1,1,N'Kitchen',N'',N'',0); " & _
+            " UPDATE TKitchen SET ktnOpen=1 WHERE ktnid=1; " & _
+            " DECLARE @id int = ISNULL((SELECT MAX(stoitmid) FROM TStoItmAcc WHERE stoitmid<CAST(0x7FFFFBFF as int)),0)+1; " & _
+            " INSERT INTO TStoItmAcc(stoitmid,stoitmCode,stoitmBarCode,stoitmPLU,stoitmName,stoitmRcpName,stoitmKtnName,stoitmPrice,stoitmActive,stoitmCanSell,stoitmCanPrint,stoitmHide,stoitmType,stoitmIndex,stoitmUnitID,ktnid,stoitmCatid,itmgrpid,itmtypeid,mnitmid,bchid) " & _
+            " VALUES(@id,@p0,@p0,@p0,@p1,@p1,@p1,@p2,1,1,1,0,1,@id,1,1,0,0,0,0,0); SELECT @id; ", szCode, szName, decPrice)
+        Return CInt(ds.Tables(0).Rows(0)(0))
+    End Function
+
+    ''' <summary>Reads one value back from the database, with the values as parameters.</summary>
+    Public Function DBValue(ByVal szSQL As String, ByVal ParamArray prms() As Object) As Object
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(szSQL, prms).Tables(0)
+        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
+    End Function
+
+    ''' <summary>
+    ''' Runs the job while a timer drives it: the first shown form of a type that acts names is given
+    ''' to that action (once per type and showing), message boxes (MsgBox and dlgMsgBox) are
+    ''' answered with OK or their default button, and their texts are returned.
+    ''' </summary>
+    Public Function RunJob(ByVal job As Action, ByVal ParamArray acts() As [Delegate]) As List(Of String)
+        Dim lstMsg As New List(Of String)
+        Dim lstDone As New List(Of Form)
+        Dim dtEnd As Date = Now.AddSeconds(30)
+        Using tmr As New Timer With {.Interval = 150}
+            AddHandler tmr.Tick, Sub()
+                                     ' A job still waiting after 30 s waits on a window nobody
+                                     ' drives: name it in the failure and close it.
+                                     If Now > dtEnd Then
+                                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                             If f.Modal Then lstMsg.Add("Left open: " & f.GetType().Name & " " & f.Text) : f.Close()
+                                         Next
+                                     End If
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                         If Not f.Visible OrElse lstDone.Contains(f) Then Continue For
+                                         If TypeOf f Is dlgMsgBox Then
+                                             lstDone.Add(f)
+                                             lstMsg.Add(CType(f, dlgMsgBox).lbMsg.Text)
+                                             CType(f, dlgMsgBox).AcceptButton.PerformClick()
+                                         ElseIf f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
+                                             lstDone.Add(f)
+                                             lstMsg.Add(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                             f.DialogResult = DialogResult.OK
+                                         Else
+                                             For Each act As [Delegate] In acts
+                                                 If act.Method.GetParameters()(0).ParameterType.IsInstanceOfType(f) Then
+                                                     lstDone.Add(f)
+                                                     act.DynamicInvoke(f)
+                                                     Exit For
+                                                 End If
+                                             Next
+                                         End If
+                                     Next
+                                 End Sub
+            tmr.Start()
+            job()
+        End Using
+        Return lstMsg
+    End Function
+
+    ' An action on a dialog, for RunJob: Answer(Sub(d As dlgX) ...).
+    Public Function Answer(Of T As Form)(ByVal act As Action(Of T)) As [Delegate]
+        Return act
+    End Function
+
+    ' Picks the Take Away table on the table plan as a click does: the plan reads the cursor.
+    Public Sub ClickTakeAway(ByVal d As frmOrder_TableCreate)
+        Cursor.Position = New Point(d.Left + d.ClientSize.Width - 110, 20)
+        d.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+    End Sub
+
+    ' Scans the barcode on the retail screen and pays the sale in cash with the amount tendered;
+    ' returns the messages shown.
+    Public Function SellForCash(ByVal f As frmMainRetail, ByVal szBarcode As String, ByVal szTender As String) As List(Of String)
+        f.txtBarcode.Text = szBarcode
+        f.btFormReturn.PerformClick()
+        Return RunJob(Sub() f.btCash.PerformClick(),
+                      Answer(Sub(d As dlgOrder_CashRecv)
+                                 d.txtPaymentAmt.Text = szTender
+                                 d.btOK.PerformClick()
+                             End Sub),
+                      Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+    End Function
+
+End Module

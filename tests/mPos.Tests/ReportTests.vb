@@ -1,0 +1,27 @@
+Imports Xunit
+Imports mPos
+
+' Reports at the POS (Report → dlgRpt): the sales and cashier reports print what
+' clsPrintPOS.GetSalesItemTrans reads, 69 result sets named by position, for a date range (types 11 to
+' 15) or for a cashier batch (types 1 to 8).
+Public Class ReportTests
+
+    <Fact>
+    Public Sub SalesReportOfTheDaySumsItsPayments()
+        UseNewDatabase("ReportTests")
+        Dim szHdr As String = "INSERT INTO TTrnHdr(trnhdrid,trnhdrType,trnhdrRoundAmt,trnhdrTotalAmt,trnhdrMachineNameid,trnhdrCreateDate,bchid) VALUES(@p0,0,@p1,@p1,1,GETDATE(),0)"
+        Dim szPym As String = "INSERT INTO TTrnPym(trnhdrid,pymtypeid,trnpymType,trnpymAmt,bchid) VALUES(@p0,@p1,@p1,@p2,0)"
+        Sql(szHdr, 1, 25.5D)
+        Sql(szPym, 1, mdConst.enumPymType.TypeCash, 25.5D)
+        Sql(szHdr, 2, 40D)
+        Sql(szPym, 2, mdConst.enumPymType.TypeCreditcard, 40D)
+
+        Dim ds As DataSet = Nothing
+        Answering(Function(f) Nothing, Sub() ds = clsPrintPOS.GetSalesItemTrans(11, 0, 0, Today, Today, "", False, False))
+        Assert.Empty(Messages)
+        Assert.Equal(25.5D, CDec(ds.Tables("VTrnPymTotalCash").Rows(0)("TotalAmount")))
+        Assert.Equal(2, ds.Tables("VTrnPymGroup").Rows.Count)
+        Assert.Equal(65.5D, ds.Tables("VTrnPymGroup").Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("Amount"))))
+    End Sub
+
+End Class

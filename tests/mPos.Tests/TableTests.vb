@@ -1,0 +1,37 @@
+Imports Xunit
+Imports mPos
+
+' Table jobs of the F&B screen. Queue number (Pop-up btQueueNo → DoQueue): dlgOrder_Queue issues the
+' next number of the business day (TCommon comidQNo), dine-in or take-away.
+Public Class TableTests
+
+    Private Shared _bDB As Boolean = False
+
+    Public Sub New()
+        If Not _bDB Then UseNewDatabase("TableTests")
+        _bDB = True
+    End Sub
+
+    ' A new queue order: the dialog offers the next number; take-away or dine-in, then OK.
+    Private Shared Function NewQueueNo(ByVal bTakeAway As Boolean) As String
+        Using dlg As New dlgOrder_Queue With {._szTableNo = ""}
+            Answering(Function(f) If(f Is dlg, Sub()
+                                                   If bTakeAway Then dlg.btTakeAway.PerformClick()
+                                                   dlg.btOK.PerformClick()
+                                               End Sub, Nothing),
+                      Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()))
+            Return dlg._szTableNo
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub QueueNumbersCountUpWithinTheDayAndRestartOnTheNext()
+        mdConst.gnQueueNoType = mdConst.enumQueueNoType.Auto
+        Assert.Equal("1", NewQueueNo(False))
+        Assert.Equal("TA2", NewQueueNo(True))
+
+        Sql("UPDATE TCommon SET comDateTime=@p0 WHERE comid=@p1", Today.AddDays(-2), CInt(mdConst.enumComID.comidQNo))
+        Assert.Equal("1", NewQueueNo(False))
+    End Sub
+
+End Class

@@ -1,0 +1,59 @@
+Imports Xunit
+
+' J6: voiding and refunding a paid sale from the transaction list (dlgOrder_RptTransList) that the
+' retail screen's report button opens.
+Public Class VoidTests
+
+    Private Shared _bStarted As Boolean = False
+
+    ' A new cash sale of one item at 7.00; returns its trnhdrid.
+    Private Shared Function PaidSale() As Integer
+        If Not _bStarted Then
+            StartPos("mPosVoidTest", enumStartUpType.POS_RetailBarcode)
+            AddStockItem("9555006", "Char Kuey Teow", 7D)
+            LogIn("1234")
+            _bStarted = True
+        End If
+        Dim lstMsg = SellForCash(_fOrder_Retail, "9555006", "7")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Return CInt(DBValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
+    End Function
+
+    ' Opens the transaction list, selects the sale and clicks the button that bt picks, answering
+    ' the reason list with its first reason.
+    Private Shared Function ActOnSale(ByVal nTrnHdrid As Integer, ByVal bt As Func(Of dlgOrder_RptTransList, Control)) As List(Of String)
+        Return RunJob(Sub() _fOrder_Retail.btRpt.PerformClick(),
+                      Answer(Sub(d As dlgRetailReport) d.btRptTrans.PerformClick()),
+                      Answer(Sub(d As dlgOrder_RptTransList)
+                                 For Each r As DataGridViewRow In d.dgLVHdr.Rows
+                                     r.Selected = CInt(r.Cells("trnhdrid").Value) = nTrnHdrid
+                                 Next
+                                 CType(bt(d), CButtonLib.CButton).PerformClick()
+                                 d.btExit.PerformClick()
+                             End Sub),
+                      Answer(Sub(d As dlgVoidReason) d.btOK.PerformClick()))
+    End Function
+
+    <Fact>
+    Public Sub VoidedSaleIsMarkedVoidAndCannotBeVoidedAgain()
+        Dim nTrnHdrid As Integer = PaidSale()
+        Dim lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoid)
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.False(IsDBNull(DBValue(" SELECT trnhdrVoidDate FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
+
+        lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoid)
+        Assert.Equal({mdTools.mdGetLangString("Global", "ItemAlreadyCancel", "")}, lstMsg)
+    End Sub
+
+    <Fact>
+    Public Sub RefundedSaleGetsARefundReceipt()
+        Dim nTrnHdrid As Integer = PaidSale()
+        Dim lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoidRestore)
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT trnhdrType, trnhdrRoundAmt FROM TTrnHdr WHERE trnhdrid>@p0 ", nTrnHdrid).Tables(0)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(CInt(enumTrnHdrLineType.HdrLineRefund), CInt(dt.Rows(0)("trnhdrType")))
+        Assert.Equal(-7D, CDec(dt.Rows(0)("trnhdrRoundAmt")))
+    End Sub
+
+End Class

@@ -1,0 +1,79 @@
+' Drives the back office's own forms in the master-data and stock tests: a dialog opened modally,
+' as the menu handlers open it, is filled and confirmed once it shows, and left closed.
+Friend Module BackOfficeDialogs
+
+    ''' <summary>
+    ''' Runs job; each dialog of type T that shows meanwhile is handed to answer, then closed if
+    ''' answer left it open. Message boxes are answered OK; returns how many were shown. An
+    ''' exception in answer fails the caller.
+    ''' </summary>
+    Public Function WhenShown(Of T As Form)(ByVal answer As Action(Of T), ByVal job As Action) As Integer
+        Dim exAnswer As Exception = Nothing
+        Dim seen As New HashSet(Of Form)
+        Dim nAsked As Integer
+        Using tmr As New Timer With {.Interval = 100}
+            AddHandler tmr.Tick, Sub()
+                                     For Each f As T In Application.OpenForms.OfType(Of T).ToArray()
+                                         If f.Visible AndAlso seen.Add(f) Then
+                                             Try
+                                                 answer(f)
+                                             Catch ex As Exception
+                                                 exAnswer = If(exAnswer, ex)
+                                             End Try
+                                             If f.Visible Then f.Close()
+                                         End If
+                                     Next
+                                 End Sub
+            tmr.Start()
+            nAsked = AnswerMessageBoxes(job)
+        End Using
+        If exAnswer IsNot Nothing Then Throw New Exception("The dialog failed: " & exAnswer.Message, exAnswer)
+        Return nAsked
+    End Function
+
+    ''' <summary>Shows dlg modally, hands it to answer once shown; returns how many message boxes came.</summary>
+    Public Function ShowAndAnswer(Of T As Form)(ByVal dlg As T, ByVal answer As Action(Of T)) As Integer
+        Return WhenShown(Of T)(answer, Sub() dlg.ShowDialog())
+    End Function
+
+    ''' <summary>Types value into a grid cell as a user does: the cell is made current, edited, and its row left.</summary>
+    Public Sub EditCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String, ByVal value As Object)
+        dg.CurrentCell = dg.Rows(nRow).Cells(szColumn)
+        dg.BeginEdit(True)
+        If TypeOf dg.EditingControl Is TextBox Then
+            dg.EditingControl.Text = CStr(value)
+        ElseIf TypeOf dg.CurrentCell Is IDataGridViewEditingCell Then
+            CType(dg.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = value
+        Else
+            dg.CurrentCell.Value = value
+        End If
+        dg.EndEdit()
+        dg.BindingContext(dg.DataSource, dg.DataMember).EndCurrentEdit()
+    End Sub
+
+    ''' <summary>
+    ''' Adds a row to the grid's table as typing it into the grid's new row does. Mono's grid shows
+    ''' no bound rows while it shows its new-row placeholder, so that is turned off first.
+    ''' </summary>
+    Public Sub AddGridRow(ByVal dg As DataGridView, ByVal ParamArray values() As Object)
+        dg.AllowUserToAddRows = False
+        CType(dg.DataSource, DataView).Table.Rows.Add(values)
+    End Sub
+
+    ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
+    Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable
+        Return mdSqlComm.mdSQLFillParam(szSQL, prms).Tables.Cast(Of DataTable).FirstOrDefault()
+    End Function
+
+    ''' <summary>Makes the named database once per run, and uses it (logged in as admin) after.</summary>
+    Public Sub UseDatabase(ByVal szDBName As String)
+        Static made As New HashSet(Of String)
+        If made.Add(szDBName) Then
+            UseNewDatabase(szDBName)
+        Else
+            mdConst.gszDBName = szDBName
+            Xunit.Assert.True(mdLogon.DoLogon("1234"))
+        End If
+    End Sub
+
+End Module

@@ -1,0 +1,233 @@
+Imports Xunit
+
+' Administration > master data of the back office: each dialog is opened as frmMain's menu opens
+' it, filled, confirmed, and the database read back.
+Public Class MasterDataTests
+
+    Public Sub New()
+        UseDatabase("mPosBackMasterDataTest")
+    End Sub
+
+    <Fact>
+    Public Sub CompanyInformationIsSaved()
+        Dim nAsked As Integer = ShowAndAnswer(New dlgCompInfo, Sub(dlg)
+                                                                  dlg.txtName.Text = "Kedai Runcit"
+                                                                  dlg.txtFullAddr.Text = "1 Jalan Besar"
+                                                                  dlg.txtCmpRegNo.Text = "REG-77"
+                                                                  dlg.OK_Button.PerformClick()
+                                                              End Sub)
+        Assert.Equal(0, nAsked)
+        Dim dr As DataRow = Query("SELECT cmpName, cmpFullAddr, cmpRegNo FROM TCompany").Rows(0)
+        Assert.Equal({"Kedai Runcit", "1 Jalan Besar", "REG-77"}, dr.ItemArray.Cast(Of String))
+    End Sub
+
+    <Fact>
+    Public Sub BranchNameIsRenamed()
+        Query("INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchid) VALUES(@p0,N'B7',N'Old Town',1,0)", 7)
+        ShowAndAnswer(New dlgBranchNameEdit, Sub(dlg)
+                                                 EditCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("bchinfoid").Value) = 7).Index, "bchinfoName", "New Town")
+                                                 dlg.OK_Button.PerformClick()
+                                             End Sub)
+        Assert.Equal("New Town", Query("SELECT bchinfoName FROM TBchInfo WHERE bchinfoid=@p0", 7).Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ChangedPasswordLogsOn()
+        Try
+            ShowAndAnswer(New dlgChangePassword, Sub(dlg)
+                                                     dlg.txtPw.Text = "4321"
+                                                     dlg.txtVerPw.Text = "4321"
+                                                     dlg.OK_Button.PerformClick()
+                                                 End Sub)
+            Assert.False(mdLogon.DoLogon("1234"))
+            Assert.True(mdLogon.DoLogon("4321"))
+        Finally
+            Query("UPDATE TUser SET usrPassword=@p0 WHERE usrName=N'admin'", clsKeyCode.GetPasswordEncrypt("1234"))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserAccountIsAddedAndNameMustBeUnique()
+        Using frm As New frmUserList
+            frm.Show()
+            WhenShown(Of dlgUserInfo)(Sub(dlg)
+                                          dlg.txtName.Text = "cashier1"
+                                          dlg.txtPw.Text = "5678"
+                                          dlg.txtVerPw.Text = "5678"
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub, Sub() frm.btAdd.PerformClick())
+            Assert.Contains(frm.dgLV.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells("usrName").Value) = "cashier1")
+            ' The same name again is refused and nothing is added.
+            Dim nAsked As Integer = WhenShown(Of dlgUserInfo)(Sub(dlg)
+                                                                  dlg.txtName.Text = "cashier1"
+                                                                  dlg.txtPw.Text = "9999"
+                                                                  dlg.txtVerPw.Text = "9999"
+                                                                  dlg.OK_Button.PerformClick()
+                                                              End Sub, Sub() frm.btAdd.PerformClick())
+            Assert.Equal(1, nAsked)
+        End Using
+        Assert.Equal(1, Query("SELECT COUNT(*) FROM TUser WHERE usrName=@p0", "cashier1").Rows(0)(0))
+        Assert.True(mdLogon.DoLogon("5678"))
+        Assert.Equal("cashier1", glUsrName)
+    End Sub
+
+    <Fact>
+    Public Sub UserLevelPermissionIsSaved()
+        Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'waiter',N'x',N'',1,0,0,0,0,0)", 50)
+        Dim nLevel As Long
+        ShowAndAnswer(New dlgUserRptLevel, Sub(dlg)
+                                               dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "waiter").Selected = True
+                                               Dim drFirst As DataRow = dlg._dtListDtl.Rows(0)
+                                               nLevel = CLng(drFirst("Level"))
+                                               Assert.Equal("usrLevel", drFirst("Field"))
+                                               drFirst("Active") = True
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub)
+        Dim nSaved As Long = CLng(Query("SELECT usrLevel FROM TUser WHERE usrid=@p0", 50).Rows(0)(0))
+        Assert.NotEqual(0L, nSaved And nLevel)
+        Assert.Equal(0L, nSaved And (nLevel << 1))
+    End Sub
+
+    <Fact>
+    Public Sub UnitIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
+                                                                                                     AddGridRow(dlg.dgLV, Nothing, Nothing, "Box")
+                                                                                                     dlg.OK_Button.PerformClick()
+                                                                                                 End Sub)
+        Assert.Equal({"Unit", "Box"}, Query("SELECT unitName FROM TUnit WHERE bchid=0 ORDER BY unitIndex").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Bar", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Assert.Equal(1, Query("SELECT COUNT(*) FROM TKitchen WHERE ktnName=N'Bar' AND bchid=0").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub PaymentTypeIsAdded()
+        ShowAndAnswer(New dlgPymTypeList, Sub(dlg)
+                                              WhenShown(Of dlgPymTypeInfo)(Sub(dlgInfo)
+                                                                               dlgInfo.txtName.Text = "E-Wallet"
+                                                                               dlgInfo.OK_Button.PerformClick()
+                                                                           End Sub, Sub() dlg.btAdd.PerformClick())
+                                              dlg.Cancel_Button.PerformClick()
+                                          End Sub)
+        Dim dr As DataRow = Query("SELECT pymtypeActive, pymtypeInternalUse FROM TPymType WHERE pymtypeName=N'E-Wallet'").Rows(0)
+        Assert.True(CBool(dr(0)))
+        Assert.False(CBool(dr(1)))
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceSettingIsSavedOnlyWithDocumentPrefixes()
+        ' The receipt, deposit and return prefixes must be given.
+        Dim nAsked As Integer = ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                                                     dlg.txtGovTax.Text = "6"
+                                                                     dlg.txtDocPrefixRcp.Text = ""
+                                                                     dlg.OK_Button.PerformClick()
+                                                                 End Sub)
+        Assert.Equal(1, nAsked)
+        Assert.Equal(0.0, CDbl(Query("SELECT comFloat FROM TCommon WHERE comid=2").Rows(0)(0)))
+
+        nAsked = ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                                      dlg.txtGovTax.Text = "6"
+                                                      dlg.txtDocPrefixRcp.Text = "R"
+                                                      dlg.txtDocPrefixDeposit.Text = "D"
+                                                      dlg.txtDocPrefixReturnSales.Text = "RS"
+                                                      dlg.OK_Button.PerformClick()
+                                                  End Sub)
+        Assert.Equal(0, nAsked)
+        Assert.Equal(6.0, CDbl(Query("SELECT comFloat FROM TCommon WHERE comid=2").Rows(0)(0)))
+        Assert.Equal("R", Query("SELECT comString FROM TCommon WHERE comid=80").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub DiscountsAreSetUpPermittedAndLimited()
+        ShowAndAnswer(New dlgDiscountInfo, Sub(dlg)
+                                               dlg.txtName1.Text = "Staff"
+                                               dlg.txtValue1.Text = "10"
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub)
+        Dim dr As DataRow = Query("SELECT dscntrefName, dscntrefVal, dscntrefPercent FROM TDscntRef WHERE dscntrefid=1").Rows(0)
+        Assert.Equal("Staff", dr(0))
+        Assert.Equal(10D, CDec(dr(1)))
+        Assert.True(CBool(dr(2)))
+
+        Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'supervisor',N'y',N'',1,0,0,0,0,0)", 60)
+        ShowAndAnswer(New dlgDiscountPermission, Sub(dlg)
+                                                     Dim nRow As Integer = dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("usrid").Value) = 60).Index
+                                                     EditCell(dlg.dgLVHdr, nRow, "DscntName1", True)
+                                                     dlg.OK_Button.PerformClick()
+                                                 End Sub)
+        Assert.True(CBool(Query("SELECT dscntpermissionAllow FROM TDscntPermission WHERE usrid=@p0 AND dscntRefid=1", 60).Rows(0)(0)))
+
+        ShowAndAnswer(New dlgDiscountOption, Sub(dlg)
+                                                 Dim nRow As Integer = dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("usrid").Value) = 60).Index
+                                                 EditCell(dlg.dgLVHdr, nRow, "dscntoptionMaxPercent", "15")
+                                                 dlg.OK_Button.PerformClick()
+                                             End Sub)
+        Assert.Equal(15D, CDec(Query("SELECT dscntoptionMaxPercent FROM TDscntOption WHERE usrid=@p0", 60).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub SalesPersonAndTargetAreSaved()
+        ShowAndAnswer(New dlgSalesPerson, Sub(dlg)
+                                              CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, "Aminah")
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub)
+        Assert.Equal("Aminah", Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson'").Rows(0)(0))
+
+        ShowAndAnswer(New dlgSalesTarget, Sub(dlg)
+                                              AddGridRow(dlg.dgLV, 5000D, 1.5D, 2D)
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub)
+        Dim dr As DataRow = Query("SELECT salestrgAmount, salestrgNormalRate, salestrgPromotionRate FROM TSalesTrg WHERE bchid=0").Rows(0)
+        Assert.Equal({5000D, 1.5D, 2D}, dr.ItemArray.Select(Function(v) CDec(v)))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerIsAddedAndIcMustBeUnique()
+        Using frm As New frmCustInfo
+            frm.Show()
+            For Each szName As String In {"Tan Ah Kow", "Lim Ah Lian"}
+                frm.btNew.PerformClick()
+                frm.ctlCustInfo.txtName.Text = szName
+                frm.ctlCustInfo.txtIC.Text = "800101-14-5555"
+                Dim nAsked As Integer = AnswerMessageBoxes(Sub() frm.btSavePrint.PerformClick())
+                Assert.Equal(If(szName = "Tan Ah Kow", 0, 1), nAsked)
+            Next
+        End Using
+        Assert.Equal({"Tan Ah Kow"}, Query("SELECT cstName FROM TCst WHERE cstIC=@p0", "800101-14-5555").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub SupplierIsAdded()
+        Using frm As New frmSprList
+            frm.Show()
+            WhenShown(Of dlgSprInfo)(Sub(dlg)
+                                         dlg.txtName.Text = "Borong Sdn Bhd"
+                                         dlg.txtTel.Text = "03-1234"
+                                         dlg.btOK.PerformClick()
+                                     End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Dim dr As DataRow = Query("SELECT cstsprDisp, cstsprTel, cstsprActive FROM TCstSpr WHERE cstsprName=N'Borong Sdn Bhd'").Rows(0)
+        Assert.Equal("Borong Sdn Bhd", dr(0))
+        Assert.Equal("03-1234", dr(1))
+    End Sub
+
+    <Fact>
+    Public Sub TableGroupIsAdded()
+        Using frm As New frmTableGroup
+            frm.Show()
+            WhenShown(Of dlgEditInfo)(Sub(dlg)
+                                          dlg.txtName.Text = "Patio"
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub, Sub() frm.btAdd.PerformClick())
+            Assert.Equal(1, frm.gvList.DataRowCount)
+        End Using
+        Assert.Equal("Patio", Query("SELECT tblgrpName FROM TTblGrp WHERE bchid=0").Rows(0)(0))
+    End Sub
+
+End Class
