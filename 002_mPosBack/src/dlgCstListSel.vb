@@ -112,9 +112,6 @@ Public Class dlgCstListSel
     Private Sub InitListItem()
         Dim view As DataView
 
-        view = New DataView(lcdtList)
-        dgLV.DataSource = view
-
         lcdtList.Columns.Add("cstid", Type.GetType("System.Int32"))
         lcdtList.Columns.Add("cstName", Type.GetType("System.String"))
         lcdtList.Columns.Add("cstDispName", Type.GetType("System.String"))
@@ -124,6 +121,11 @@ Public Class dlgCstListSel
         lcdtList.Columns.Add("cstExpiredDate", Type.GetType("System.DateTime"))
         lcdtList.Columns.Add("cstSmlImg", Type.GetType("System.Byte[]"))
         lcdtList.Columns.Add("cstPointBal", Type.GetType("System.Int32"))
+
+        ' The columns are made before binding; Mono makes none for the picture, so it gets its own.
+        view = New DataView(lcdtList)
+        dgLV.DataSource = view
+        If dgLV.Columns("cstSmlImg") Is Nothing Then dgLV.Columns.Add(New DataGridViewImageColumn With {.Name = "cstSmlImg", .DataPropertyName = "cstSmlImg"})
 
         dgLV.AutoGenerateColumns = False
 
@@ -242,6 +244,14 @@ Public Class dlgCstListSel
         End If
 
         clsLV.LVAutoColumn(dgLV)
+    End Sub
+
+    ' An empty picture shows the column's null image; Mono can't format a null into one.
+    Private Sub dgLV_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgLV.CellFormatting
+        If e.Value Is DBNull.Value AndAlso TypeOf dgLV.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
+            e.Value = TryCast(e.CellStyle.NullValue, Image)
+            e.FormattingApplied = True
+        End If
     End Sub
 
     Private Sub dgLV_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgLV.CellDoubleClick

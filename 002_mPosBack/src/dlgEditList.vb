@@ -310,6 +310,16 @@ Public Class dlgEditList
         dgLV.ReadOnly = True
     End Sub
 
+    ''' <summary>
+    ''' Adds the picture columns, hidden, where the grid made none from the table: Mono's grid
+    ''' makes no column for a byte array, and btEdit reads the pictures from the grid's cells.
+    ''' </summary>
+    Private Sub AddImageColumns()
+        For Each szCol As String In {"mnstoimgTN", "mnstoimgFS"}
+            If Not dgLV.Columns.Contains(szCol) Then dgLV.Columns.Add(New DataGridViewImageColumn With {.Name = szCol, .DataPropertyName = szCol, .Visible = False})
+        Next
+    End Sub
+
     Private Sub InitListItem_StoItmCat()
         Dim dv As New DataView(lcdtList)
         Dim dataGridViewCellStyle2 As DataGridViewCellStyle
@@ -338,6 +348,7 @@ Public Class dlgEditList
         ' from lcdtList and named after its columns. Turning it off afterwards keeps them, and the
         ' Columns("...") lookups below depend on those names.
         dgLV.AutoGenerateColumns = False
+        AddImageColumns()
 
         ' Set the InUses column style
         dataGridViewCellStyle2 = dgLV.Columns("InUses").DefaultCellStyle
@@ -512,6 +523,7 @@ Public Class dlgEditList
 
         dgLV.DataSource = dv
         dgLV.AutoGenerateColumns = False
+        AddImageColumns()
 
         ' Set the InUses column style
         dataGridViewCellStyle2 = dgLV.Columns("InUses").DefaultCellStyle

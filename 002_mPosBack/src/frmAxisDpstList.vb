@@ -5,6 +5,8 @@ Public Class frmAxisDpstList
     Dim _gcClass As clsGcClass
     Public _dtSpr As New DataTable
     Public _trnhdrid As Int32 ' the deposit confirmed in dlgAxisDeposit, for the POS screens that open this list as a dialog
+    ''' <summary>The stored layouts the list prints through; Deposit Details opens it with the details ones.</summary>
+    Public _XmlStoType As clsXmlSto.enumXmlStoType = clsXmlSto.enumXmlStoType.TypeRptAxisDpstList
 
     Private Sub frmSalesReport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' _gcClass is created in Load through InitList, and cleared here after disposal so it is
@@ -67,7 +69,7 @@ Public Class frmAxisDpstList
             Exit Sub
         End If
 
-        Dim rptClass As New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptAxisDpstList, 0)
+        Dim rptClass As New clsRptDesigner(Me, _XmlStoType, 0)
 
         If Not rptClass.SelectReportid(dlgRptSelect.enumAction.Design) Then
             Exit Sub
@@ -84,7 +86,7 @@ Public Class frmAxisDpstList
             Exit Sub
         End If
 
-        Dim rptClass As New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptAxisDpstList, 0)
+        Dim rptClass As New clsRptDesigner(Me, _XmlStoType, 0)
         Dim rpt As DevExpress.XtraReports.UI.XtraReport
 
         If Not rptClass.SelectReportid(dlgRptSelect.enumAction.Print) Then
@@ -104,12 +106,12 @@ Public Class frmAxisDpstList
     Private Sub btReportManage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportManage.Click
         Dim dsXmlSto As dsXmlSto
 
-        dsXmlSto = dlgRptSelect.LoadData(clsXmlSto.enumXmlStoType.TypeRptAxisDpstList)
+        dsXmlSto = dlgRptSelect.LoadData(_XmlStoType)
 
         If dsXmlSto.Tables("TXmlSto").Rows.Count > 0 Then
             Dim f As New dlgRptSelect
 
-            f._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptAxisDpstList
+            f._XmlStoType = _XmlStoType
             f._dsXmlSto = dsXmlSto
             f._Action = dlgRptSelect.enumAction.Manage
             If f.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then

@@ -1342,6 +1342,69 @@ Partial Public Class frmMain
         MsgBox(gszProjName & " " & mdTools.mdGetVersion(), MsgBoxStyle.Information)
     End Sub
 
+    Private Sub CommissionReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommissionReportToolStripMenuItem.Click
+        ' The sales analysis carries each line's commission and its total; it prints through the commission layouts.
+        DoShowMdi("Commission Report", Function() New frmSalesItemReport With {._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptCommission})
+    End Sub
+
+    Private Sub MnMainOrderTransaction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainOrderTransaction.Click
+        ' The POS's transaction list: reprint, void and edit of the day's receipts.
+        Dim dlg As New dlgOrder_RptTransList
+        dlg.Text = "Order Transaction"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub AxisDepositDetailsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxisDepositDetailsToolStripMenuItem.Click
+        DoShowMdi("Deposit Details", Function() New frmAxisDpstList With {._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptDepositDetails})
+    End Sub
+
+    Private Sub MemberAdjustmentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MemberAdjustmentToolStripMenuItem.Click
+        ' A deposit or payment on a member's account (TCstPym), which Transaction History and Balance read.
+        Dim dlg As New dlgCstPym
+        dlg.Text = "Member Adjustment"
+        dlg.ShowDialog(Me)
+    End Sub
+
+    Private Sub MnMainKtnCatSorting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainKtnCatSorting.Click
+        DoShowMdi("Sorting - Kitchen Category", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnKtnDtlCat})
+    End Sub
+
+    Private Sub MnMainStockControlPrintBarcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPrintBarcode.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        ' The stock item list, printed through the barcode label layouts.
+        DoShowMdi("Print Barcode", Function() New frmStockItemsReport With {._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptBarcode})
+    End Sub
+
+    Private Sub StockCardsSummarryTransactionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StockCardsSummarryTransactionToolStripMenuItem.Click
+        If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
+        ' Its item list is the summary: brought forward, each kind of move and the balance, per item.
+        DoShowMdi("Stock Cards Summary Transaction", Function() New frmStockTransList)
+    End Sub
+
+    Private Sub GSTCodeListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GSTCodeListingToolStripMenuItem.Click
+        DoShowMdi("GST Code Listing", Function() New frmGSTAccList)
+    End Sub
+
+    Private Sub RepaymentListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RepaymentListingToolStripMenuItem.Click
+        DoShowMdi("Repayment Listing", Function() New frmCustRepaymentList)
+    End Sub
+
+    Private Sub DOTransferListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DOTransferListingToolStripMenuItem.Click
+        DoShowMdi("DO Transfer Listing", Function() New frmDOTrnList)
+    End Sub
+
+    ''' <summary>
+    ''' The report manager of the Manage Report buttons, over the stored layouts of every report:
+    ''' renamed or deleted here as there for one report.
+    ''' </summary>
+    Private Sub ReportMaintainanceToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportMaintainanceToolStripMenuItem.Click
+        Dim ds As New dsXmlSto
+        mdSQLFillData(" Select xmlstoName,xmlstoType,xmlstoid,xmlstoCreateByAlias,xmlstoModifyByAlias,xmlstoCreateDate,xmlstoModifyDate from TXmlSto order by xmlstoType, xmlstoName ", ds, "TXmlSto")
+        Dim dlg As New dlgRptSelect With {._dsXmlSto = ds, ._Action = dlgRptSelect.enumAction.Manage}
+        dlg.Text = "Report Maintenance"
+        dlg.ShowDialog(Me)
+    End Sub
+
 #End Region
 
 End Class

@@ -6,6 +6,8 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraReports.UI
 
 Public Class frmSalesItemReport
+    ''' <summary>The stored layouts the report prints through; Commission Report opens it with the commission ones.</summary>
+    Public _XmlStoType As clsXmlSto.enumXmlStoType = clsXmlSto.enumXmlStoType.TypeRptSalesItemReport
 
     Dim _dtList As DataTable
     Private _gcClass As clsGcClass
@@ -160,7 +162,7 @@ Public Class frmSalesItemReport
             Exit Sub
         End If
 
-        rptDesigner = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptSalesItemReport, 0)
+        rptDesigner = New clsRptDesigner(Me, _XmlStoType, 0)
         If rptDesigner.SelectReportid(dlgRptSelect.enumAction.Design) = False Then Exit Sub
         rptDesigner.Run(ReportDataSet())
     End Sub
@@ -175,7 +177,7 @@ Public Class frmSalesItemReport
             Exit Sub
         End If
 
-        rptDesigner = New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptSalesItemReport, 0)
+        rptDesigner = New clsRptDesigner(Me, _XmlStoType, 0)
         If rptDesigner.SelectReportid(dlgRptSelect.enumAction.Print) = False Then Exit Sub
         rpt = rptDesigner.LoadRpt()
 
@@ -190,13 +192,13 @@ Public Class frmSalesItemReport
         Dim dlgSelect As dlgRptSelect
         Dim dsStoData As dsXmlSto
 
-        dsStoData = dlgRptSelect.LoadData(clsXmlSto.enumXmlStoType.TypeRptSalesItemReport)
+        dsStoData = dlgRptSelect.LoadData(_XmlStoType)
 
         ' The manage dialog opens only when at least one stored report exists. Otherwise the click
         ' does nothing.
         If dsStoData.Tables("TXmlSto").Rows.Count > 0 Then
             dlgSelect = New dlgRptSelect
-            dlgSelect._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptSalesItemReport
+            dlgSelect._XmlStoType = _XmlStoType
             dlgSelect._dsXmlSto = dsStoData
             dlgSelect._Action = dlgRptSelect.enumAction.Manage
 

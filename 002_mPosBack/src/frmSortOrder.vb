@@ -9,6 +9,7 @@ Public Class frmSortOrder
         TypeMnItemSortRcp
         TypeMnCat
         TypeStoItemSortOrder
+        TypeMnKtnDtlCat ' the kitchen display's item categories (TMnKtnDtlCat), kept in the order it shows them
     End Enum
     Private _bDitry As Boolean = False
     Dim _dtGrpEdit As DataTable
@@ -40,7 +41,7 @@ Public Class frmSortOrder
         mdChgCulture(Me, GetType(frmSortOrder))
         ' The group selector is offered only at branch id 9999 with multi-group editing. It is
         ' never offered for menu categories, so SaveIndex_mnCat never uses a group filter.
-        If (gnBchid = 9999) AndAlso gbHasMultiGroupEdit AndAlso _FormType <> enumFormType.TypeMnCat Then
+        If (gnBchid = 9999) AndAlso gbHasMultiGroupEdit AndAlso _FormType <> enumFormType.TypeMnCat AndAlso _FormType <> enumFormType.TypeMnKtnDtlCat Then
             Dim ds As DataSet = New DataSet
             ' The first result is the distinct group names for the lookup. The second maps each
             ' group to its bchinfoid, returned as bchid for the handler and the save.
@@ -73,6 +74,8 @@ Public Class frmSortOrder
             InitListItem_mnCat()
         ElseIf _FormType = enumFormType.TypeStoItemSortOrder Then
             InitListItem_StoItem()
+        ElseIf _FormType = enumFormType.TypeMnKtnDtlCat Then
+            Me.btSort.Visible = False
         Else
             InitListItem()
         End If
@@ -84,9 +87,27 @@ Public Class frmSortOrder
             DispDetail_mnCat()
         ElseIf _FormType = enumFormType.TypeStoItemSortOrder Then
             DispDetail_StoItem()
+        ElseIf _FormType = enumFormType.TypeMnKtnDtlCat Then
+            DispDetail_KtnDtlCat()
         Else
             DispDetail()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The kitchen categories as dlgMnKtnDtlCat lists them; the grid takes its two columns from the
+    ''' first fill.
+    ''' </summary>
+    Private Sub DispDetail_KtnDtlCat()
+        lcdtList.Clear()
+        mdSQLFillData(" Select mnktndtlcatid, mnktndtlcatName from TMnKtnDtlCat order by mnktndtlcatIndex ", lcdtList, Nothing)
+        If dgLV.DataSource Is Nothing Then
+            dgLV.DataSource = New BindingSource With {.DataSource = New DataView(lcdtList)}
+            dgLV.Columns("mnktndtlcatid").Visible = False
+            dgLV.Columns("mnktndtlcatName").HeaderText = mdGetLangString(Me.Name, "Name", "")
+            dgLV.Columns("mnktndtlcatName").SortMode = DataGridViewColumnSortMode.NotSortable
+        End If
+        clsLV.LVAutoColumn(dgLV)
     End Sub
 
     Private Sub InitListStyle()
@@ -649,6 +670,9 @@ Public Class frmSortOrder
             ElseIf _FormType = enumFormType.TypeStoItemSortOrder Then
 
                 mdSqlTSql.mdSQLTransSet(scond1, "TStoItmAcc", "stoitmIndex=" & i + 1, "stoitmid=" & dgLV.Rows(i).Cells("stoitmid").Value & sWhere)
+            ElseIf _FormType = enumFormType.TypeMnKtnDtlCat Then
+                ' The kitchen display orders its lines by this index (frmKtnMain, VMapMnKtnDtlCat).
+                mdSqlTSql.mdSQLTransSet(scond1, "TMnKtnDtlCat", "mnktndtlcatIndex=" & i + 1, "mnktndtlcatid=" & dgLV.Rows(i).Cells("mnktndtlcatid").Value)
 
             End If
 

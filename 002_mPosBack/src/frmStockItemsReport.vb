@@ -6,6 +6,8 @@ Public Class frmStockItemsReport
     Private _gcClass As clsGcClass
     Private _htDept As New Hashtable
     Private _bInit As Boolean = False
+    ''' <summary>The stored layouts the list prints through; Print Barcode opens it with the barcode label ones.</summary>
+    Public _XmlStoType As clsXmlSto.enumXmlStoType = clsXmlSto.enumXmlStoType.TypeRptStockItemsList
 
     ''' <summary>
     ''' The reference is cleared after disposing so a later close does not dispose the helper again.
@@ -95,7 +97,7 @@ Public Class frmStockItemsReport
             Exit Sub
         End If
 
-        Dim rpd As New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptStockItemsList, 0)
+        Dim rpd As New clsRptDesigner(Me, _XmlStoType, 0)
         If rpd.SelectReportid(dlgRptSelect.enumAction.Design) = False Then Exit Sub
 
         ' The dataset name "StockItemsList" must match the one used when printing, or saved
@@ -110,7 +112,7 @@ Public Class frmStockItemsReport
             Exit Sub
         End If
 
-        Dim rpd As New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptStockItemsList, 0)
+        Dim rpd As New clsRptDesigner(Me, _XmlStoType, 0)
         If rpd.SelectReportid(dlgRptSelect.enumAction.Print) = False Then Exit Sub
 
         Dim report As XtraReport = rpd.LoadRpt
@@ -125,13 +127,13 @@ Public Class frmStockItemsReport
     Private Sub btReportManage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportManage.Click
         Dim ds As dsXmlSto
         Dim dlg As dlgRptSelect
-        ds = dlgRptSelect.LoadData(clsXmlSto.enumXmlStoType.TypeRptStockItemsList)
+        ds = dlgRptSelect.LoadData(_XmlStoType)
 
         ' The manage dialog opens only when at least one layout is saved for this report type.
         ' Otherwise the click does nothing.
         If ds.Tables("TXmlSto").Rows.Count > 0 Then
             dlg = New dlgRptSelect()
-            dlg._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptStockItemsList
+            dlg._XmlStoType = _XmlStoType
             dlg._dsXmlSto = ds
             dlg._Action = dlgRptSelect.enumAction.Manage
             If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then Exit Sub

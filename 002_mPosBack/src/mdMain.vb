@@ -6,6 +6,7 @@ Module mdMain
 
     Public fMain As Form = Nothing
     Public _gcVFD As clsVFD = Nothing ' the customer display, which the POS opens; the back office has none (001's dlgAxisDeposit reads it)
+    Public _fOrder_Retail, _fOrder_RtlTouch As Object ' the POS sale screens; the back office has none (001's dlgOrder_RptTransList reads them)
 
     <STAThread()>
     Sub Main()

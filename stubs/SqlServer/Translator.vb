@@ -622,11 +622,13 @@ Public Class Translator
                 If v.IsDefaultValues Then
                     sb.Append(" DEFAULT VALUES")
                 Else
-                    ' A string literal in a column of another type converts as SQL Server converts it: '' is 0 in an int column.
+                    ' A string literal in a column of another type converts as SQL Server converts it: '' is 0 in an int,
+                    ' float or money column.
                     Dim info = If(ins.Columns.Count > 0, Catalog.ByName(S, TargetName(ins.Target)), Nothing)
                     Dim value = Function(x As ScalarExpression, i As Integer)
                                     Dim col = If(info Is Nothing OrElse Not TypeOf x Is StringLiteral OrElse i >= ins.Columns.Count, Nothing,
                                         info.Columns.Values.FirstOrDefault(Function(c) c.Name.Equals(ins.Columns(i).MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)))
+                                    If col IsNot Nothing AndAlso {TKind.Float, TKind.Real, TKind.Money, TKind.SmallMoney}.Contains(col.Type.Kind) Then Return Cast($"tsql.num({Expr(x)})", col.Type)
                                     Return If(col IsNot Nothing AndAlso Not col.Type.IsString AndAlso Not col.Type.IsBinary, Cast(Expr(x), col.Type), Expr(x))
                                 End Function
                     sb.Append(" VALUES ").Append(String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(value)) & ")")))

@@ -158,6 +158,12 @@ DO $$ BEGIN
   CREATE CAST (citext AS timestamp) WITH FUNCTION tsql.citext_ts(citext) AS ASSIGNMENT;
 EXCEPTION WHEN duplicate_object THEN NULL; END $$;
 
+-- a whole number stored into a date column counts days from 1900-01-01, as SQL Server converts it
+CREATE OR REPLACE FUNCTION tsql.int_ts(v integer) RETURNS timestamp LANGUAGE sql IMMUTABLE AS 'SELECT timestamp ''1900-01-01'' + v * interval ''1 day''';
+DO $$ BEGIN
+  CREATE CAST (integer AS timestamp) WITH FUNCTION tsql.int_ts(integer) AS ASSIGNMENT;
+EXCEPTION WHEN duplicate_object THEN NULL; END $$;
+
 -- date parts: p is one of year quarter month dayofyear day week weekday hour minute second millisecond
 CREATE OR REPLACE FUNCTION tsql.dateadd(p text, n numeric, d timestamp) RETURNS timestamp LANGUAGE sql IMMUTABLE AS $$
   SELECT d + trunc(n) * CASE p WHEN 'year' THEN interval '1 year' WHEN 'quarter' THEN interval '3 months'

@@ -93,7 +93,15 @@ Public Module PosTestKit
                                              For Each act As [Delegate] In acts
                                                  If act.Method.GetParameters()(0).ParameterType.IsInstanceOfType(f) Then
                                                      lstDone.Add(f)
-                                                     act.DynamicInvoke(f)
+                                                     ' Posted, so the timer goes on driving what the action opens.
+                                                     Dim fAct As Form = f, a As [Delegate] = act
+                                                     f.BeginInvoke(New Action(Sub()
+                                                                                   Try
+                                                                                       a.DynamicInvoke(fAct)
+                                                                                   Catch ex As Exception
+                                                                                       lstMsg.Add(fAct.GetType().Name & ": " & ex.GetBaseException().Message)
+                                                                                   End Try
+                                                                               End Sub))
                                                      Exit For
                                                  End If
                                              Next

@@ -31,7 +31,10 @@ Public Class VoidTests
                                  CType(bt(d), CButtonLib.CButton).PerformClick()
                                  d.btExit.PerformClick()
                              End Sub),
-                      Answer(Sub(d As dlgVoidReason) d.btOK.PerformClick()))
+                      Answer(Sub(d As dlgVoidReason)
+                                 d.dgLV.Rows(0).Selected = True
+                                 d.btOK.PerformClick()
+                             End Sub))
     End Function
 
     <Fact>

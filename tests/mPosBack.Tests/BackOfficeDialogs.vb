@@ -4,32 +4,52 @@ Friend Module BackOfficeDialogs
 
     ''' <summary>
     ''' Runs job; each dialog of type T that shows meanwhile is handed to answer, then closed if
-    ''' answer left it open. Message boxes are answered OK; returns how many were shown. An
-    ''' exception in answer fails the caller.
+    ''' answer left it open. Message boxes are answered msgAnswer (OK unless given); returns how many
+    ''' were shown. An exception in answer fails the caller.
     ''' </summary>
-    Public Function WhenShown(Of T As Form)(ByVal answer As Action(Of T), ByVal job As Action) As Integer
+    Public Function WhenShown(Of T As Form)(ByVal answer As Action(Of T), ByVal job As Action, Optional ByVal msgAnswer As DialogResult = DialogResult.OK) As Integer
         Dim exAnswer As Exception = Nothing
         Dim seen As New HashSet(Of Form)
-        Dim nAsked As Integer
-        Using tmr As New Timer With {.Interval = 100}
-            AddHandler tmr.Tick, Sub()
-                                     For Each f As T In Application.OpenForms.OfType(Of T).ToArray()
-                                         If f.Visible AndAlso seen.Add(f) Then
-                                             Try
-                                                 answer(f)
-                                             Catch ex As Exception
-                                                 exAnswer = If(exAnswer, ex)
-                                             End Try
-                                             If f.Visible Then f.Close()
-                                         End If
-                                     Next
-                                 End Sub
-            tmr.Start()
-            nAsked = AnswerMessageBoxes(job)
+        Dim nAsked As Integer = 0
+        ' Two timers: a timer's tick does not come again while its handler runs, and answer may
+        ' raise a message box.
+        Using tmrDialog As New Timer With {.Interval = 100}, tmrMsgBox As New Timer With {.Interval = 100}
+            AddHandler tmrDialog.Tick, Sub()
+                                           For Each f As T In Application.OpenForms.OfType(Of T).ToArray()
+                                               If f.Visible AndAlso seen.Add(f) Then
+                                                   Try
+                                                       answer(f)
+                                                   Catch ex As Exception
+                                                       exAnswer = If(exAnswer, ex)
+                                                   End Try
+                                                   If f.Visible Then f.Close()
+                                               End If
+                                           Next
+                                       End Sub
+            AddHandler tmrMsgBox.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                               If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                   nAsked += 1
+                                                   f.DialogResult = msgAnswer
+                                               End If
+                                           Next
+                                       End Sub
+            tmrDialog.Start()
+            tmrMsgBox.Start()
+            job()
         End Using
         If exAnswer IsNot Nothing Then Throw New Exception("The dialog failed: " & exAnswer.Message, exAnswer)
         Return nAsked
     End Function
+
+    ''' <summary>Runs job while message boxes are answered msgAnswer; returns how many were shown.</summary>
+    Public Function AnswerMessages(ByVal job As Action, ByVal msgAnswer As DialogResult) As Integer
+        Return WhenShown(Of NoDialog)(Nothing, job, msgAnswer)
+    End Function
+
+    Private Class NoDialog
+        Inherits Form
+    End Class
 
     ''' <summary>Shows dlg modally, hands it to answer once shown; returns how many message boxes came.</summary>
     Public Function ShowAndAnswer(Of T As Form)(ByVal dlg As T, ByVal answer As Action(Of T)) As Integer
@@ -52,11 +72,16 @@ Friend Module BackOfficeDialogs
     End Sub
 
     ''' <summary>
-    ''' Adds a row to the grid's table as typing it into the grid's new row does. Mono's grid shows
-    ''' no bound rows while it shows its new-row placeholder, so that is turned off first.
+    ''' Mono's grid shows no bound rows while it shows its new-row placeholder (a fault of Mono's
+    ''' DataGridView), so the placeholder is turned off to show them, as .NET's grid does.
     ''' </summary>
-    Public Sub AddGridRow(ByVal dg As DataGridView, ByVal ParamArray values() As Object)
+    Public Sub ShowBoundRows(ByVal dg As DataGridView)
         dg.AllowUserToAddRows = False
+    End Sub
+
+    ''' <summary>Adds a row to the grid's table, as typing it into the grid's new row does.</summary>
+    Public Sub AddGridRow(ByVal dg As DataGridView, ByVal ParamArray values() As Object)
+        ShowBoundRows(dg)
         CType(dg.DataSource, DataView).Table.Rows.Add(values)
     End Sub
 

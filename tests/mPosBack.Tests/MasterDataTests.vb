@@ -230,4 +230,14 @@ Public Class MasterDataTests
         Assert.Equal("Patio", Query("SELECT tblgrpName FROM TTblGrp WHERE bchid=0").Rows(0)(0))
     End Sub
 
+    <Fact>
+    Public Sub TablePlanIsSaved()
+        ShowAndAnswer(New frmOrder_TableCreate With {._bCreate = True}, Sub(frm)
+                                                                           frm.NewRoundTableToolStripMenuItem.PerformClick()
+                                                                           frm.NewRectangleTableToolStripMenuItem.PerformClick()
+                                                                           frm.btExit.PerformClick()
+                                                                       End Sub)
+        Assert.Equal({"1", "2"}, Query("SELECT tblposNum FROM TTblPos ORDER BY tblposid").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
 End Class

@@ -30,7 +30,8 @@ Public Module SalesData
                                                    f.DialogResult = DialogResult.OK
                                                ElseIf f.Modal Then
                                                    seen.Add(f)
-                                                   If onForm Is Nothing Then f.Close() Else onForm(f)
+                                                   ' Posted, so a window that onForm opens in turn is answered too.
+                                                   If onForm Is Nothing Then f.Close() Else f.BeginInvoke(Sub() onForm(f))
                                                End If
                                            Next
                                        End Sub
@@ -38,6 +39,14 @@ Public Module SalesData
             job()
         End Using
         Return lst
+    End Function
+
+    ' Answers the save-file dialog that opens with this file name.
+    Public Function SaveAs(ByVal szFile As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = szFile
+                   f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+               End Sub
     End Function
 
     Public Sub AddStoItem(ByVal nId As Integer, ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal, ByVal decCost As Decimal)

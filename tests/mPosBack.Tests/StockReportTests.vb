@@ -14,7 +14,6 @@ Public Class StockReportTests
             Return
         End If
         UseNewDatabase(DBName)
-        ExecSQL(" INSERT INTO TKitchen(ktnid,ktnName,ktnIndex,ktnActive,bchid) VALUES(1,N'Main',1,1,0) ")
         AddStoItem(1, "TEA", "Tea", 3D, 1D)
         AddStoItem(2, "RICE", "Rice", 10D, 6D)
         AddStoItem(3, "CR39-0100-000", "CR39-0100-000", 50D, 20D)

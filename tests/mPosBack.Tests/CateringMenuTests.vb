@@ -1,0 +1,130 @@
+Imports Xunit
+
+' Catering > menu master data: categories, properties, prices, items, sorting and the menu export,
+' each through the dialog or window frmMain's menu opens, then read back from the database.
+Public Class CateringMenuTests
+
+    Public Sub New()
+        UseDatabase("mPosBackCateringTest")
+    End Sub
+
+    ''' <summary>Opens the list's own editor for a new row, as selecting the new row and Edit does.</summary>
+    Private Shared Sub EditNewRow(Of T As Form)(ByVal dlg As dlgEditList, ByVal fill As Action(Of T))
+        dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells(dlg.dgLV.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index).Selected = True
+        WhenShown(Of T)(fill, Sub() dlg.btEdit.PerformClick())
+        ShowBoundRows(dlg.dgLV)
+    End Sub
+
+    <Fact>
+    Public Sub MenuCategoryIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat}, Sub(dlg)
+                                                                                                      EditNewRow(Of dlgCatInfo)(dlg, Sub(dlgCat)
+                                                                                                                                         dlgCat.txtName.Text = "Noodles"
+                                                                                                                                         dlgCat.OK_Button.PerformClick()
+                                                                                                                                     End Sub)
+                                                                                                      dlg.OK_Button.PerformClick()
+                                                                                                  End Sub)
+        Dim dr As DataRow = Query("SELECT mncatActive, ktnid FROM TMnCat WHERE mncatName=N'Noodles'").Rows(0)
+        Assert.True(CBool(dr(0)))
+        Assert.Equal(1, CInt(dr(1)))
+    End Sub
+
+    <Fact>
+    Public Sub ItemPropertyIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnProp}, Sub(dlg)
+                                                                                                       EditNewRow(Of dlgMnPropAddNew)(dlg, Sub(dlgProp)
+                                                                                                                                               dlgProp.txtName.Text = "Less Ice"
+                                                                                                                                               dlgProp.txtPrice.Text = "0.50"
+                                                                                                                                               dlgProp.OK_Button.PerformClick()
+                                                                                                                                           End Sub)
+                                                                                                       dlg.OK_Button.PerformClick()
+                                                                                                   End Sub)
+        Dim dr As DataRow = Query("SELECT mnpropDespKtn, mnpropPrice FROM TMnProp WHERE mnpropName=N'Less Ice'").Rows(0)
+        Assert.Equal("Less Ice", dr(0))
+        Assert.Equal(0.5D, CDec(dr(1)))
+    End Sub
+
+    <Fact>
+    Public Sub PricePropertyIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnPrice}, Sub(dlg)
+                                                                                                        EditNewRow(Of dlgMnPriceEdit)(dlg, Sub(dlgPrice)
+                                                                                                                                               dlgPrice.txtName.Text = "Large"
+                                                                                                                                               dlgPrice.OK_Button.PerformClick()
+                                                                                                                                           End Sub)
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Dim dr As DataRow = Query("SELECT mnPriceDespKtn, ktnid FROM TMnPrice WHERE mnPriceName=N'Large'").Rows(0)
+        Assert.Equal("Large", dr(0))
+        Assert.Equal(1, CInt(dr(1)))
+    End Sub
+
+    <Fact>
+    Public Sub MenuItemIsAddedWithItsPrice()
+        Query("INSERT INTO TMnPrice(mnPriceid,ktnid,mnPriceName,mnPriceDespKtn,mnPriceDespRcp,mnPriceIndex,bchid) VALUES(@p0,1,N'Regular',N'Regular',N'Regular',1,0)", 50)
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
+            frm.Show()
+            WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                           dlg.txtName.Text = "Laksa"
+                                           WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                        dlgMap.lcdtList.Select("mnPriceid=50")(0)("Active") = True
+                                                                        dlgMap.OK_Button.PerformClick()
+                                                                    End Sub, Sub() dlg.btAddItmPrice.PerformClick())
+                                           EditCell(dlg.dgLVItmPrice, 0, "mapItmPricePrice", "8.50")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAdd.PerformClick())
+            Assert.Contains(frm.dgLV.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells("mnitmName").Value) = "Laksa")
+        End Using
+        Dim dr As DataRow = Query("SELECT i.mnitmRcpName, i.ktnid, p.mapItmPricePrice, p.mapItmPriceDefault FROM TMnItem i JOIN TMapItmPrice p ON p.mnitmid=i.mnitmid WHERE i.mnitmName=N'Laksa' AND p.mnPriceid=@p0", 50).Rows(0)
+        Assert.Equal("Laksa", dr(0))
+        Assert.Equal(1, CInt(dr(1)))
+        Assert.Equal(8.5D, CDec(dr(2)))
+        Assert.True(CBool(dr(3)))
+    End Sub
+
+    ''' <summary>Two menu items, Satay then Rojak, with a price each; returns their ids.</summary>
+    Private Shared Function TwoItems(ByVal nFirstId As Integer) As Integer()
+        For Each nId As Integer In {nFirstId, nFirstId + 1}
+            Query("INSERT INTO TMnItem(mnitmid,ktnid,mnitmName,mnitmRcpName,mnitmKtnName,mnitmActive,mnitmHide,mnitmSortOrder,mnitmSortKtn,mnitmSortRcp,bchid) VALUES(@p0,1,@p1,@p1,@p1,1,0,@p0,@p0,@p0,0) " &
+                  "INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceType,ktnid,bchid) VALUES(@p0,@p2,5,1,0,1,0)", nId, If(nId = nFirstId, "Satay", "Rojak"), nFirstId)
+        Next
+        Return {nFirstId, nFirstId + 1}
+    End Function
+
+    <Fact>
+    Public Sub ItemPriceIsAdjusted()
+        Dim nIds() As Integer = TwoItems(200)
+        Using frm As New frmMnItmPriceAdj With {._nViewType = frmMnItmPriceAdj.enumViewType.ItemPrice}
+            frm.Show()
+            CType(frm.gcList.DataSource, DataTable).Select("mnitmid=" & nIds(1))(0)("mapItmNewPrice") = 7.2D
+            Assert.Equal(1, AnswerMessageBoxes(Sub() frm.OK_Button.PerformClick()))
+        End Using
+        Assert.Equal({5D, 7.2D}, Query("SELECT mapItmPricePrice FROM TMapItmPrice WHERE mnitmid IN (@p0,@p1) ORDER BY mnitmid", nIds(0), nIds(1)).AsEnumerable().Select(Function(r) CDec(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub OrderListSortingIsSavedOnClose()
+        Dim nIds() As Integer = TwoItems(300)
+        Dim frm As New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortOrder}
+        frm.Show()
+        Dim nRow As Integer = frm.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("mnitmid").Value) = nIds(1)).Index
+        frm.dgLV.ClearSelection()
+        frm.dgLV.Rows(nRow).Selected = True
+        frm.btUp.PerformClick()
+        Assert.Equal(1, AnswerMessages(Sub() frm.Close(), DialogResult.Yes))
+        Dim nOrder() As Integer = Query("SELECT mnitmSortOrder FROM TMnItem WHERE mnitmid IN (@p0,@p1) ORDER BY mnitmid", nIds(0), nIds(1)).AsEnumerable().Select(Function(r) CInt(r(0))).ToArray()
+        Assert.True(nOrder(1) < nOrder(0))
+    End Sub
+
+    <Fact>
+    Public Sub PriceGroupIsAdded()
+        ShowAndAnswer(New dlgMnPriceGroup, Sub(dlg)
+                                               WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
+                                                                             dlgInfo.txtName.Text = "Member Price"
+                                                                             dlgInfo.OK_Button.PerformClick()
+                                                                         End Sub, Sub() dlg.btAdd.PerformClick())
+                                               Assert.Equal(1, dlg.gvList.DataRowCount)
+                                           End Sub)
+        Assert.Equal("Member Price", Query("SELECT mnpricegrpName FROM TMnPriceGrp WHERE bchid=0").Rows(0)(0))
+    End Sub
+
+End Class

@@ -1,0 +1,198 @@
+Imports Xunit
+
+' The frmMain menu items joined for issue 9: each clicked on the main window, as the admin uses it,
+' and its form driven through its own buttons.
+Public Class MenuJobTests
+
+    Private Const DBName As String = "mPosBackMenuJobTest"
+    Private Shared _bMade As Boolean
+
+    Public Sub New()
+        UseDatabase(DBName)
+        If _bMade Then Return
+        AddStoItem(1, "TEA", "Tea", 3D, 1D)
+        For Each lay In {Tuple.Create("Commission by staff", clsXmlSto.enumXmlStoType.TypeRptCommission), Tuple.Create("Commission by item", clsXmlSto.enumXmlStoType.TypeRptCommission),
+                         Tuple.Create("Sales analysis", clsXmlSto.enumXmlStoType.TypeRptSalesItemReport), Tuple.Create("Deposit slip", clsXmlSto.enumXmlStoType.TypeRptDepositDetails),
+                         Tuple.Create("Deposit card", clsXmlSto.enumXmlStoType.TypeRptDepositDetails), Tuple.Create("Label 40x30", clsXmlSto.enumXmlStoType.TypeRptBarcode),
+                         Tuple.Create("Label 60x40", clsXmlSto.enumXmlStoType.TypeRptBarcode), Tuple.Create("Stock list", clsXmlSto.enumXmlStoType.TypeRptStockItemsList)}
+            clsXmlSto.Save(lay.Item1, True, 0, 1, lay.Item2, "<XtraReport/>")
+        Next
+        _bMade = True
+    End Sub
+
+    ' Runs job on the main window as mdMain makes it after the login, then closes the window.
+    Private Shared Sub OnMain(ByVal job As Action(Of frmMain))
+        Dim main As New frmMain
+        mdMain.fMain = main
+        main.Show()
+        Try
+            job(main)
+        Finally
+            AnswerMessageBoxes(Sub() main.Close())
+        End Try
+    End Sub
+
+    ' Clicks the menu item; returns the window it opened in the main window, with its caption checked.
+    Private Shared Function Opened(Of T As Form)(ByVal main As frmMain, ByVal item As ToolStripMenuItem) As T
+        item.PerformClick()
+        Dim frm As T = Assert.IsType(Of T)(Assert.Single(main.MdiChildren))
+        Assert.Equal(item.Text, frm.Text)
+        Return frm
+    End Function
+
+    ' Stock control is offered to the retail shop types only (clsPkgCtrl.GetPkgVal); runs job as one.
+    Private Shared Sub AsRetailShop(ByVal job As Action)
+        Dim nOld As enumStartUpType = mdConst.gStartUpType
+        mdConst.gStartUpType = enumStartUpType.POS_RetailBarcode
+        Try
+            job()
+        Finally
+            mdConst.gStartUpType = nOld
+        End Try
+    End Sub
+
+    ' Searches, then clicks Print; returns the stored layouts the report offers to print through.
+    Private Shared Function LayoutsOffered(ByVal btSch As Button, ByVal btPrint As Button) As String()
+        Dim names As String() = {}
+        WhenShown(Of dlgRptSelect)(Sub(d) names = d._dsXmlSto.TXmlSto.Select(Function(r) r.xmlstoName).OrderBy(Function(s) s).ToArray(),
+                                   Sub()
+                                       If btSch IsNot Nothing Then btSch.PerformClick()
+                                       btPrint.PerformClick()
+                                   End Sub)
+        Return names
+    End Function
+
+    <Fact>
+    Public Sub CommissionReportPrintsThroughTheCommissionLayouts()
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmSalesItemReport)(main, main.CommissionReportToolStripMenuItem)
+                   Assert.Equal({"Commission by item", "Commission by staff"}, LayoutsOffered(Nothing, frm.btReportPrint))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DepositDetailsPrintThroughTheDetailLayouts()
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmAxisDpstList)(main, main.AxisDepositDetailsToolStripMenuItem)
+                   Assert.Equal({"Deposit card", "Deposit slip"}, LayoutsOffered(frm.btSch, frm.btReportPrint))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintBarcodePrintsTheStockItemsThroughTheLabelLayouts()
+        AsRetailShop(Sub() OnMain(Sub(main)
+                                      Dim frm = Opened(Of frmStockItemsReport)(main, main.MnMainStockControlPrintBarcode)
+                                      Assert.Equal({"Label 40x30", "Label 60x40"}, LayoutsOffered(frm.btSch, frm.btReportPrint))
+                                  End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub StockCardsSummaryOpensTheStockCards()
+        AsRetailShop(Sub() OnMain(Sub(main) Opened(Of frmStockTransList)(main, main.StockCardsSummarryTransactionToolStripMenuItem)))
+    End Sub
+
+    <Fact>
+    Public Sub OrderTransactionListsTheDaysReceipts()
+        AddSale(1, 1, Now, 1, 1, 2D, 3D, 1D, "SR", 0D, 0D, 1)
+        Dim rcps As New List(Of String)
+        OnMain(Sub(main) WhenShown(Of dlgOrder_RptTransList)(Sub(d) rcps.AddRange(d.lcdtList.AsEnumerable().Select(Function(r) CStr(r("trnhdrRcpStr")))),
+                                                            Sub() main.MnMainOrderTransaction.PerformClick()))
+        Assert.Equal({"R00001"}, rcps)
+    End Sub
+
+    <Fact>
+    Public Sub MemberAdjustmentAddsADepositToTheMembersAccount()
+        OnMain(Sub(main) WhenShown(Of dlgCstPym)(Sub(d)
+                                                     d.txtCstId.Text = "2"
+                                                     d.cbPymType.SelectedItem = "Deposit"
+                                                     d.txtAmt.Text = "50"
+                                                     d.OK_Button.PerformClick()
+                                                 End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick()))
+        Assert.Equal(50D, CDec(ExecSQL(" SELECT SUM(cstpymDeposit) FROM TCstPym WHERE cstid=2 AND cstpymType=@p0 ", CInt(mdConst.enumCstPymType.Deposit))))
+    End Sub
+
+    <Fact>
+    Public Sub KitchenCategorySortingKeepsTheOrderForTheKitchenDisplay()
+        ExecSQL(" INSERT INTO TMnKtnDtlCat(mnktndtlcatid,mnktndtlcatName,mnktndtlcatIndex) VALUES(1,N'Grill',1),(2,N'Drinks',2) ")
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmSortOrder)(main, main.MnMainKtnCatSorting)
+                   frm.dgLV.CurrentCell = frm.dgLV.Rows(1).Cells("mnktndtlcatName")
+                   frm.btUp.PerformClick()
+                   ' Closing asks whether to save the new order; Yes saves it.
+                   Using tmrYes As New Timer With {.Interval = 200}
+                       AddHandler tmrYes.Tick, Sub()
+                                                   For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible).ToArray()
+                                                       f.DialogResult = DialogResult.Yes
+                                                   Next
+                                               End Sub
+                       tmrYes.Start()
+                       frm.Close()
+                   End Using
+               End Sub)
+        Assert.Equal(1, CInt(ExecSQL(" SELECT mnktndtlcatIndex FROM TMnKtnDtlCat WHERE mnktndtlcatName=N'Drinks' ")))
+        Assert.Equal(2, CInt(ExecSQL(" SELECT mnktndtlcatIndex FROM TMnKtnDtlCat WHERE mnktndtlcatName=N'Grill' ")))
+    End Sub
+
+    <Fact>
+    Public Sub GSTCodeListingAddsACode()
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmGSTAccList)(main, main.GSTCodeListingToolStripMenuItem)
+                   WhenShown(Of dlgGSTAccInfo)(Sub(d)
+                                                   d.txtCode.Text = "SR"
+                                                   d.txtPercentage.Text = "6"
+                                                   d.btOK.PerformClick()
+                                               End Sub, Sub() frm.btAdd.PerformClick())
+                   Dim r As DataRow = Assert.Single(CType(frm.dgLV.DataSource, DataTable).Rows.Cast(Of DataRow))
+                   Assert.Equal("SR", r("gstaccCode"))
+                   Assert.Equal(6.0, CDbl(r("gstaccPercent")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RepaymentListingAddsARepaymentWithItsBalance()
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmCustRepaymentList)(main, main.RepaymentListingToolStripMenuItem)
+                   WhenShown(Of dlgCustRepayment)(Sub(d)
+                                                      d.txtCustomer.Text = "Alice"
+                                                      d.txtRcpNo.Text = "R00009"
+                                                      d.txTtlAmt.Text = "100"
+                                                      d.txtRepayAmt.Text = "40"
+                                                      d.btOK.PerformClick()
+                                                  End Sub, Sub() frm.btAdd.PerformClick())
+                   Dim r As DataRow = Assert.Single(CType(frm.dgLV.DataSource, DataTable).Rows.Cast(Of DataRow))
+                   Assert.Equal("R00009", r("repymRcpStr"))
+                   Assert.Equal(60D, CDec(r("repymBalAmt")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DOTransferListingReceivesTheDeliveryOrder()
+        ' A delivery order the head office (9999) issued to this branch (0), as the sync brings it.
+        ExecSQL(" INSERT INTO TDOTrnHdr(dotrnhdrRefDocNo,dotrnhdrRefNo,dotrnhdrDocDate,dotrnhdrDateCreated,dotrnhdrBchid,bchid,dotrnhdrType,dotrnhdrAmt,dotrnhdrIsAccept,dotrnhdrMemo,dotrnhdrRounding) " &
+                " VALUES(N'DO0001',N'',GETDATE(),GETDATE(),9999,0,1,10,0,N'',0) ")
+        ExecSQL(" INSERT INTO TDOTrnDtl(dotrndtlid,dotrnhdrRefDocNo,dotrndtlIndex,stoitmid,dotrndtlItemName,dotrndtlQty,dotrndtlUnitAmt,dotrndtlLineAmt,dotrndtlOrgLineAmt,dotrndtlUomRate,dotrndtlUnitName,dotrndtlType,bchid) " &
+                " VALUES(1,N'DO0001',1,1,N'Tea',10,1,10,10,1,N'',1,0) ")
+        OnMain(Sub(main)
+                   Dim frm = Opened(Of frmDOTrnList)(main, main.DOTransferListingToolStripMenuItem)
+                   Assert.Equal("DO0001", Assert.Single(CType(frm.dgLV.DataSource, DataTable).Rows.Cast(Of DataRow))("dotrnhdrRefDocNo"))
+                   frm.dgLV.CurrentCell = frm.dgLV.Rows(0).Cells("dotrnhdrRefDocNo")
+                   WhenShown(Of dlgGdRcvInfo)(Sub(d) d.OK_Button.PerformClick(), Sub() frm.btView.PerformClick())
+               End Sub)
+        Assert.True(CBool(ExecSQL(" SELECT dotrnhdrIsAccept FROM TDOTrnHdr WHERE dotrnhdrRefDocNo=N'DO0001' ")))
+        Assert.Equal(10.0, CDbl(ExecSQL(" SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=1 ")))
+    End Sub
+
+    <Fact>
+    Public Sub ReportMaintenanceDeletesAStoredLayoutOfAnyReport()
+        Dim nCount As Integer = CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto "))
+        OnMain(Sub(main) WhenShown(Of dlgRptSelect)(Sub(d)
+                                                        Assert.Equal(nCount, d.gvList.DataRowCount)
+                                                        d.gvList.FocusedRowHandle = d._dsXmlSto.TXmlSto.Rows.IndexOf(d._dsXmlSto.TXmlSto.First(Function(r) r.xmlstoName = "Stock list"))
+                                                        d.btDel.PerformClick()
+                                                        d.OK_Button.PerformClick()
+                                                    End Sub, Sub() main.ReportMaintainanceToolStripMenuItem.PerformClick()))
+        Assert.Equal(nCount - 1, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto ")))
+        Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto WHERE xmlstoName=N'Stock list' ")))
+    End Sub
+
+End Class

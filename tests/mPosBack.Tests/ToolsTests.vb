@@ -1,0 +1,95 @@
+Imports System.IO
+Imports Xunit
+Imports mPosBack
+
+' The Tools menu: the scheduled backup, Manage DB, reindex, the language, and the time-attendance
+' records kept from the back office.
+Public Class ToolsTests
+
+    Private Const DBName As String = "mPosBackToolsTest"
+    Private Shared _bMade As Boolean
+
+    Public Sub New()
+        If Not _bMade Then UseNewDatabase(DBName)
+        _bMade = True
+        mdConst.gszDBName = DBName
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleBackupRegistersTheDailyTask()
+        Dim dlg As New dlgScheduleBackup
+        AddHandler dlg.Shown, Sub()
+                                  dlg.ckUseSchBackup.Checked = True
+                                  dlg.tpSchdBackup.EditValue = Today.AddHours(23.5)
+                                  dlg.OK_Button.PerformClick()
+                              End Sub
+        Assert.Empty(MessagesOf(Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog())))
+        Assert.Equal(Today.AddHours(23.5), CDate(ExecSQL(" SELECT comString FROM TCommon WHERE comid=194 ")))
+        Dim xTask As XElement = XElement.Load(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TaskScheduler", "Schedule Backup For mPos System.xml"))
+        Assert.EndsWith("T23:30:00", xTask...<StartBoundary>.Value)
+        Assert.Equal("-schedulebackup", xTask...<Arguments>.Value)
+    End Sub
+
+    <Fact>
+    Public Sub ManageDBDeletesTheTransactions()
+        AddStoItem(1, "TEA", "Tea", 3D, 1D)
+        AddSale(1, 1, Now, 1, 1, 1D, 3D, 1D, "SR", 0D, 0D, 1)
+        Dim dlg As New dlgDBManage
+        AddHandler dlg.Shown, Sub()
+                                  dlg.btDelTrans.PerformClick()
+                                  dlg.Cancel_Button.PerformClick()
+                              End Sub
+        Assert.Equal({"Are you sure to delete all tansaction?", "Delete Successful."}, MessagesOf(Sub() dlg.ShowDialog()))
+        Assert.Equal(0, ExecSQL(" SELECT COUNT(*) FROM TTrnHdr "))
+        Assert.Equal(0, ExecSQL(" SELECT COUNT(*) FROM TTrnPym "))
+        Assert.Equal(1, ExecSQL(" SELECT COUNT(*) FROM TStoItmAcc WHERE stoitmid=1 "))
+    End Sub
+
+    <Fact>
+    Public Sub ReindexRunsAfterTheQuestion()
+        Assert.Equal({mdTools.mdGetLangString("Global", "AreYouSureToReindexDatabase", ""), mdTools.mdGetLangString("Global", "ReindexCompleted", "")},
+                     MessagesOf(Sub() clsCommon.ReindexDatabase()))
+    End Sub
+
+    <Fact>
+    Public Sub LanguageMenuSwitchesTheCulture()
+        Dim frm As New frmMain
+        Try
+            frm.MnMainLanguageChinese.PerformClick()
+            Assert.Equal("zh-CHS", mdRegistry.mdRegGetString("Language", ""))
+            Assert.Equal("zh-CHS", Threading.Thread.CurrentThread.CurrentCulture.Name)
+        Finally
+            frm.MnMainLanguageEnglish.PerformClick()
+        End Try
+        Assert.Equal("en-US", Threading.Thread.CurrentThread.CurrentUICulture.Name)
+    End Sub
+
+    <Fact>
+    Public Sub TimeAttendanceShowsThePunchesAddedForTheDay()
+        ExecSQL(" IF NOT EXISTS(SELECT * FROM TUser WHERE usrid=2) INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrActive,usrLevel,bchid) VALUES(2,N'bob',N'Bob Lee',N'',1,0,0) ")
+        ExecSQL(" DELETE FROM TTmAttLog ")
+        Dim frm As New frmTimeAttList
+        ' Two punches through Add: in at 09:00, out at 18:00.
+        Dim punch = Sub(dlg As dlgTmAttInfo)
+                        dlg.sluUser.EditValue = 2
+                        dlg.ckClockIn.Checked = True
+                        dlg.timeTime.EditValue = Today.AddHours(9)
+                        dlg.OK_Button.PerformClick()
+                        dlg.ckClockIn.Checked = False
+                        dlg.timeTime.EditValue = Today.AddHours(18)
+                        dlg.OK_Button.PerformClick()
+                        dlg.Cancel_Button.PerformClick()
+                    End Sub
+        Dim lstMsg As List(Of String) = MessagesOf(Sub()
+                                                       frm.Show()
+                                                       frm.btAdd.PerformClick()
+                                                       frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(g) CStr(g.Cells("UserName").Value) = "bob").Selected = True
+                                                   End Sub, Sub(f) punch(f))
+        Dim r As DataRow = frm._dtDtlList.Select("Day=" & Today.Day)(0)
+        frm.Close()
+        Assert.Equal(2, lstMsg.Count)
+        Assert.Equal("09:00 AM **", r("TimeInStr"))
+        Assert.Equal("06:00 PM **", r("TimeOutStr"))
+    End Sub
+
+End Class
