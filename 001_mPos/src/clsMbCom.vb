@@ -11,7 +11,7 @@ Public Class clsMbCom
     Public Shared Function GetCommonAppDataPath() As String
         Dim nPos As Integer
         Dim s As String = Application.CommonAppDataPath
-        nPos = s.LastIndexOf("\")
+        nPos = s.LastIndexOf(IO.Path.DirectorySeparatorChar)
         s = s.Substring(0, nPos) + "\" + "1.0.0.0"
         If Not Directory.Exists(s) Then
             Directory.CreateDirectory(s)

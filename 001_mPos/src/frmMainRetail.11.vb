@@ -270,16 +270,16 @@ Partial Public Class frmMainRetail
         If dgOrder.Rows(intSelectIndex).Cells("odrdtlid").Value = 0 Then  'odrdtlXXX 為 db's field
             If dr("odrdtlLineType") = enumTrnDtlLineType.LineCmbParent Then
                 Dim nGrpId As Integer = dgOrder.Rows(intSelectIndex).Cells("odrdtlCmbGp").Value
-                ' The loop runs backwards so RemoveAt does not shift rows still to be visited.
+                ' The loop runs backwards so a delete does not shift rows still to be visited.
                 ' Every row sharing the parent's odrdtlCmbGp goes, wherever it sits.
                 For i As Integer = dgOrder.RowCount - 1 To 0 Step -1
                     If nGrpId = dgOrder.Rows(i).Cells("odrdtlCmbGp").Value Then
-                        dgOrder.Rows.RemoveAt(i)
+                        CType(dgOrder.Rows(i).DataBoundItem, DataRowView).Row.Delete()
                     End If
                 Next
             Else
                 imgStoItem.Images.RemoveByKey(dgOrder.Rows(intSelectIndex).Cells("stoitmid").Value)
-                dgOrder.Rows.RemoveAt(intSelectIndex)
+                CType(dgOrder.Rows(intSelectIndex).DataBoundItem, DataRowView).Row.Delete()
             End If
             _dtOdrDtl.AcceptChanges()
             If dgOrder.Rows.Count > 0 Then

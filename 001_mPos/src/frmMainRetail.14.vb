@@ -123,8 +123,11 @@ Partial Public Class frmMainRetail
     Private Sub dgOrder_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgOrder.SelectionChanged
         If dgOrder.SelectedRows.Count = 0 Then Exit Sub
 
-        ' This assumes the grid is bound to a DataView. Images are keyed by stoitmid as text.
-        Dim row As DataRow = CType(dgOrder.SelectedRows(0).DataBoundItem, DataRowView).Row
+        ' The grid is bound to a DataView; a row being deleted has no item any more. Images are
+        ' keyed by stoitmid as text.
+        Dim drv As DataRowView = TryCast(dgOrder.SelectedRows(0).DataBoundItem, DataRowView)
+        If drv Is Nothing Then Exit Sub
+        Dim row As DataRow = drv.Row
         If imgStoItem.Images.ContainsKey(row("stoitmid").ToString) Then
             pbxImage.Image = imgStoItem.Images(row("stoitmid").ToString)
         Else

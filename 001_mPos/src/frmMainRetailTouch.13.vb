@@ -172,19 +172,19 @@ Partial Public Class frmMainRetailTouch
 
                 nCmbGp = CInt(dgOrder.Rows(nRowIndex).Cells("odrdtlCmbGp").Value)
 
-                ' Walks backwards so each RemoveAt does not shift rows that are still to be
+                ' Walks backwards so each delete does not shift rows that are still to be
                 ' checked. Every row in the same combo group is removed, wherever it sits in the
                 ' grid.
                 For n As Integer = dgOrder.RowCount - 1 To 0 Step -1
 
                     If nCmbGp = dgOrder.Rows(n).Cells("odrdtlCmbGp").Value Then
-                        dgOrder.Rows.RemoveAt(n)
+                        CType(dgOrder.Rows(n).DataBoundItem, DataRowView).Row.Delete()
                     End If
 
                 Next
 
             Else
-                dgOrder.Rows.RemoveAt(nRowIndex)
+                CType(dgOrder.Rows(nRowIndex).DataBoundItem, DataRowView).Row.Delete()
             End If
             ' Rows removed through the grid stay in _dtOdrDtl as Deleted until committed. btExit
             ' counts _dtOdrDtl.Rows, so without this an emptied bill would still block exit.

@@ -49,20 +49,70 @@ Public Class frmOrder_Login
     End Sub
 
     ''' <summary>
-    ''' The POS settings that the back office's Advanced Setting keeps in TCommon, into the globals
-    ''' the sale screens read, as mPosBack's frmMain loads its own: must open cash (41), salesperson
-    ''' entry (69), combine order items (70), repayment (99), auto-logout seconds (120) and combine
-    ''' items after payment (128).
+    ''' The POS settings that the back office's Advanced Setting keeps in TCommon and, for this
+    ''' branch, TSyncCommon, into the globals the sale screens read, as mPosBack's frmMain loads its
+    ''' own. The tax (clsCommon.GetSSTTax), rounding and negative-item settings have loaders of their
+    ''' own. A menu grid or font size of 0 means this machine's registry value, as Advanced Setting
+    ''' shows it.
     ''' </summary>
     Private Sub InitVal()
-        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT comid, comInt32 FROM TCommon WHERE comid IN (41,69,70,99,120,128) ").Tables(0)
-        Dim nVal = Function(nComid As Integer) CInt(mdUtil.mdVal(dt.Select("comid=" & nComid).Select(Function(r) r("comInt32")).FirstOrDefault()))
-        gbMustOpenCash = nVal(41) <> 0
-        gnMustEnterCaptain = nVal(69)
-        gbCombineOrderItem = nVal(70) <> 0
-        gbAllowRepayment = nVal(99) <> 0
-        gnAutoLogoutInterval = nVal(120)
-        gbCombineItemAfterCash = nVal(128) <> 0
+        Dim ds As DataSet = mdSqlComm.mdSQLFillParam(" SELECT * FROM TCommon; SELECT * FROM TSyncCommon WHERE bchid=@p0 ", gnBchid)
+        Dim oVal = Function(nTbl As Integer, nComid As Integer, szField As String) ds.Tables(nTbl).Select("comid=" & nComid).Select(Function(r) r(szField)).DefaultIfEmpty(DBNull.Value).First()
+        Dim nVal = Function(nComid As Integer) CInt(mdUtil.mdVal(oVal(0, nComid, "comInt32")))
+        Dim nSync = Function(nComid As Integer) CInt(mdUtil.mdVal(oVal(1, nComid, "comInt32")))
+        Dim nSize = Function(nComid As Integer, szReg As String, nDefault As Integer) If(nVal(nComid) <> 0, nVal(nComid), CInt(mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString(szReg, CStr(nDefault)))))
+
+        gbAutoSvcFee = nVal(enumCommon.AutoSvcFee) <> 0
+        gszTaxDisplayName = oVal(0, enumCommon.TaxFee, "comString").ToString
+        gdecSvcChgFee = CDec(mdUtil.mdVal(oVal(0, enumCommon.SvcChgFee, "comFloat")))
+        gszSvcChgDisplayName = oVal(0, enumCommon.SvcChgFee, "comString").ToString
+        If Not IsDBNull(oVal(0, enumCommon.TimeDayShift, "comDateTime")) Then gdtTimeDayShift = oVal(0, enumCommon.TimeDayShift, "comDateTime")
+        gbAllowChrPendingClose = nVal(enumTCommon.AllowChrPendingClose) <> 0
+        gbcatItmSwap = nVal(enumTCommon.SwapMenu) <> 0
+        gnMenuCatColNum = nSize(enumTCommon.MenuCatColNum, "CatGridDiv", 5)
+        gnMenuCatRowNum = nSize(enumTCommon.MenuCatRowNum, "CatRowCount", 2)
+        gnMenuMnColNum = nSize(enumTCommon.MenuMnColNum, "MnGridDiv", 5)
+        gnMenuMnRowHeight = nSize(enumTCommon.MenuRowHeight, "MnGridHeight", 60)
+        gnMenuFontSize = nSize(enumTCommon.MenuFontSize, "FontSizeMnItm", 12)
+        gnPropFontSize = nSize(enumTCommon.PropFontSize, "FontSizeProp", 12)
+        gbMustOpenCash = nVal(enumTCommon.MustOpenCash) <> 0
+        gbCashSendToKtn = nVal(enumTCommon.CashSendToKtn) <> 0
+        gbPrintTableReceipt = nVal(enumTCommon.PrintTableReceipt) <> 0
+        gbVoidAndDeleteOrder = nVal(enumTCommon.VoidAndDeleteOrder) <> 0
+        gbMustEnterPax = nVal(enumTCommon.MustEnterPax) <> 0
+        gbPropDlgDefaultOpen = nVal(enumTCommon.PropDlgDefaultOpen) <> 0
+        gnMustEnterCaptain = nVal(enumTCommon.MustEnterCaptain)
+        gbCombineOrderItem = nVal(enumTCommon.CombineOrderItem) <> 0
+        ' The weighing-scale barcode layout: a one-row ScaleTbl in XML, none when empty.
+        Dim szScale As String = oVal(0, enumTCommon.ScaleWeight, "comString").ToString
+        gdtScaleWeight = If(szScale = "", Nothing, New dsCom.ScaleTblDataTable)
+        If szScale <> "" Then clsUtil.SetDataTableXML(gdtScaleWeight, szScale)
+        gbAllowRepayment = nVal(enumTCommon.AllowRepayment) <> 0
+        gReceiptPaperType = nVal(enumTCommon.ReceiptPaperType)
+        gCalCostType = nVal(enumTCommon.CalculateCostType)
+        gszCurrencySymbol = If(IsDBNull(oVal(0, enumTCommon.CurrencySymbol, "comString")), "RM", oVal(0, enumTCommon.CurrencySymbol, "comString"))
+        gszCurrencyFormat = gszCurrencySymbol & "#,##0.00;-" & gszCurrencySymbol & "#,##0.00"
+        gnAutoLogoutInterval = nVal(enumTCommon.AutoLogoutInterval)
+        gbShowDuplicateCopyOnRcp = nVal(enumTCommon.ShowDuplicateCopyOnReceipt) <> 0
+        gnReportMaxRoll = nVal(enumTCommon.ReportMaxRoll)
+        gbCombineItemAfterCash = nVal(enumTCommon.CombineItemAfterCash) <> 0
+        gbRcpItemHideIfLineAmountZero = nVal(enumTCommon.RcpItemHideIfLineAmountZero) <> 0
+        gnOrderListNameType = nVal(enumTCommon.OrderListNameType)
+        gbOpenDrawerNeedPermission = nVal(enumTCommon.OpenDrawerNeedPermission) <> 0
+        gnQueueNoType = nVal(enumTCommon.QueueNoType)
+        gbAllowScanBarcodeOnNoTableWithProp = nVal(enumTCommon.AllowScanBarcodeOnNoTableWithProp) <> 0
+        gbMustEnterTblRefNo = nVal(enumTCommon.MustEnterTableRefNo) <> 0
+        gbQtyDlgDefaultOpen = nVal(enumTCommon.QtyDlgDefaultOpen) <> 0
+        gnAskPrintReceipt = nVal(enumTCommon.AskPrintReceipt)
+        gnDepositTopUpPaymentVerify = nVal(enumTCommon.DepositTopUpPaymentVerify)
+        gnRetailImageExpandSize = nVal(enumTCommon.RetailImageSize)
+
+        gbTimeAttPromptInputBox = nSync(enumTSyncCommon.TimeAttPromptInputBox) <> 0
+        gbCustPointRedeemGivenPoint = nSync(enumTSyncCommon.RedeemGivenPoint) <> 0
+        gnCustPointType = nSync(enumTSyncCommon.CustomerPointType)
+        gszCustPointEarnWording = oVal(1, enumTSyncCommon.CustomerPointEarnWording, "comString").ToString
+        gszCustPointRedeemWording = oVal(1, enumTSyncCommon.CustomerPointRedeemWording, "comString").ToString
+        gszCustPointBalanceWording = oVal(1, enumTSyncCommon.CustomerPointBalanceWording, "comString").ToString
     End Sub
 
     Private Sub frmOrder_Login_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

@@ -58,16 +58,16 @@ Partial Public Class frmOrder_Main_1
                 Dim nOdrDtlCmbGp As Integer
 
                 nOdrDtlCmbGp = dgOrder.Rows(nSelIndex).Cells("odrdtlCmbGp").Value
-                ' Walk backwards because RemoveAt shifts the later rows up. Walking forwards would
+                ' Walk backwards because a delete shifts the later rows up. Walking forwards would
                 ' skip the row after each removal. Every row in the grid with the same combo group
                 ' goes, not just the rows next to the parent.
                 For icou As Integer = (dgOrder.RowCount - 1) To 0 Step -1
                     If nOdrDtlCmbGp = dgOrder.Rows(icou).Cells("odrdtlCmbGp").Value Then
-                        dgOrder.Rows.RemoveAt(icou)
+                        CType(dgOrder.Rows(icou).DataBoundItem, DataRowView).Row.Delete()
                     End If
                 Next
             Else
-                dgOrder.Rows.RemoveAt(nSelIndex)
+                CType(dgOrder.Rows(nSelIndex).DataBoundItem, DataRowView).Row.Delete()
             End If
 
 

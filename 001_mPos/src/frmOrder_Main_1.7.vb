@@ -617,7 +617,7 @@ Partial Public Class frmOrder_Main_1
                     If decRefQty <> 0 Then
                         ' The quantity is rounded to at most four decimals before it is stored.
                         drow("odrdtlQty") = decRefQty.ToString("##0.####")
-                        drow("odrdtlPrice") = drow("odrdtlPrice") / decRefQty
+                        If decRefPrice <> 0 Then drow("odrdtlPrice") = drow("odrdtlPrice") / decRefQty
                     Else
                         drow("odrdtlQty") = mdVal(dig.txtQty.Text)
                     End If

@@ -276,10 +276,9 @@ Partial Public Class dlgGdRcvInfo
         Dim bindsource As DataView
         Dim colList As System.Windows.Forms.DataGridViewComboBoxColumn
 
-        ' The grid is bound before any columns exist. AutoGenerateColumns is still at its default
-        ' of true, so each Columns.Add below creates a matching grid column.
+        ' The grid is bound once the columns exist (Mono's grid makes columns only for those there
+        ' when it is bound); AutoGenerateColumns is still at its default of true then.
         bindsource = New DataView(lcdtList)
-        dgLV.DataSource = bindsource
 
         lcdtList.Columns.Add("gdRcvdtlid", Type.GetType("System.Int32"))
         lcdtList.Columns.Add("gdRcvhdrid", Type.GetType("System.Int32"))
@@ -301,6 +300,7 @@ Partial Public Class dlgGdRcvInfo
         lcdtList.Columns.Add("gdRcvdtlGSTAmt", Type.GetType("System.Decimal"))
         lcdtList.Columns.Add("gdRcvdtlLineAmt", Type.GetType("System.Decimal"))
 
+        dgLV.DataSource = bindsource
         ' This is turned off only after the data columns exist. The generated columns stay, and
         ' the combo column below must be added by hand.
         dgLV.AutoGenerateColumns = False

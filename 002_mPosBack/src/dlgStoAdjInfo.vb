@@ -218,7 +218,6 @@ Public Class dlgStoAdjInfo
     ''' </summary>
     Private Sub InitListItem()
         Dim dv As New DataView(_dtList)
-        dgLV.DataSource = dv
 
         _dtList.Columns.Add("stoadtdtlid", System.Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", System.Type.GetType("System.Int32"))
@@ -236,6 +235,8 @@ Public Class dlgStoAdjInfo
         _dtList.Columns.Add("stoadtdtlMemo", System.Type.GetType("System.String"))
         _dtList.Columns.Add("ktnid", System.Type.GetType("System.Int32"))
 
+        ' Bound once the columns stand: Mono's grid makes no columns for those added after.
+        dgLV.DataSource = dv
         dgLV.AutoGenerateColumns = False
 
         dgLV.Columns("stoadtdtlid").Visible = False

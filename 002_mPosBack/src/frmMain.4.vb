@@ -1366,7 +1366,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub MnMainKtnCatSorting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainKtnCatSorting.Click
-        DoShowMdi("Sorting - Kitchen Category", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnKtnDtlCat})
+        DoShowMdi("Kitchen Category Sorting", Function() New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnKtnDtlCat})
     End Sub
 
     Private Sub MnMainStockControlPrintBarcode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPrintBarcode.Click

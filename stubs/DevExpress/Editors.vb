@@ -35,7 +35,7 @@ Namespace DevExpress.XtraEditors
         End Function
     End Module
 
-    ''' <summary>A text box; EditValue is the value last set while the text still shows it, else the text.</summary>
+    ''' <summary>A text box; EditValue is the value last set while the text still shows it, else the text (Nothing while nothing was set or typed).</summary>
     Public Class TextEdit
         Inherits TextBox
         Public Event EditValueChanged As EventHandler
@@ -74,6 +74,8 @@ Namespace DevExpress.XtraEditors
         Public Property EditValue As Object
             Get
                 If _ValueText IsNot Nothing AndAlso Text = _ValueText Then Return _Value
+                ' The editor starts empty, with no value, until one is set or typed.
+                If _ValueText Is Nothing AndAlso Text = "" Then Return Nothing
                 Return Text
             End Get
             Set(value As Object)

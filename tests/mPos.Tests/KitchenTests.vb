@@ -54,4 +54,25 @@ Public Class KitchenTests
         Assert.Equal(1, CInt(DBValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", nOdrHdrid)))
     End Sub
 
+    <Fact>
+    Public Sub PaidOrderIsFinishedWithItsReceipt()
+        Dim f As frmOrder_Main_1 = OrderScreen()
+        Dim szOrderNo As String = f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString
+        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
+                            Answer(Sub(d As dlgOrder_CashRecv)
+                                       d.txtPaymentAmt.Text = "20"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()),
+                            Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d)))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam( _
+            " SELECT h.odrhdrFinish, t.trnhdrRoundAmt, t.trnhdrPymRecvAmt FROM TOdrHdr h JOIN TTrnDtl d ON d.odrhdrid=h.odrhdrid JOIN TTrnHdr t ON t.trnhdrid=d.trnhdrid " & _
+            " WHERE h.odrhdrOrderNo=@p0 ", szOrderNo).Tables(0)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.True(CBool(dt.Rows(0)("odrhdrFinish")))
+        Assert.Equal(13D, CDec(dt.Rows(0)("trnhdrRoundAmt")))
+        Assert.Equal(20D, CDec(dt.Rows(0)("trnhdrPymRecvAmt")))
+    End Sub
+
 End Class

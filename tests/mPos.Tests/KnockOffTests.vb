@@ -8,7 +8,7 @@ Public Class KnockOffTests
     <Fact>
     Public Sub PaymentIsSpreadOverTheOpenInvoicesOldestFirst()
         UseNewDatabase("KnockOffTests")
-        Sql("INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(2,N'Bob',N'Bob',1,0)")
+        Sql("INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(2,N'Bob',N'Bob',1,0,0)")
         Dim szHdr As String = "INSERT INTO TTrnHdr(trnhdrid,trnhdrType,cstid,trnhdrRoundAmt,trnhdrRcpStr,trnhdrCreateDate,bchid) VALUES(@p0,4,2,@p1,@p2,@p3,0)"
         Sql(szHdr, 1, 100D, "INV1", Now.AddDays(-2))
         Sql(szHdr, 2, 50D, "INV2", Now.AddDays(-1))
@@ -26,9 +26,12 @@ Public Class KnockOffTests
                       ElseIf TypeOf f Is dlgCstListSel Then
                           Return Sub()
                                      Dim dlgCst As dlgCstListSel = f
+                                     dlgCst.dgLV.ClearSelection()
                                      dlgCst.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cstid").Value) = 2).Selected = True
                                      dlgCst.OK_Button.PerformClick()
                                  End Sub
+                      ElseIf f.Text = "Preview" Then
+                          Return Sub() f.Close() ' the knock-off invoice's print preview
                       End If
                       Return Nothing
                   End Function,

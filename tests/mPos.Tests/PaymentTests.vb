@@ -34,12 +34,73 @@ Public Class PaymentTests
         Assert.Equal("5.80", szChange)
         Assert.Equal(0, f._dtOdrDtl.Rows.Count)
         Dim dt As DataTable = mdSqlComm.mdSQLFillParam( _
-            " SELECT h.trnhdrPymType, h.trnhdrRoundAmt, h.trnhdrPymRecvAmt, d.stoitmid, d.trndtlQty FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid WHERE h.trnhdrType=@p0 ", _
-            CInt(enumTrnHdrLineType.HdrLineSales)).Tables(0)
+            " SELECT h.trnhdrPymType, h.trnhdrRoundAmt, h.trnhdrPymRecvAmt, d.stoitmid, d.trndtlQty FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid " & _
+            " WHERE h.trnhdrid=(SELECT MAX(trnhdrid) FROM TTrnHdr) ").Tables(0)
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(CInt(enumPymType.Cash), CInt(dt.Rows(0)("trnhdrPymType")))
         Assert.Equal(4.2D, CDec(dt.Rows(0)("trnhdrRoundAmt")))
         Assert.Equal(10D, CDec(dt.Rows(0)("trnhdrPymRecvAmt")))
+    End Sub
+
+    ' Picks a payment type's button on the payment dialog, as the cashier taps it.
+    Private Shared Sub PickType(ByVal d As dlgOrder_CashRecv, ByVal szName As String)
+        d.pnlPymType.Controls.Cast(Of CButtonLib.CButton).First(Function(bt) bt.Text = szName).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SplitPaymentIsSavedAsMixWithEachTender()
+        Dim f As frmMainRetail = RetailScreen()
+        f.txtBarcode.Text = "3+9555002"
+        f.btFormReturn.PerformClick()
+        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
+                            Answer(Sub(d As dlgOrder_CashRecv)
+                                       PickType(d, "Credit Card")
+                                       d.txtPaymentAmt.Text = "10"
+                                       d.btSplit.PerformClick()
+                                       PickType(d, "Cash")
+                                       d.txtPaymentAmt.Text = "5"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymCardNum)
+                                       d.txtNum.Text = "4111"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim nTrnHdrid As Integer = CInt(DBValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
+        Assert.Equal(CInt(enumPymType.Mix), CInt(DBValue(" SELECT trnhdrPymType FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT trnpymType, trnpymAmt, trnpymNo FROM TTrnPym WHERE trnhdrid=@p0 ORDER BY trnpymAmt DESC ", nTrnHdrid).Tables(0)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(2, CInt(dt.Rows(0)("trnpymType")))
+        Assert.Equal(10D, CDec(dt.Rows(0)("trnpymAmt")))
+        Assert.Equal("4111", dt.Rows(0)("trnpymNo").ToString)
+        Assert.Equal(CInt(enumPymType.Cash), CInt(dt.Rows(1)("trnpymType")))
+        Assert.Equal(2.6D, CDec(dt.Rows(1)("trnpymAmt")))
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceNeedsACustomerAndIsSavedUnpaid()
+        Dim f As frmMainRetail = RetailScreen()
+        f.txtBarcode.Text = "9555002"
+        f.btFormReturn.PerformClick()
+        Dim nTrnHdr As Integer = CInt(DBValue(" SELECT COUNT(*) FROM TTrnHdr "))
+        Dim lstMsg = RunJob(Sub() f.btInvoice.PerformClick(), Answer(Sub(d As dlgCstListSel) d.Cancel_Button.PerformClick()))
+        Assert.Equal({mdTools.mdGetLangString("Global", "PleaseInputCustomer", "")}, lstMsg)
+        Assert.Equal(nTrnHdr, CInt(DBValue(" SELECT COUNT(*) FROM TTrnHdr ")))
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+
+        ' The new database's one customer, CASH.
+        lstMsg = RunJob(Sub() f.btInvoice.PerformClick(),
+                        Answer(Sub(d As dlgCstListSel)
+                                   d.dgLV.Rows(0).Selected = True
+                                   d.OK_Button.PerformClick()
+                               End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT trnhdrType, cstid, trnhdrRoundAmt, trnhdrPymRecvAmt FROM TTrnHdr WHERE trnhdrid=(SELECT MAX(trnhdrid) FROM TTrnHdr) ").Tables(0)
+        Assert.Equal(CInt(enumTrnHdrLineType.HdrLineInvoice), CInt(dt.Rows(0)("trnhdrType")))
+        Assert.Equal(1, CInt(dt.Rows(0)("cstid")))
+        Assert.Equal(4.2D, CDec(dt.Rows(0)("trnhdrRoundAmt")))
+        Assert.Equal(0D, CDec(dt.Rows(0)("trnhdrPymRecvAmt")))
     End Sub
 
 End Class

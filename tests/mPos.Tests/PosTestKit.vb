@@ -7,11 +7,13 @@ Imports Xunit
 Public Module PosTestKit
 
     ''' <summary>
-    ''' A new database whose start-up type (TCommon 43, kept by the back office's Program Control)
-    ''' is nStartUpType, then what mdMain does before frmOrder_Login: SetModuleStartupType and the
-    ''' tax settings. POS screens of an earlier database are dropped, as a new start has none.
+    ''' A new run of mPos on a new database whose start-up type (TCommon 43, kept by the back
+    ''' office's Program Control) is nStartUpType: the run before ends as the program ends, by
+    ''' closing its log-in form (with its screens and printer monitor); then what mdMain does before
+    ''' frmOrder_Login: the update pass, SetModuleStartupType and the tax settings.
     ''' </summary>
     Public Sub StartPos(ByVal szDBName As String, ByVal nStartUpType As enumStartUpType)
+        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then RunJob(Sub() fMain.Close())
         ' mdMain stops without a work folder; where none is set, the one start.sh writes.
         If mdRegistry.mdRegGetLocalMachineString("WorkFolder", "") = "" Then
             Dim szWork As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "mPosWork")
@@ -22,36 +24,33 @@ Public Module PosTestKit
         mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
         clsPkgCtrl.SetModuleStartupType()
         clsCommon.GetSSTTax()
-        For Each f As Form In New Form() {_fOrder_Main, _fOrder_Retail, _fOrder_RtlTouch, fMain}
-            If f IsNot Nothing Then f.Dispose()
-        Next
-        _fOrder_Main = Nothing : _fOrder_Retail = Nothing : _fOrder_RtlTouch = Nothing : fMain = Nothing
     End Sub
 
-    ''' <summary>Logs in at frmOrder_Login with the password, as the cashier does; the form is fMain.</summary>
+    ''' <summary>
+    ''' Logs in at the program's log-in form (fMain) with the password, as the cashier does; a run
+    ''' whose log-in form was closed starts a new one, without screens.
+    ''' </summary>
     Public Function LogIn(ByVal szPassword As String) As frmOrder_Login
-        ' Closing the log-in ends a run and its screens; the next log-in is a new run.
-        If _fOrder_Retail IsNot Nothing AndAlso _fOrder_Retail.IsDisposed Then _fOrder_Retail = Nothing
-        If _fOrder_RtlTouch IsNot Nothing AndAlso _fOrder_RtlTouch.IsDisposed Then _fOrder_RtlTouch = Nothing
-        If _fOrder_Main IsNot Nothing AndAlso _fOrder_Main.IsDisposed Then _fOrder_Main = Nothing
-        Dim fLogin As New frmOrder_Login
-        fMain = fLogin
-        fLogin.Show()
-        Application.DoEvents()
+        Dim fLogin As frmOrder_Login = TryCast(fMain, frmOrder_Login)
+        If fLogin Is Nothing OrElse fLogin.IsDisposed Then
+            _fOrder_Main = Nothing : _fOrder_Retail = Nothing : _fOrder_RtlTouch = Nothing
+            fLogin = New frmOrder_Login
+            fMain = fLogin
+            fLogin.Show()
+            Application.DoEvents()
+        End If
         fLogin.txtPassword.Text = szPassword
         fLogin.btLogin.PerformClick()
         Application.DoEvents()
         Return fLogin
     End Function
 
-    ''' <summary>A sellable stock item in department 1, which is opened; returns its stoitmid.</summary>
+    ''' <summary>A sellable stock item in the new database's department; returns its stoitmid.</summary>
     Public Function AddStockItem(ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As Integer
         Dim ds As DataSet = mdSqlComm.mdSQLFillParam( _
-            " IF NOT EXISTS(SELECT * FROM TKitchen WHERE ktnid=1) INSERT INTO TKitchen(ktnid,ktnActive,ktnIndex,ktnName,ktnPrinter,ktnPrinter2,bchid) VALUES(1,1,1,N'Kitchen',N'',N'',0); " & _
-            " UPDATE TKitchen SET ktnOpen=1 WHERE ktnid=1; " & _
             " DECLARE @id int = ISNULL((SELECT MAX(stoitmid) FROM TStoItmAcc WHERE stoitmid<CAST(0x7FFFFBFF as int)),0)+1; " & _
-            " INSERT INTO TStoItmAcc(stoitmid,stoitmCode,stoitmBarCode,stoitmPLU,stoitmName,stoitmRcpName,stoitmKtnName,stoitmPrice,stoitmActive,stoitmCanSell,stoitmCanPrint,stoitmHide,stoitmType,stoitmIndex,stoitmUnitID,ktnid,stoitmCatid,itmgrpid,itmtypeid,mnitmid,bchid) " & _
-            " VALUES(@id,@p0,@p0,@p0,@p1,@p1,@p1,@p2,1,1,1,0,1,@id,1,1,0,0,0,0,0); SELECT @id; ", szCode, szName, decPrice)
+            " INSERT INTO TStoItmAcc(stoitmid,stoitmCode,stoitmBarCode,stoitmPLU,stoitmName,stoitmRcpName,stoitmKtnName,stoitmPrice,stoitmActive,stoitmCanSell,stoitmCanPrint,stoitmHide,stoitmType,stoitmIndex,stoitmBackColor,stoitmForeColor,stoitmUnitID,ktnid,stoitmCatid,itmgrpid,itmtypeid,mnitmid,bchid) " & _
+            " VALUES(@id,@p0,@p0,@p0,@p1,@p1,@p1,@p2,1,1,1,0,1,@id,@p3,@p4,1,1,0,0,0,0,0); SELECT @id; ", szCode, szName, decPrice, Color.White.ToArgb, Color.Black.ToArgb)
         Return CInt(ds.Tables(0).Rows(0)(0))
     End Function
 

@@ -1,38 +1,143 @@
 Imports Xunit
 
-' J2: building a sale on the POS screens.
+' J2: building a sale on the retail screen: scanned barcodes, an open item, deleting a line.
 Public Class SaleTests
+
+    Private Shared _bStarted As Boolean = False
+
+    Private Shared Function RetailScreen() As frmMainRetail
+        If Not _bStarted Then
+            StartPos("mPosSaleTest", enumStartUpType.POS_RetailBarcode)
+            AddStockItem("9555001", "Teh Tarik", 3.5D)
+            LogIn("1234")
+            _bStarted = True
+        End If
+        Dim f As frmMainRetail = _fOrder_Retail
+        RunJob(Sub() f.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
+        Return f
+    End Function
 
     <Fact>
     Public Sub ScannedBarcodeAddsTheItemAtItsPrice()
-        StartPos("mPosSaleTest", enumStartUpType.POS_RetailBarcode)
-        Console.WriteLine("TRACE 7")
-        AnswerMessageBoxes(Sub()
- Try
- AddStockItem("9555001", "Teh Tarik", 3.5D)
- Catch ex As Exception
- Console.WriteLine(ex.ToString)
- End Try
- End Sub)
-        Console.WriteLine("TRACE 8")
-        Dim fLogin As frmOrder_Login = LogIn("1234")
-        Console.WriteLine("TRACE 9")
-        Dim f As frmMainRetail = _fOrder_Retail
-        Console.WriteLine("TRACE 10")
-        Assert.NotNull(f)
-        Console.WriteLine("TRACE 11")
+        Dim f As frmMainRetail = RetailScreen()
         f.txtBarcode.Text = "2+9555001"
-        Console.WriteLine("TRACE 12")
-        Dim lst = RunJob(Sub() f.btFormReturn.PerformClick())
-        Console.WriteLine("TRACE 13")
-        Assert.Empty(lst)
-        Console.WriteLine("TRACE 14")
+        f.btFormReturn.PerformClick()
+        Assert.Equal("", f.lbBarcodeError.Text)
         Assert.Equal(1, f._dtOdrDtl.Rows.Count)
-        Console.WriteLine("TRACE 15")
         Assert.Equal(2.0, f._dtOdrDtl.Rows(0)("odrdtlQty"))
-        Console.WriteLine("TRACE 16")
         Assert.Equal(7D, f._decRoundAmount)
-        Console.WriteLine("TRACE 17")
+
+        f.txtBarcode.Text = "9555999"
+        f.btFormReturn.PerformClick()
+        Assert.Equal("No Item", f.lbBarcodeError.Text)
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OpenItemIsAddedAndAnUnsavedLineDeleted()
+        Dim f As frmMainRetail = RetailScreen()
+        f.txtBarcode.Text = "9555001"
+        f.btFormReturn.PerformClick()
+        Dim lstMsg = RunJob(Sub() f.btOpenItem.PerformClick(),
+                            Answer(Sub(d As dlgOrder_PropAdd)
+                                       d.txtProp.Text = "Gift wrap"
+                                       d.OK_Button.PerformClick()
+                                       d.txtPrice.Text = "2.50"
+                                       d.OK_Button.PerformClick()
+                                   End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(2, f._dtOdrDtl.Rows.Count)
+        Assert.Equal("Gift wrap", f._dtOdrDtl.Rows(1)("odrdtlDesp1"))
+        Assert.Equal(6D, f._decRoundAmount)
+
+        f.dgOrder.Rows(0).Selected = True
+        lstMsg = RunJob(Sub() f.btDelRow.PerformClick())
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(2.5D, f._decRoundAmount)
+    End Sub
+
+End Class
+
+' J2 on the F&B screen: menu buttons, and a promotion of the shop's schedule pricing a scanned item.
+Public Class FnbSaleTests
+
+    Private Shared _bStarted As Boolean = False
+
+    ' The F&B screen on a new take-away order. The shop has Milo Ais (4.00, at 3.00 all day by a
+    ' promotion) and, on the menu under Drinks, Teh O Ais at 2.50.
+    Private Shared Function OrderScreen() As frmOrder_Main_1
+        If Not _bStarted Then
+            StartPos("mPosFnbSaleTest", enumStartUpType.POS_Barcode)
+            Dim nid As Integer = AddStockItem("9555007", "Milo Ais", 4D)
+            ' Every day of the week (bits 1-64), from yesterday for a year.
+            mdSqlComm.mdSQLFillParam( _
+                " INSERT INTO TPmtSchdHdr(pmtschdhdrid,pmtschdhdrActive,pmtschdhdrName,pmtschdhdrDateFrom,pmtschdhdrDateTo,pmtschdhdrTimeFrom,pmtschdhdrTimeTo,pmtschdhdrDOW,pmtschdhdrGender,pmtschdhdrIsMbrPmt,pmtschdrefid,bchid) " & _
+                " VALUES(1,1,N'Happy hour',@p1,@p2,@p3,@p3,127,0,0,0,0); " & _
+                " INSERT INTO TPmtSchdDtl(pmtschddtlid,pmtschdhdrid,stoitmid,pmtschdItmType,pmtschdItmPricingType,pmtschdItmSinglePrice,pmtschdItmSinglePriceUseDiscount,pmtschdItmPriceBookUseDiscount,bchid) " & _
+                " VALUES(1,1,@p0,0,@p4,3,0,0,0); " & _
+                " INSERT INTO TMnCat(mncatid,mncatName,mncatRcpName,mncatActive,mncatParentid,mncatIndex,ktnid,bchid) VALUES(1,N'Drinks',N'Drinks',1,0,1,1,0); " & _
+                " INSERT INTO TMnItem(mnitmid,mnitmName,mnitmRcpName,mnitmKtnName,mnitmPLU,mnitmActive,mnitmHide,mnitmSortOrder,ktnid,bchid) VALUES(1,N'Teh O Ais',N'Teh O Ais',N'Teh O Ais',N'',1,0,1,1,0); " & _
+                " INSERT INTO TMapItmCat(mnitmid,mncatid,ktnid,bchid) VALUES(1,1,1,0); " & _
+                " INSERT INTO TMnPrice(mnPriceid,mnPriceName,mnPriceIndex,ktnid,bchid) VALUES(1,N'Normal',1,1,0); " & _
+                " INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceType,mapItmPriceIndex,ktnid,bchid) VALUES(1,1,2.5,1,0,1,1,0); ", _
+                nid, Today.AddDays(-1), Today.AddYears(1), New Date(1900, 1, 1), CInt(enumPmtPricingType.SinglePrice))
+            Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+            _bStarted = True
+        End If
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        If f._dtOdrDtl.Rows.Count > 0 Then
+            Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+        End If
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub MenuItemButtonAddsTheItemAtItsPrice()
+        Dim f As frmOrder_Main_1 = OrderScreen()
+        f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Drinks")._btBtn.PerformClick()
+        f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Teh O Ais")._btBtn.PerformClick()
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(1, CInt(f._dtOdrDtl.Rows(0)("mnitmid")))
+        Assert.Equal(2.5D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))
+    End Sub
+
+    <Fact>
+    Public Sub PromotionPricesTheScannedItem()
+        Dim f As frmOrder_Main_1 = OrderScreen()
+        f.txtBarcode.Text = "9555007+2"
+        f.btFormReturn.PerformClick()
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(-1D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPropMinusAmt")))
+        Assert.Equal(6D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))
+    End Sub
+
+End Class
+
+' J2 and J5 on the touch retail screen: an item button puts the item on the sale, which is paid.
+Public Class TouchSaleTests
+
+    <Fact>
+    Public Sub ItemButtonAddsTheItemAndTheSaleIsPaid()
+        StartPos("mPosTouchSaleTest", enumStartUpType.POS_RetailTouchScreen)
+        AddStockItem("9555009", "Ais Kacang", 5.5D)
+        LogIn("1234")
+        Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        Dim bt As Button = f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Ais Kacang")._btBtn
+        bt.PerformClick()
+        bt.PerformClick()
+        Assert.Equal(11D, f._decRoundAmount)
+
+        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
+                            Answer(Sub(d As dlgOrder_CashRecv)
+                                       d.txtPaymentAmt.Text = "20"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(0, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(11D, CDec(DBValue(" SELECT SUM(trndtlLineAmt) FROM TTrnDtl ")))
+        Assert.Equal(2.0, CDbl(DBValue(" SELECT SUM(trndtlQty) FROM TTrnDtl ")))
     End Sub
 
 End Class

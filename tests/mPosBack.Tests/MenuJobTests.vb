@@ -94,6 +94,8 @@ Public Class MenuJobTests
     <Fact>
     Public Sub OrderTransactionListsTheDaysReceipts()
         AddSale(1, 1, Now, 1, 1, 2D, 3D, 1D, "SR", 0D, 0D, 1)
+        ' The POS names a line's (empty) property list too, as it saves every name: TDocName.
+        ExecSQL(" INSERT INTO TDocName(docnameid,docName,bchid) VALUES(900,N'',0); UPDATE TTrnDtl SET trndtlDesp2id=900 WHERE trnhdrid=1 ")
         Dim rcps As New List(Of String)
         OnMain(Sub(main) WhenShown(Of dlgOrder_RptTransList)(Sub(d) rcps.AddRange(d.lcdtList.AsEnumerable().Select(Function(r) CStr(r("trnhdrRcpStr")))),
                                                             Sub() main.MnMainOrderTransaction.PerformClick()))
@@ -167,7 +169,9 @@ Public Class MenuJobTests
 
     <Fact>
     Public Sub DOTransferListingReceivesTheDeliveryOrder()
-        ' A delivery order the head office (9999) issued to this branch (0), as the sync brings it.
+        ' A delivery order the head office (9999) issued to this branch (0), as the sync brings it; the
+        ' head office is the branch's supplier of its goods.
+        ExecSQL(" INSERT INTO TCstSpr(cstsprid,cstsprName,cstsprDisp,cstsprIsCst,cstsprActive,bchid) VALUES(9999,N'HQ',N'HQ',0,1,0) ")
         ExecSQL(" INSERT INTO TDOTrnHdr(dotrnhdrRefDocNo,dotrnhdrRefNo,dotrnhdrDocDate,dotrnhdrDateCreated,dotrnhdrBchid,bchid,dotrnhdrType,dotrnhdrAmt,dotrnhdrIsAccept,dotrnhdrMemo,dotrnhdrRounding) " &
                 " VALUES(N'DO0001',N'',GETDATE(),GETDATE(),9999,0,1,10,0,N'',0) ")
         ExecSQL(" INSERT INTO TDOTrnDtl(dotrndtlid,dotrnhdrRefDocNo,dotrndtlIndex,stoitmid,dotrndtlItemName,dotrndtlQty,dotrndtlUnitAmt,dotrndtlLineAmt,dotrndtlOrgLineAmt,dotrndtlUomRate,dotrndtlUnitName,dotrndtlType,bchid) " &
@@ -193,6 +197,53 @@ Public Class MenuJobTests
                                                     End Sub, Sub() main.ReportMaintainanceToolStripMenuItem.PerformClick()))
         Assert.Equal(nCount - 1, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto ")))
         Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto WHERE xmlstoName=N'Stock list' ")))
+    End Sub
+
+End Class
+
+' Account > Export To Auto Count (issue 8): a day's cash sale, between the cashier's opening and closing,
+' exported to the AutoCount file through the data file dsAutoCount.xsd the program ships.
+Public Class AutoCountExportTests
+
+    <Fact>
+    Public Sub ExportWritesTheDaysCashSalesToTheFile()
+        UseDatabase("mPosBackAutoCountTest")
+        AddStoItem(1, "TEA", "Tea", 3D, 1D)
+        ' The branch's accounts, as the head office's branch list brings them.
+        ExecSQL(" UPDATE TBchInfo SET bchinfoDebtorCode=N'300-C001', bchinfoAccNo=N'500-000', bchinfoProjNo=N'0' WHERE bchinfoid=0 ")
+        Dim cChr As New clsChrCtrl
+        cChr.LoadInfo(clsCommon.GetCashierMachineName())
+        Assert.True(cChr.SaveOpen(Nothing, 0D, "", Nothing, mdConst.enumChrType.TypeOpen))
+        AddSale(1, 1, Now, 1, 1, 2D, 3D, 1D, "SR", 0D, 0D, 1)
+        Assert.Empty(MessagesOf(Sub() Assert.True(cChr.SaveCloseChr(Nothing, 6D, "", Nothing, mdConst.enumChrType.TypeClose, False))))
+        ' The user's own mapping in the work folder: method|account|branch|type (1 cash, 2 card, 3 deposit).
+        IO.File.WriteAllLines(clsCommon.GetTmpFolder() & "PaymentMethod.txt", {"CASH|320-000|0|1", "CARD|320-001|0|2", "DEPOSIT|320-002|0|3"})
+        ' The program reads the data file from the folder it is started in, its own (start.sh).
+        Dim szOldDir As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.GetDirectoryName(GetType(frmPostAutoCount).Assembly.Location)
+        Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "AutoCountExportTest.xml")
+        IO.File.Delete(szFile)
+
+        Dim frm As New frmPostAutoCount With {._nFormType = frmPostAutoCount.enumFormType.AutoCount}
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.btGenerate.PerformClick()
+                                    frm.btExport.PerformClick()
+                                    frm.Close()
+                                End Sub, SaveAs(szFile)))
+        Environment.CurrentDirectory = szOldDir
+        Dim doc As XDocument = XDocument.Load(szFile)
+        Assert.Equal("AutoCount", doc.Root.Name.LocalName)
+        Assert.Empty(doc.Descendants("zAutoCountz"))
+        Dim inv As XElement = Assert.Single(doc.Root.Elements("ARInvoice"))
+        Assert.Equal("SO0" & Today.ToString("yyMMdd"), inv.Element("DocNo").Value)
+        Assert.Equal("300-C001", inv.Element("DebtorCode").Value)
+        Dim dtl As XElement = Assert.Single(inv.Elements("Detail"))
+        Assert.Equal("500-000", dtl.Element("AccNo").Value)
+        Assert.Equal(6D, CDec(dtl.Element("Amount").Value))
+        Dim pym As XElement = Assert.Single(doc.Root.Element("ARPayment").Elements("Detail"))
+        Assert.Equal("CASH", pym.Element("PaymentMethod").Value)
+        Assert.Equal(6D, CDec(pym.Element("PaymentAmt").Value))
     End Sub
 
 End Class

@@ -38,6 +38,10 @@ Public Module SalesData
             tmrAnswer.Start()
             job()
         End Using
+        ' Disposed here, not by Mono's finalizer, which fails on a form that had an owner.
+        For Each f As Form In seen
+            If Not f.IsDisposed Then f.Dispose()
+        Next
         Return lst
     End Function
 

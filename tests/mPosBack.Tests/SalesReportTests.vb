@@ -192,4 +192,46 @@ Public Class SalesReportTests
         Assert.Equal({"Preview"}, lstShown)
     End Sub
 
+    <Fact>
+    Public Sub SalesTransactionReportByDayEndNeedsTheBatchAndTakesItsReceipts()
+        Dim frm As New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.Sales}
+        Dim nBefore As Integer = -1
+        Dim lstMsg As List(Of String) = MessagesOf(Sub()
+                                                       frm.Show()
+                                                       frm.cbView.Text = "Non-Void"
+                                                       frm.cbDateType.SelectedIndex = 2
+                                                       frm.btSch.PerformClick()
+                                                       nBefore = frm.gvList.DataRowCount
+                                                       frm.cbEODTo.EditValue = 1
+                                                       frm.btSch.PerformClick()
+                                                   End Sub)
+        Dim lstRcp As List(Of String) = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(i) CStr(frm.gvList.GetRowCellValue(i, "trnhdrRcpStr"))).ToList()
+        frm.Close()
+        Assert.Equal({"EOD To cannot empty."}, lstMsg)
+        Assert.Equal(0, nBefore)
+        Assert.Equal({"R00001", "R00002", "R00003"}, lstRcp.OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
+    Public Sub CommissionReportTotalsCommissionAndKeepsItsOwnLayouts()
+        ExecSQL(" DELETE FROM TXmlSto ")
+        clsXmlSto.Save("By salesman", True, 0, 1, clsXmlSto.enumXmlStoType.TypeRptCommission, "<XtraReport />")
+        clsXmlSto.Save("Items", True, 0, 1, clsXmlSto.enumXmlStoType.TypeRptSalesItemReport, "<XtraReport />")
+        Dim frm As New frmSalesItemReport With {._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptCommission}
+        Dim decCommission As Decimal, lstLayouts As New List(Of String)
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.cbView.Text = "Non-Void"
+                                    frm.btSch.PerformClick()
+                                    decCommission = Enumerable.Range(0, frm.gvList.DataRowCount).Sum(Function(i) CDec(frm.gvList.GetRowCellValue(i, "trndtlCommission")))
+                                    frm.btReportManage.PerformClick()
+                                    frm.Close()
+                                End Sub, Sub(f)
+                                             lstLayouts.AddRange(CType(f, dlgRptSelect)._dsXmlSto.TXmlSto.Select(Function(r) r.xmlstoName))
+                                             f.Close()
+                                         End Sub))
+        Assert.Equal(3.5D, decCommission)
+        Assert.Equal({"By salesman"}, lstLayouts)
+    End Sub
+
 End Class

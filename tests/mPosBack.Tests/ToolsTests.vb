@@ -92,4 +92,19 @@ Public Class ToolsTests
         Assert.Equal("06:00 PM **", r("TimeOutStr"))
     End Sub
 
+    <Fact>
+    Public Sub TimeScheduleStartsWithTheWeekAndAddsADay()
+        ExecSQL(" DELETE FROM TTmAttSchd ")
+        Dim frm As New frmTmtSchd
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.btAdd.PerformClick()
+                                    frm.Close()
+                                End Sub, Sub(f) CType(f, dlgTmAttDefSchd).btOK.PerformClick()))
+        Assert.Equal(7, frm._dtList.Rows.Count)
+        Dim r As DataRow = Assert.Single(frm._dtSchd.Rows.Cast(Of DataRow))
+        Assert.Equal(Today.AddDays(1), CDate(r("tmattschdDate")))
+        Assert.Equal(8, ExecSQL(" SELECT COUNT(*) FROM TTmAttSchd "))
+    End Sub
+
 End Class

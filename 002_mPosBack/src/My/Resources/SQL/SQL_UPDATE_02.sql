@@ -28,4 +28,4 @@ IF NOT EXISTS(SELECT * FROM TPymType) INSERT INTO TPymType(pymtypeid,pymtypeName
 (20,N'Member Card',20,1,0,0,1,1,1,1,1,0,0,0,0,0,N'',N'',N'',0,1,0)
 IF NOT EXISTS(SELECT * FROM TDocName) INSERT INTO TDocName(docnameid,docName,bchid) VALUES(1,N'',0)
 IF NOT EXISTS(SELECT * FROM TUnit) INSERT INTO TUnit(unitID,unitName,unitIndex,bchid) VALUES(1,N'Unit',1,0)
-IF NOT EXISTS(SELECT * FROM TKitchen) INSERT INTO TKitchen(ktnid,ktnName,ktnIndex,ktnActive,ktnOpenItem,bchid) VALUES(1,N'Kitchen',1,1,0,0) -- the department lists select the first department
+IF NOT EXISTS(SELECT * FROM TKitchen) INSERT INTO TKitchen(ktnid,ktnName,ktnIndex,ktnActive,ktnOpen,ktnOpenItem,ktnPrinter,ktnPrinter2,bchid) VALUES(1,N'Kitchen',1,1,1,0,N'',N'',0) -- the department lists select the first department; open, so its items sell, with no printer

@@ -1,0 +1,178 @@
+Imports Xunit
+
+' Stock Control of the back office: stock items and their lists, prices, adjustments, transfers,
+' purchases and invoices, each through the window or dialog frmMain's menu opens, then read back.
+Public Class StockTests
+
+    Public Sub New()
+        UseDatabase("mPosBackStockTest")
+    End Sub
+
+    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level), as Stock Items saves one.</summary>
+    Private Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
+        Dim nId As Integer = 0
+        Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
+        Using frm As New frmStoItmList
+            frm.Show()
+            WhenShown(Of dlgStoItmInfo)(Sub(dlg)
+                                            dlg.txtName.Text = szName
+                                            dlg.cbCat.Text = "Drinks"
+                                            dlg.txtQtyInStore.Text = decQty.ToString
+                                            dlg.txtCostPrice.Text = decCost.ToString
+                                            dlg.txtSellPrice.Text = "3.50"
+                                            If nReOrder > 0 Then dlg.txtReOrder.Text = nReOrder.ToString
+                                            dlg.OK_Button.PerformClick()
+                                            nId = dlg._nId
+                                        End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Return nId
+    End Function
+
+    ''' <summary>The quantity in store, as the stock movements add it up.</summary>
+    Private Shared Function QtyInStore(ByVal nStoItmId As Integer) As Decimal
+        Return CDec(Query("SELECT ISNULL(SUM(StoTransQty),0) FROM TStoTrans WHERE stoitmid=@p0", nStoItmId).Rows(0)(0))
+    End Function
+
+    <Fact>
+    Public Sub StockItemIsAddedWithItsOpeningQuantity()
+        Dim nId As Integer = NewStockItem("Teh Botol", 24D)
+        Dim dr As DataRow = Query("SELECT stoitmName, stoitmPrice, stoitmUnitID FROM TStoItmAcc WHERE stoitmid=@p0", nId).Rows(0)
+        Assert.Equal("Teh Botol", dr(0))
+        Assert.Equal(3.5D, CDec(dr(1)))
+        Assert.Equal(1, CInt(dr(2)))
+        Assert.Equal(24D, QtyInStore(nId))
+    End Sub
+
+    <Fact>
+    Public Sub StockTypeAndGroupAreAdded()
+        ShowAndAnswer(New dlgStockType, Sub(dlg)
+                                            WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
+                                                                          dlgInfo.txtName.Text = "Canned"
+                                                                          dlgInfo.OK_Button.PerformClick()
+                                                                      End Sub, Sub() dlg.btAdd.PerformClick())
+                                        End Sub)
+        ShowAndAnswer(New dlgStockGroup, Sub(dlg)
+                                             WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
+                                                                           dlgInfo.txtName.Text = "Imported"
+                                                                           dlgInfo.OK_Button.PerformClick()
+                                                                       End Sub, Sub() dlg.btAdd.PerformClick())
+                                         End Sub)
+        Assert.Equal("Canned", Query("SELECT itmtypeName FROM TItmType WHERE bchid=0").Rows(0)(0))
+        Assert.Equal("Imported", Query("SELECT itmgrpName FROM TItmGrp WHERE bchid=0").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub StockCategoryIsAdded()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
+                                                                                                          dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
+                                                                                                          WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                                                                                                       dlgCat.txtName.Text = "Snacks"
+                                                                                                                                       dlgCat.OK_Button.PerformClick()
+                                                                                                                                   End Sub, Sub() dlg.btEdit.PerformClick())
+                                                                                                          dlg.OK_Button.PerformClick()
+                                                                                                      End Sub)
+        Assert.Equal(1, CInt(Query("SELECT ktnid FROM TStoItmCat WHERE stoitmCatName=N'Snacks'").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub StockPriceIsRaisedByAPercentRounded()
+        Dim nId As Integer = NewStockItem("Kopi Tin", 6D)
+        Using frm As New frmStockPriceAdj
+            frm.Show()
+            frm.btSch.PerformClick()
+            frm.cbSignPrice.SelectedIndex = 0
+            frm.cbTypePrice.SelectedIndex = 1
+            frm.txtValPrice.Text = "10"
+            frm.btGenNewPrice.PerformClick()
+            ' The question whether to update, then that the update is done.
+            Assert.Equal(2, AnswerMessages(Sub() frm.btUpdate.PerformClick(), DialogResult.Yes))
+        End Using
+        ' 3.50 and 10% is 3.85.
+        Assert.Equal(3.85D, CDec(Query("SELECT stoitmPrice FROM TStoItmAcc WHERE stoitmid=@p0", nId).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub StockAdjustmentSetsTheCountedQuantity()
+        Dim nId As Integer = NewStockItem("Milo Tin", 24D)
+        ShowAndAnswer(New dlgStoAdj, Sub(dlg)
+                                         EditCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Index, "QtyNew", "20")
+                                         dlg.btOK.PerformClick()
+                                     End Sub)
+        Assert.Equal(20D, QtyInStore(nId))
+        ' The difference of -4 is valued at the item's cost of 2.
+        Assert.Equal(-8D, CDec(Query("SELECT a.stoadjAmtDiff FROM TStoAdj a JOIN TStoTrans t ON t.stoadjid=a.stoadjid WHERE t.stoitmid=@p0", nId).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub AdjustmentDocumentIsListedWithItsLine()
+        Dim nId As Integer = NewStockItem("Sardin Tin", 10D)
+        Using frm As New frmStoAdjustList
+            frm.Show()
+            WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
+                                            WhenShown(Of dlgItmListSel)(Sub(dlgSel)
+                                                                            dlgSel.txtSearch.Text = "Sardin"
+                                                                            dlgSel.btSch.PerformClick()
+                                                                            dlgSel.dgLV.ClearSelection()
+                                                                            dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Selected = True
+                                                                            dlgSel.OK_Button.PerformClick()
+                                                                        End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                            EditCell(dlg.dgLV, 0, "stoadtdtlQty", "-3")
+                                            dlg.OK_Button.PerformClick()
+                                        End Sub, Sub() frm.btAddRecv.PerformClick())
+            frm.btSch.PerformClick()
+            Assert.Equal(1, frm.gvList.DataRowCount)
+        End Using
+        Assert.Equal(7D, QtyInStore(nId))
+        Using frm As New frmStoAdjustDetailList
+            frm.Show()
+            frm.btSch.PerformClick()
+            Assert.Contains(CType(frm.gcList.DataSource, DataTable).AsEnumerable(), Function(r) CInt(r("stoitmid")) = nId AndAlso CDec(r("stoadtdtlQty")) = -3D)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReorderListsItemsBelowTheirLevelWithTheQuantityToOrder()
+        Dim nLow As Integer = NewStockItem("Gula 1kg", 6D, nReOrder:=10)
+        Dim nEnough As Integer = NewStockItem("Garam 1kg", 20D, nReOrder:=10)
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeReOrderStoItem}
+            frm.Show()
+            Dim rows = frm.dgLV.Rows.Cast(Of DataGridViewRow)
+            Assert.Equal(4D, CDec(rows.First(Function(r) CInt(r.Cells("stoitmid").Value) = nLow).Cells("OrderQty").Value))
+            Assert.DoesNotContain(rows, Function(r) CInt(r.Cells("stoitmid").Value) = nEnough)
+        End Using
+    End Sub
+
+    ''' <summary>A supplier for the purchases, made once.</summary>
+    Private Shared Function Supplier() As Integer
+        Query("IF NOT EXISTS(SELECT * FROM TCstSpr WHERE cstsprid=80) INSERT INTO TCstSpr(cstsprid,cstsprName,cstsprDisp,cstsprIsCst,cstsprActive,bchid) VALUES(80,N'Pembekal',N'Pembekal',0,1,0)")
+        Return 80
+    End Function
+
+    <Fact>
+    Public Sub GoodsReceivedAddStockAndAverageItsCost()
+        Dim nId As Integer = NewStockItem("Susu Tin", 10D, 2D)
+        Dim nSprId As Integer = Supplier()
+        Using frm As New frmStoPurchaseInOutTransaction
+            frm.Show()
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluSpr.EditValue = nSprId
+                                           dlg.txtInvNo.Text = "INV-1"
+                                           WhenShown(Of dlgItmListSel)(Sub(dlgSel)
+                                                                           dlgSel.txtSearch.Text = "Susu"
+                                                                           dlgSel.btSch.PerformClick()
+                                                                           dlgSel.dgLV.ClearSelection()
+                                                                           dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Selected = True
+                                                                           dlgSel.OK_Button.PerformClick()
+                                                                       End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "4")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+        End Using
+        Assert.Equal(20D, QtyInStore(nId))
+        ' 10 at 2 and 10 at 4 average to 3.
+        Assert.Equal(3D, CDec(Query("SELECT stoitmMvAvg FROM TStoItmMvg WHERE stoitmid=@p0", nId).Rows(0)(0)))
+        Assert.Equal(40D, CDec(Query("SELECT gdRcvhdrTotalAmt FROM TGdRcvHdr WHERE gdRcvhdrInvNo=N'INV-1'").Rows(0)(0)))
+    End Sub
+
+End Class
