@@ -95,8 +95,11 @@ Public Class FnbSaleTests
     <Fact>
     Public Sub MenuItemButtonAddsTheItemAtItsPrice()
         Dim f As frmOrder_Main_1 = OrderScreen()
-        f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Drinks")._btBtn.PerformClick()
-        f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Teh O Ais")._btBtn.PerformClick()
+        Dim lstMsg = RunJob(Sub()
+                                f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Drinks")._btBtn.PerformClick()
+                                f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Teh O Ais")._btBtn.PerformClick()
+                            End Sub)
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal(1, f._dtOdrDtl.Rows.Count)
         Assert.Equal(1, CInt(f._dtOdrDtl.Rows(0)("mnitmid")))
         Assert.Equal(2.5D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))

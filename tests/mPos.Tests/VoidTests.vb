@@ -20,9 +20,9 @@ Public Class VoidTests
     End Function
 
     ' Opens the transaction list, selects the sale and clicks the button that bt picks, answering
-    ' the reason list with its first reason.
-    Private Shared Function ActOnSale(ByVal nTrnHdrid As Integer, ByVal bt As Func(Of dlgOrder_RptTransList, Control)) As List(Of String)
-        Return RunJob(Sub() _fOrder_Retail.btRpt.PerformClick(),
+    ' the reason list with its first reason and any other dialog with acts.
+    Private Shared Function ActOnSale(ByVal nTrnHdrid As Integer, ByVal bt As Func(Of dlgOrder_RptTransList, Control), ByVal ParamArray acts() As [Delegate]) As List(Of String)
+        Return RunJob(Sub() _fOrder_Retail.btRpt.PerformClick(), acts.Concat(New [Delegate]() {
                       Answer(Sub(d As dlgRetailReport) d.btRptTrans.PerformClick()),
                       Answer(Sub(d As dlgOrder_RptTransList)
                                  For Each r As DataGridViewRow In d.dgLVHdr.Rows
@@ -34,7 +34,7 @@ Public Class VoidTests
                       Answer(Sub(d As dlgVoidReason)
                                  d.dgLV.Rows(0).Selected = True
                                  d.btOK.PerformClick()
-                             End Sub))
+                             End Sub)}).ToArray())
     End Function
 
     <Fact>
@@ -57,6 +57,22 @@ Public Class VoidTests
         Assert.Equal(1, dt.Rows.Count)
         Assert.Equal(CInt(enumTrnHdrLineType.HdrLineRefund), CInt(dt.Rows(0)("trnhdrType")))
         Assert.Equal(-7D, CDec(dt.Rows(0)("trnhdrRoundAmt")))
+    End Sub
+
+    <Fact>
+    Public Sub VoidAndReRingReturnsTheItemsCappedAtTheReceiptQuantity()
+        Dim nTrnHdrid As Integer = PaidSale()
+        Dim lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoidNew,
+                               Answer(Sub(d As dlgVoidNewList)
+                                          d.dgLV.Rows(0).Cells("VoidQty").Value = 3D
+                                          d.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim f As frmMainRetail = _fOrder_Retail
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(-1.0, f._dtOdrDtl.Rows(0)("odrdtlQty"))
+        Assert.Equal(-7D, f._decRoundAmount)
+        RunJob(Sub() f.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
     End Sub
 
 End Class
