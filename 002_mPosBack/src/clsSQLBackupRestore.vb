@@ -442,10 +442,11 @@ Public Class clsSQLBackupRestore
 	Private Shared Function GetConnectionString() As String
 		Dim szCloudMode As String = mdRegistry.mdRegGetLocalMachineString("IsCloud", "0")
 
-		' A missing IsCloud value reads as "0", the local instance over shared memory (lpc:). Both
-		' modes connect to master, so this connection does not hold the database being restored.
+		' A missing IsCloud value reads as "0", the local instance, reached as the rest of the program
+		' reaches it. Both modes connect to master, so this connection does not hold the database being
+		' restored.
 		If szCloudMode = "0" Then
-			Return String.Format("Server=lpc:{0};Database=master;User ID=sa;Password={1}", mdConst.mdGetSQLInst, mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Local))
+			Return mdConst.mdGetMasterSQLConnectString()
 		Else
 			Return String.Format("Server={0};Database=master;User ID=sa;Password={1}", mdConst.mdGetSQLInst, mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud))
 		End If

@@ -186,9 +186,6 @@ Public Class dlgStoBchStockTrans
         Dim szAccSQL As String = ""
         Dim szStoItmId As String = ""
 
-        Dim szServer As String
-        Dim szSQLInst As String
-        Dim szDBName As String
 
         'Get Positive of stock issue and stock balance
         szSQL = <a><![CDATA[
@@ -196,15 +193,9 @@ Public Class dlgStoBchStockTrans
  Select -SUM(StoTransQty) as Qty, stoitmid, ktnid, bchid From TStoTrans Group by stoitmid, ktnid, bchid HAVING SUM(StoTransQty) < 0 order by stoitmid;
         ]]></a>.Value
 
-        ' Server, instance and database come from the local machine registry. When an instance
-        ' name is set, it is appended as Server\Instance.
-        szServer = mdRegistry.mdRegGetLocalMachineString("Server", "(local)")
-        szSQLInst = mdRegistry.mdRegGetLocalMachineString("SQLInst", "")
-        szDBName = mdRegistry.mdRegGetLocalMachineString("DBName", "mPos")
-        If szSQLInst <> "" Then
-            szServer = szServer & "\" & szSQLInst
-        End If
-        szConn = String.Format("Server=lpc:{0};Database={1};User ID=sa;Password={2}", szServer, szDBName, mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Local))
+        ' Server, instance and database come from the local machine registry, as for the rest of the
+        ' program.
+        szConn = mdConst.mdGetSQLConnectString()
         Using cm As New clsSQLConn(szConn)
             If cm.IsConnOK(True) = True Then
                 Try

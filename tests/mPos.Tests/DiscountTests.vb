@@ -1,6 +1,7 @@
 Imports Xunit
 
-' J3: price override and discounts from the retail screen's discount button (dlgOrder_Discount).
+' J3: the retail screen's discount button. With preset discounts (TDscntRef) it asks for a preset
+' discount (dlgOrder_DiscountSelect) or a price override (dlgOrder_Discount).
 Public Class DiscountTests
 
     Private Shared _bStarted As Boolean = False
@@ -10,7 +11,11 @@ Public Class DiscountTests
         If Not _bStarted Then
             StartPos("mPosDiscountTest", enumStartUpType.POS_RetailBarcode)
             Dim nid As Integer = AddStockItem("9555005", "Mee Goreng", 10D)
-            mdSqlComm.mdSQLFillParam(" UPDATE TStoItmAcc SET stoitmMinPrice=9 WHERE stoitmid=@p0 ", nid)
+            ' A preset 5% off one item, which the admin user may give (as the back office keeps it).
+            mdSqlComm.mdSQLFillParam(" UPDATE TStoItmAcc SET stoitmMinPrice=9 WHERE stoitmid=@p0; " & _
+                " INSERT INTO TDscntRef(dscntrefid,dscntrefName,dscntrefPercent,dscntrefType,dscntrefVal,bchid) VALUES(1,N'Staff',1,@p1,5,0); " & _
+                " INSERT INTO TDscntPermission(dscntpermissionid,dscntpermissionAllow,dscntRefid,usrid,bchid) VALUES(1,1,1,1,0); ", _
+                nid, CInt(dlgOrder_DiscountSelect.enumDiscountType.OneItem))
             LogIn("1234")
             _bStarted = True
         End If
@@ -24,6 +29,7 @@ Public Class DiscountTests
 
     Private Shared Function Discount(ByVal f As frmMainRetail, ByVal bt As Func(Of dlgOrder_Discount, Control), ByVal bAmount As Boolean, ByVal szAmt As String) As List(Of String)
         Return RunJob(Sub() f.btAddDiscount.PerformClick(),
+                      Answer(Sub(d As dlgDiscountSelect) d.btPrcOverride.PerformClick()),
                       Answer(Sub(d As dlgOrder_Discount)
                                  CType(bt(d), CButtonLib.CButton).PerformClick()
                                  If bAmount Then d.btAmount.PerformClick() Else d.btPercent.PerformClick()
@@ -59,6 +65,17 @@ Public Class DiscountTests
         Assert.Equal(CInt(enumTrnDtlLineType.LineDiscount), CInt(f._dtOdrDtl.Rows(1)("odrdtlLineType")))
         Assert.Equal(-1.5D, CDec(f._dtOdrDtl.Rows(1)("odrdtlPrice")))
         Assert.Equal(8.5D, f._decRoundAmount)
+    End Sub
+
+    <Fact>
+    Public Sub PresetDiscountTakesItsPercentOffTheLine()
+        Dim f As frmMainRetail = SaleOfOne()
+        Dim lstMsg = RunJob(Sub() f.btAddDiscount.PerformClick(),
+                            Answer(Sub(d As dlgDiscountSelect) d.btDiscount.PerformClick()),
+                            Answer(Sub(d As dlgOrder_DiscountSelect) d.btDiscount1.PerformClick()))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(-5.0, CDbl(f._dtOdrDtl.Rows(0)("odrdtlPropMinusPercent")))
+        Assert.Equal(9.5D, f._decRoundAmount)
     End Sub
 
 End Class
