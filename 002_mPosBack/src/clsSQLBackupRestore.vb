@@ -156,7 +156,7 @@ Public Class clsSQLBackupRestore
 		End If
 		File.WriteAllText(szTempFilePath, "process")
 
-		Dim szPKZIPCProcess As String = Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName) & "\PKZIPC.exe"
+		Dim szPKZIPCProcess As String = Application.StartupPath & "\PKZIPC.exe"
 		' This check comes before the .rbakx branch, so PKZIPC.exe must sit beside the executable
 		' even when it is not used.
 		If File.Exists(szPKZIPCProcess) = False Then
@@ -294,7 +294,7 @@ Public Class clsSQLBackupRestore
 		End If
 		File.WriteAllText(szTempFilePath, "process")
 
-		Dim szPKZIPCProcess As String = Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName) & "\PKZIPC.exe"
+		Dim szPKZIPCProcess As String = Application.StartupPath & "\PKZIPC.exe"
 		If File.Exists(szPKZIPCProcess) = False Then
 			szError = "PKZIPC.exe not found. '" & szPKZIPCProcess & "'"
 			File.WriteAllText(szTempFilePath, "error|" & szError)
@@ -593,8 +593,8 @@ Public Class clsSQLBackupRestore
 
 		Dim infoProcess As New ProcessStartInfo
 		infoProcess.UseShellExecute = True
-		infoProcess.WorkingDirectory = Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName)
-		infoProcess.FileName = Process.GetCurrentProcess().MainModule.FileName
+		infoProcess.WorkingDirectory = Application.StartupPath
+		infoProcess.FileName = Application.ExecutablePath
 		infoProcess.Arguments = " -runbackup "
 		If szHandle <> "" Then
 			infoProcess.Arguments += " -owner " & szHandle
@@ -665,8 +665,8 @@ Public Class clsSQLBackupRestore
 
 		Dim infoProcess As New ProcessStartInfo
 		infoProcess.UseShellExecute = True
-		infoProcess.WorkingDirectory = Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName)
-		infoProcess.FileName = Process.GetCurrentProcess().MainModule.FileName
+		infoProcess.WorkingDirectory = Application.StartupPath
+		infoProcess.FileName = Application.ExecutablePath
 		infoProcess.Arguments = "  -runrestore  "
 		If szFolder <> "" Then
 			If szDBName = "" Then

@@ -161,7 +161,7 @@ Partial Public Class dlgSalesInvoice
         End If
 
         CtrlItemScan1.SetFormType = ctrlItemScan.enumFormType.SalesInvoice
-        _szPriceCol = "stoimtPrice"
+        _szPriceCol = "stoitmPrice"
 
         ' A template is offered only for new invoices. _bLoadXml is set before InitVal and
         ' DispDetail run.
@@ -277,11 +277,9 @@ Partial Public Class dlgSalesInvoice
     End Sub
 
     Private Sub InitListItem()
-        ' The grid is bound before the columns are added. The column lookups below rely on the
-        ' grid columns that are generated as each table column is added.
+        ' The grid is bound once the columns exist (Mono's grid makes columns only for those there
+        ' when it is bound). The column lookups below rely on the generated grid columns.
         Dim dv As DataView = New DataView(lcdtList)
-
-        dgLV.DataSource = dv
 
         lcdtList.Columns.Add("trnhdrid", Type.GetType("System.Int32"))
         lcdtList.Columns.Add("trndtlid", Type.GetType("System.Int32"))
@@ -304,6 +302,7 @@ Partial Public Class dlgSalesInvoice
         lcdtList.Columns.Add("trndtlGSTLineAmt", Type.GetType("System.Decimal"))
         lcdtList.Columns.Add("trndtlUOMRate", Type.GetType("System.Decimal"))
 
+        dgLV.DataSource = dv
 
         ' Columns that already exist are kept. Turning this off only stops later regeneration.
         dgLV.AutoGenerateColumns = False

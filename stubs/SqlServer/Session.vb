@@ -452,7 +452,7 @@ Public Class Session
             Case TypeOf st Is InsertStatement
                 Dim ins = DirectCast(st, InsertStatement)
                 Dim target = tr.TargetName(ins.InsertSpecification.Target)
-                Dim info = Catalog.ByName(Me, target)
+                Dim info = tr.TableOf(target)
                 Dim idCol = info?.IdentityColumn
                 Dim sql = tr.Ctes(ins.WithCtesAndXmlNamespaces) & tr.Insert(ins.InsertSpecification, idCol)
                 Dim r = Exec(sql, tr.Params)

@@ -55,11 +55,42 @@ Public Class SqlType
             Return Kind = TKind.VarBinary OrElse Kind = TKind.Binary OrElse Kind = TKind.Image
         End Get
     End Property
+    Public ReadOnly Property IsInteger As Boolean
+        Get
+            Return Kind = TKind.Int OrElse Kind = TKind.BigInt OrElse Kind = TKind.SmallInt OrElse Kind = TKind.TinyInt OrElse Kind = TKind.Bit
+        End Get
+    End Property
     Public ReadOnly Property IsDateTime As Boolean
         Get
             Return Kind = TKind.DateTime OrElse Kind = TKind.SmallDateTime OrElse Kind = TKind.DateTime2 OrElse Kind = TKind.Date
         End Get
     End Property
+
+    ''' <summary>SQL Server's data type precedence: where two types meet (CASE, COALESCE, UNION, an operator), the higher one wins.</summary>
+    Private Shared ReadOnly PrecedenceOrder As TKind() = {TKind.Binary, TKind.VarBinary, TKind.Char, TKind.VarChar, TKind.NChar, TKind.NVarChar,
+        TKind.Guid, TKind.RowVersion, TKind.Image, TKind.Text, TKind.NText, TKind.Bit, TKind.TinyInt, TKind.SmallInt, TKind.Int, TKind.BigInt,
+        TKind.SmallMoney, TKind.Money, TKind.Decimal, TKind.Real, TKind.Float, TKind.Time, TKind.Date, TKind.SmallDateTime, TKind.DateTime,
+        TKind.DateTime2, TKind.Xml}
+    Public Shared Function Wider(a As SqlType, b As SqlType) As SqlType
+        If a Is Nothing Then Return b
+        If b Is Nothing Then Return a
+        Return If(Array.IndexOf(PrecedenceOrder, b.Kind) > Array.IndexOf(PrecedenceOrder, a.Kind), b, a)
+    End Function
+
+    ''' <summary>True when PostgreSQL holds both types in one family (strings, numbers, dates, …) and needs no conversion between them.</summary>
+    Public Function SameFamily(o As SqlType) As Boolean
+        Dim family = Function(t As SqlType) If(t.IsString, 1, If(t.IsBinary, 2, If(t.IsDateTime, 3, If(t.Kind = TKind.Time, 4, If(t.Kind = TKind.Guid, 5, 0)))))
+        Return family(Me) = family(o)
+    End Function
+
+    ''' <summary>A value of this type as text that PostgreSQL reads back (for a literal that was converted ahead).</summary>
+    Public Shared Function Canonical(v As Object) As String
+        If TypeOf v Is Date Then Return DirectCast(v, Date).ToString("yyyy-MM-dd HH:mm:ss.fffffff", CultureInfo.InvariantCulture)
+        If TypeOf v Is TimeSpan Then Return DirectCast(v, TimeSpan).ToString("c", CultureInfo.InvariantCulture)
+        If TypeOf v Is Double Then Return DirectCast(v, Double).ToString("R", CultureInfo.InvariantCulture)
+        If TypeOf v Is Single Then Return DirectCast(v, Single).ToString("R", CultureInfo.InvariantCulture)
+        Return System.Convert.ToString(v, CultureInfo.InvariantCulture)
+    End Function
 
     ''' <summary>The column type in PostgreSQL: strings are citext, so that they compare without regard to case.</summary>
     Public Function PgType() As String
@@ -185,6 +216,7 @@ Public Class SqlType
         If pgTypeName.StartsWith("timestamp") Then Return New SqlType(TKind.DateTime)
         If pgTypeName.StartsWith("time") OrElse pgTypeName = "interval" Then Return New SqlType(TKind.Time)
         If pgTypeName.StartsWith("numeric") Then Return New SqlType(TKind.Decimal, 0, 38, -1)
+        If pgTypeName.EndsWith("money") Then Return Parse(pgTypeName.Substring(pgTypeName.IndexOf("."c) + 1))
         Return New SqlType(TKind.NVarChar, -1)
     End Function
 
@@ -211,8 +243,8 @@ Public Class SqlType
                 Case TKind.Decimal, TKind.Money, TKind.SmallMoney
                     Dim d = ToDec(v)
                     Return If(Scale >= 0, Math.Round(d, Scale, MidpointRounding.AwayFromZero), d)
-                Case TKind.Float : Return If(TypeOf v Is String, Double.Parse(DirectCast(v, String), inv), System.Convert.ToDouble(v, inv))
-                Case TKind.Real : Return If(TypeOf v Is String, Single.Parse(DirectCast(v, String), inv), System.Convert.ToSingle(v, inv))
+                Case TKind.Float : Return If(TypeOf v Is String, CDbl(ToDec(v)), System.Convert.ToDouble(v, inv))
+                Case TKind.Real : Return If(TypeOf v Is String, CSng(ToDec(v)), System.Convert.ToSingle(v, inv))
                 Case TKind.DateTime, TKind.SmallDateTime, TKind.DateTime2, TKind.Date
                     Dim d As Date
                     If TypeOf v Is Date Then

@@ -316,6 +316,8 @@ Public Class TdsConnection
     Private _tranId As Long
     ''' <summary>Attentions already acknowledged in the reply of the batch they stopped.</summary>
     Private _acked As Integer
+    ''' <summary>Set when the client has closed the connection.</summary>
+    Private _closed As Boolean
 
     Private Class Request
         Public Type As Integer
@@ -366,6 +368,9 @@ Public Class TdsConnection
             Loop
         Catch ex As Exception
         End Try
+        ' a client gone (closed, or given up after a timeout) ends the work begun for it, as in SQL Server
+        _closed = True
+        _session?.Cancel()
         _queue.CompleteAdding()
     End Sub
 
@@ -382,6 +387,7 @@ Public Class TdsConnection
             Dim reader As New Threading.Thread(AddressOf ReaderLoop) With {.IsBackground = True}
             reader.Start()
             For Each r In _queue.GetConsumingEnumerable()
+                If _closed Then Exit For
                 Try
                     If (r.Status And &H8) <> 0 AndAlso r.Type <> 6 Then _session.Reset()
                     Select Case r.Type

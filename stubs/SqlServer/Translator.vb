@@ -116,6 +116,171 @@ Public Class Translator
         Return name
     End Function
 
+    '--- types ----------------------------------------------------------------------------------
+
+    ''' <summary>The FROM clauses of the queries being translated, the innermost last: where ExprType finds columns.</summary>
+    Private ReadOnly Froms As New List(Of IList(Of TableReference))
+    Private ReadOnly Tables As New Dictionary(Of String, TableInfo)
+    Private ReadOnly CteDefs As New Dictionary(Of String, CommonTableExpression)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>Types the next select list converts its items to (the columns of a UNION or of an INSERT … SELECT).</summary>
+    Private ColumnTypes As List(Of SqlType)
+
+    ''' <summary>The T-SQL type of an expression where the translator can tell it (literals, variables, conversions, columns of the
+    ''' tables in scope, built-ins), else Nothing.</summary>
+    Public Function ExprType(e As ScalarExpression) As SqlType
+        Select Case True
+            Case TypeOf e Is ParenthesisExpression : Return ExprType(DirectCast(e, ParenthesisExpression).Expression)
+            Case TypeOf e Is StringLiteral : Return New SqlType(TKind.NVarChar, Math.Max(1, DirectCast(e, Literal).Value.Length))
+            Case TypeOf e Is IntegerLiteral : Return New SqlType(If(DirectCast(e, Literal).Value.Length > 9, TKind.BigInt, TKind.Int))
+            Case TypeOf e Is NumericLiteral : Return New SqlType(TKind.Decimal, 0, 38, -1)
+            Case TypeOf e Is RealLiteral : Return New SqlType(TKind.Float)
+            Case TypeOf e Is MoneyLiteral : Return New SqlType(TKind.Money, 0, 19, 4)
+            Case TypeOf e Is BinaryLiteral : Return New SqlType(TKind.VarBinary, -1)
+            Case TypeOf e Is VariableReference : Return Sc.GetVar(DirectCast(e, VariableReference).Name).Type
+            Case TypeOf e Is CastCall : Return SqlType.FromRef(DirectCast(e, CastCall).DataType, True)
+            Case TypeOf e Is TryCastCall : Return SqlType.FromRef(DirectCast(e, TryCastCall).DataType, True)
+            Case TypeOf e Is ConvertCall : Return SqlType.FromRef(DirectCast(e, ConvertCall).DataType, True)
+            Case TypeOf e Is TryConvertCall : Return SqlType.FromRef(DirectCast(e, TryConvertCall).DataType, True)
+            Case TypeOf e Is ColumnReferenceExpression : Return TypeOfColumn(DirectCast(e, ColumnReferenceExpression))
+            Case TypeOf e Is ScalarSubquery : Return QueryType(DirectCast(e, ScalarSubquery).QueryExpression, Nothing)
+            Case TypeOf e Is UnaryExpression : Return ExprType(DirectCast(e, UnaryExpression).Expression)
+            Case TypeOf e Is BinaryExpression
+                Dim a = ExprType(DirectCast(e, BinaryExpression).FirstExpression), b = ExprType(DirectCast(e, BinaryExpression).SecondExpression)
+                Return If(a Is Nothing OrElse b Is Nothing, Nothing, SqlType.Wider(a, b))
+            Case TypeOf e Is SearchedCaseExpression
+                Dim c = DirectCast(e, SearchedCaseExpression)
+                Return Widest(c.WhenClauses.Select(Function(w) w.ThenExpression).Append(c.ElseExpression))
+            Case TypeOf e Is SimpleCaseExpression
+                Dim c = DirectCast(e, SimpleCaseExpression)
+                Return Widest(c.WhenClauses.Select(Function(w) w.ThenExpression).Append(c.ElseExpression))
+            Case TypeOf e Is CoalesceExpression : Return Widest(DirectCast(e, CoalesceExpression).Expressions)
+            Case TypeOf e Is NullIfExpression : Return ExprType(DirectCast(e, NullIfExpression).FirstExpression)
+            Case TypeOf e Is IIfCall : Return Widest({DirectCast(e, IIfCall).ThenExpression, DirectCast(e, IIfCall).ElseExpression})
+            Case TypeOf e Is LeftFunctionCall, TypeOf e Is RightFunctionCall : Return New SqlType(TKind.NVarChar, -1)
+            Case TypeOf e Is ParameterlessCall
+                Return If(DirectCast(e, ParameterlessCall).ParameterlessCallType = ParameterlessCallType.CurrentTimestamp, New SqlType(TKind.DateTime), Nothing)
+            Case TypeOf e Is FunctionCall AndAlso DirectCast(e, FunctionCall).CallTarget Is Nothing
+                Dim f = DirectCast(e, FunctionCall)
+                Dim a0 = f.Parameters.FirstOrDefault()
+                Select Case f.FunctionName.Value.ToUpperInvariant()
+                    Case "GETDATE", "GETUTCDATE", "DATEADD" : Return New SqlType(TKind.DateTime)
+                    Case "SYSDATETIME", "SYSUTCDATETIME" : Return New SqlType(TKind.DateTime2)
+                    Case "EOMONTH", "DATEFROMPARTS" : Return New SqlType(TKind.Date)
+                    Case "DATEDIFF", "DATEPART", "YEAR", "MONTH", "DAY", "LEN", "CHARINDEX", "COUNT", "ASCII", "UNICODE", "ISNUMERIC", "ISDATE", "DATALENGTH", "OBJECT_ID"
+                        Return New SqlType(TKind.Int)
+                    Case "COUNT_BIG", "ROW_NUMBER", "RANK", "DENSE_RANK", "NTILE" : Return New SqlType(TKind.BigInt)
+                    Case "ISNULL", "SUM", "MIN", "MAX", "AVG", "ABS", "ROUND", "FLOOR", "CEILING", "SIGN" : Return If(a0 Is Nothing, Nothing, ExprType(a0))
+                    Case "SQRT", "POWER", "EXP", "LOG", "LOG10", "PI", "RAND", "SQUARE", "STDEV" : Return New SqlType(TKind.Float)
+                    Case "NEWID", "NEWSEQUENTIALID" : Return New SqlType(TKind.Guid)
+                    Case "DATENAME", "SUBSTRING", "LTRIM", "RTRIM", "TRIM", "UPPER", "LOWER", "REVERSE", "REPLACE", "SPACE", "REPLICATE", "CHAR", "NCHAR", "STR", "CONCAT"
+                        Return New SqlType(TKind.NVarChar, -1)
+                End Select
+        End Select
+        Return Nothing
+    End Function
+
+    Private Function Widest(list As IEnumerable(Of ScalarExpression)) As SqlType
+        Dim t As SqlType = Nothing
+        For Each x In list
+            If x IsNot Nothing Then t = SqlType.Wider(t, ExprType(x))
+        Next
+        Return t
+    End Function
+
+    ''' <summary>The type of a column, from the tables of the FROM clauses in scope, the innermost first. A scope with a table whose
+    ''' columns are unknown (a common table expression, a catalog function) ends the search.</summary>
+    Private Function TypeOfColumn(c As ColumnReferenceExpression) As SqlType
+        If c.MultiPartIdentifier Is Nothing Then Return Nothing
+        Dim ids = c.MultiPartIdentifier.Identifiers
+        Dim name = ids(ids.Count - 1).Value
+        Dim qualifier = If(ids.Count >= 2, ids(ids.Count - 2).Value, Nothing)
+        For k = Froms.Count - 1 To 0 Step -1
+            Dim opaque = False
+            For Each t In Leaves(Froms(k))
+                Dim n = TryCast(t, NamedTableReference)
+                If qualifier IsNot Nothing AndAlso Not qualifier.Equals(If(RefName(t), TryCast(t, TableReferenceWithAlias)?.Alias?.Value), StringComparison.OrdinalIgnoreCase) AndAlso
+                   Not (n IsNot Nothing AndAlso qualifier.Equals(n.SchemaObject.BaseIdentifier.Value, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                Dim found As SqlType = Nothing
+                Dim cte As CommonTableExpression = Nothing
+                If n IsNot Nothing AndAlso n.SchemaObject.SchemaIdentifier Is Nothing Then CteDefs.TryGetValue(n.SchemaObject.BaseIdentifier.Value, cte)
+                If TypeOf t Is QueryDerivedTable OrElse cte IsNot Nothing Then
+                    Dim columns = If(cte IsNot Nothing, cte.Columns, DirectCast(t, QueryDerivedTable).Columns)
+                    Dim i = columns.ToList().FindIndex(Function(x) x.Value.Equals(name, StringComparison.OrdinalIgnoreCase))
+                    found = QueryType(If(cte IsNot Nothing, cte.QueryExpression, DirectCast(t, QueryDerivedTable).QueryExpression), If(i >= 0, Nothing, name), Math.Max(i, 0))
+                    opaque = opaque OrElse found Is Nothing
+                Else
+                    Dim pgName = If(n IsNot Nothing, If(SpecialTable(n.SchemaObject) Is Nothing, ObjectName(n.SchemaObject), Nothing),
+                                    If(TypeOf t Is VariableTableReference, Sc.GetTableVar(DirectCast(t, VariableTableReference).Variable.Name), Nothing))
+                    Dim info = TableOf(pgName)
+                    found = info?.Columns.Values.FirstOrDefault(Function(x) x.Name.Equals(name, StringComparison.OrdinalIgnoreCase))?.Type
+                    opaque = opaque OrElse info Is Nothing
+                End If
+                If found IsNot Nothing OrElse qualifier IsNot Nothing Then Return found
+            Next
+            If opaque Then Return Nothing
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function Leaves(refs As IEnumerable(Of TableReference)) As IEnumerable(Of TableReference)
+        Return refs.SelectMany(Function(t) If(TypeOf t Is JoinTableReference, Leaves({DirectCast(t, JoinTableReference).FirstTableReference, DirectCast(t, JoinTableReference).SecondTableReference}),
+                                             If(TypeOf t Is JoinParenthesisTableReference, Leaves({DirectCast(t, JoinParenthesisTableReference).Join}), {t})))
+    End Function
+
+    Public Function TableOf(pgName As String) As TableInfo
+        If pgName Is Nothing Then Return Nothing
+        Dim t As TableInfo = Nothing
+        If Not Tables.TryGetValue(pgName, t) Then t = Catalog.ByName(S, pgName) : Tables(pgName) = t
+        Return t
+    End Function
+
+    ''' <summary>The type of a column of a query, by name or else by position, in its first SELECT.</summary>
+    Private Function QueryType(q As QueryExpression, name As String, Optional index As Integer = 0) As SqlType
+        While TypeOf q Is BinaryQueryExpression OrElse TypeOf q Is QueryParenthesisExpression
+            q = If(TypeOf q Is BinaryQueryExpression, DirectCast(q, BinaryQueryExpression).FirstQueryExpression, DirectCast(q, QueryParenthesisExpression).QueryExpression)
+        End While
+        Dim spec = TryCast(q, QuerySpecification)
+        If spec Is Nothing Then Return Nothing
+        Froms.Add(If(spec.FromClause?.TableReferences, New List(Of TableReference)))
+        Try
+            Dim items = spec.SelectElements
+            If name Is Nothing Then
+                Return If(index < items.Count AndAlso TypeOf items(index) Is SelectScalarExpression, ExprType(DirectCast(items(index), SelectScalarExpression).Expression), Nothing)
+            End If
+            For Each se In items.OfType(Of SelectScalarExpression)()
+                Dim written = If(se.ColumnName?.Value, TryCast(se.Expression, ColumnReferenceExpression)?.MultiPartIdentifier?.Identifiers.Last().Value)
+                If name.Equals(written, StringComparison.OrdinalIgnoreCase) Then Return ExprType(se.Expression)
+            Next
+            If Not items.Any(Function(el) TypeOf el Is SelectStarExpression) Then Return Nothing
+            Dim ref As New MultiPartIdentifier
+            ref.Identifiers.Add(New Identifier With {.Value = name})
+            Return TypeOfColumn(New ColumnReferenceExpression With {.MultiPartIdentifier = ref})
+        Finally
+            Froms.RemoveAt(Froms.Count - 1)
+        End Try
+    End Function
+
+    ''' <summary>An expression where SQL Server converts it to type t (ISNULL, CASE, COALESCE, UNION, INSERT, UPDATE): a string
+    ''' literal converts here as SQL Server converts it ('' is 0, or 1900-01-01 for a date); a value of another family (a string
+    ''' where a number goes, a number where a date goes) converts in PostgreSQL.</summary>
+    Public Function Conform(e As ScalarExpression, t As SqlType) As String
+        If t Is Nothing Then Return Expr(e)
+        Dim x = e
+        While TypeOf x Is ParenthesisExpression
+            x = DirectCast(x, ParenthesisExpression).Expression
+        End While
+        If TypeOf x Is StringLiteral AndAlso Not t.IsString AndAlso Not t.IsBinary AndAlso t.Kind <> TKind.Guid Then
+            Try
+                Return Cast(Lit(SqlType.Canonical(t.Convert(DirectCast(x, StringLiteral).Value))), t)
+            Catch ex As SqlError
+                Return Expr(e) ' SQL Server fails only where the value is used; PostgreSQL fails as before
+            End Try
+        End If
+        Dim et = ExprType(e)
+        If et Is Nothing OrElse et.SameFamily(t) AndAlso Not (t.IsInteger AndAlso Not et.IsInteger) Then Return Expr(e)
+        Return Cast(Expr(e), t) ' also a fraction into an integer, which SQL Server truncates
+    End Function
+
     '--- expressions --------------------------------------------------------------------------
 
     ''' <summary>Row mode (SELECT @v = @v + col FROM …): columns, aggregates and subqueries become numbered
@@ -187,28 +352,32 @@ Public Class Translator
             Case TypeOf e Is ScalarSubquery : Return "(" & SubQuery(DirectCast(e, ScalarSubquery).QueryExpression) & ")"
             Case TypeOf e Is SearchedCaseExpression
                 Dim c = DirectCast(e, SearchedCaseExpression)
+                Dim t = ExprType(c)
                 Dim sb As New StringBuilder("CASE")
                 For Each w In c.WhenClauses
-                    sb.Append(" WHEN ").Append(Cond(w.WhenExpression)).Append(" THEN ").Append(Expr(w.ThenExpression))
+                    sb.Append(" WHEN ").Append(Cond(w.WhenExpression)).Append(" THEN ").Append(Conform(w.ThenExpression, t))
                 Next
-                If c.ElseExpression IsNot Nothing Then sb.Append(" ELSE ").Append(Expr(c.ElseExpression))
+                If c.ElseExpression IsNot Nothing Then sb.Append(" ELSE ").Append(Conform(c.ElseExpression, t))
                 Return sb.Append(" END").ToString()
             Case TypeOf e Is SimpleCaseExpression
                 Dim c = DirectCast(e, SimpleCaseExpression)
+                Dim t = ExprType(c)
                 Dim sb As New StringBuilder("CASE " & Expr(c.InputExpression))
                 For Each w In c.WhenClauses
-                    sb.Append(" WHEN ").Append(Expr(w.WhenExpression)).Append(" THEN ").Append(Expr(w.ThenExpression))
+                    sb.Append(" WHEN ").Append(Expr(w.WhenExpression)).Append(" THEN ").Append(Conform(w.ThenExpression, t))
                 Next
-                If c.ElseExpression IsNot Nothing Then sb.Append(" ELSE ").Append(Expr(c.ElseExpression))
+                If c.ElseExpression IsNot Nothing Then sb.Append(" ELSE ").Append(Conform(c.ElseExpression, t))
                 Return sb.Append(" END").ToString()
             Case TypeOf e Is CoalesceExpression
-                Return "COALESCE(" & String.Join(", ", DirectCast(e, CoalesceExpression).Expressions.Select(AddressOf Expr)) & ")"
+                Dim t = ExprType(e)
+                Return "COALESCE(" & String.Join(", ", DirectCast(e, CoalesceExpression).Expressions.Select(Function(x) Conform(x, t))) & ")"
             Case TypeOf e Is NullIfExpression
                 Dim n = DirectCast(e, NullIfExpression)
                 Return $"NULLIF({Expr(n.FirstExpression)}, {Expr(n.SecondExpression)})"
             Case TypeOf e Is IIfCall
                 Dim i = DirectCast(e, IIfCall)
-                Return $"CASE WHEN {Cond(i.Predicate)} THEN {Expr(i.ThenExpression)} ELSE {Expr(i.ElseExpression)} END"
+                Dim t = ExprType(i)
+                Return $"CASE WHEN {Cond(i.Predicate)} THEN {Conform(i.ThenExpression, t)} ELSE {Conform(i.ElseExpression, t)} END"
             Case TypeOf e Is ParameterlessCall
                 Select Case DirectCast(e, ParameterlessCall).ParameterlessCallType
                     Case ParameterlessCallType.CurrentTimestamp : Return "tsql.getdate()"
@@ -287,6 +456,9 @@ Public Class Translator
         End If
         Select Case name
             Case "ISNULL"
+                ' the result has the type of the first argument, and the second converts to it
+                Dim t = ExprType(a(0))
+                If t IsNot Nothing Then Return $"COALESCE({Expr(a(0))}, {Conform(a(1), t)})"
                 If TypeOf a(1) Is StringLiteral AndAlso DirectCast(a(1), StringLiteral).Value = "" AndAlso Not TypeOf a(0) Is Literal Then
                     Dim x = Expr(a(0))
                     Return $"COALESCE({x}, tsql.blank_of({x}))"
@@ -450,6 +622,7 @@ Public Class Translator
         If TypeOf e Is CastCall Then Return SqlType.FromRef(DirectCast(e, CastCall).DataType, True)
         If TypeOf e Is ConvertCall Then Return SqlType.FromRef(DirectCast(e, ConvertCall).DataType, True)
         If TypeOf e Is VariableReference Then Return Sc.GetVar(DirectCast(e, VariableReference).Name).Type
+        If TypeOf e Is FunctionCall AndAlso DirectCast(e, FunctionCall).FunctionName.Value.Equals("ISNULL", StringComparison.OrdinalIgnoreCase) Then Return ExprType(e)
         Return Nothing
     End Function
 
@@ -467,12 +640,44 @@ Public Class Translator
             Dim b = DirectCast(q, BinaryQueryExpression)
             Dim op = If(b.BinaryQueryExpressionType = BinaryQueryExpressionType.Union, " UNION ",
                         If(b.BinaryQueryExpressionType = BinaryQueryExpressionType.Except, " EXCEPT ", " INTERSECT ")) & If(b.All, "ALL ", "")
-            sql = Branch(b.FirstQueryExpression) & op & Branch(b.SecondQueryExpression)
+            ' each column takes the type of highest precedence among the branches, as in SQL Server
+            Dim types = If(ColumnTypes, BranchTypes(b))
+            ColumnTypes = types
+            sql = Branch(b.FirstQueryExpression) & op
+            ColumnTypes = types
+            sql &= Branch(b.SecondQueryExpression)
+            ColumnTypes = Nothing
         Else
             Throw Unsupported(q)
         End If
         If q.OrderByClause IsNot Nothing Then sql &= " " & OrderBy(q.OrderByClause)
         Return sql
+    End Function
+
+    ''' <summary>The column types of a UNION, EXCEPT or INTERSECT: by position, the widest among its SELECTs.</summary>
+    Private Function BranchTypes(b As BinaryQueryExpression) As List(Of SqlType)
+        Dim specs As New List(Of QuerySpecification), pending As New Stack(Of QueryExpression)({b})
+        While pending.Count > 0
+            Dim q = pending.Pop()
+            If TypeOf q Is BinaryQueryExpression Then
+                pending.Push(DirectCast(q, BinaryQueryExpression).SecondQueryExpression) : pending.Push(DirectCast(q, BinaryQueryExpression).FirstQueryExpression)
+            ElseIf TypeOf q Is QueryParenthesisExpression Then
+                pending.Push(DirectCast(q, QueryParenthesisExpression).QueryExpression)
+            ElseIf TypeOf q Is QuerySpecification AndAlso DirectCast(q, QuerySpecification).SelectElements.All(Function(el) TypeOf el Is SelectScalarExpression) Then
+                specs.Add(DirectCast(q, QuerySpecification))
+            Else
+                Return Nothing
+            End If
+        End While
+        Dim n = specs(0).SelectElements.Count
+        If specs.Any(Function(x) x.SelectElements.Count <> n) Then Return Nothing
+        Dim types = Enumerable.Repeat(Of SqlType)(Nothing, n).ToList()
+        For Each qs In specs
+            For i = 0 To n - 1
+                types(i) = SqlType.Wider(types(i), QueryType(qs, Nothing, i))
+            Next
+        Next
+        Return types
     End Function
 
     Private Function Branch(q As QueryExpression) As String
@@ -490,9 +695,12 @@ Public Class Translator
     Public Function Spec(q As QuerySpecification, defaultOrder As Boolean, Optional selectList As String = Nothing) As String
         Dim saved = Aggregates
         Aggregates = 0
+        Dim types = If(ColumnTypes?.Count = q.SelectElements.Count AndAlso q.SelectElements.All(Function(el) TypeOf el Is SelectScalarExpression), ColumnTypes, Nothing)
+        ColumnTypes = Nothing
+        Froms.Add(If(q.FromClause?.TableReferences, New List(Of TableReference)))
         Dim sb As New StringBuilder("SELECT ")
         If q.UniqueRowFilter = UniqueRowFilter.Distinct Then sb.Append("DISTINCT ")
-        sb.Append(If(selectList, String.Join(", ", q.SelectElements.Select(AddressOf SelectItem))))
+        sb.Append(If(selectList, String.Join(", ", q.SelectElements.Select(Function(el, i) SelectItem(el, types?(i))))))
         If q.FromClause IsNot Nothing Then sb.Append(" FROM ").Append(String.Join(", ", q.FromClause.TableReferences.Select(AddressOf TableRef)))
         If q.WhereClause IsNot Nothing Then sb.Append(" WHERE ").Append(Cond(q.WhereClause.SearchCondition))
         If q.GroupByClause IsNot Nothing Then
@@ -515,6 +723,7 @@ Public Class Translator
             End If
         End If
         Aggregates = saved
+        Froms.RemoveAt(Froms.Count - 1)
         Return sb.ToString()
     End Function
 
@@ -532,7 +741,7 @@ Public Class Translator
         Return " ORDER BY " & String.Join(", ", info.KeyColumns.Select(Function(c) prefix & Q(c)))
     End Function
 
-    Private Function SelectItem(el As SelectElement) As String
+    Private Function SelectItem(el As SelectElement, t As SqlType) As String
         If TypeOf el Is SelectStarExpression Then
             Dim st = DirectCast(el, SelectStarExpression)
             If st.Qualifier Is Nothing Then Return "*"
@@ -540,7 +749,7 @@ Public Class Translator
         End If
         If TypeOf el Is SelectScalarExpression Then
             Dim se = DirectCast(el, SelectScalarExpression)
-            Dim x = Expr(se.Expression)
+            Dim x = Conform(se.Expression, t)
             If se.ColumnName IsNot Nothing Then Return x & " AS " & Q(se.ColumnName.Value)
             Return x
         End If
@@ -599,6 +808,9 @@ Public Class Translator
 
     Public Function Ctes(w As WithCtesAndXmlNamespaces) As String
         If w Is Nothing OrElse w.CommonTableExpressions.Count = 0 Then Return ""
+        For Each c In w.CommonTableExpressions
+            CteDefs(c.ExpressionName.Value) = c
+        Next
         Return "WITH RECURSIVE " & String.Join(", ", w.CommonTableExpressions.Select(
             Function(c) Q(c.ExpressionName.Value) & If(c.Columns.Count > 0, "(" & String.Join(", ", c.Columns.Select(Function(x) Q(x.Value))) & ")", "") &
                 " AS (" & SubQuery(c.QueryExpression) & ")")) & " "
@@ -615,26 +827,30 @@ Public Class Translator
 
     Public Function Insert(ins As InsertSpecification, Optional returning As String = Nothing) As String
         Dim sb As New StringBuilder("INSERT INTO " & TargetName(ins.Target))
-        If ins.Columns.Count > 0 Then sb.Append(" (").Append(String.Join(", ", ins.Columns.Select(Function(c) Q(c.MultiPartIdentifier.Identifiers.Last().Value)))).Append(")")
+        ' the values convert to the columns' types as SQL Server converts them; without a column list they go, as there,
+        ' to the columns other than the identity and rowversion ones
+        Dim info = TableOf(TargetName(ins.Target))
+        Dim cols = If(info Is Nothing, New List(Of ColumnInfo), If(ins.Columns.Count > 0,
+            ins.Columns.Select(Function(c) info.Columns.Values.FirstOrDefault(Function(x) x.Name.Equals(c.MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase))),
+            info.Columns.OrderBy(Function(kv) kv.Key).Select(Function(kv) kv.Value).Where(Function(c) c.PgName <> info.IdentityColumn AndAlso c.Type.Kind <> TKind.RowVersion)).ToList())
+        If ins.Columns.Count > 0 Then
+            sb.Append(" (").Append(String.Join(", ", ins.Columns.Select(Function(c) Q(c.MultiPartIdentifier.Identifiers.Last().Value)))).Append(")")
+        ElseIf cols.Count > 0 AndAlso Not (TypeOf ins.InsertSource Is ValuesInsertSource AndAlso DirectCast(ins.InsertSource, ValuesInsertSource).IsDefaultValues) Then
+            sb.Append(" (").Append(String.Join(", ", cols.Select(Function(c) Q(c.PgName)))).Append(")")
+        End If
+        Dim colType = Function(i As Integer) If(i < cols.Count, cols(i)?.Type, Nothing)
         Select Case True
             Case TypeOf ins.InsertSource Is ValuesInsertSource
                 Dim v = DirectCast(ins.InsertSource, ValuesInsertSource)
                 If v.IsDefaultValues Then
                     sb.Append(" DEFAULT VALUES")
                 Else
-                    ' A string literal in a column of another type converts as SQL Server converts it: '' is 0 in an int,
-                    ' float or money column.
-                    Dim info = If(ins.Columns.Count > 0, Catalog.ByName(S, TargetName(ins.Target)), Nothing)
-                    Dim value = Function(x As ScalarExpression, i As Integer)
-                                    Dim col = If(info Is Nothing OrElse Not TypeOf x Is StringLiteral OrElse i >= ins.Columns.Count, Nothing,
-                                        info.Columns.Values.FirstOrDefault(Function(c) c.Name.Equals(ins.Columns(i).MultiPartIdentifier.Identifiers.Last().Value, StringComparison.OrdinalIgnoreCase)))
-                                    If col IsNot Nothing AndAlso {TKind.Float, TKind.Real, TKind.Money, TKind.SmallMoney}.Contains(col.Type.Kind) Then Return Cast($"tsql.num({Expr(x)})", col.Type)
-                                    Return If(col IsNot Nothing AndAlso Not col.Type.IsString AndAlso Not col.Type.IsBinary, Cast(Expr(x), col.Type), Expr(x))
-                                End Function
-                    sb.Append(" VALUES ").Append(String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(value)) & ")")))
+                    sb.Append(" VALUES ").Append(String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(Function(x, i) Conform(x, colType(i)))) & ")")))
                 End If
             Case TypeOf ins.InsertSource Is SelectInsertSource
+                ColumnTypes = Enumerable.Range(0, cols.Count).Select(colType).ToList()
                 sb.Append(" ").Append(SubQuery(DirectCast(ins.InsertSource, SelectInsertSource).Select))
+                ColumnTypes = Nothing
             Case Else
                 Throw Unsupported(ins.InsertSource)
         End Select
@@ -642,13 +858,20 @@ Public Class Translator
         Return sb.ToString()
     End Function
 
-    Private Function SetClauses(clauses As IList(Of SetClause)) As String
+    ''' <summary>The value of a SET clause, converted to the type of the column it sets as SQL Server converts it.</summary>
+    Private Function SetValue(a As AssignmentSetClause, info As TableInfo) As String
+        Dim name = a.Column.MultiPartIdentifier.Identifiers.Last().Value
+        Dim value = Conform(a.NewValue, info?.Columns.Values.FirstOrDefault(Function(x) x.Name.Equals(name, StringComparison.OrdinalIgnoreCase))?.Type)
+        If a.AssignmentKind <> AssignmentKind.Equals Then value = Compound(Col(a.Column), a.AssignmentKind, value)
+        Return value
+    End Function
+
+    Private Function SetClauses(clauses As IList(Of SetClause), Optional info As TableInfo = Nothing) As String
         Return String.Join(", ", clauses.Select(Function(c)
                                                      Dim a = TryCast(c, AssignmentSetClause)
                                                      If a Is Nothing OrElse a.Column Is Nothing Then Throw Unsupported(c)
                                                      Dim target = Q(a.Column.MultiPartIdentifier.Identifiers.Last().Value)
-                                                     Dim value = Expr(a.NewValue)
-                                                     If a.AssignmentKind <> AssignmentKind.Equals Then value = Compound(Col(a.Column), a.AssignmentKind, value)
+                                                     Dim value = SetValue(a, info)
                                                      Return target & " = " & value
                                                  End Function))
     End Function
@@ -699,22 +922,23 @@ Public Class Translator
         Dim cte = w?.CommonTableExpressions.FirstOrDefault(Function(c) c.ExpressionName.Value.Equals(tname, StringComparison.OrdinalIgnoreCase))
         If cte IsNot Nothing Then Return UpdateCte(u, w, cte)
         If u.TopRowFilter IsNot Nothing Then Throw Unsupported(u.TopRowFilter)
+        Dim found = If(u.FromClause Is Nothing, Nothing, FindTarget(u.FromClause.TableReferences, tname))
+        Froms.Add(If(u.FromClause?.TableReferences, New List(Of TableReference)).Concat(If(found Is Nothing, {u.Target}, {})).ToList())
+        Dim info = TableOf(TargetName(If(found, u.Target)))
         Dim whereSql = If(u.WhereClause IsNot Nothing, Cond(u.WhereClause.SearchCondition), Nothing)
         If u.FromClause Is Nothing Then
-            Return cteSql & "UPDATE " & TableRef(u.Target) & " SET " & SetClauses(u.SetClauses) & If(whereSql IsNot Nothing, " WHERE " & whereSql, "")
+            Return cteSql & "UPDATE " & TableRef(u.Target) & " SET " & SetClauses(u.SetClauses, info) & If(whereSql IsNot Nothing, " WHERE " & whereSql, "")
         End If
-        Dim found = FindTarget(u.FromClause.TableReferences, tname)
         Dim fromSql = String.Join(", ", u.FromClause.TableReferences.Select(AddressOf TableRef))
         If found Is Nothing Then
-            Return cteSql & "UPDATE " & TableRef(u.Target) & " SET " & SetClauses(u.SetClauses) & " FROM " & fromSql & If(whereSql IsNot Nothing, " WHERE " & whereSql, "")
+            Return cteSql & "UPDATE " & TableRef(u.Target) & " SET " & SetClauses(u.SetClauses, info) & " FROM " & fromSql & If(whereSql IsNot Nothing, " WHERE " & whereSql, "")
         End If
         ' the new values are computed where T-SQL computes them, among the FROM tables only
         Dim targets As New List(Of String), values As New List(Of String)
         For Each c In u.SetClauses
             Dim a = TryCast(c, AssignmentSetClause)
             If a Is Nothing OrElse a.Column Is Nothing Then Throw Unsupported(c)
-            Dim value = Expr(a.NewValue)
-            If a.AssignmentKind <> AssignmentKind.Equals Then value = Compound(Col(a.Column), a.AssignmentKind, value)
+            Dim value = SetValue(a, info)
             targets.Add(Q(a.Column.MultiPartIdentifier.Identifiers.Last().Value) & " = ""__s"".""__v" & targets.Count & """")
             values.Add(value & " AS ""__v" & values.Count & """")
         Next

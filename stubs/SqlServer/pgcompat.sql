@@ -70,7 +70,7 @@ CREATE OR REPLACE FUNCTION tsql.to_bit(v double precision) RETURNS smallint LANG
 CREATE OR REPLACE FUNCTION tsql.to_bit(v bigint) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT (CASE WHEN v <> 0 THEN 1 WHEN v = 0 THEN 0 END)::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_bit(v boolean) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT v::integer::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_bit(v text) RETURNS smallint LANGUAGE sql IMMUTABLE AS $$
-  SELECT (CASE pg_catalog.lower(btrim(v)) WHEN 'true' THEN 1 WHEN 'false' THEN 0 ELSE tsql.to_bit(btrim(v)::numeric) END)::smallint $$;
+  SELECT (CASE pg_catalog.lower(btrim(v)) WHEN 'true' THEN 1 WHEN 'false' THEN 0 ELSE tsql.to_bit(tsql.num(v)) END)::smallint $$;
 CREATE OR REPLACE FUNCTION tsql.to_bin(v bytea) RETURNS bytea LANGUAGE sql IMMUTABLE AS 'SELECT v';
 CREATE OR REPLACE FUNCTION tsql.to_bin(v text) RETURNS bytea LANGUAGE sql IMMUTABLE AS 'SELECT convert_to(v, ''UTF8'')';
 CREATE OR REPLACE FUNCTION tsql.to_bin(v bigint) RETURNS bytea LANGUAGE sql IMMUTABLE AS 'SELECT int8send(v)';
@@ -128,8 +128,8 @@ CREATE OR REPLACE FUNCTION tsql.str_to_dt(v text, style integer) RETURNS timesta
 -- a string compared with a number is read as a number, as SQL Server converts it
 CREATE OR REPLACE FUNCTION tsql.num(a text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN btrim(a) = '''' THEN 0 ELSE btrim(a)::numeric END';
 DO $$ DECLARE op text; t text; f text; conv text; BEGIN
-  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'double precision', 'timestamp'] LOOP
-    conv := CASE t WHEN 'timestamp' THEN 'tsql.to_dt' ELSE 'tsql.num' END;
+  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'double precision', 'real', 'timestamp', 'date', 'time'] LOOP
+    conv := CASE t WHEN 'timestamp' THEN 'tsql.to_dt' WHEN 'date' THEN 'tsql.to_dt' WHEN 'time' THEN 'tsql.to_time' ELSE 'tsql.num' END;
     FOREACH op IN ARRAY ARRAY['=', '<>', '<', '>', '<=', '>='] LOOP
       f := 'cmp_' || md5(op || t);
       EXECUTE format('CREATE OR REPLACE FUNCTION tsql.%s(a citext, b %s) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', f || 'l', t, 'SELECT ' || conv || '(a::text) ' || op || ' b');

@@ -124,8 +124,9 @@ Public Class TouchSaleTests
     Public Sub ItemButtonAddsTheItemAndTheSaleIsPaid()
         StartPos("mPosTouchSaleTest", enumStartUpType.POS_RetailTouchScreen)
         AddStockItem("9555009", "Ais Kacang", 5.5D)
-        LogIn("1234")
+        Dim fLogin As frmOrder_Login = LogIn("1234")
         Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        Assert.True(f IsNot Nothing, "no touch screen after log-in: " & fLogin.lbMsg.Text & " / " & gStartUpType.ToString)
         Dim bt As Button = f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Ais Kacang")._btBtn
         bt.PerformClick()
         bt.PerformClick()

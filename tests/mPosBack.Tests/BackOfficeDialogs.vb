@@ -87,7 +87,15 @@ Friend Module BackOfficeDialogs
 
     ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
     Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable
-        Return mdSqlComm.mdSQLFillParam(szSQL, prms).Tables.Cast(Of DataTable).FirstOrDefault()
+        ' Not through mdSqlComm, whose error message box would wait for a click: an error fails the test.
+        Dim ds As New DataSet
+        Using cn As New SqlClient.SqlConnection(mdConst.mdGetSQLConnectString()), da As New SqlClient.SqlDataAdapter(szSQL, cn)
+            For i As Integer = 0 To prms.Length - 1
+                da.SelectCommand.Parameters.AddWithValue("@p" & i, If(prms(i), DBNull.Value))
+            Next
+            da.Fill(ds)
+        End Using
+        Return ds.Tables.Cast(Of DataTable).FirstOrDefault()
     End Function
 
     ''' <summary>Makes the named database once per run, and uses it (logged in as admin) after.</summary>

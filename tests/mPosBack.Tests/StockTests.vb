@@ -172,7 +172,35 @@ Public Class StockTests
         Assert.Equal(20D, QtyInStore(nId))
         ' 10 at 2 and 10 at 4 average to 3.
         Assert.Equal(3D, CDec(Query("SELECT stoitmMvAvg FROM TStoItmMvg WHERE stoitmid=@p0", nId).Rows(0)(0)))
-        Assert.Equal(40D, CDec(Query("SELECT gdRcvhdrTotalAmt FROM TGdRcvHdr WHERE gdRcvhdrInvNo=N'INV-1'").Rows(0)(0)))
+        Assert.Equal(40D, CDec(Query("SELECT gdRcvhdrAmt FROM TGdRcvHdr WHERE gdRcvhdrInvNo=N'INV-1'").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>Picks the stock item in the item list a document's Add button opens.</summary>
+    Private Shared Sub PickItem(ByVal btAdd As Button, ByVal szSearch As String, ByVal nStoItmId As Integer)
+        WhenShown(Of dlgItmListSel)(Sub(dlgSel)
+                                        dlgSel.txtSearch.Text = szSearch
+                                        dlgSel.btSch.PerformClick()
+                                        dlgSel.dgLV.ClearSelection()
+                                        dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nStoItmId).Selected = True
+                                        dlgSel.OK_Button.PerformClick()
+                                    End Sub, Sub() btAdd.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub SalesInvoiceIsPaidAndTakesTheStock()
+        Dim nId As Integer = NewStockItem("Roti Gardenia", 10D)
+        ShowAndAnswer(New dlgSalesInvoice With {._nViewType = dlgSalesInvoice.ViewType.Customer, ._trnhdrid = 0}, Sub(dlg)
+                                                                                                                      PickItem(dlg.btItmAdd, "Roti", nId)
+                                                                                                                      EditCell(dlg.dgLV, 0, "trndtlQty", "2")
+                                                                                                                      WhenShown(Of dlgOrder_CashRecv)(Sub(dlgPay)
+                                                                                                                                                          dlgPay.txtPaymentAmt.Text = "10"
+                                                                                                                                                          dlgPay.btOK.PerformClick()
+                                                                                                                                                      End Sub, Sub() dlg.OK_Button.PerformClick())
+                                                                                                                  End Sub)
+        Assert.Equal(8D, QtyInStore(nId))
+        Dim dr As DataRow = Query("SELECT h.trnhdrTotalAmt, h.trnhdrPymChgAmt FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid WHERE d.stoitmid=@p0", nId).Rows(0)
+        Assert.Equal(7D, CDec(dr(0)))
+        Assert.Equal(3D, CDec(dr(1)))
     End Sub
 
 End Class
