@@ -16,7 +16,7 @@ bash stubs/SqlServer/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
-foreach (var v in new[] { new[] {\"Server\", \"127.0.0.1\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
+foreach (var v in new[] { new[] {\"Server\", \"(local)\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);
 k.Close();"
 cd "$(dirname "$exe")"

@@ -82,10 +82,9 @@ Public Class dlgStoItmHistoryInfo
     End Sub
 
     Private Sub InitListSalesItem()
-        ' The view is bound before columns exist, so the grid generates a column for each Add
-        ' below. Grid column order follows the Add order, not the SELECT order.
+        ' The view is bound once the columns exist (Mono's grid makes columns only for those there
+        ' when it is bound). Grid column order follows the Add order, not the SELECT order.
         Dim oView As DataView = New DataView(_dtList)
-        dgLV.DataSource = oView
 
         _dtList.Columns.Add("trnhdrCreateDate", Type.GetType("System.DateTime"))
         _dtList.Columns.Add("trnhdrRcpStr", Type.GetType("System.String"))
@@ -95,6 +94,7 @@ Public Class dlgStoItmHistoryInfo
             _dtList.Columns.Add("trndtlQty", Type.GetType("System.Decimal"))
             _dtList.Columns.Add("trndtlPrice", Type.GetType("System.Decimal"))
         End If
+        dgLV.DataSource = oView
 
         ' Turned off after the columns are generated, so the grid keeps them. The Columns("...")
         ' lookups below depend on these exact names.
@@ -124,7 +124,6 @@ Public Class dlgStoItmHistoryInfo
 
     Private Sub InitListSalesInvoiceItem()
         Dim oView As DataView = New DataView(_dtList)
-        dgLV.DataSource = oView
 
         _dtList.Columns.Add("Tick", Type.GetType("System.Boolean"))
         _dtList.Columns.Add("trnhdrCreateDate", Type.GetType("System.DateTime"))
@@ -142,6 +141,7 @@ Public Class dlgStoItmHistoryInfo
         _dtList.Columns.Add("ktnid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("trndtlid", Type.GetType("System.Int32"))
+        dgLV.DataSource = oView
 
         dgLV.AutoGenerateColumns = False
 
@@ -200,7 +200,6 @@ Public Class dlgStoItmHistoryInfo
 
     Private Sub InitListPurchaseItem()
         Dim oView As DataView = New DataView(_dtList)
-        dgLV.DataSource = oView
 
         _dtList.Columns.Add("gdRcvhdrDocDate", Type.GetType("System.DateTime"))
         _dtList.Columns.Add("gdRcvhdrRcpStr", Type.GetType("System.String"))
@@ -209,6 +208,7 @@ Public Class dlgStoItmHistoryInfo
         _dtList.Columns.Add("gdRcvdtlQty", Type.GetType("System.Decimal"))
         _dtList.Columns.Add("unitName", Type.GetType("System.String"))
         _dtList.Columns.Add("gdRcvdtlUnitAmt", Type.GetType("System.Decimal"))
+        dgLV.DataSource = oView
 
         dgLV.AutoGenerateColumns = False
 

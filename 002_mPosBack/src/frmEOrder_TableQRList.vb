@@ -23,7 +23,8 @@ Public Class frmEOrder_TableQRList
         InitVal()
         ' If the first load fails, the form closes instead of showing an empty list.
         If Not DispDetail() Then
-            Me.Close()
+            ' Posted: Mono's MDI window fails on a child that closes inside its own Load.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Close))
         End If
     End Sub
 #End Region

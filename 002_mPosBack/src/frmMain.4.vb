@@ -153,6 +153,12 @@ Partial Public Class frmMain
         dlg.ShowDialog(Me)
     End Sub
 
+    Private Sub BranchCheckDataToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BranchCheckDataToolStripMenuItem.Click
+        ' The full sync with HQ: the branch's upload and the master data download.
+        Dim dlg As New dlgDBDataSync
+        dlg.ShowDialog(Me)
+    End Sub
+
     Private Sub SyncMemberOnlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SyncMemberOnlyToolStripMenuItem.Click
         Dim dlg As New dlgDBDataSync
         ' The flag is set before ShowDialog, so the dialog has it when it is shown; the rest of

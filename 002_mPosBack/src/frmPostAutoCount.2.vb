@@ -88,7 +88,8 @@ Partial Public Class frmPostAutoCount
             Call InitdsAutoCount()
             ' Without a usable payment-method mapping the form cannot continue, so it closes.
             If InitAutoCountPaymentMethod() = False Then
-                Me.Close()
+                ' Posted: Mono's MDI window fails on a child that closes inside its own Load.
+                Me.BeginInvoke(New MethodInvoker(AddressOf Close))
             End If
         ElseIf _nFormType = enumFormType.SQLAccount Then
             lcExportXml.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never

@@ -112,7 +112,8 @@ DROP TABLE #tSalesTrn;
 
         InitdsAutoCount()
         If InitAutoCountPaymentMethod() = False Then
-            Me.Close()
+            ' Posted: Mono's MDI window fails on a child that closes inside its own Load.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Close))
         End If
     End Sub
 

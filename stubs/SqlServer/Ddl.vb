@@ -1,5 +1,6 @@
 ' Stand-in for Microsoft SQL Server (see Program.vb): the DDL that schema scripts and the program use:
-' databases (PostgreSQL schemas), tables, views, indexes, ALTER TABLE and DROP.
+' databases (PostgreSQL schemas) with their BACKUP and RESTORE (pg_dump and psql), tables, views, indexes,
+' ALTER TABLE and DROP.
 Imports Microsoft.SqlServer.TransactSql.ScriptDom
 Imports Npgsql
 
@@ -95,9 +96,63 @@ Friend Module Ddl
                     s.Exec($"DROP SCHEMA {Translator.Q(name)} CASCADE")
                 Next
                 Catalog.Invalidate()
+            Case TypeOf st Is BackupDatabaseStatement
+                Dim b = DirectCast(st, BackupDatabaseStatement)
+                Dim r = s.Exec("SELECT name::text FROM master.sysdatabases WHERE name = $1", New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = b.DatabaseName.Value, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}})
+                If r.Rows.Count = 0 Then Throw New SqlError(911, $"Database '{b.DatabaseName.Value}' does not exist. Make sure that the name is entered correctly.")
+                Dim file = DiskFile(b.Devices)
+                If Not IO.Directory.Exists(IO.Path.GetDirectoryName(IO.Path.GetFullPath(file))) Then Throw New SqlError(3201, $"Cannot open backup device '{file}'. Operating system error 3(The system cannot find the path specified.).")
+                PgTool("pg_dump", {"--no-owner", "-n", Translator.Q(CStr(r.Rows(0)(0))), "-f", file}, "BACKUP DATABASE is terminating abnormally.")
+            Case TypeOf st Is RestoreStatement AndAlso DirectCast(st, RestoreStatement).Kind = RestoreStatementKind.Database
+                Dim rs = DirectCast(st, RestoreStatement)
+                RestoreDatabase(s, rs.DatabaseName.Value, DiskFile(rs.Devices))
             Case Else
                 Throw New SqlError(40000, $"The SQL Server stand-in does not support {st.GetType().Name}.")
         End Select
+    End Sub
+
+    ''' <summary>The file of TO DISK or FROM DISK = N'…'; the programs give Windows paths.</summary>
+    Private Function DiskFile(devices As IList(Of DeviceInfo)) As String
+        Dim file = TryCast(devices.FirstOrDefault(Function(d) d.DeviceType = DeviceType.Disk)?.PhysicalDevice, Literal)
+        If file Is Nothing Then Throw New SqlError(40000, "The SQL Server stand-in backs up and restores only TO or FROM DISK = '<file>'.")
+        Return file.Value.Replace("\"c, "/"c)
+    End Function
+
+    ''' <summary>RESTORE DATABASE … FROM DISK: the backup (a pg_dump of one schema) replaces the database, or makes it, in one
+    ''' transaction; a backup of another database is restored under the name given while that database stays as it is.</summary>
+    Private Sub RestoreDatabase(s As Session, name As String, file As String)
+        If name.Equals(s.Db, StringComparison.OrdinalIgnoreCase) Then Throw New SqlError(3102, $"RESTORE cannot process database '{name}' because it is in use by this session. It is recommended that the master database be used when performing this operation.")
+        If Not IO.File.Exists(file) Then Throw New SqlError(3201, $"Cannot open backup device '{file}'. Operating system error 2(The system cannot find the file specified.).")
+        Dim m = Text.RegularExpressions.Regex.Match(IO.File.ReadAllText(file), "^CREATE SCHEMA ""?(.+?)""?;$", Text.RegularExpressions.RegexOptions.Multiline)
+        If Not m.Success Then Throw New SqlError(3241, $"The media family on device '{file}' is incorrectly formed. SQL Server cannot process this media family.")
+        Dim source = Translator.Q(m.Groups(1).Value), target = Translator.Q(name), held = Translator.Q("tsql_restore_held")
+        Dim rename = Function(a As String, b As String) $"DO $$ BEGIN IF to_regnamespace({Translator.Lit(a)}) IS NOT NULL THEN ALTER SCHEMA {a} RENAME TO {b}; END IF; END $$"
+        Dim steps As New List(Of String) From {"-X", "-q", "-v", "ON_ERROR_STOP=1", "--single-transaction", "-c", $"DROP SCHEMA IF EXISTS {target} CASCADE"}
+        If source = target Then
+            steps.AddRange({"-f", file})
+        Else
+            steps.AddRange({"-c", rename(source, held), "-f", file, "-c", $"ALTER SCHEMA {source} RENAME TO {target}", "-c", rename(held, source)})
+        End If
+        PgTool("psql", steps, "RESTORE DATABASE is terminating abnormally.")
+        s.Exec("INSERT INTO master.sysdatabases(name, filename) VALUES ($1, $2) ON CONFLICT (name) DO NOTHING",
+               New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext},
+                                                  New NpgsqlParameter With {.Value = name & ".mdf", .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}})
+        Catalog.Invalidate()
+    End Sub
+
+    ''' <summary>Runs pg_dump or psql (from --pgbin, else the PATH) on the stand-in's PostgreSQL database; a failure is error 3013.</summary>
+    Private Sub PgTool(tool As String, args As IEnumerable(Of String), failure As String)
+        Dim cs As New NpgsqlConnectionStringBuilder(DataSource.ConnectionString)
+        Dim psi As New Diagnostics.ProcessStartInfo(IO.Path.Combine(PgBin, tool)) With {.RedirectStandardError = True, .RedirectStandardOutput = True}
+        For Each a In {"-h", cs.Host, "-p", cs.Port.ToString(), "-U", cs.Username, "-d", cs.Database}.Concat(args)
+            psi.ArgumentList.Add(a)
+        Next
+        Using p = Diagnostics.Process.Start(psi)
+            Dim err = p.StandardError.ReadToEndAsync()
+            p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New SqlError(3013, failure & " " & err.Result.Trim())
+        End Using
     End Sub
 
     ''' <summary>SQL Server names indexes per table, PostgreSQL per schema.</summary>

@@ -11,6 +11,8 @@ Imports Npgsql
 
 Module Program
     Public DataSource As NpgsqlDataSource
+    ''' <summary>The folder of PostgreSQL's pg_dump and psql (--pgbin), which BACKUP and RESTORE run; empty: the PATH.</summary>
+    Public PgBin As String = ""
 
     Sub Main(args As String())
         Dim port = 1433
@@ -18,6 +20,7 @@ Module Program
         For i = 0 To args.Length - 2
             If args(i) = "--port" Then port = CInt(args(i + 1))
             If args(i) = "--pg" Then pg = args(i + 1)
+            If args(i) = "--pgbin" Then PgBin = args(i + 1)
         Next
         Using admin As New NpgsqlConnection(pg)
             admin.Open()

@@ -37,7 +37,7 @@ if [ -f "$BASE/server.pid" ] && kill -0 "$(cat "$BASE/server.pid")" 2>/dev/null;
     [ -z "$REBUILT" ] && { echo "SQL Server stand-in already running on 127.0.0.1:$PORT"; exit 0; }
     kill "$(cat "$BASE/server.pid")"; sleep 0.5
 fi
-nohup dotnet "$DLL" --port "$PORT" --pg "Host=$SOCK;Username=postgres;Database=postgres" >"$LOG" 2>&1 &
+nohup dotnet "$DLL" --port "$PORT" --pg "Host=$SOCK;Username=postgres;Database=postgres" --pgbin "$PGBIN" >"$LOG" 2>&1 &
 echo $! >"$BASE/server.pid"
 for i in $(seq 1 100); do
     if (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; then echo "SQL Server stand-in listening on 127.0.0.1:$PORT"; exit 0; fi

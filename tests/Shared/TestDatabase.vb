@@ -7,6 +7,11 @@ Imports System.Data.SqlClient
 Public Module TestDatabase
 
     Public Sub UseNewDatabase(ByVal szDBName As String)
+#If MPOS Then
+        ' The printer monitor of an earlier test's log-in form queries on the program's shared
+        ' connection, which the update pass below uses from its worker thread.
+        If _gcPntMon IsNot Nothing Then _gcPntMon.EndRun()
+#End If
         Dim cmd As New SqlCommand(" IF EXISTS(SELECT * FROM master.dbo.sysdatabases WHERE name=@name) DROP DATABASE " & szDBName & " ")
         cmd.Parameters.AddWithValue("@name", szDBName)
         Using oSC As New clsSQLConn(mdConst.mdGetMasterSQLConnectString())

@@ -2,7 +2,8 @@ Imports Xunit
 Imports torvaBex
 
 ' Printing and the drawer from the waiter app, on the shop's ESC/POS network printers: the service answers
-' with the ticket the app sends on to the printer. A receipt is reprinted and the cash drawer opened.
+' with the ticket the app sends on to the printer. The table bill is printed, a receipt reprinted and the cash
+' drawer opened.
 Public Class PrintTests
 
     Public Sub New()
@@ -10,16 +11,17 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Public Sub ReceiptIsReprintedAndTheDrawerOpened()
+    Public Sub BillAndReceiptArePrintedAndTheDrawerOpened()
         AddMenuItem(1, "Fried Rice", 8.5D)
         Dim svc As New Service1()
         Dim szKeyCode As String = clsKeyCode.GetKeyCode()
         Dim szTable As String = svc.SendItem(szKeyCode, "", NewOrderXml("5", 1, "Fried Rice", 8.5D, 2D), "Send", "admin", "Tab1")
         Dim drDtl As DataRow = ReadAnswer(szTable).Tables("OdrDtlTable").Rows(0)
+        Dim szMerchant As String = NetworkPrinterMerchant()
+        Assert.Contains("Fried Rice", TicketText(svc.PrintBill2(szKeyCode, szMerchant, CStr(drDtl("odrhdrid")), "admin", "")))
         ReadAnswer(svc.SplitBill(szKeyCode, "", TableXml(szTable), PaymentXml(17D, 20D, mdConst.enumPymType.TypeCash), CStr(drDtl("odrdtlid")), CStr(drDtl("odrdtlQty")), "admin", "0"))
         Dim nTrnHdrid As Integer = CInt(Scalar("SELECT MAX(trnhdrid) FROM TTrnHdr"))
 
-        Dim szMerchant As String = NetworkPrinterMerchant()
         Dim szAnswer As String = svc.PrintRcp(szKeyCode, szMerchant, nTrnHdrid, "admin", "")
         Assert.Equal("printer1", ReadAnswer(szAnswer).Tables("ESCPOS").Rows(0)("devip"))
         Assert.Contains("Fried Rice", TicketText(szAnswer))

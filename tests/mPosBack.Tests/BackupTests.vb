@@ -1,0 +1,34 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports Xunit
+
+' Tools > Backup and the restore: the program starts itself with -runbackup or -runrestore, and that
+' start (mdMain) calls clsSQLBackupRestore's Backup or Restore on its main thread, which waits in
+' Application.Run until the worker (PKZIPC and the SQL Server's BACKUP or RESTORE) ends it. Here the
+' test's thread takes that place.
+Public Class BackupTests
+
+    Private Const DBName As String = "mPosBackBackupTest"
+
+    <Fact>
+    Public Sub RestoreBringsBackTheRowsOfTheBackup()
+        UseNewDatabase(DBName)
+        ' The worker runs PKZIPC.exe from the program's folder, Application.StartupPath, which under the
+        ' test runner is the runner's: the PKZIPC.exe built beside mPosBack.exe is put there.
+        Dim szPKZIPC As String = Path.Combine(Application.StartupPath, "PKZIPC.exe")
+        If Not File.Exists(szPKZIPC) Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(clsSQLBackupRestore).Assembly.Location), "PKZIPC.exe"), szPKZIPC)
+        AddStoItem(1, "TEA", "Tea", 3D, 1D)
+        Dim szFile As String = clsCommon.GetTmpFolder() & "mPos_BackupTest.rbak"
+        Call New clsSQLBackupRestore().Backup(szFile, IntPtr.Zero, False, DBName)
+        Assert.Equal("complete", File.ReadAllText(clsCommon.GetTmpFolder() & "temp\bl_mPos_BackupTest.tmp"))
+        Using zip As ZipArchive = ZipFile.OpenRead(szFile)
+            Assert.Equal("mPosBkup.bak", zip.Entries.Single().Name)
+        End Using
+
+        ExecSQL(" UPDATE TStoItmAcc SET stoitmPrice=9 WHERE stoitmid=1 ")
+        Call New clsSQLBackupRestore().Restore(szFile, DBName, False)
+        Assert.Equal("complete", File.ReadAllText(clsCommon.GetTmpFolder() & "temp\rl_mPos_BackupTest.tmp"))
+        Assert.Equal(3D, CDec(ExecSQL(" SELECT stoitmPrice FROM TStoItmAcc WHERE stoitmid=1 ")))
+    End Sub
+
+End Class
