@@ -91,10 +91,9 @@ Partial Public Class dlgAxisDeposit
     End Sub
 
     Private Sub InitListItem()
-        ' The grid is bound before the columns are added. The name lookups below use the columns
-        ' the grid created as the table gained them.
+        ' The grid is bound once the columns are added (Mono's grid makes columns only for those
+        ' there when it is bound). The name lookups below use the columns the grid made for them.
         Dim dv As DataView = New DataView(_dtList)
-        dgLV.DataSource = dv
         _dtList.Columns.Add("trndtlid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("trndtlIndex", Type.GetType("System.Int32"))
@@ -116,6 +115,7 @@ Partial Public Class dlgAxisDeposit
         _dtList.Columns.Add("trndtlGSTCode", Type.GetType("System.String"))
         _dtList.Columns.Add("trndtlGSTPercent", Type.GetType("System.Decimal"))
         _dtList.Columns.Add("trndtlGSTAmt", Type.GetType("System.Decimal"))
+        dgLV.DataSource = dv
 
         ' Turned off only after the columns exist, so the columns already created are kept.
         dgLV.AutoGenerateColumns = False

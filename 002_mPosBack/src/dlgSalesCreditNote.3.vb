@@ -42,11 +42,9 @@ Partial Public Class dlgSalesCreditNote
     End Sub
 
     Private Sub InitListItem()
-        ' The view is bound before the columns are added, so the grid builds its columns from the
-        ' table as each one appears. The lookups by name below depend on that order; without it
-        ' they find no column.
+        ' The view is bound once the columns are added (Mono's grid makes columns only for those
+        ' there when it is bound). The lookups by name below depend on those columns.
         Dim cdv As New DataView(lcdtList)
-        dgLV.DataSource = cdv
 
         lcdtList.Columns.Add("trnhdrid", Type.GetType("System.Int32"))
         lcdtList.Columns.Add("trndtlid", Type.GetType("System.Int32"))
@@ -71,6 +69,7 @@ Partial Public Class dlgSalesCreditNote
         lcdtList.Columns.Add("trndtlGSTLineAmt", Type.GetType("System.Decimal"))
 
         lcdtList.Columns.Add("trndtlUOMRate", Type.GetType("System.Decimal"))
+        dgLV.DataSource = cdv
 
         ' This is turned off only after the columns exist, so later schema changes do not rebuild
         ' the grid and discard the settings below.
@@ -149,10 +148,9 @@ Partial Public Class dlgSalesCreditNote
     End Sub
 
     Private Sub InitListItem_KnkOff()
-        ' As with the item grid, the view is bound before the columns are added so the grid
-        ' generates the columns that are looked up by name below.
+        ' As with the item grid, the view is bound once the columns are added, so the grid has
+        ' the columns that are looked up by name below.
         Dim cdv As New DataView(_dtKnkOff)
-        dgKnkOff.DataSource = cdv
 
         _dtKnkOff.Columns.Add("trnhdrid", Type.GetType("System.Int32"))
         _dtKnkOff.Columns.Add("trnhdrCreateDate", Type.GetType("System.DateTime"))

@@ -481,7 +481,6 @@ Public Class dlgStoDepositInfo
         Dim dv As DataView
 
         dv = New DataView(_dtList)
-        dgLV.DataSource = dv
 
         _dtList.Columns.Add("stodpstdtlid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stodpstdtlIndex", Type.GetType("System.Int32"))
@@ -495,6 +494,7 @@ Public Class dlgStoDepositInfo
 
         _dtList.Columns.Add("stodpstdtlUomRate", Type.GetType("System.Decimal"))
         _dtList.Columns.Add("stodpstdtlRemarks", Type.GetType("System.String"))
+        dgLV.DataSource = dv
 
         dgLV.AutoGenerateColumns = False
         dgLV.Columns("stodpstdtlid").Visible = False

@@ -100,8 +100,6 @@ Public Class dlgStoItmBom
 
         Dim dv As New DataView(_dtList)
 
-        dgLV.DataSource = dv
-
         _dtList.Columns.Add("stoitmbomid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmbomMapItmid", Type.GetType("System.Int32"))
@@ -110,6 +108,7 @@ Public Class dlgStoItmBom
         _dtList.Columns.Add("stoitmName", Type.GetType("System.String"))
         _dtList.Columns.Add("stoitmbomQty", Type.GetType("System.Decimal"))
         _dtList.Columns.Add("stoitmbomUnit", Type.GetType("System.String"))
+        dgLV.DataSource = dv
 
         dgLV.AutoGenerateColumns = False
 

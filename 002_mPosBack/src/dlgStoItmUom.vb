@@ -138,9 +138,8 @@ Public Class dlgStoItmUom
     Private Sub InitListItem()
         Dim _iVw As New DataView(_dtList)
 
-        ' The view is bound before the columns exist. Each Columns.Add below auto-generates a grid
-        ' column with the same name, which the dgLV.Columns("...") lookups rely on.
-        dgLV.DataSource = _iVw
+        ' The view is bound once the columns exist (Mono's grid makes columns only for those there
+        ' when it is bound); the dgLV.Columns("...") lookups rely on the grid column made for each.
         _dtList.Columns.Add("InUses", Type.GetType("System.String"))
         _dtList.Columns.Add("stoitmuomid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
@@ -160,6 +159,7 @@ Public Class dlgStoItmUom
         _dtList.Columns("stoitmuomActive").DefaultValue = True
         _dtList.Columns("stoitmuomSpyDefault").DefaultValue = False
         _dtList.Columns("stoitmuomPchDefault").DefaultValue = False
+        dgLV.DataSource = _iVw
 
 
         ' Switched off only after the columns are generated, so the grid keeps them.

@@ -108,10 +108,10 @@ Public Class dlgStoRequestIssue
     Private Sub InitListItem()
         'Bind datasource to dgLV
         Dim dv As DataView = New DataView(_dtList)
-        ' The grid is bound before the columns are added, so it generates one column per field.
+        ' The grid is bound once the columns are added (Mono's grid makes columns only for those
+        ' there when it is bound), so it has one column per field.
         ' AutoGenerateColumns is switched off only afterwards. The name lookups below depend on
         ' those generated columns.
-        dgLV.DataSource = dv
 
         'DataTable dtLV
         _dtList.Columns.Add("storeqhdrid", Type.GetType("System.Int32"))
@@ -132,6 +132,7 @@ Public Class dlgStoRequestIssue
         _dtList.Columns.Add("storeqdtlUomRate", Type.GetType("System.Decimal"))
         _dtList.Columns.Add("storeqdtlComplete", Type.GetType("System.Boolean"))
         _dtList.Columns.Add("storeqdtlUnitAmt", Type.GetType("System.Decimal"))
+        dgLV.DataSource = dv
 
         dgLV.AutoGenerateColumns = False
         dgLV.Columns("storeqhdrid").Visible = False

@@ -56,11 +56,11 @@ Public Class dlgUsrAccessTemplateSel
 
     Private Sub InitListItem()
         Dim dv As New Data.DataView(_dtList)
-        dgLV.DataSource = dv
         'add columns
         _dtList.Columns.Add("RefLocalName", Type.GetType("System.String"))
         _dtList.Columns.Add("RefLocalValUInt641", Type.GetType("System.Int64"))
         _dtList.Columns.Add("RefLocalValUInt642", Type.GetType("System.Int64"))
+        dgLV.DataSource = dv
         dgLV.AutoGenerateColumns = False
         'set column properties
 

@@ -46,6 +46,35 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.ColumnWidthChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Scroll, Sub() Footer.Invalidate()
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
+            AddHandler Binding.AddingNew, Sub() _bUserAdding = True
+            AddHandler Binding.ListChanged, AddressOf Binding_ItemAdded
+            AddHandler Grid.Leave, AddressOf Grid_Leave
+        End Sub
+
+        Private _bUserAdding As Boolean
+        Private ReadOnly _UserRows As New List(Of DataRowView)
+
+        Private Sub Binding_ItemAdded(sender As Object, e As ListChangedEventArgs)
+            If Not _bUserAdding OrElse e.ListChangedType <> ListChangedType.ItemAdded Then Return
+            _bUserAdding = False
+            Dim drv As DataRowView = TryCast(Binding(e.NewIndex), DataRowView)
+            If drv IsNot Nothing Then _UserRows.Add(drv)
+        End Sub
+
+        ''' <summary>
+        ''' Mono's grid keeps a typed value in the cell until the edit ends and adds a second row when
+        ''' typing starts in its new row: leaving the grid ends the edit and drops the rows the grid
+        ''' added that were left blank, as DevExpress's new item row commits only a row that was filled.
+        ''' </summary>
+        Private Sub Grid_Leave(sender As Object, e As EventArgs)
+            Grid.EndEdit()
+            Binding.EndEdit()
+            For Each drv As DataRowView In _UserRows
+                Dim dr As DataRow = drv.Row
+                If dr.RowState = DataRowState.Added AndAlso
+                   dr.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse Object.Equals(dr(c), c.DefaultValue)) Then dr.Table.Rows.Remove(dr)
+            Next
+            _UserRows.Clear()
         End Sub
 
         Public ReadOnly Property ViewCollection As New ViewRepositoryCollection

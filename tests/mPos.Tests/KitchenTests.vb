@@ -54,11 +54,15 @@ Public Class KitchenTests
         Assert.Equal(1, CInt(DBValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", nOdrHdrid)))
     End Sub
 
+    ' The bill sends the order and reads it back (VOdrHdr, with its bill user); the cash then saves it.
     <Fact>
     Public Sub PaidOrderIsFinishedWithItsReceipt()
         Dim f As frmOrder_Main_1 = OrderScreen()
         Dim szOrderNo As String = f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString
-        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
+        Dim lstMsg = RunJob(Sub()
+                                f.btBill.PerformClick()
+                                f.btCash.PerformClick()
+                            End Sub,
                             Answer(Sub(d As dlgOrder_CashRecv)
                                        d.txtPaymentAmt.Text = "20"
                                        d.btOK.PerformClick()

@@ -14,12 +14,6 @@ Public Module PosTestKit
     ''' </summary>
     Public Sub StartPos(ByVal szDBName As String, ByVal nStartUpType As enumStartUpType)
         If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then RunJob(Sub() fMain.Close())
-        ' mdMain stops without a work folder; where none is set, the one start.sh writes.
-        If mdRegistry.mdRegGetLocalMachineString("WorkFolder", "") = "" Then
-            Dim szWork As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "mPosWork")
-            IO.Directory.CreateDirectory(szWork)
-            mdRegistry.mdRegSetLocalMachineString("WorkFolder", szWork)
-        End If
         UseNewDatabase(szDBName)
         mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
         clsPkgCtrl.SetModuleStartupType()

@@ -57,6 +57,23 @@ Public Class SaleTests
         Assert.Equal(2.5D, f._decRoundAmount)
     End Sub
 
+    ' Purchase History (btStoItmInfo) lists the sales of the selected item.
+    <Fact>
+    Public Sub PurchaseHistoryListsTheItemsSales()
+        Dim f As frmMainRetail = RetailScreen()
+        Assert.Empty(SellForCash(f, "9555001", "5"))
+        f.txtBarcode.Text = "9555001"
+        f.btFormReturn.PerformClick()
+        Dim nRows As Integer = -1
+        Dim lstMsg = RunJob(Sub() f.btStoItmInfo.PerformClick(),
+                            Answer(Sub(d As dlgStoItmHistoryInfo)
+                                       nRows = d.dgLV.Rows.Count
+                                       d.btCancel.PerformClick()
+                                   End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(1, nRows)
+    End Sub
+
 End Class
 
 ' J2 on the F&B screen: menu buttons, and a promotion of the shop's schedule pricing a scanned item.

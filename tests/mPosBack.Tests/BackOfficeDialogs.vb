@@ -38,6 +38,13 @@ Friend Module BackOfficeDialogs
             tmrMsgBox.Start()
             job()
         End Using
+        ' Mono's finalizer fails on a closed form that still has an owner: the owners let go of their
+        ' closed dialogs (not disposed: the program may show one again).
+        For Each fOwner As Form In seen.Concat(Application.OpenForms.Cast(Of Form)).ToArray()
+            For Each f As Form In fOwner.OwnedForms.Concat({fOwner}).Where(Function(x) Not x.IsDisposed AndAlso Not x.Visible).ToArray()
+                f.Owner = Nothing
+            Next
+        Next
         If exAnswer IsNot Nothing Then Throw New Exception("The dialog failed: " & exAnswer.Message, exAnswer)
         Return nAsked
     End Function

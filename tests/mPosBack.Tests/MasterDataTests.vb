@@ -89,6 +89,24 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub UserLevelIsSetFromATemplate()
+        Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'cook',N'x',N'',1,0,0,0,0,0)", 51)
+        Query("INSERT INTO TRefLocal(RefLocalName,RefLocalType,RefLocalValUInt641,RefLocalValUInt642,RefLocalValUInt643,RefLocalValUInt644,bchid) VALUES(N'Kitchen staff',1,5,6,7,8,0)")
+        ShowAndAnswer(New dlgUserRptLevel, Sub(dlg)
+                                               dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "cook").Selected = True
+                                               WhenShown(Of dlgUsrAccessTemplateSel)(Sub(dlgSel)
+                                                                                         dlgSel.dgLV.Rows(0).Selected = True
+                                                                                         dlgSel.OK_Button.PerformClick()
+                                                                                     End Sub, Sub() dlg.btSetFromTemplate.PerformClick())
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub)
+        Dim dr As DataRow = Query("SELECT usrLevel, usrLevelTemplateName FROM TUser WHERE usrid=@p0", 51).Rows(0)
+        ' The template's level 5 (bits 0 and 2) is what the permission list now holds for its first bits.
+        Assert.Equal(5L, CLng(dr(0)) And 7L)
+        Assert.Equal("Kitchen staff", dr(1))
+    End Sub
+
+    <Fact>
     Public Sub UnitIsAdded()
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
                                                                                                      AddGridRow(dlg.dgLV, Nothing, Nothing, "Box")

@@ -203,4 +203,46 @@ Public Class StockTests
         Assert.Equal(3D, CDec(dr(1)))
     End Sub
 
+    <Fact>
+    Public Sub StockDepositHoldsTheCustomersItemsInStore()
+        Dim nId As Integer = NewStockItem("Hennessy VSOP", 5D)
+        Query("INSERT INTO TCstStoDpst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(7,N'Bob',N'Bob',1,0)")
+        ' The captain who takes the deposit, from the users.
+        Query("IF NOT EXISTS(SELECT * FROM TUser WHERE usrName=N'captain') INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(60,N'captain',N'x',N'',1,0,0,0,0,0)")
+        Using frm As New frmStoDpstList
+            frm.Show()
+            ' Message boxes answered No: the deposit slip is not printed.
+            WhenShown(Of dlgStoDepositInfo)(Sub(dlg)
+                                                dlg.sluCst.EditValue = 7
+                                                dlg.txtRcvTblNo.Text = "T5"
+                                                dlg.dateExpired.DateTime = Today.AddDays(30)
+                                                PickItem(dlg.btItmAdd, "Hennessy", nId)
+                                                EditCell(dlg.dgLV, 0, "stodpstdtlQty", "2")
+                                                dlg.OK_Button.PerformClick()
+                                            End Sub, Sub() frm.btNewDeposit.PerformClick(), DialogResult.No)
+        End Using
+        Assert.Equal(2D, CDec(Query("SELECT d.stodpstdtlQty FROM TStoDpstDtl d JOIN TStoDpstHdr h ON h.stodpsthdrid=d.stodpsthdrid WHERE h.stodpsthdrCstid=7 AND d.stoitmid=@p0", nId).Rows(0)(0)))
+        ' Deposited as Count Stock, the 2 bottles are held in store.
+        Assert.Equal(7D, QtyInStore(nId))
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
+        Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
+        AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Kicap"
+            frm.btSearch.PerformClick()
+            frm.dgLV.ClearSelection()
+            frm.dgLV.CurrentCell = frm.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Cells("stoitmid")
+            frm.dgLV.CurrentRow.Selected = True
+            WhenShown(Of dlgStoItmHistoryInfo)(Sub(dlg)
+                                                   Dim r As DataGridViewRow = Assert.Single(dlg.dgLV.Rows.Cast(Of DataGridViewRow))
+                                                   Assert.Equal("GR0501", r.Cells("gdRcvhdrRcpStr").Value)
+                                                   Assert.Equal(12D, CDec(r.Cells("gdRcvdtlQty").Value))
+                                               End Sub, Sub() frm.cmsPchHistory.PerformClick())
+        End Using
+    End Sub
+
 End Class
