@@ -14,6 +14,8 @@ Public Module PosTestKit
     ''' </summary>
     Public Sub StartPos(ByVal szDBName As String, ByVal nStartUpType As enumStartUpType)
         If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then RunJob(Sub() fMain.Close())
+        ' A screen may refuse to close (an order it can't save); the next start is a new run all the same.
+        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then fMain.Dispose()
         UseNewDatabase(szDBName)
         mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
         clsPkgCtrl.SetModuleStartupType()
@@ -32,6 +34,8 @@ Public Module PosTestKit
             fMain = fLogin
             fLogin.Show()
             Application.DoEvents()
+        ElseIf Not fLogin.Visible Then
+            fLogin.DoVisible() ' as a POS screen shows it on leaving; a hidden button takes no click
         End If
         fLogin.txtPassword.Text = szPassword
         fLogin.btLogin.PerformClick()
