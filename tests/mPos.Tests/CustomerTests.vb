@@ -28,7 +28,7 @@ Public Class CustomerTests
                                        d.OK_Button.PerformClick()
                                    End Sub))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
-        Dim nCstid As Integer = CInt(DBValue(" SELECT cstid FROM TCst WHERE cstName=@p0 AND cstTel=@p1 ", "Siti Aminah", "0123456789"))
+        Dim nCstid As Integer = CInt(SqlValue(" SELECT cstid FROM TCst WHERE cstName=@p0 AND cstTel=@p1 ", "Siti Aminah", "0123456789"))
         Assert.Equal(nCstid, CInt(f._dtOdrHdr.Rows(0)("cstid")))
         Assert.Equal("Siti Aminah", f._dtOdrHdr.Rows(0)("cstDispName"))
 
@@ -39,7 +39,7 @@ Public Class CustomerTests
                                End Sub),
                         Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
-        Assert.Equal(nCstid, CInt(DBValue(" SELECT cstid FROM TTrnHdr WHERE trnhdrType=@p0 ", CInt(enumTrnHdrLineType.HdrLineSales))))
+        Assert.Equal(nCstid, CInt(SqlValue(" SELECT cstid FROM TTrnHdr WHERE trnhdrType=@p0 ", CInt(enumTrnHdrLineType.HdrLineSales))))
     End Sub
 
 End Class

@@ -24,24 +24,17 @@ Public Class DepositTests
     Public Sub DepositIsPaidAndSavedAsADepositReceipt()
         Sql("INSERT INTO TCst(cstid,cstName,cstActive,bchid) VALUES(2,N'Alice',1,0)")
         Dim dlg As New dlgCstDpstInfo With {._formType = dlgCstDpstInfo.enumFormType.DepositNoItem, ._dtTrnHdr = NewTrnHdr(), ._nCstid = 2}
-        Answering(Function(f)
-                      If f Is dlg Then
-                          Return Sub()
-                                     dlg.txtCstName.Text = "Alice"
-                                     dlg.txtAmt.Text = "80"
-                                     dlg.btOK.PerformClick()
-                                 End Sub
-                      ElseIf TypeOf f Is dlgOrder_PymChg Then
-                          Return AddressOf f.Close
-                      ElseIf TypeOf f Is dlgOrder_CashRecv Then
-                          Return Sub()
-                                     CType(f, dlgOrder_CashRecv).txtPaymentAmt.Text = "100"
-                                     CType(f, dlgOrder_CashRecv).btOK.PerformClick()
-                                 End Sub
-                      End If
-                      Return Nothing
-                  End Function,
-                  Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()))
+        RunJob(Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()),
+               Answer(Sub(d As dlgCstDpstInfo)
+                          d.txtCstName.Text = "Alice"
+                          d.txtAmt.Text = "80"
+                          d.btOK.PerformClick()
+                      End Sub),
+               Answer(Sub(d As dlgOrder_PymChg) d.Close()),
+               Answer(Sub(d As dlgOrder_CashRecv)
+                          d.txtPaymentAmt.Text = "100"
+                          d.btOK.PerformClick()
+                      End Sub))
 
         Dim drHdr As DataRow = Sql("SELECT trnhdrid, trnhdrType, cstid, trnhdrRoundAmt, trnhdrPymRecvAmt, trnhdrPymChgAmt FROM TTrnHdr").Rows.Cast(Of DataRow).Single()
         Assert.Equal(CInt(enumTrnHdrLineType.HdrLineDpstRecv), CInt(drHdr("trnhdrType")))

@@ -50,8 +50,8 @@ Public Class KitchenTests
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim nOdrHdrid As Integer = f._dtOdrHdr.Rows(0)("odrhdrid")
         Assert.NotEqual(0, nOdrHdrid)
-        Assert.Equal(1, CInt(DBValue(" SELECT odrhdrPntBill FROM TOdrHdr WHERE odrhdrid=@p0 ", nOdrHdrid)))
-        Assert.Equal(1, CInt(DBValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", nOdrHdrid)))
+        Assert.Equal(1, CInt(SqlValue(" SELECT odrhdrPntBill FROM TOdrHdr WHERE odrhdrid=@p0 ", nOdrHdrid)))
+        Assert.Equal(1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", nOdrHdrid)))
     End Sub
 
     ' The bill sends the order and reads it back (VOdrHdr, with its bill user); the cash then saves it.

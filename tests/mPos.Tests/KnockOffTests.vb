@@ -16,27 +16,19 @@ Public Class KnockOffTests
 
         ' Disposed here: Mono's finalizer can't dispose a form that had an owner.
         Using dlg As New dlgKnockoffInv
-            Answering(Function(f)
-                          If f Is dlg Then
-                              Return Sub()
-                                         dlg.btCustomer.PerformClick()
-                                         dlg.txtPayAmt.Text = "100"
-                                         dlg.OK_Button.PerformClick()
-                                         If dlg.Visible Then dlg.Cancel_Button.PerformClick()
-                                     End Sub
-                          ElseIf TypeOf f Is dlgCstListSel Then
-                              Return Sub()
-                                         Dim dlgCst As dlgCstListSel = f
-                                         dlgCst.dgLV.ClearSelection()
-                                         dlgCst.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cstid").Value) = 2).Selected = True
-                                         dlgCst.OK_Button.PerformClick()
-                                     End Sub
-                          ElseIf f.Text = "Preview" Then
-                              Return Sub() f.Close() ' the knock-off invoice's print preview
-                          End If
-                          Return Nothing
-                      End Function,
-                      Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()))
+            RunJob(Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()),
+                   Answer(Sub(d As dlgKnockoffInv)
+                              d.btCustomer.PerformClick()
+                              d.txtPayAmt.Text = "100"
+                              d.OK_Button.PerformClick()
+                              If d.Visible Then d.Cancel_Button.PerformClick()
+                          End Sub),
+                   Answer(Sub(dlgCst As dlgCstListSel)
+                              dlgCst.dgLV.ClearSelection()
+                              dlgCst.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cstid").Value) = 2).Selected = True
+                              dlgCst.OK_Button.PerformClick()
+                          End Sub),
+                   Answer(Sub(f As Form) If f.Text = "Preview" Then f.Close())) ' the knock-off invoice's print preview
         End Using
 
         Dim drKnk As DataRow = Sql("SELECT trnknkoffid, cstid, trnknkoffTotalAmt FROM TTrnKnkOff").Rows.Cast(Of DataRow).Single()

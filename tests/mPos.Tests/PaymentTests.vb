@@ -67,8 +67,8 @@ Public Class PaymentTests
                                    End Sub),
                             Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
-        Dim nTrnHdrid As Integer = CInt(DBValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
-        Assert.Equal(CInt(enumPymType.Mix), CInt(DBValue(" SELECT trnhdrPymType FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
+        Dim nTrnHdrid As Integer = CInt(SqlValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
+        Assert.Equal(CInt(enumPymType.Mix), CInt(SqlValue(" SELECT trnhdrPymType FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
         Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT trnpymType, trnpymAmt, trnpymNo FROM TTrnPym WHERE trnhdrid=@p0 ORDER BY trnpymAmt DESC ", nTrnHdrid).Tables(0)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal(2, CInt(dt.Rows(0)("trnpymType")))
@@ -83,10 +83,10 @@ Public Class PaymentTests
         Dim f As frmMainRetail = RetailScreen()
         f.txtBarcode.Text = "9555002"
         f.btFormReturn.PerformClick()
-        Dim nTrnHdr As Integer = CInt(DBValue(" SELECT COUNT(*) FROM TTrnHdr "))
+        Dim nTrnHdr As Integer = CInt(SqlValue(" SELECT COUNT(*) FROM TTrnHdr "))
         Dim lstMsg = RunJob(Sub() f.btInvoice.PerformClick(), Answer(Sub(d As dlgCstListSel) d.Cancel_Button.PerformClick()))
         Assert.Equal({mdTools.mdGetLangString("Global", "PleaseInputCustomer", "")}, lstMsg)
-        Assert.Equal(nTrnHdr, CInt(DBValue(" SELECT COUNT(*) FROM TTrnHdr ")))
+        Assert.Equal(nTrnHdr, CInt(SqlValue(" SELECT COUNT(*) FROM TTrnHdr ")))
         Assert.Equal(1, f._dtOdrDtl.Rows.Count)
 
         ' The new database's one customer, CASH.

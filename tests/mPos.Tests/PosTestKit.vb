@@ -52,12 +52,6 @@ Public Module PosTestKit
         Return CInt(ds.Tables(0).Rows(0)(0))
     End Function
 
-    ''' <summary>Reads one value back from the database, with the values as parameters.</summary>
-    Public Function DBValue(ByVal szSQL As String, ByVal ParamArray prms() As Object) As Object
-        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(szSQL, prms).Tables(0)
-        Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
-    End Function
-
     ''' <summary>
     ''' Runs the job while a timer drives it: the first shown form of a type that acts names is given
     ''' to that action (once per type and showing), message boxes (MsgBox and dlgMsgBox) are

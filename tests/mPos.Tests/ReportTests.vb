@@ -17,8 +17,7 @@ Public Class ReportTests
         Sql(szPym, 2, mdConst.enumPymType.TypeCreditcard, 40D)
 
         Dim ds As DataSet = Nothing
-        Answering(Function(f) Nothing, Sub() ds = clsPrintPOS.GetSalesItemTrans(11, 0, 0, Today, Today, "", False, False))
-        Assert.Empty(Messages)
+        Assert.Empty(RunJob(Sub() ds = clsPrintPOS.GetSalesItemTrans(11, 0, 0, Today, Today, "", False, False)))
         Assert.Equal(25.5D, CDec(ds.Tables("VTrnPymTotalCash").Rows(0)("TotalAmount")))
         Assert.Equal(2, ds.Tables("VTrnPymGroup").Rows.Count)
         Assert.Equal(65.5D, ds.Tables("VTrnPymGroup").Rows.Cast(Of DataRow).Sum(Function(r) CDec(r("Amount"))))

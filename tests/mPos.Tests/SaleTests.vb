@@ -157,8 +157,8 @@ Public Class TouchSaleTests
                             Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal(0, f._dtOdrDtl.Rows.Count)
-        Assert.Equal(11D, CDec(DBValue(" SELECT SUM(trndtlLineAmt) FROM TTrnDtl ")))
-        Assert.Equal(2.0, CDbl(DBValue(" SELECT SUM(trndtlQty) FROM TTrnDtl ")))
+        Assert.Equal(11D, CDec(SqlValue(" SELECT SUM(trndtlLineAmt) FROM TTrnDtl ")))
+        Assert.Equal(2.0, CDbl(SqlValue(" SELECT SUM(trndtlQty) FROM TTrnDtl ")))
     End Sub
 
 End Class

@@ -15,7 +15,7 @@ Public Class SettingsTests
             Dim f As frmMainRetail = _fOrder_Retail
             ' The till is not open: the sale is refused and nothing is saved.
             Assert.Single(SellForCash(f, "9555009", "2"))
-            Assert.Null(DBValue(" SELECT COUNT(*) FROM TTrnHdr HAVING COUNT(*)>0 "))
+            Assert.Null(SqlValue(" SELECT COUNT(*) FROM TTrnHdr HAVING COUNT(*)>0 "))
 
             Dim bAsked As Boolean = False
             RunJob(Sub() f.btOpenDrawer.PerformClick(), Answer(Sub(d As dlgCaptainPw)

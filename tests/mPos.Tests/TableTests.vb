@@ -15,11 +15,11 @@ Public Class TableTests
     ' A new queue order: the dialog offers the next number; take-away or dine-in, then OK.
     Private Shared Function NewQueueNo(ByVal bTakeAway As Boolean) As String
         Using dlg As New dlgOrder_Queue With {._szTableNo = ""}
-            Answering(Function(f) If(f Is dlg, Sub()
-                                                   If bTakeAway Then dlg.btTakeAway.PerformClick()
-                                                   dlg.btOK.PerformClick()
-                                               End Sub, Nothing),
-                      Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()))
+            RunJob(Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()),
+                   Answer(Sub(d As dlgOrder_Queue)
+                              If bTakeAway Then d.btTakeAway.PerformClick()
+                              d.btOK.PerformClick()
+                          End Sub))
             Return dlg._szTableNo
         End Using
     End Function

@@ -15,18 +15,17 @@ Public Class TillTests
         Sql("DELETE FROM TChrTrn; DELETE FROM TTrnPym; DELETE FROM TTrnHdr; DELETE FROM TOdrHdr; DELETE FROM TOdrDtl")
     End Sub
 
-    ' The cashier keys the amount and memo into dlgChrOpen and presses OK.
-    Private Shared Sub OpenChr(ByVal nType As mdConst.enumChrType, ByVal szAmt As String, ByVal szMemo As String)
-        Answering(Function(f) If(TypeOf f Is dlgChrOpen, Sub()
-                                                             Dim dlg As dlgChrOpen = f
-                                                             dlg.txtAmt.Text = szAmt
-                                                             dlg.txtMemo.Text = szMemo
-                                                             dlg.btOK.PerformClick()
-                                                             ' A refused save keeps the dialog open.
-                                                             If dlg.Visible Then dlg.btCancel.PerformClick()
-                                                         End Sub, Nothing),
-                  Sub() Call New clsChrCtrl().DoOpenChr(nType))
-    End Sub
+    ' The cashier keys the amount and memo into dlgChrOpen and presses OK; returns the messages shown.
+    Private Shared Function OpenChr(ByVal nType As mdConst.enumChrType, ByVal szAmt As String, ByVal szMemo As String) As List(Of String)
+        Return RunJob(Sub() Call New clsChrCtrl().DoOpenChr(nType),
+                      Answer(Sub(dlg As dlgChrOpen)
+                                 dlg.txtAmt.Text = szAmt
+                                 dlg.txtMemo.Text = szMemo
+                                 dlg.btOK.PerformClick()
+                                 ' A refused save keeps the dialog open.
+                                 If dlg.Visible Then dlg.btCancel.PerformClick()
+                             End Sub))
+    End Function
 
     ' A paid sale of this machine: the header and its cash payment.
     Private Shared Sub CashSale(ByVal nTrnhdrid As Integer, ByVal decAmt As Decimal)
@@ -64,9 +63,9 @@ Public Class TillTests
     <Fact>
     Public Sub CashCannotBeOpenedTwice()
         OpenChr(mdConst.enumChrType.TypeOpen, "100", "")
-        OpenChr(mdConst.enumChrType.TypeOpen, "70", "")
+        Dim lstMsg = OpenChr(mdConst.enumChrType.TypeOpen, "70", "")
         Assert.Equal(1, SqlValue("SELECT COUNT(*) FROM TChrTrn"))
-        Assert.Equal(mdTools.mdGetLangString("Global", "CashAlreadyOpen", ""), Messages.Single())
+        Assert.Equal(mdTools.mdGetLangString("Global", "CashAlreadyOpen", ""), lstMsg.Single())
     End Sub
 
     <Fact>
@@ -76,25 +75,18 @@ Public Class TillTests
         Dim szSummary As String = Nothing
         Dim szExpected As String = Nothing
         Dim fParent As New Form
-        Answering(Function(f)
-                      If TypeOf f Is dlgOrder_CashCount Then
-                          Return Sub()
-                                     Dim dlg As dlgOrder_CashCount = f
-                                     szExpected = dlg.txtTtlCash.Text
-                                     Dim lstTxt As List(Of TextBox) = dlg.Controls.OfType(Of TextBox).Where(Function(t) t IsNot dlg.txtTtlCash AndAlso t IsNot dlg.txtCashRcv).ToList()
-                                     lstTxt(11).Text = "1"  ' one 100 note
-                                     lstTxt(9).Text = "1"   ' one 20 note
-                                     dlg.btOK.PerformClick()
-                                 End Sub
-                      ElseIf TypeOf f Is dlgChrSumClose Then
-                          Return Sub()
-                                     szSummary = CType(f, dlgChrSumClose).lbMsg.Text
-                                     f.Close()
-                                 End Sub
-                      End If
-                      Return Nothing
-                  End Function,
-                  Sub() Assert.True(dlgPopupMain.CashClose(fParent, False)))
+        RunJob(Sub() Assert.True(dlgPopupMain.CashClose(fParent, False)),
+               Answer(Sub(dlg As dlgOrder_CashCount)
+                          szExpected = dlg.txtTtlCash.Text
+                          Dim lstTxt As List(Of TextBox) = dlg.Controls.OfType(Of TextBox).Where(Function(t) t IsNot dlg.txtTtlCash AndAlso t IsNot dlg.txtCashRcv).ToList()
+                          lstTxt(11).Text = "1"  ' one 100 note
+                          lstTxt(9).Text = "1"   ' one 20 note
+                          dlg.btOK.PerformClick()
+                      End Sub),
+               Answer(Sub(dlg As dlgChrSumClose)
+                          szSummary = dlg.lbMsg.Text
+                          dlg.Close()
+                      End Sub))
 
         Assert.Equal("125.50", szExpected)
         Dim dr As DataRow = Sql("SELECT chrtrnAmount, chrtrn100d00, chrtrn20d00, chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnType=2").Rows(0)
@@ -105,8 +97,8 @@ Public Class TillTests
         Assert.Contains(mdTools.mdGetLangString("Global", "TotalDifferent") & "-5.50", szSummary)
         Assert.Equal(clsChrCtrl.enumChrStatus.ChrNotOpen, clsChrCtrl.GetCashierStatus())
 
-        Answering(Function(f) Nothing, Sub() Assert.False(dlgPopupMain.CashClose(fParent, False)))
-        Assert.Equal(mdTools.mdGetLangString("Global", "CashAlreadyClose", ""), Messages.Single())
+        Dim lstMsg = RunJob(Sub() Assert.False(dlgPopupMain.CashClose(fParent, False)))
+        Assert.Equal(mdTools.mdGetLangString("Global", "CashAlreadyClose", ""), lstMsg.Single())
     End Sub
 
     ' Open, one sale, close: the cashier as the POS leaves it before the end of day.
@@ -122,14 +114,14 @@ Public Class TillTests
     Public Sub EndOfDayEndsTheBatchAndClearsTheOrders()
         OpenSellClose()
         Sql("INSERT INTO TOdrHdr(odrhdrFinish,bchid) VALUES(1,0)")
-        Answering(Function(f) Nothing, Sub() dlgPopupMain.DoEOD(New Form))
+        Dim lstMsg = RunJob(Sub() dlgPopupMain.DoEOD(New Form))
 
-        Assert.Equal(mdTools.mdGetLangString("Global", "SuccessfulEOD", ""), Messages.Last())
+        Assert.Equal(mdTools.mdGetLangString("Global", "SuccessfulEOD", ""), lstMsg.Last())
         Assert.Equal(1, SqlValue("SELECT COUNT(*) FROM TChrTrn WHERE chrtrnType=6 AND chrtrnBatch=1 AND chrtrnLasttrnhdrid=1"))
         Assert.Equal(0, SqlValue("SELECT COUNT(*) FROM TOdrHdr"))
 
-        Answering(Function(f) Nothing, Sub() dlgPopupMain.DoEOD(New Form))
-        Assert.Equal(mdTools.mdGetLangString("Global", "EODAlreadyClose", ""), Messages.Single())
+        lstMsg = RunJob(Sub() dlgPopupMain.DoEOD(New Form))
+        Assert.Equal(mdTools.mdGetLangString("Global", "EODAlreadyClose", ""), lstMsg.Single())
     End Sub
 
     <Fact>
@@ -137,12 +129,12 @@ Public Class TillTests
         OpenSellClose()
         Sql("INSERT INTO TOdrHdr(odrhdrFinish,bchid) VALUES(0,0)")
         Dim szMsg As String = ""
-        Answering(Function(f) Nothing, Sub() Assert.False(clsChrCtrl.SaveCloseEOD(Nothing, szErrMsg:=szMsg)))
+        RunJob(Sub() Assert.False(clsChrCtrl.SaveCloseEOD(Nothing, szErrMsg:=szMsg)))
         Assert.Equal(mdTools.mdGetLangString("Global", "BillNotFinish"), szMsg)
 
         Sql("DELETE FROM TOdrHdr")
         CashSale(2, 5D)
-        Answering(Function(f) Nothing, Sub() Assert.False(clsChrCtrl.SaveCloseEOD(Nothing, szErrMsg:=szMsg)))
+        RunJob(Sub() Assert.False(clsChrCtrl.SaveCloseEOD(Nothing, szErrMsg:=szMsg)))
         Assert.Equal(mdTools.mdGetLangString("Global", "TransactionAfterEODAndNotOpenCashPleaseOpenCashierAgain"), szMsg)
         Assert.Equal(0, SqlValue("SELECT COUNT(*) FROM TChrTrn WHERE chrtrnType=6"))
     End Sub

@@ -16,7 +16,7 @@ Public Class VoidTests
         End If
         Dim lstMsg = SellForCash(_fOrder_Retail, "9555006", "7")
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
-        Return CInt(DBValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
+        Return CInt(SqlValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
     End Function
 
     ' Opens the transaction list, selects the sale and clicks the button that bt picks, answering
@@ -42,7 +42,7 @@ Public Class VoidTests
         Dim nTrnHdrid As Integer = PaidSale()
         Dim lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoid)
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
-        Assert.False(IsDBNull(DBValue(" SELECT trnhdrVoidDate FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
+        Assert.False(IsDBNull(SqlValue(" SELECT trnhdrVoidDate FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
 
         lstMsg = ActOnSale(nTrnHdrid, Function(d) d.btVoid)
         Assert.Equal({mdTools.mdGetLangString("Global", "ItemAlreadyCancel", "")}, lstMsg)
