@@ -120,7 +120,7 @@ Public Class clsPkgCtrl
             Try
 
 
-                Dim vTemp As Json.Linq.JToken = _jsonPkg(nSubPkg)
+                Dim vTemp As Json.Linq.JToken = _jsonPkg(CStr(nSubPkg))
                 ' This exit returns False, which matches bDisabled in this branch.
                 If vTemp Is Nothing Then Exit Function
                 Dim oStr As String = ""
@@ -205,7 +205,7 @@ Public Class clsPkgCtrl
                     ' If gModuleType carries no edition flag, the result is False.
                     If GetPkgValExtracted(nModule) = "" Then Exit Function
 
-                    Dim vTemp As Json.Linq.JToken = _jsonPkg(nSubPkg)
+                    Dim vTemp As Json.Linq.JToken = _jsonPkg(CStr(nSubPkg))
                     If vTemp Is Nothing Then Exit Function
 
                     Dim nPkgFilter = vTemp(GetPkgValExtracted(nModule))
