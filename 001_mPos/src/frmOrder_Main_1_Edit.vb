@@ -334,6 +334,9 @@ Partial Public Class frmOrder_Main_1
     End Sub
     Private Sub RefreshHeader()
         If dgOrder.SelectedRows.Count = 0 Then Return
+        ' Mono's grid selects the next row while it still removes a deleted line, when the view
+        ' no longer holds that row's line; the selection made after the delete shows the header.
+        If dgOrder.SelectedRows(0).DataBoundItem Is Nothing Then Return
 
         Dim row As DataRow
         row = CType(dgOrder.SelectedRows(0).DataBoundItem, System.Data.DataRowView).Row

@@ -1,0 +1,94 @@
+Imports Xunit
+
+' Jobs of the F&B order screen (start-up type POS_Barcode) on tables opened through the table
+' plan's Special table: menu item buttons, deleting order lines before and after they are sent.
+Public Class FaultPosFnbTests
+
+    Private Shared _bStarted As Boolean = False
+
+    ' The table plan's Special table with the table number keyed into its pad.
+    Private Shared Function OpenTable(ByVal szTable As String) As [Delegate]()
+        Return {Answer(Sub(d As frmOrder_TableCreate)
+                   Cursor.Position = New Point(d.Left + d.ClientSize.Width - 110, 95)
+                   d.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+               End Sub),
+        Answer(Sub(d As dlgOrder_SpTable)
+                   d.txtTblNum.Text = szTable
+                   d.btOK.PerformClick()
+               End Sub)}
+    End Function
+
+    ' The order screen on a new table with a new line of each item.
+    Private Shared Function OrderScreen(ByVal szTable As String) As frmOrder_Main_1
+        If Not _bStarted Then
+            StartPos("mPosFaultPosFnb", enumStartUpType.POS_Barcode)
+            AddStockItem("9555004", "Nasi Lemak", 6.5D)
+            AddStockItem("9555005", "Roti", 2D)
+            ' Two menu items under Drinks, priced as the back office's menu item dialog saves them:
+            ' Teh O at a normal price (Multiple Price), Air Sirap at the price keyed in (Custom Price).
+            mdSqlComm.mdSQLFillParam( _
+                " INSERT INTO TMnCat(mncatid,mncatName,mncatRcpName,mncatActive,mncatParentid,mncatIndex,ktnid,bchid) VALUES(1,N'Drinks',N'Drinks',1,0,1,1,0); " & _
+                " INSERT INTO TMnPrice(mnPriceid,mnPriceName,mnPriceIndex,ktnid,bchid) VALUES(1,N'Normal',1,1,0); " & _
+                " INSERT INTO TMnItem(mnitmid,mnitmName,mnitmRcpName,mnitmKtnName,mnitmPLU,mnitmActive,mnitmHide,mnitmSortOrder,ktnid,bchid) VALUES(1,N'Teh O',N'Teh O',N'Teh O',N'',1,0,1,1,0),(2,N'Air Sirap',N'Air Sirap',N'Air Sirap',N'',1,0,2,1,0); " & _
+                " INSERT INTO TMapItmCat(mnitmid,mncatid,ktnid,bchid) VALUES(1,1,1,0),(2,1,1,0); " & _
+                " INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceCatName,mapItmPriceType,mapItmPriceIndex,ktnid,bchid) VALUES(1,1,2.5,1,N'Normal',@p0,1,1,0),(2,0,0,1,N'-',@p1,1,1,0); ", _
+                CInt(enumMnItmPriceType.MultiplePrice), CInt(enumMnItmPriceType.CustomPrice))
+            Assert.Empty(RunJob(Sub() LogIn("1234"), OpenTable(szTable)))
+            _bStarted = True
+        End If
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        If f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString <> szTable Then Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), OpenTable(szTable)))
+        For Each szCode As String In {"9555004", "9555005"}
+            f.txtBarcode.Text = szCode
+            f.btFormReturn.PerformClick()
+        Next
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub MenuItemButtonTakesItsPriceOrAsksTheCustomOne()
+        Dim f As frmOrder_Main_1 = OrderScreen("4")
+        f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Drinks")._btBtn.PerformClick()
+        Dim lstMsg = RunJob(Sub()
+                                f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Teh O")._btBtn.PerformClick()
+                                f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Air Sirap")._btBtn.PerformClick()
+                            End Sub,
+                            Answer(Sub(d As dlgOrder_Number)
+                                       d.txtPrice.Text = "1.80"
+                                       d.btOK.PerformClick()
+                                   End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal({6.5D, 2D, 2.5D, 1.8D}, f._dtOdrDtl.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("odrdtlLineAmt"))).ToArray())
+    End Sub
+
+    ' The cashier picks the first of two unsent lines and deletes it.
+    <Fact>
+    Public Sub DeletedNewLineLeavesTheOrder()
+        Dim f As frmOrder_Main_1 = OrderScreen("5")
+        Assert.Equal(2, f.dgOrder.Rows.Count)
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        Dim lstMsg = RunJob(Sub() f.btDelRow.PerformClick())
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(1, f.dgOrder.Rows.Count)
+        Assert.Equal(2D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))
+        ' The screen goes on: the next item is added.
+        f.txtBarcode.Text = "9555004"
+        f.btFormReturn.PerformClick()
+        Assert.Equal(2, f.dgOrder.Rows.Count)
+    End Sub
+
+    ' A sent line is deleted after its confirmation; the order keeps the other lines.
+    <Fact>
+    Public Sub DeletedSentLineLeavesTheOrder()
+        Dim f As frmOrder_Main_1 = OrderScreen("6")
+        Dim lstMsg = RunJob(Sub() f.btSendToKtn.PerformClick(), OpenTable("6"))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim nCount As Integer = f._dtOdrDtl.Rows.Count
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        lstMsg = RunJob(Sub() f.btDelRow.PerformClick())
+        Assert.Equal(mdTools.mdGetLangString("Global", "AreYouSureToDeleteThisItem", ""), lstMsg.Single())
+        Assert.Equal(nCount - 1, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(nCount - 1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
+    End Sub
+
+End Class
