@@ -1,7 +1,8 @@
 Imports Xunit
 
 ' Jobs of the F&B order screen (start-up type POS_Barcode) on tables opened through the table
-' plan's Special table: menu item buttons, deleting order lines before and after they are sent.
+' plan's Special table: menu item buttons, deleting order lines before and after they are sent,
+' the Finance pop-up's Open Cash behind the shop's edition.
 Public Class FaultPosFnbTests
 
     Private Shared _bStarted As Boolean = False
@@ -89,6 +90,35 @@ Public Class FaultPosFnbTests
         Assert.Equal(mdTools.mdGetLangString("Global", "AreYouSureToDeleteThisItem", ""), lstMsg.Single())
         Assert.Equal(nCount - 1, f._dtOdrDtl.Rows.Count)
         Assert.Equal(nCount - 1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
+    End Sub
+
+    ' Finance > Open Cash on the F&B screen; returns the messages shown.
+    Private Shared Function OpenCash(ByVal f As frmOrder_Main_1) As List(Of String)
+        f.btFinance.PerformClick()
+        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First()
+        Return RunJob(Sub() dlgPopup.btCashOpen.PerformClick(),
+                      Answer(Sub(d As dlgChrOpen)
+                                 d.txtAmt.Text = "100"
+                                 d.btOK.PerformClick()
+                             End Sub))
+    End Function
+
+    ' The edition (TCommon 206, as a registration sets it) gates Open Cash: Offline Lite lacks it
+    ' and says which editions have it; the new database's trial (Offline Pro) opens the cash.
+    <Fact>
+    Public Sub OpenCashFollowsTheEdition()
+        Dim f As frmOrder_Main_1 = OrderScreen("8")
+        Try
+            mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=@p1 ", CInt(enumModuleType.PkgOfflineLite), CInt(enumComID.comidPkgModule))
+            clsPkgCtrl.SetModuleStartupType()
+            Assert.Equal("This feature is only available in Cloud Standard/Cloud Pro/Offline Standard/Offline Pro version.", OpenCash(f).Single())
+            Assert.Equal(0, CInt(SqlValue(" SELECT COUNT(*) FROM TChrTrn ")))
+        Finally
+            mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=0 WHERE comid=@p0 ", CInt(enumComID.comidPkgModule))
+            clsPkgCtrl.SetModuleStartupType()
+        End Try
+        Assert.Empty(OpenCash(f))
+        Assert.Equal(100D, CDec(SqlValue(" SELECT chrtrnAmount FROM TChrTrn WHERE chrtrnType=@p0 ", CInt(enumChrType.TypeOpen))))
     End Sub
 
 End Class
