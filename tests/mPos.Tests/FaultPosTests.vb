@@ -122,3 +122,33 @@ Public Class FaultPosFnbTests
     End Sub
 
 End Class
+
+' The retail screen (start-up type POS_RetailBarcode): the line's quantity and price keyed in the
+' grid's editor that F5 and F6 open on the current line.
+Public Class FaultPosRetailTests
+
+    ' Presses the key on the screen (KeyPreview) and keys the text into the editor it opens.
+    Private Shared Function KeyIn(ByVal f As frmMainRetail, ByVal nKey As Keys, ByVal szText As String) As List(Of String)
+        f.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {New KeyEventArgs(nKey)})
+        Assert.True(f.dgOrder.IsCurrentCellInEditMode, nKey.ToString & " opened no editor")
+        f.dgOrder.EditingControl.Text = szText
+        Return RunJob(Sub() f.dgOrder.EndEdit())
+    End Function
+
+    <Fact>
+    Public Sub KeyedQuantityAndPriceRepriceTheLine()
+        StartPos("mPosFaultPosRetail", enumStartUpType.POS_RetailBarcode)
+        AddStockItem("9555001", "Milo Tin", 12.5D)
+        LogIn("1234")
+        Dim f As frmMainRetail = _fOrder_Retail
+        f.txtBarcode.Text = "9555001"
+        RunJob(Sub() f.btFormReturn.PerformClick())
+        KeyIn(f, Keys.F5, "3")
+        Assert.Equal(3D, CDec(f._dtOdrDtl.Rows(0)("odrdtlQty")))
+        Assert.Equal(37.5D, f._decRoundAmount)
+        KeyIn(f, Keys.F6, "10")
+        Assert.Equal(10D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPrice")))
+        Assert.Equal(30D, f._decRoundAmount)
+    End Sub
+
+End Class
