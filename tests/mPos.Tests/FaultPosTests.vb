@@ -8,7 +8,7 @@ Public Class FaultPosFnbTests
     Private Shared _bStarted As Boolean = False
 
     ' The table plan's Special table with the table number keyed into its pad.
-    Private Shared Function OpenTable(ByVal szTable As String) As [Delegate]()
+    Friend Shared Function OpenTable(ByVal szTable As String) As [Delegate]()
         Return {Answer(Sub(d As frmOrder_TableCreate)
                    Cursor.Position = New Point(d.Left + d.ClientSize.Width - 110, 95)
                    d.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
@@ -149,6 +149,37 @@ Public Class FaultPosRetailTests
         KeyIn(f, Keys.F6, "10")
         Assert.Equal(10D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPrice")))
         Assert.Equal(30D, f._decRoundAmount)
+    End Sub
+
+End Class
+
+' The kitchen display (mPos -kitchen, frmKtnMain) on an order sent from the F&B screen: the
+' department picked, Next shows the order, the Status button marks a line prepared, then done.
+Public Class FaultPosKitchenDisplayTests
+
+    <Fact>
+    Public Sub SentOrderShowsAndItsLineIsMarkedDone()
+        StartPos("mPosFaultPosKtn", enumStartUpType.POS_Barcode)
+        AddStockItem("9555004", "Nasi Lemak", 6.5D)
+        Assert.Empty(RunJob(Sub() LogIn("1234"), FaultPosFnbTests.OpenTable("5")))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        f.txtBarcode.Text = "9555004+2"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), FaultPosFnbTests.OpenTable("6")))
+
+        Using fKtn As New frmKtnMain
+            fKtn.Show()
+            Assert.Empty(RunJob(Sub() fKtn.btDeptSel.PerformClick(), Answer(Sub(d As dlgPCKtnDeptSel) d.btOK.PerformClick())))
+            Assert.Empty(RunJob(Sub() fKtn.btNext.PerformClick()))
+            Assert.Equal(1, fKtn.dgLV1.Rows.Count)
+            Assert.Equal(2.0, CDbl(fKtn.dgLV1.Rows(0).Cells("odrdtlQty").Value))
+            Dim nOdrDtlid As Integer = fKtn.dgLV1.Rows(0).Cells("odrdtlid").Value
+            Dim nStatusCol As Integer = fKtn.dgLV1.Columns("ktndtlStatusStrButton").Index
+            For n As Integer = 1 To 2
+                fKtn.GetType().GetMethod("grdData_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fKtn, New Object() {fKtn.dgLV1, New DataGridViewCellEventArgs(nStatusCol, 0)})
+            Next
+            Assert.True(CBool(SqlValue(" SELECT odrdtlKtnEnd FROM TOdrDtl WHERE odrdtlid=@p0 ", nOdrDtlid)))
+        End Using
     End Sub
 
 End Class
