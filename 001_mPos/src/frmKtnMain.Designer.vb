@@ -515,7 +515,7 @@ Partial Class frmKtnMain
         Me.btExit.Location = New System.Drawing.Point(920, 2)
         Me.btExit.Margin = New System.Windows.Forms.Padding(0)
         Me.btExit.Name = "btExit"
-        Me.btExit.SideImage = Global.mPos.My.Resources.Resources.exit_40
+        Me.btExit.SideImage = My.Resources.Resources.exit_40
         Me.btExit.SideImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.btExit.SideImageSize = New System.Drawing.Size(30, 30)
         Me.btExit.Size = New System.Drawing.Size(92, 40)

@@ -683,6 +683,7 @@ EndFunc:
         If rect.Height < 500 Or Screen.PrimaryScreen.WorkingArea.Width < 700 Then
             MsgBox("Screen to small. Please adjust your screen to minimun 800 x 600.", MsgBoxStyle.Exclamation)
         Else
+            fMain = New frmKtnMain()
             fMain.Icon = My.Resources.icoMain
             Application.DoEvents()
             Application.EnableVisualStyles()
@@ -713,6 +714,11 @@ EndFunc:
         If rect.Height < 500 Or Screen.PrimaryScreen.WorkingArea.Width < 700 Then
             MsgBox("Screen to small. Please adjust your screen to minimun 800 x 600.", MsgBoxStyle.Exclamation)
         Else
+            ' As mPos's own time clock: the clock-in or clock-out choice opens the log form.
+            Dim fTimeAtt As New dlgTimeAttSel
+            fTimeAtt.StartPosition = FormStartPosition.CenterScreen
+            If fTimeAtt.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            fMain = New frmTimeAttLog With {._enumType = If(fTimeAtt._bIsClockIn, clsTimeAtt.enumType.TimeAttnClockIn, clsTimeAtt.enumType.TimeAttnClockOut)}
             fMain.Icon = My.Resources.icoMain
             Application.EnableVisualStyles()
             Application.DoEvents()
