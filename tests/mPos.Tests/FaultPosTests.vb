@@ -123,8 +123,8 @@ Public Class FaultPosFnbTests
 
 End Class
 
-' The retail screen (start-up type POS_RetailBarcode): the line's quantity and price keyed in the
-' grid's editor that F5 and F6 open on the current line.
+' The retail screen (start-up type POS_RetailBarcode): its currency symbol, and the line's quantity
+' and price keyed in the grid's editor that F5 and F6 open on the current line.
 Public Class FaultPosRetailTests
 
     ' Presses the key on the screen (KeyPreview) and keys the text into the editor it opens.
@@ -135,12 +135,28 @@ Public Class FaultPosRetailTests
         Return RunJob(Sub() f.dgOrder.EndEdit())
     End Function
 
+    Private Shared _bStarted As Boolean = False
+
+    Private Shared Function RetailScreen() As frmMainRetail
+        If Not _bStarted Then
+            StartPos("mPosFaultPosRetail", enumStartUpType.POS_RetailBarcode)
+            AddStockItem("9555001", "Milo Tin", 12.5D)
+            LogIn("1234")
+            _bStarted = True
+        End If
+        Return _fOrder_Retail
+    End Function
+
+    ' A new database's currency symbol is the one the login takes for none.
+    <Fact>
+    Public Sub TotalShowsTheCurrencySymbol()
+        Assert.Equal("Total (RM)", RetailScreen().lbTotalTitle.Text)
+    End Sub
+
     <Fact>
     Public Sub KeyedQuantityAndPriceRepriceTheLine()
-        StartPos("mPosFaultPosRetail", enumStartUpType.POS_RetailBarcode)
-        AddStockItem("9555001", "Milo Tin", 12.5D)
-        LogIn("1234")
-        Dim f As frmMainRetail = _fOrder_Retail
+        Dim f As frmMainRetail = RetailScreen()
+        RunJob(Sub() f.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
         f.txtBarcode.Text = "9555001"
         RunJob(Sub() f.btFormReturn.PerformClick())
         KeyIn(f, Keys.F5, "3")

@@ -8,6 +8,7 @@ SET @i=@i+1
 END
 UPDATE TCommon SET comInt32=1 WHERE comid IN (44,127,177) -- 44, 127: the close-cash and EOD slips print the first report type
 UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid IN (4,90,91,141) -- 90, 91, 141: Advance Setting shows the attendance times and the transaction date lock
+UPDATE TCommon SET comString=N'RM' WHERE comid=118 -- 118: the currency symbol the login and the back office take for none (NULL), as text that Advance Setting reads
 END
 IF NOT EXISTS(SELECT * FROM TSyncCommon) BEGIN
 DECLARE @c int
