@@ -1,7 +1,7 @@
 Partial Public Class dlgAxisDeposit
     Inherits System.Windows.Forms.Form
 
-    Private _dtList As DataTable
+    Private _dtList As New DataTable
     Public _nTrnhdrid As Integer
     Public _dtTrnHdr As DataTable
     Private _nVoidtrnhdrId As Integer

@@ -199,3 +199,76 @@ Public Class FaultPosKitchenDisplayTests
     End Sub
 
 End Class
+
+' Finance > Cash List on the touch retail screen (start-up type POS_RetailTouchScreen): the cash
+' opened through the same pop-up is listed.
+Public Class FaultPosTouchRetailTests
+
+    <Fact>
+    Public Sub CashListShowsTheOpenedCash()
+        StartPos("mPosFaultPosTouch", enumStartUpType.POS_RetailTouchScreen)
+        LogIn("1234")
+        Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        Dim dlgPopup As dlgPopupMain = Nothing
+        Dim lstMsg = RunJob(Sub()
+                                f.btFinance.PerformClick()
+                                dlgPopup = Application.OpenForms.OfType(Of dlgPopupMain).First()
+                                dlgPopup.btCashOpen.PerformClick()
+                            End Sub,
+                            Answer(Sub(d As dlgChrOpen)
+                                       d.txtAmt.Text = "80"
+                                       d.btOK.PerformClick()
+                                   End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim decListed As Decimal = 0
+        f.btFinance.PerformClick()
+        lstMsg = RunJob(Sub() dlgPopup.btCashList.PerformClick(),
+                        Answer(Sub(d As dlgChsList)
+                                   decListed = CDec(d.dgLVCashIn.Rows(0).Cells("chrtrnAmount").Value)
+                                   d.btOK.PerformClick()
+                               End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(80D, decListed)
+        ' Mono's finalizer fails on a form that still owns the hidden pop-up.
+        dlgPopup.Owner = Nothing
+    End Sub
+
+End Class
+
+' Other > New Deposit on the eyewear screen (start-up type POS_Eyewear): the deposit dialog opens
+' and takes an item from the item list.
+Public Class FaultPosEyewearTests
+
+    <Fact>
+    Public Sub NewDepositTakesAnItem()
+        StartPos("mPosFaultPosEyewear", enumStartUpType.POS_Eyewear)
+        AddStockItem("9555009", "Frame", 120D)
+        LogIn("1234")
+        Dim f As frmMainRetail = _fOrder_Retail
+        Dim nLines As Integer = -1
+        Dim lstShown As New List(Of Form)
+        Dim lstMsg = RunJob(Sub() f.btOther.PerformClick(),
+                            Answer(Sub(d As dlgRetailOther)
+                                       lstShown.Add(d)
+                                       d.btNewDeposit.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgAxisDeposit)
+                                       lstShown.Add(d)
+                                       d.btItmAdd.PerformClick()
+                                       nLines = d.dgLV.Rows.Count
+                                       d.Cancel_Button.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgItmListSel)
+                                       lstShown.Add(d)
+                                       d.txtSearch.Text = "Frame"
+                                       d.btSch.PerformClick()
+                                       d.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("stoitmName").Value) = "Frame").Selected = True
+                                       d.OK_Button.PerformClick()
+                                   End Sub))
+        Assert.Equal("Are You Sure to Cancel? ", lstMsg.Single())
+        Assert.Equal(1, nLines)
+        ' Mono's finalizer fails on closed dialogs that still have an owner: they go now.
+        lstShown.ForEach(Sub(fShown) fShown.Dispose())
+    End Sub
+
+End Class

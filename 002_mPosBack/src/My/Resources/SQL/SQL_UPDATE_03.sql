@@ -3,4 +3,3 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceBase') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceBase money
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceUnit') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceUnit nvarchar(250)
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='mnitmKtnIndex') ALTER TABLE TKtnDtl ADD mnitmKtnIndex int
-ALTER TABLE TKtnDtl ALTER COLUMN ktndtlmapItmPriceType tinyint
