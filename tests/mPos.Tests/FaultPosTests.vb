@@ -92,13 +92,13 @@ Public Class FaultPosFnbTests
         Assert.Equal(nCount - 1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
     End Sub
 
-    ' Finance > Open Cash on the F&B screen; returns the messages shown.
-    Private Shared Function OpenCash(ByVal f As frmOrder_Main_1) As List(Of String)
-        f.btFinance.PerformClick()
+    ' Finance > Open Cash on a POS screen with the amount keyed; returns the messages shown.
+    Friend Shared Function OpenCash(ByVal btFinance As CButtonLib.CButton, ByVal szAmt As String) As List(Of String)
+        btFinance.PerformClick()
         Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First()
         Return RunJob(Sub() dlgPopup.btCashOpen.PerformClick(),
                       Answer(Sub(d As dlgChrOpen)
-                                 d.txtAmt.Text = "100"
+                                 d.txtAmt.Text = szAmt
                                  d.btOK.PerformClick()
                              End Sub))
     End Function
@@ -111,13 +111,13 @@ Public Class FaultPosFnbTests
         Try
             mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=@p1 ", CInt(enumModuleType.PkgOfflineLite), CInt(enumComID.comidPkgModule))
             clsPkgCtrl.SetModuleStartupType()
-            Assert.Equal("This feature is only available in Cloud Standard/Cloud Pro/Offline Standard/Offline Pro version.", OpenCash(f).Single())
+            Assert.Equal("This feature is only available in Cloud Standard/Cloud Pro/Offline Standard/Offline Pro version.", OpenCash(f.btFinance, "100").Single())
             Assert.Equal(0, CInt(SqlValue(" SELECT COUNT(*) FROM TChrTrn ")))
         Finally
             mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=0 WHERE comid=@p0 ", CInt(enumComID.comidPkgModule))
             clsPkgCtrl.SetModuleStartupType()
         End Try
-        Assert.Empty(OpenCash(f))
+        Assert.Empty(OpenCash(f.btFinance, "100"))
         Assert.Equal(100D, CDec(SqlValue(" SELECT chrtrnAmount FROM TChrTrn WHERE chrtrnType=@p0 ", CInt(enumChrType.TypeOpen))))
     End Sub
 
@@ -209,20 +209,11 @@ Public Class FaultPosTouchRetailTests
         StartPos("mPosFaultPosTouch", enumStartUpType.POS_RetailTouchScreen)
         LogIn("1234")
         Dim f As frmMainRetailTouch = _fOrder_RtlTouch
-        Dim dlgPopup As dlgPopupMain = Nothing
-        Dim lstMsg = RunJob(Sub()
-                                f.btFinance.PerformClick()
-                                dlgPopup = Application.OpenForms.OfType(Of dlgPopupMain).First()
-                                dlgPopup.btCashOpen.PerformClick()
-                            End Sub,
-                            Answer(Sub(d As dlgChrOpen)
-                                       d.txtAmt.Text = "80"
-                                       d.btOK.PerformClick()
-                                   End Sub))
-        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Empty(FaultPosFnbTests.OpenCash(f.btFinance, "80"))
         Dim decListed As Decimal = 0
         f.btFinance.PerformClick()
-        lstMsg = RunJob(Sub() dlgPopup.btCashList.PerformClick(),
+        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First()
+        Dim lstMsg = RunJob(Sub() dlgPopup.btCashList.PerformClick(),
                         Answer(Sub(d As dlgChsList)
                                    decListed = CDec(d.dgLVCashIn.Rows(0).Cells("chrtrnAmount").Value)
                                    d.btOK.PerformClick()
