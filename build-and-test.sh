@@ -5,6 +5,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
+bash stubs/MemberWebSvc/start.sh
+bash stubs/MessageHub/start.sh
+export http_proxy=http://127.0.0.1:8112 no_proxy=127.0.0.1,localhost  # the SMS hub and chat stand-in
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do

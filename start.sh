@@ -13,11 +13,15 @@ case "$prog" in
 esac
 [ -f "$exe" ] || dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
+bash stubs/MemberWebSvc/start.sh
+bash stubs/MessageHub/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
 foreach (var v in new[] { new[] {\"Server\", \"(local)\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);
+if (k.GetValue(\"MemberWebSvcURL\") == null) k.SetValue(\"MemberWebSvcURL\", \"http://127.0.0.1:8110/Service1.asmx\");
 k.Close();"
 cd "$(dirname "$exe")"
+export http_proxy="${http_proxy:-http://127.0.0.1:8112}" no_proxy="${no_proxy:-127.0.0.1,localhost}"  # the SMS hub and chat stand-in
 MONO_IOMAP=all exec mono "$(basename "$exe")" "$@"

@@ -1260,6 +1260,18 @@ Partial Public Class frmMain
         objMemb.MMMchtSendPushMsg("0.0.0.0", "", "", clsCommon.GetMchtCode(), szMsg)
     End Sub
 
+    ''' <summary>
+    ''' Sends the activation request of this copy to the member service, with the keys the program
+    ''' keeps for it (this PC's hardware key and value, the saved keys of clsMbCom), and shows the
+    ''' answer.
+    ''' </summary>
+    Private Sub mnMainLoyaltyActivateProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyActivateProduct.Click
+        Dim objMemb As New MemberWebSvc.Service1
+        objMemb.Url = mdConst.mdGetMemberWebSvcURL(objMemb.Url)
+        Dim szRes As String = objMemb.MMActivation("0.0.0.0", clsMbCom.GetCompName(), clsCommon.GetMchtCode(), clsHWUniqueCode.GetHash(), clsMbCom.GetHWKey(), clsCommon.GetHWValue(), clsMbCom.GetRegKey())
+        MsgBox(szRes, MsgBoxStyle.Information)
+    End Sub
+
     Private Sub mnMainLoyaltyReceiptMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyReceiptMessage.Click
         Dim dlg As New dlgMbRcpMsg
         dlg.Text = "Receipt Message"
