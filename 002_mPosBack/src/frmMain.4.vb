@@ -1266,10 +1266,16 @@ Partial Public Class frmMain
     ''' answer.
     ''' </summary>
     Private Sub mnMainLoyaltyActivateProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyActivateProduct.Click
-        Dim objMemb As New MemberWebSvc.Service1
-        objMemb.Url = mdConst.mdGetMemberWebSvcURL(objMemb.Url)
-        Dim szRes As String = objMemb.MMActivation("0.0.0.0", clsMbCom.GetCompName(), clsCommon.GetMchtCode(), clsHWUniqueCode.GetHash(), clsMbCom.GetHWKey(), clsCommon.GetHWValue(), clsMbCom.GetRegKey())
-        MsgBox(szRes, MsgBoxStyle.Information)
+        Try
+            Dim objMemb As New MemberWebSvc.Service1
+            objMemb.Url = mdConst.mdGetMemberWebSvcURL(objMemb.Url)
+            Dim szRes As String = objMemb.MMActivation("0.0.0.0", clsMbCom.GetCompName(), clsCommon.GetMchtCode(), clsHWUniqueCode.GetHash(), clsMbCom.GetHWKey(), clsCommon.GetHWValue(), clsMbCom.GetRegKey())
+            MsgBox(szRes, MsgBoxStyle.Information)
+        Catch ex As Exception
+            ' The hardware key is read through WMI, which Mono lacks; then no request is sent.
+            clsCommon.LogException("frmMain.ActivateProduct.Error : ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
     End Sub
 
     Private Sub mnMainLoyaltyReceiptMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyReceiptMessage.Click

@@ -1,0 +1,133 @@
+Imports System.IO
+Imports Xunit
+
+' The Loyalty menu's jobs on the member web service (its stand-in, stubs/MemberWebSvc): the member list
+' (list, blacklist, message), Send Message, Upload Redeem Item, the member transaction history of an
+' uploaded receipt, and Activate Product, which the service refuses. The shop's loyalty merchant code
+' is set in Advance Setting, as a user sets it.
+Public Class MemberSvcTests
+
+    Private Const DBName As String = "mPosBackMemberTest"
+    Private Shared _szMcht As String
+
+    Public Sub New()
+        UseDatabase(DBName)
+        UseMemberSvc()
+        If _szMcht IsNot Nothing Then Return
+        _szMcht = NewNumber("M")
+        Assert.Equal(0, ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                                              dlg.txtDocPrefixRcp.Text = "R"
+                                                              dlg.txtDocPrefixDeposit.Text = "D"
+                                                              dlg.txtDocPrefixReturnSales.Text = "RS"
+                                                              dlg.txtLoyaltyMerchantCode.Text = _szMcht
+                                                              dlg.OK_Button.PerformClick()
+                                                          End Sub))
+        Assert.Equal(_szMcht, clsCommon.GetMchtCode())
+    End Sub
+
+    ' Runs job on the main window as mdMain makes it after the login, then closes the window.
+    Private Shared Sub OnMain(ByVal job As Action(Of frmMain))
+        Dim main As New frmMain
+        mdMain.fMain = main
+        main.Show()
+        Try
+            job(main)
+        Finally
+            AnswerMessageBoxes(Sub() main.Close())
+        End Try
+    End Sub
+
+    ' The lines the service queued for the phone number (messages.txt of the stand-in's data).
+    Private Shared Function MessagesTo(ByVal szPhone As String) As String()
+        Dim szFile As String = Path.Combine(DataFolder(), "messages.txt")
+        Return If(File.Exists(szFile), File.ReadAllLines(szFile).Where(Function(s) s.Contains(" -> " & szPhone & " ")).ToArray(), {})
+    End Function
+
+    <Fact>
+    Public Sub MemberListShowsBlacklistsAndMessagesTheMembers()
+        Dim szAlice As String = NewNumber("601"), szBob As String = NewNumber("601")
+        Assert.Equal({"OK", "OK"}, MemberApp("join," & _szMcht & "," & szAlice & ",Alice", "join," & _szMcht & "," & szBob & ",Bob"))
+        OnMain(Sub(main)
+                   main.mnMainLoyeltyMemberList.PerformClick()
+                   Dim frm As frmMbInfoList = Assert.IsType(Of frmMbInfoList)(Assert.Single(main.MdiChildren))
+                   Dim rows = frm.dgLV.Rows.Cast(Of DataGridViewRow).ToList()
+                   Dim rowAlice As DataGridViewRow = rows.Single(Function(r) CStr(r.Cells("mbinfPhoneNumberDisp").Value) = szAlice)
+                   Dim rowBob As DataGridViewRow = rows.Single(Function(r) CStr(r.Cells("mbinfPhoneNumberDisp").Value) = szBob)
+                   Assert.Equal("Alice", rowAlice.Cells("mbinfNickNameDisp").Value)
+
+                   ' Ticking Black List blocks her at the service: she can no longer reserve.
+                   EditCell(frm.dgLV, rowAlice.Index, "mbptrecBlock", True)
+                   Assert.Equal({"Error: member blocked"}, MemberApp("reserve," & _szMcht & "," & szAlice & ",Anything,1,"))
+
+                   ' Message To Selection reaches the selected member only.
+                   frm.dgLV.ClearSelection()
+                   rowBob.Selected = True
+                   frm.dgLV.CurrentCell = rowBob.Cells("mbinfNickNameDisp")
+                   WhenShown(Of dlgMbPushMsg)(Sub(dlg)
+                                                  dlg.txtMsg.Text = "Happy hour at five"
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btMsgToSel.PerformClick())
+               End Sub)
+        Assert.Single(MessagesTo(szBob).Where(Function(s) s.EndsWith("Happy hour at five")))
+        Assert.Empty(MessagesTo(szAlice))
+    End Sub
+
+    <Fact>
+    Public Sub SendMessageReachesEveryMember()
+        Dim szAlice As String = NewNumber("602"), szBob As String = NewNumber("602")
+        MemberApp("join," & _szMcht & "," & szAlice & ",Alice", "join," & _szMcht & "," & szBob & ",Bob")
+        OnMain(Sub(main) WhenShown(Of dlgMbPushMsg)(Sub(dlg)
+                                                         dlg.txtMsg.Text = "New menu tomorrow"
+                                                         dlg.OK_Button.PerformClick()
+                                                     End Sub, Sub() main.mnMainLoyaltySendMsg.PerformClick()))
+        Assert.Single(MessagesTo(szAlice).Where(Function(s) s.EndsWith("New menu tomorrow")))
+        Assert.Single(MessagesTo(szBob).Where(Function(s) s.EndsWith("New menu tomorrow")))
+    End Sub
+
+    <Fact>
+    Public Sub UploadedRedeemItemIsOfferedToTheMembers()
+        Dim szPhone As String = NewNumber("603"), szItem As String = NewNumber("Free coffee ")
+        OnMain(Sub(main) WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
+                                                            dlg.txtItemName.Text = szItem
+                                                            dlg.txtPoint.Text = "0"
+                                                            dlg.OK_Button.PerformClick()
+                                                        End Sub, Sub() main.cmsUploadRedeemItem.PerformClick()))
+        ' A member of the shop reserves it in the app and gets the code the cashier keys in.
+        Dim aRes() As String = MemberApp("join," & _szMcht & "," & szPhone & ",Carol", "reserve," & _szMcht & "," & szPhone & "," & szItem & ",1,no sugar")
+        Assert.StartsWith("code ", aRes(1))
+    End Sub
+
+    <Fact>
+    Public Sub MemberTransactionHistoryShowsTheScannedReceipt()
+        Dim szPhone As String = NewNumber("604"), szKey As String = NewNumber("")
+        ' The receipt as the POS's upload queue (clsMbUploadRcpTrn) sends it; under Mono the queue
+        ' can't send it itself, lacking the hardware key (see PointRedeemTests). The member scans it.
+        Dim ws As New MemberWebSvc.Service1
+        ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
+        Assert.Equal("OK", ws.MMMchtTrnRcp("0.0.0.0", _szMcht, "", szKey, "R000123;15.00;15"))
+        Assert.Equal({"OK", "15 points"}, MemberApp("join," & _szMcht & "," & szPhone & ",Dave", "scan," & _szMcht & "," & szPhone & "," & szKey))
+
+        OnMain(Sub(main)
+                   main.mnMainLoyeltyMemberScanList.PerformClick()
+                   Dim frm As frmMbMbTrnList = Assert.IsType(Of frmMbMbTrnList)(Assert.Single(main.MdiChildren))
+                   frm.txtSch.Text = szPhone
+                   frm.btGO.PerformClick()
+                   Dim row As DataGridViewRow = Assert.Single(frm.dgLV.Rows.Cast(Of DataGridViewRow))
+                   Assert.Equal("R000123", row.Cells("mbpttrnRcpNum").Value)
+                   Assert.Equal(15, CInt(row.Cells("mbpttrnPoint").Value))
+                   Assert.Equal("Dave", row.Cells("mbinfNickNameDisp").Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ActivateProductLeavesTheProductUnactivated()
+        ' The service refuses; under Mono the hardware key can't even be read (no WMI), and the
+        ' program says so instead of sending. Either way one message, and no key is kept.
+        Dim lstMsg As List(Of String) = Nothing
+        OnMain(Sub(main) lstMsg = MessagesOf(Sub() main.mnMainLoyaltyActivateProduct.PerformClick()))
+        Dim szMsg As String = Assert.Single(lstMsg)
+        Assert.True(szMsg.StartsWith("Error: Activation refused") OrElse szMsg = New NotImplementedException().Message, szMsg)
+        Assert.Equal("", clsMbCom.GetHWKey())
+    End Sub
+
+End Class
