@@ -25,18 +25,6 @@ Public Class MemberSvcTests
         Assert.Equal(_szMcht, clsCommon.GetMchtCode())
     End Sub
 
-    ' Runs job on the main window as mdMain makes it after the login, then closes the window.
-    Private Shared Sub OnMain(ByVal job As Action(Of frmMain))
-        Dim main As New frmMain
-        mdMain.fMain = main
-        main.Show()
-        Try
-            job(main)
-        Finally
-            AnswerMessageBoxes(Sub() main.Close())
-        End Try
-    End Sub
-
     ' The lines the service queued for the phone number (messages.txt of the stand-in's data).
     Private Shared Function MessagesTo(ByVal szPhone As String) As String()
         Dim szFile As String = Path.Combine(DataFolder(), "messages.txt")
@@ -47,7 +35,7 @@ Public Class MemberSvcTests
     Public Sub MemberListShowsBlacklistsAndMessagesTheMembers()
         Dim szAlice As String = NewNumber("601"), szBob As String = NewNumber("601")
         Assert.Equal({"OK", "OK"}, MemberApp("join," & _szMcht & "," & szAlice & ",Alice", "join," & _szMcht & "," & szBob & ",Bob"))
-        OnMain(Sub(main)
+        MenuJobTests.OnMain(Sub(main)
                    main.mnMainLoyeltyMemberList.PerformClick()
                    Dim frm As frmMbInfoList = Assert.IsType(Of frmMbInfoList)(Assert.Single(main.MdiChildren))
                    Dim rows = frm.dgLV.Rows.Cast(Of DataGridViewRow).ToList()
@@ -76,7 +64,7 @@ Public Class MemberSvcTests
     Public Sub SendMessageReachesEveryMember()
         Dim szAlice As String = NewNumber("602"), szBob As String = NewNumber("602")
         MemberApp("join," & _szMcht & "," & szAlice & ",Alice", "join," & _szMcht & "," & szBob & ",Bob")
-        OnMain(Sub(main) WhenShown(Of dlgMbPushMsg)(Sub(dlg)
+        MenuJobTests.OnMain(Sub(main) WhenShown(Of dlgMbPushMsg)(Sub(dlg)
                                                          dlg.txtMsg.Text = "New menu tomorrow"
                                                          dlg.OK_Button.PerformClick()
                                                      End Sub, Sub() main.mnMainLoyaltySendMsg.PerformClick()))
@@ -87,7 +75,7 @@ Public Class MemberSvcTests
     <Fact>
     Public Sub UploadedRedeemItemIsOfferedToTheMembers()
         Dim szPhone As String = NewNumber("603"), szItem As String = NewNumber("Free coffee ")
-        OnMain(Sub(main) WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
+        MenuJobTests.OnMain(Sub(main) WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
                                                             dlg.txtItemName.Text = szItem
                                                             dlg.txtPoint.Text = "0"
                                                             dlg.OK_Button.PerformClick()
@@ -107,7 +95,7 @@ Public Class MemberSvcTests
         Assert.Equal("OK", ws.MMMchtTrnRcp("0.0.0.0", _szMcht, "", szKey, "R000123;15.00;15"))
         Assert.Equal({"OK", "15 points"}, MemberApp("join," & _szMcht & "," & szPhone & ",Dave", "scan," & _szMcht & "," & szPhone & "," & szKey))
 
-        OnMain(Sub(main)
+        MenuJobTests.OnMain(Sub(main)
                    main.mnMainLoyeltyMemberScanList.PerformClick()
                    Dim frm As frmMbMbTrnList = Assert.IsType(Of frmMbMbTrnList)(Assert.Single(main.MdiChildren))
                    frm.txtSch.Text = szPhone
@@ -124,7 +112,7 @@ Public Class MemberSvcTests
         ' The service refuses; under Mono the hardware key can't even be read (no WMI), and the
         ' program says so instead of sending. Either way one message, and no key is kept.
         Dim lstMsg As List(Of String) = Nothing
-        OnMain(Sub(main) lstMsg = MessagesOf(Sub() main.mnMainLoyaltyActivateProduct.PerformClick()))
+        MenuJobTests.OnMain(Sub(main) lstMsg = MessagesOf(Sub() main.mnMainLoyaltyActivateProduct.PerformClick()))
         Dim szMsg As String = Assert.Single(lstMsg)
         Assert.True(szMsg.StartsWith("Error: Activation refused") OrElse szMsg = New NotImplementedException().Message, szMsg)
         Assert.Equal("", clsMbCom.GetHWKey())

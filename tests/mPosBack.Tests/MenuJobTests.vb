@@ -21,7 +21,7 @@ Public Class MenuJobTests
     End Sub
 
     ' Runs job on the main window as mdMain makes it after the login, then closes the window.
-    Private Shared Sub OnMain(ByVal job As Action(Of frmMain))
+    Friend Shared Sub OnMain(ByVal job As Action(Of frmMain))
         Dim main As New frmMain
         mdMain.fMain = main
         main.Show()
