@@ -312,11 +312,12 @@ Public Class dlgEditList
 
     ''' <summary>
     ''' Adds the picture columns, hidden, where the grid made none from the table: Mono's grid
-    ''' makes no column for a byte array, and btEdit reads the pictures from the grid's cells.
+    ''' makes no column for a byte array, and btEdit reads the pictures from the grid's cells. They
+    ''' are text columns: Mono's image cell fails to format a category without a picture (DBNull).
     ''' </summary>
     Private Sub AddImageColumns()
         For Each szCol As String In {"mnstoimgTN", "mnstoimgFS"}
-            If Not dgLV.Columns.Contains(szCol) Then dgLV.Columns.Add(New DataGridViewImageColumn With {.Name = szCol, .DataPropertyName = szCol, .Visible = False})
+            If Not dgLV.Columns.Contains(szCol) Then dgLV.Columns.Add(New DataGridViewTextBoxColumn With {.Name = szCol, .DataPropertyName = szCol, .Visible = False})
         Next
     End Sub
 
@@ -704,6 +705,9 @@ Public Class dlgEditList
     ''' comes from sluBch, where -1 means all branches.
     ''' </summary>
     Private Function Save() As Boolean
+        ' Mono's grid leaves the cell and row being edited uncommitted when OK is pressed.
+        dgLV.EndEdit()
+        DropGridNewRows()
         If _DialogType = enumDialogType.TypeKitchen Then
             Save = Save_Kitchen(CInt(If(mdConst.gnBchid = 9999, sluBch.EditValue, mdConst.gnBchid)))
         ElseIf _DialogType = enumDialogType.TypeMnCat Then
@@ -766,6 +770,42 @@ Public Class dlgEditList
         Next
         Return False
     End Function
+    ''' <summary>
+    ''' True for the new-row placeholder, and for the rows Mono's grid makes of it when its current cell
+    ''' lands there (a click, or rows coming into an empty list): a blank row of lcdtList, a pending one and
+    ''' one with no row behind it. NewRowIndex has moved past those.
+    ''' </summary>
+    Private Function IsNewRow(ByVal nRow As Integer) As Boolean
+        Dim drv As DataRowView = TryCast(dgLV.Rows(nRow).DataBoundItem, DataRowView)
+        Return nRow = dgLV.NewRowIndex OrElse drv Is Nothing OrElse IsBlankNewRow(drv)
+    End Function
+    Private Function IsBlankNewRow(ByVal drv As DataRowView) As Boolean
+        Return (drv.IsNew OrElse drv.Row.RowState = DataRowState.Added) AndAlso lcdtList.Columns.Cast(Of DataColumn).All(Function(c) Object.Equals(drv(c.Ordinal), c.DefaultValue))
+    End Function
+    ''' <summary>
+    ''' Ends the edit of every row, deletes drvDelete (Mono's grid removes only its own row for
+    ''' Rows.Remove), drops the blank rows Mono's grid made (see IsNewRow) and shows lcdtList's rows again under
+    ''' a new placeholder. The placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid
+    ''' is told that no new row is being edited (it would add no placeholder again).
+    ''' </summary>
+    Private Sub DropGridNewRows(Optional ByVal drvDelete As DataRowView = Nothing)
+        Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
+        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
+        dgLV.AllowUserToAddRows = False
+        If drvDelete IsNot Nothing Then drvDelete.Delete()
+        For Each drv As DataRowView In CType(dgLV.DataSource, DataView).Cast(Of DataRowView).ToArray()
+            drv.EndEdit()
+        Next
+        For Each drv As DataRowView In CType(dgLV.DataSource, DataView).Cast(Of DataRowView).Where(AddressOf IsBlankNewRow).ToArray()
+            drv.Delete()
+        Next
+        Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, False)
+        CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
+        dgLV.AllowUserToAddRows = bAddRows
+        ' Typing goes on in the new row, where it was.
+        If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)
+    End Sub
     ''' <summary>
     ''' True only if at least one row is marked Deleted.
     ''' </summary>
@@ -1567,6 +1607,10 @@ Public Class dlgEditList
     End Function
 
     Private Sub DispDetail()
+        ' Rows coming into an empty list move Mono's grid onto its new-row placeholder, which then makes
+        ' rows of its own (see IsNewRow): the placeholder is off while the list loads.
+        Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
+        dgLV.AllowUserToAddRows = False
 
         If _DialogType = enumDialogType.TypeKitchen Then
             DispDetail_Kitchen(_nBchid)
@@ -1581,6 +1625,7 @@ Public Class dlgEditList
         ElseIf _DialogType = enumDialogType.TypeUnit Then
             DispDetail_Unit()
         End If
+        dgLV.AllowUserToAddRows = bAddRows
 
         ' Column widths are fitted after each load, so they follow the data just shown.
         clsLV.LVAutoColumn(dgLV)
@@ -1848,7 +1893,7 @@ Public Class dlgEditList
 
             ' The placeholder row stands for "add". Category id 0 tells dlgCatInfo that no
             ' category exists yet.
-            If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+            If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                 dlgCatName._nCatid = 0
             Else
                 dgRow = New DataGridViewRow
@@ -1875,7 +1920,7 @@ Public Class dlgEditList
             End If
 
             If dlgCatName.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+                If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     drItm("mncatid") = dlgCatName._nCatid
                     drItm("mncatName") = dlgCatName.txtName.Text
@@ -1943,7 +1988,7 @@ Public Class dlgEditList
                 Return
             End If
 
-            If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+            If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                 dlgCatName._nCatid = 0
             Else
                 dgRow = New DataGridViewRow
@@ -1966,7 +2011,7 @@ Public Class dlgEditList
             End If
 
             If dlgCatName.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+                If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     drItm("stoitmCatid") = dlgCatName._nCatid
                     drItm("stoitmCatName") = dlgCatName.txtName.Text
@@ -2020,7 +2065,7 @@ Public Class dlgEditList
                 Return
             End If
 
-            If dgLV.NewRowIndex <> dgLV.SelectedCells(0).RowIndex Then
+            If Not IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                 dgRow = New DataGridViewRow
                 dgRow = dgLV.Rows(dgLV.SelectedCells(0).RowIndex)
                 dlgEvt.txtName.Text = dgRow.Cells("mnpropName").Value
@@ -2038,7 +2083,7 @@ Public Class dlgEditList
 
             If dlgEvt.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 _bLVDirty = True
-                If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+                If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     drItm("mnpropName") = dlgEvt.txtName.Text.Trim
                     drItm("mnpropDespKtn") = dlgEvt.txtDespKtn.Text.Trim
@@ -2079,7 +2124,7 @@ Public Class dlgEditList
                 Return
             End If
 
-            If dgLV.NewRowIndex <> dgLV.SelectedCells(0).RowIndex Then
+            If Not IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                 dgRow = New DataGridViewRow
                 dgRow = dgLV.Rows(dgLV.SelectedCells(0).RowIndex)
                 dlgEvt.txtName.Text = dgRow.Cells("mnpriceName").Value
@@ -2096,7 +2141,7 @@ Public Class dlgEditList
 
             If dlgEvt.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 _bLVDirty = True
-                If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+                If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     If dlgEvt.ckTime.Checked Then
                         drItm("mnPriceTimeFrom") = dlgEvt.dpTimeFrom.Value
@@ -2131,7 +2176,7 @@ Public Class dlgEditList
                 Return
             End If
 
-            If dgLV.NewRowIndex <> dgLV.SelectedCells(0).RowIndex Then
+            If Not IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                 dgRow = New DataGridViewRow
                 dgRow = dgLV.Rows(dgLV.SelectedCells(0).RowIndex)
                 dlgEvt.txtName.Text = dgRow.Cells("mnpriceName").Value
@@ -2141,7 +2186,7 @@ Public Class dlgEditList
 
             If dlgEvt.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 _bLVDirty = True
-                If dgLV.NewRowIndex = dgLV.SelectedCells(0).RowIndex Then
+                If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     drItm("mnpriceName") = dlgEvt.txtName.Text.Trim
                     drItm("mnpriceDespKtn") = dlgEvt.txtDespKtn.Text.Trim
@@ -2155,6 +2200,7 @@ Public Class dlgEditList
                 End If
             End If
         End If
+        DropGridNewRows()
     End Sub
 
     Private Sub btDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDel.Click
@@ -2224,7 +2270,7 @@ Public Class dlgEditList
         End If
         ' Removing a bound row marks it Deleted in lcdtList, or drops it if it was never saved.
         ' The database changes only on the next save.
-        dgLV.Rows.RemoveAt(dgLV.SelectedCells(0).RowIndex)
+        DropGridNewRows(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).DataBoundItem)
     End Sub
 
     ''' <summary>
@@ -2325,6 +2371,11 @@ Public Class dlgEditList
         ElseIf _DialogType = enumDialogType.TypeMnPrice Then
         ElseIf _DialogType = enumDialogType.TypeStoItmCat Then
         End If
+    End Sub
+
+    Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
+        ' Mono's grid takes a second new row only once its rows are put right (see DropGridNewRows).
+        BeginInvoke(New MethodInvoker(AddressOf DropGridNewRows))
     End Sub
 
     Private Sub dgLV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellValueChanged
