@@ -509,6 +509,40 @@ End Class
 #End If
 Public Class clsLV
     ''' <summary>
+    ''' Puts a grid bound to a DataView right under Mono, whose DataGridView makes rows of the table whenever
+    ''' its current cell lands on the new-row placeholder (a click, or rows coming into an empty list): a blank
+    ''' row, a pending one and one with no row behind it; it also leaves the row being edited uncommitted
+    ''' when OK is pressed, and its Rows.Remove leaves the table's row. Ends the edit of every row, deletes
+    ''' drvDelete, drops the blank new rows and shows the table's rows again under a new placeholder. The
+    ''' placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid is told that no new
+    ''' row is being edited (it would add no placeholder again); typing goes on in the new row, where it was.
+    ''' </summary>
+    Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
+        Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
+        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
+        Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
+        dgLV.EndEdit()
+        dgLV.AllowUserToAddRows = False
+        If drvDelete IsNot Nothing Then drvDelete.Delete()
+        For Each drv As DataRowView In dv.Cast(Of DataRowView).ToArray()
+            drv.EndEdit()
+        Next
+        For Each drv As DataRowView In dv.Cast(Of DataRowView).Where(AddressOf LVIsBlankNewRow).ToArray()
+            drv.Delete()
+        Next
+        Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, False)
+        CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
+        dgLV.AllowUserToAddRows = bAddRows
+        If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)
+    End Sub
+
+    ''' <summary>True for a new row (pending, or added to the table) that holds only its columns' defaults.</summary>
+    Public Shared Function LVIsBlankNewRow(ByVal drv As DataRowView) As Boolean
+        Return (drv.IsNew OrElse drv.Row.RowState = DataRowState.Added) AndAlso drv.Row.Table.Columns.Cast(Of DataColumn).All(Function(c) Object.Equals(drv(c.Ordinal), c.DefaultValue))
+    End Function
+
+    ''' <summary>
     ''' Width of the first VScrollBar child, or 0 when it is hidden or absent.
     ''' </summary>
     Public Shared Function VScrollBarWidth(ByVal dgLV As DataGridView) As Integer

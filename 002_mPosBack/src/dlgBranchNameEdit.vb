@@ -115,6 +115,8 @@ Public Class dlgBranchNameEdit
         Dim lcSql As String
         Dim lcRet As Object
 
+        ' Mono's grid leaves the row being edited uncommitted when OK is pressed.
+        clsLV.LVEndEdit(dgLV)
         mdUtil.mdWait(True)
         lcSql = ""
         Dim lcFName As String = ""

@@ -124,6 +124,8 @@ Public Class dlgDiscountOption
         Dim sSQL As String = ""
         Dim sTable As String
 
+        ' Mono's grid leaves the row being edited uncommitted when OK is pressed.
+        clsLV.LVEndEdit(dgLVHdr)
         Call mdUtil.mdWait(True)
         sSQL += " declare @id int " + vbCrLf
         sSQL += " declare @Count int " + vbCrLf

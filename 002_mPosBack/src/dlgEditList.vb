@@ -705,9 +705,8 @@ Public Class dlgEditList
     ''' comes from sluBch, where -1 means all branches.
     ''' </summary>
     Private Function Save() As Boolean
-        ' Mono's grid leaves the cell and row being edited uncommitted when OK is pressed.
-        dgLV.EndEdit()
-        DropGridNewRows()
+        ' Mono's grid leaves the row being edited uncommitted when OK is pressed.
+        clsLV.LVEndEdit(dgLV)
         If _DialogType = enumDialogType.TypeKitchen Then
             Save = Save_Kitchen(CInt(If(mdConst.gnBchid = 9999, sluBch.EditValue, mdConst.gnBchid)))
         ElseIf _DialogType = enumDialogType.TypeMnCat Then
@@ -771,41 +770,13 @@ Public Class dlgEditList
         Return False
     End Function
     ''' <summary>
-    ''' True for the new-row placeholder, and for the rows Mono's grid makes of it when its current cell
-    ''' lands there (a click, or rows coming into an empty list): a blank row of lcdtList, a pending one and
-    ''' one with no row behind it. NewRowIndex has moved past those.
+    ''' True for the new-row placeholder, and for the rows Mono's grid makes of it (see clsLV.LVEndEdit), past
+    ''' which NewRowIndex has moved.
     ''' </summary>
     Private Function IsNewRow(ByVal nRow As Integer) As Boolean
         Dim drv As DataRowView = TryCast(dgLV.Rows(nRow).DataBoundItem, DataRowView)
-        Return nRow = dgLV.NewRowIndex OrElse drv Is Nothing OrElse IsBlankNewRow(drv)
+        Return nRow = dgLV.NewRowIndex OrElse drv Is Nothing OrElse clsLV.LVIsBlankNewRow(drv)
     End Function
-    Private Function IsBlankNewRow(ByVal drv As DataRowView) As Boolean
-        Return (drv.IsNew OrElse drv.Row.RowState = DataRowState.Added) AndAlso lcdtList.Columns.Cast(Of DataColumn).All(Function(c) Object.Equals(drv(c.Ordinal), c.DefaultValue))
-    End Function
-    ''' <summary>
-    ''' Ends the edit of every row, deletes drvDelete (Mono's grid removes only its own row for
-    ''' Rows.Remove), drops the blank rows Mono's grid made (see IsNewRow) and shows lcdtList's rows again under
-    ''' a new placeholder. The placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid
-    ''' is told that no new row is being edited (it would add no placeholder again).
-    ''' </summary>
-    Private Sub DropGridNewRows(Optional ByVal drvDelete As DataRowView = Nothing)
-        Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
-        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
-        dgLV.AllowUserToAddRows = False
-        If drvDelete IsNot Nothing Then drvDelete.Delete()
-        For Each drv As DataRowView In CType(dgLV.DataSource, DataView).Cast(Of DataRowView).ToArray()
-            drv.EndEdit()
-        Next
-        For Each drv As DataRowView In CType(dgLV.DataSource, DataView).Cast(Of DataRowView).Where(AddressOf IsBlankNewRow).ToArray()
-            drv.Delete()
-        Next
-        Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, False)
-        CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
-        dgLV.AllowUserToAddRows = bAddRows
-        ' Typing goes on in the new row, where it was.
-        If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)
-    End Sub
     ''' <summary>
     ''' True only if at least one row is marked Deleted.
     ''' </summary>
@@ -1608,7 +1579,7 @@ Public Class dlgEditList
 
     Private Sub DispDetail()
         ' Rows coming into an empty list move Mono's grid onto its new-row placeholder, which then makes
-        ' rows of its own (see IsNewRow): the placeholder is off while the list loads.
+        ' rows of its own (see clsLV.LVEndEdit): the placeholder is off while the list loads.
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
         dgLV.AllowUserToAddRows = False
 
@@ -2200,7 +2171,7 @@ Public Class dlgEditList
                 End If
             End If
         End If
-        DropGridNewRows()
+        clsLV.LVEndEdit(dgLV)
     End Sub
 
     Private Sub btDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDel.Click
@@ -2270,7 +2241,7 @@ Public Class dlgEditList
         End If
         ' Removing a bound row marks it Deleted in lcdtList, or drops it if it was never saved.
         ' The database changes only on the next save.
-        DropGridNewRows(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).DataBoundItem)
+        clsLV.LVEndEdit(dgLV, dgLV.Rows(dgLV.SelectedCells(0).RowIndex).DataBoundItem)
     End Sub
 
     ''' <summary>
@@ -2374,8 +2345,8 @@ Public Class dlgEditList
     End Sub
 
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        ' Mono's grid takes a second new row only once its rows are put right (see DropGridNewRows).
-        BeginInvoke(New MethodInvoker(AddressOf DropGridNewRows))
+        ' Mono's grid takes a second new row only once its rows are put right (see clsLV.LVEndEdit).
+        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
     End Sub
 
     Private Sub dgLV_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellValueChanged

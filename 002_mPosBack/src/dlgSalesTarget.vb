@@ -125,8 +125,12 @@ Public Class dlgSalesTarget
         ssql = ssql & " Order by salestrgAmount"
 
         ' Without Clear, switching branches would append rows onto the previous branch's list.
+        ' Rows coming into an empty list make Mono's grid add rows of its own (see clsLV.LVEndEdit): the
+        ' new-row placeholder is off while the list loads.
+        dgLV.AllowUserToAddRows = False
         _dtList.Clear()
         Call mdSQLFillData(ssql, _dtList, Nothing)
+        dgLV.AllowUserToAddRows = True
 
         Call LVAutoColumn(dgLV)
     End Sub
@@ -142,6 +146,8 @@ Public Class dlgSalesTarget
 
     Private Function Save() As Boolean
         Save = False
+        ' Mono's grid leaves the row being edited uncommitted when OK is pressed, and adds blank rows.
+        clsLV.LVEndEdit(dgLV)
         Dim bchid As Integer
         Dim ssql, sfld, sval, sset As String
 

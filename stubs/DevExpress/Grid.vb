@@ -69,6 +69,10 @@ Namespace DevExpress.XtraGrid
         Private Sub Grid_Leave(sender As Object, e As EventArgs)
             Grid.EndEdit()
             Binding.EndEdit()
+            ' The row typed in may not be the current one: Mono's grid adds its rows around it.
+            For Each drv As DataRowView In Binding.List.OfType(Of DataRowView)().ToArray()
+                drv.EndEdit()
+            Next
             For Each drv As DataRowView In _UserRows
                 Dim dr As DataRow = drv.Row
                 If dr.RowState = DataRowState.Added AndAlso
