@@ -135,6 +135,8 @@ Public Class ctrlCustInfo
     ''' </summary>
     Public Function Save(ByRef nId As Integer) As Boolean
         If Not CheckVal() Then Return False
+        ' The caller hands 0; the customer being modified is the one this control shows.
+        If nId = 0 Then nId = _nId
         Dim oRet As Object = SaveTo(mdGetSQLConnectString(), nId)
         If oRet Is Nothing Then Return False
         nId = oRet
@@ -149,6 +151,7 @@ Public Class ctrlCustInfo
     ''' </summary>
     Public Function SaveCustOnCloud(ByRef nId As Integer, ByVal bSaveLocal As Boolean) As Boolean
         If Not CheckVal() Then Return False
+        If nId = 0 Then nId = _nId
         Dim oRet As Object = SaveTo(mdGetCloudSvrSQLConnectString(), nId)
         If oRet Is Nothing Then Return False
         If bSaveLocal AndAlso SaveTo(mdGetSQLConnectString(), oRet) Is Nothing Then Return False

@@ -108,6 +108,8 @@ Public Class frmCustInfo
             btSavePrint.Text = mdGetLangString(Me.Name, "Print", "")
         ElseIf Me.ctlCustInfo.GetEditType = mdConst.enumEditType.TypeNew Then
             btShowInfo.Visible = False
+            ' With no customer yet the fields were hidden (view mode above).
+            ctlCustInfo.Show()
             ctlCustList.Visible = False
             btNew.Enabled = False
             btModify.Enabled = False

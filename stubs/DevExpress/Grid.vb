@@ -908,9 +908,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If col.UnboundType <> UnboundColumnType.Bound Then
                 e.Value = UnboundValue(e.RowIndex, col)
                 e.FormattingApplied = TypeOf e.Value Is String
-            ElseIf TypeOf e.Value Is Byte() AndAlso TypeOf _Grid.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
-                Try
-                    e.Value = Image.FromStream(New MemoryStream(CType(e.Value, Byte())))
+            ElseIf (TypeOf e.Value Is Byte() OrElse e.Value Is DBNull.Value) AndAlso TypeOf _Grid.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
+                Try ' Mono's image cell fails to format DBNull (no picture)
+                    e.Value = If(e.Value Is DBNull.Value, Nothing, Image.FromStream(New MemoryStream(CType(e.Value, Byte()))))
                 Catch ex As ArgumentException
                     e.Value = Nothing
                 End Try
