@@ -64,7 +64,7 @@ Public Class StockTests
     <Fact>
     Public Sub StockCategoryIsAdded()
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
-                                                                                                          dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
+                                                                                                          dlg.dgLV.CurrentCell = dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName")
                                                                                                           WhenShown(Of dlgCatInfo)(Sub(dlgCat)
                                                                                                                                        dlgCat.txtName.Text = "Snacks"
                                                                                                                                        dlgCat.OK_Button.PerformClick()
