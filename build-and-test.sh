@@ -5,6 +5,8 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
+HQ_DBNAME=mPosBackHqOffice bash stubs/HQWebSvc/start.sh  # the HQ database of the HQ sync tests
+export http_proxy=http://127.0.0.1:8100 no_proxy=127.0.0.1,localhost
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do

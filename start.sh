@@ -13,11 +13,15 @@ case "$prog" in
 esac
 [ -f "$exe" ] || dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
+bash stubs/HQWebSvc/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
 foreach (var v in new[] { new[] {\"Server\", \"(local)\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);
 k.Close();"
+# The HQ web service stand-in: its address, and this machine as the cloud server whose fixed-port upload pages the proxy below answers.
+csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\"); if (k.GetValue(\"HQWebSvcURL\") == null) k.SetValue(\"HQWebSvcURL\", \"http://127.0.0.1:8100/Service1.asmx\"); if (k.GetValue(\"CloudServer\") == null) k.SetValue(\"CloudServer\", \"$(hostname)\"); k.Close();"
+export http_proxy=http://127.0.0.1:8100 no_proxy=127.0.0.1,localhost  # the vendor's fixed http addresses reach the HQ stand-in
 cd "$(dirname "$exe")"
 MONO_IOMAP=all exec mono "$(basename "$exe")" "$@"

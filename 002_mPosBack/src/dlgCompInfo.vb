@@ -165,9 +165,10 @@ Public Class dlgCompInfo
             ds = New DataSet()
             mdSQLFillData(szSQL, ds, Nothing)
 
-            ' Up to two TStoItmAcc rows for the old branch are tolerated. Any TMnItem or TStoTrans
-            ' row for it blocks the change.
-            If mdVal(ds.Tables(0).AsEnumerable()(0)(0)) > 2 OrElse
+            ' Up to three TStoItmAcc rows for the old branch are tolerated: the built-in EXTRA CHARGES,
+            ' DISCOUNT and DELIVERY CHARGES items the update pass adds. Any TMnItem or TStoTrans row
+            ' for it blocks the change.
+            If mdVal(ds.Tables(0).AsEnumerable()(0)(0)) > 3 OrElse
                 mdVal(ds.Tables(1).AsEnumerable()(0)(0)) > 0 OrElse
                 mdVal(ds.Tables(2).AsEnumerable()(0)(0)) > 0 Then
                 MsgBox(mdTools.mdGetLangString("Global", "BranchIdInUsed", "Branch ID In Used. Cannot Change."), MsgBoxStyle.Exclamation)

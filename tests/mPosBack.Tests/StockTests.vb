@@ -9,7 +9,7 @@ Public Class StockTests
     End Sub
 
     ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level), as Stock Items saves one.</summary>
-    Private Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
+    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
         Dim nId As Integer = 0
         Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
         Using frm As New frmStoItmList
@@ -176,7 +176,7 @@ Public Class StockTests
     End Sub
 
     ''' <summary>Picks the stock item in the item list a document's Add button opens.</summary>
-    Private Shared Sub PickItem(ByVal btAdd As Button, ByVal szSearch As String, ByVal nStoItmId As Integer)
+    Friend Shared Sub PickItem(ByVal btAdd As Button, ByVal szSearch As String, ByVal nStoItmId As Integer)
         WhenShown(Of dlgItmListSel)(Sub(dlgSel)
                                         dlgSel.txtSearch.Text = szSearch
                                         dlgSel.btSch.PerformClick()

@@ -1,0 +1,120 @@
+Imports System.Reflection
+Imports Xunit
+
+' The HQ jobs through the HQ web service stand-in that build-and-test.sh starts (stubs/HQWebSvc on
+' 127.0.0.1:8100, its HQ database mPosBackHqOffice): a head office and a branch of it, each made as a user
+' makes them (a new database, its merchant and branch ids in Company Info, the program's start), then the
+' sync dialogs and classes as the menus and the start run them.
+Public Class HqSyncTests
+
+    Private Const HQDB As String = "mPosBackHqOffice"
+    Private Const BranchDB As String = "mPosBackHqBranch"
+    Private Const Company As String = "HQTEST"
+    Private Const BranchId As Integer = 1
+
+    Public Sub New()
+        ' The address start.sh writes where none is set.
+        If mdRegistry.mdRegGetLocalMachineString("HQWebSvcURL", "") = "" Then mdRegistry.mdRegSetLocalMachineString("HQWebSvcURL", "http://127.0.0.1:8100/Service1.asmx")
+    End Sub
+
+    ''' <summary>
+    ''' Uses the shop's database, made once per run: a new database whose program start has stamped its
+    ''' version, made part of the company with its branch id in Company Info; then the start's own steps
+    ''' (the settings read, TSyncCtrl moved to the branch id).
+    ''' </summary>
+    Private Shared Sub UseShop(ByVal szDBName As String, ByVal nBchid As Integer)
+        Static made As New HashSet(Of String)
+        Dim tpMain As Type = GetType(frmMain).Assembly.GetType("mPosBack.mdMain")
+        If made.Add(szDBName) Then
+            UseNewDatabase(szDBName)
+            ' As in a new start of the program: no branch yet.
+            gnBchid = 0
+            gszSyncMchtCode = ""
+            clsPkgCtrl.SetModuleStartupType()
+            tpMain.GetMethod("CheckVersion", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Dim lstMsg As List(Of String) = MessagesOf(Sub() Call New dlgCompInfo().ShowDialog(), Sub(f)
+                                                                                          Dim dlg As dlgCompInfo = CType(f, dlgCompInfo)
+                                                                                          dlg.txtName.Text = szDBName
+                                                                                          dlg.txtMerchantId.Text = Company
+                                                                                          dlg.txtBranchId.Text = nBchid.ToString
+                                                                                          dlg.OK_Button.PerformClick()
+                                                                                      End Sub)
+            Assert.Empty(lstMsg)
+        Else
+            mdConst.gszDBName = szDBName
+            Assert.True(mdLogon.DoLogon("1234"))
+        End If
+        clsPkgCtrl.SetModuleStartupType()
+        tpMain.GetMethod("CheckSyncCtrl", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        Assert.Equal(nBchid, gnBchid)
+    End Sub
+
+    ''' <summary>Presses the sync dialog's button and waits for its work to end; returns the status shown.</summary>
+    Private Shared Function RunSync(ByVal dlg As dlgDBDataSync, ByVal bt As Button) As String
+        bt.PerformClick()
+        Do While dlg.bgwkSync.IsBusy OrElse Not dlg.lbStatus.Visible
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return dlg.lbStatus.Text & ": " & dlg.lblMsg.Text
+    End Function
+
+    ''' <summary>
+    ''' A stock item HQ keeps for its branches, with unit Pack, in department Bar and category Drinks
+    ''' (added first as Unit Setup, Department Setup and Stock Category add them), as Stock Items saves one.
+    ''' </summary>
+    Private Shared Function NewHQItem(ByVal szName As String) As Integer
+        If Query("SELECT * FROM TKitchen WHERE ktnName=N'Bar'").Rows.Count = 0 Then
+            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
+                                                                                                         AddGridRow(dlg.dgLV, Nothing, Nothing, "Pack")
+                                                                                                         dlg.OK_Button.PerformClick()
+                                                                                                     End Sub)
+            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                            AddGridRow(dlg.dgLV, Nothing, Nothing, "Bar", "")
+                                                                                                            dlg.OK_Button.PerformClick()
+                                                                                                        End Sub)
+        End If
+        If Query("SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks'").Rows.Count = 0 Then
+            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
+                                                                                                              dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
+                                                                                                              WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                                                                                                           dlgCat.txtName.Text = "Drinks"
+                                                                                                                                           dlgCat.OK_Button.PerformClick()
+                                                                                                                                       End Sub, Sub() dlg.btEdit.PerformClick())
+                                                                                                              dlg.OK_Button.PerformClick()
+                                                                                                          End Sub)
+        End If
+        Return StockTests.NewStockItem(szName, 5D)
+    End Function
+
+    <Fact>
+    Public Sub BranchCheckDataTakesHQItemsAndGivesTheBranchSales()
+        UseShop(HQDB, 9999)
+        ' The branch's first sync makes it known to HQ, whose item list then offers its group.
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim nItem As Integer = NewHQItem("Kopi HQ")
+        UseShop(BranchDB, BranchId)
+        Dim nSale As Integer = 0
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg)
+                                             Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload))
+                                             ' The item is the branch's now, and sold there.
+                                             Assert.Equal("Kopi HQ", CStr(Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
+                                             ' A sale of the branch, as the POS saves one (SalesData), under its branch id.
+                                             AddSale(7001, 1, Now, 0, nItem, 2D, 3.5D, 2D, "SR", 0D, 0D, 1)
+                                             ExecSQL(" UPDATE TTrnHdr SET bchid=@p0 WHERE trnhdrid=7001 UPDATE TTrnDtl SET bchid=@p0 WHERE trnhdrid=7001 ", BranchId)
+                                             nSale = 7001
+                                             Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload))
+                                         End Sub)
+        UseShop(HQDB, 9999)
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TTrnDtl WHERE trnhdrid=@p0 AND bchid=@p1 AND stoitmid=@p2", nSale, BranchId, nItem).Rows(0)(0)))
+        ' Sync > Last Sync Date at HQ lists the branch with both dates.
+        ShowAndAnswer(New dlgLastSyncDate, Sub(dlg)
+                                               Dim row As DataGridViewRow = dlg.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("bchinfoid").Value) = BranchId)
+                                               Assert.Equal(Today, CDate(row.Cells("bchinfoLastDownloadDate").Value).Date)
+                                               Assert.Equal(Today, CDate(row.Cells("bchinfoLastUploadDate").Value).Date)
+                                           End Sub)
+    End Sub
+
+End Class
