@@ -6,6 +6,7 @@ Imports Xunit
 ' makes them (a new database, its merchant and branch ids in Company Info, the program's start), then the
 ' sync dialogs and classes as the menus and the start run them.
 Public Class HqSyncTests
+    Implements IDisposable
 
     Private Const HQDB As String = "mPosBackHqOffice"
     Private Const BranchDB As String = "mPosBackHqBranch"
@@ -15,6 +16,12 @@ Public Class HqSyncTests
     Public Sub New()
         ' The address start.sh writes where none is set.
         If mdRegistry.mdRegGetLocalMachineString("HQWebSvcURL", "") = "" Then mdRegistry.mdRegSetLocalMachineString("HQWebSvcURL", "http://127.0.0.1:8100/Service1.asmx")
+    End Sub
+
+    ''' <summary>The other tests' shops are of no branch, as each new start of the program reads it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gnBchid = 0
+        gszSyncMchtCode = ""
     End Sub
 
     ''' <summary>
@@ -41,7 +48,9 @@ Public Class HqSyncTests
                                                                                       End Sub)
             Assert.Empty(lstMsg)
         Else
+            ' Logged on as the seed user, of branch 0: no screen makes the head office's own users (of 9999).
             mdConst.gszDBName = szDBName
+            gnBchid = 0
             Assert.True(mdLogon.DoLogon("1234"))
         End If
         clsPkgCtrl.SetModuleStartupType()
@@ -115,6 +124,41 @@ Public Class HqSyncTests
                                                Assert.Equal(Today, CDate(row.Cells("bchinfoLastDownloadDate").Value).Date)
                                                Assert.Equal(Today, CDate(row.Cells("bchinfoLastUploadDate").Value).Date)
                                            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VersionCheckMatchesTheVersionHQHolds()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        Assert.True(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
+        Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection("NOSUCH", True))
+        ' HQ holds a newer version: the branch's program is older, and the hidden check (the auto sync's) flags it.
+        UseShop(HQDB, 9999)
+        ExecSQL(" UPDATE TCommon SET comString=N'9.9.9.9' WHERE comid=10 ")
+        UseShop(BranchDB, BranchId)
+        Try
+            Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
+            Assert.Equal(1, CInt(ExecSQL(" SELECT comInt32 FROM TCommon WHERE comid=129 ")))
+        Finally
+            UseShop(HQDB, 9999)
+            ExecSQL(" UPDATE TCommon SET comString=@p0 WHERE comid=10 ", mdTools.mdGetVersion())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CentralDepositsAndPointsAreKeptAtHQ()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        Assert.True(clsTopic.TestConnection())
+        Assert.True(clsCustPoint.TestConnection())
+        ' A deposit payment of the branch's customer 55 is written, and read back, at HQ.
+        Dim nId As Integer, decBalance As Decimal
+        Assert.True(clsTopic.InsertCstPymRecord(55, 4D, nId, decBalance))
+        Dim decHQBalance As Decimal
+        Assert.True(clsTopic.CheckBalanceAmount(55, decHQBalance))
+        Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TCstPym ")))
+        UseShop(HQDB, 9999)
+        Assert.Equal(4D, CDec(ExecSQL(" SELECT cstpymPay FROM TCstPym WHERE cstpymid=@p0 AND cstid=55 AND bchid=@p1 ", nId, BranchId)))
     End Sub
 
 End Class
