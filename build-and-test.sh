@@ -7,7 +7,8 @@ dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
 bash stubs/MemberWebSvc/start.sh
 bash stubs/MessageHub/start.sh
-export http_proxy=http://127.0.0.1:8112 no_proxy=127.0.0.1,localhost  # the SMS hub and chat stand-in
+HQ_DBNAME=mPosBackHqOffice bash stubs/HQWebSvc/start.sh  # the HQ database of the HQ sync tests
+export http_proxy=http://127.0.0.1:8112 no_proxy=127.0.0.1,localhost  # the vendor's fixed addresses: the SMS hub and chat stand-in, which hands the upload pages on to the HQ stand-in
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
