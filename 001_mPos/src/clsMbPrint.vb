@@ -319,6 +319,8 @@ Public Class clsMbPrint
     End Function
 
     Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ' Mono draws a printed page's units as 1/72 inch, where Windows draws them as 1/100 inch.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
         If _PntType = enumPntType.QRCode Then
             PrintDoc_QRCode(e)
         ElseIf _PntType = enumPntType.FullTrn Then

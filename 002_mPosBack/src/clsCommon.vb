@@ -2897,6 +2897,7 @@ ret:
         sqlstr = " Select comInt32 from TCommon where comid=" & mdConst.enumComID.comidStartUpType & ";"
         sqlstr = sqlstr + " Select comInt32 from TCommon where comid=" & mdConst.enumComID.comidPkgModule & ";"
         sqlstr = sqlstr + " Select * from TCompany; "
+        sqlstr = sqlstr + " Select comInt32 from TCommon where comid=" & mdConst.enumTCommon.ReportMaxRoll & ";"
 
         mdSqlComm.mdSQLFillData(sqlstr, ds, Nothing)
 
@@ -2912,6 +2913,8 @@ ret:
                 gszEOderMchtCode = If(ds.Tables(2).Rows(0).Item("cmpEOrderMchtCode") Is DBNull.Value, "", ds.Tables(2).Rows(0).Item("cmpEOrderMchtCode"))
             End If
         End If
+        ' The paper length after which a printout stops (Advance Setting's Report Max Roll).
+        If ds.Tables(3).Rows.Count > 0 Then gnReportMaxRoll = mdVal(ds.Tables(3).Rows(0).Item(0))
 
         clsKeyCode.PresetPkgModule()
     End Sub

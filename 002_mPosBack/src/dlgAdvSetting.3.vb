@@ -465,6 +465,9 @@ Partial Public Class dlgAdvSetting
         dgLV.AllowUserToDeleteRows = True
         dgLV.AllowUserToAddRows = True
         dgLV.ReadOnly = False
+        ' Mono's grid binds again when its window is made, which drops the columns it made from the
+        ' data while its tab was hidden; so the window is made here, before the grid is bound.
+        Dim hWnd As IntPtr = dgLV.Handle
     End Sub
 
     Private Sub InitListItem_Drw()

@@ -75,6 +75,15 @@ Partial Public Class dlgAdvSetting
         End If
         gszDateTimeShortFormat = "dd/MM/yyyy " & gszTimeFormat
 
+        ' Mono's grids keep the row being typed until their edit ends, and add a blank row when
+        ' typing starts in the new row: the edits are ended and the blank rows dropped.
+        For Each dgLV As DataGridView In New DataGridView() {dgRcpPnt, dgDrw, dgPCKtnPnt}
+            BindingContext(dgLV.DataSource).EndCurrentEdit()
+            For Each dr As DataRow In CType(dgLV.DataSource, DataView).Table.Select("piPCName IS NULL AND piDevName IS NULL")
+                dr.Delete()
+            Next
+        Next
+
         ' Any row state other than Unchanged (Added, Modified or Deleted) marks the whole
         ' receipt-printer list for a rebuild.
         For i = 0 To _dtRcpPnt.Rows.Count - 1

@@ -7,6 +7,8 @@ Partial Public Class clsPrintPOS
     ''' HasMorePages False, so the job ends after one blank page.
     ''' </summary>
     Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ' Mono draws a printed page's units as 1/72 inch, where Windows draws them as 1/100 inch.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
         ' Counted before drawing, so the first page reports 1. The counter is not reset here; a
         ' new document relies on it being cleared elsewhere.
         _nTotalPage += 1

@@ -676,8 +676,8 @@ Public Module mdConst
         KtnPnt = 3
         KtnStickerPnt
         KtnStickerPnt_2
-        RcpPnt2
-        BillPnt
+        RcpPnt2 = 7
+        BillPnt = 7
         PCKtnPrint
         KitchenList
         MoveTablePrint
@@ -707,9 +707,9 @@ Public Module mdConst
         CommissionByCaptainDetail
         CommissionByCaptainSum
         BillByUser
-        FinancialEODSalesS
+        FinancialEODSalesS = 1
         FinancialEODSalesM
-        FinancialDateSalesS
+        FinancialDateSalesS = 11
         FinancialDateSalesM
     End Enum
 
@@ -730,7 +730,7 @@ Public Module mdConst
     ' TPntHdr type
     Public Enum enumPntHdrType
         NewItem = 1
-        AddOn = 2
+        AddOn = 6
         ChangeItem = 3
         RemoveItem = 4
         MoveTable = 5

@@ -2917,6 +2917,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
 
         RetStr = ""
+        clsCommon.GetModuleStartupType()
         VelvodorPrinter = New clsPrintESCPOS(Nothing)
 
         If (clsCommon.UseESCPOS(szMerchantCode) = True) Then

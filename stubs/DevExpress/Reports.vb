@@ -138,6 +138,8 @@ Namespace DevExpress.XtraReports.UI
                                            nNext = 0
                                        End Sub
             AddHandler doc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                          ' Mono draws a printed page's units as 1/72 inch, where Windows draws them as 1/100 inch.
+                                          If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not doc.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
                                           nNext = DrawPage(e.Graphics, e.MarginBounds, lines, nNext)
                                           e.HasMorePages = nNext < lines.Count
                                       End Sub

@@ -7,6 +7,7 @@ INSERT INTO TCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) V
 SET @i=@i+1
 END
 UPDATE TCommon SET comInt32=1 WHERE comid IN (44,127,177) -- 44, 127: the close-cash and EOD slips print the first report type
+UPDATE TCommon SET comInt32=50000 WHERE comid=124 -- 124: a printout stops at 500 inches of paper (Advance Setting, Report Max Roll)
 UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid IN (4,90,91,141) -- 90, 91, 141: Advance Setting shows the attendance times and the transaction date lock
 END
 IF NOT EXISTS(SELECT * FROM TSyncCommon) BEGIN
