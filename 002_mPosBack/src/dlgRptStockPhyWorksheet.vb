@@ -35,7 +35,14 @@ Public Class dlgRptStockPhyWorksheet
 
     End Sub
 
+    ''' <summary>
+    ''' Prints the worksheet the POS prints (its report screen), for the chosen department on this
+    ''' PC's receipt printer: "Hide Zero Item" lists the items whose balance is not zero (type 1),
+    ''' "Show All" every item (type 2).
+    ''' </summary>
     Private Function PrintData() As Boolean
+        Dim cPrint As New clsPrintPOS(mdConst.enumSendPostchatType.NoSendPostchat)
+        cPrint.Rpt_PhysicalStockWorksheet(Me, If(cbView.SelectedIndex = 0, 1, 2), New List(Of String) From {cbKtn.Text}, "Physical Stock Worksheet")
         Return True
 
     End Function

@@ -1,7 +1,7 @@
 ' Stand-in for DevExpress.XtraReports (UI and UserDesigner) and DevExpress.XtraPrinting. XtraReports is
 ' a report renderer, so this is a plain stand-in: a report keeps the layout text the parts store, and
 ' prints its bound data as text tables. A layout names the tables and fields to print:
-'   <XtraReport Title="..."><Table Name="..."><Field Name="..." Caption="..." Format="n2"/></Table></XtraReport>
+'   <XtraReport Title="..."><Table Name="..."><Field Name="..." Caption="..." Format="n2" Total="Sum"/></Table></XtraReport>
 ' With no layout, or no Table in it, every table and field of the data is printed. The end-user designer
 ' edits the layout text and hands Save, Save As and closing to the parts' command handlers.
 Imports System.Drawing.Printing
@@ -103,6 +103,13 @@ Namespace DevExpress.XtraReports.UI
                         Dim texts As String() = fields.Select(Function(f) text(dr, f)).ToArray()
                         et.AddRow(texts.Cast(Of Object).ToArray(), texts)
                     Next
+                    ' A field with Total="Sum" gets its column's total in a last row.
+                    If fields.Any(Function(f) CStr(f.@Total) = "Sum") Then
+                        Dim totals As String() = fields.Select(Function(f, i) If(CStr(f.@Total) = "Sum",
+                            tbl.Rows.Cast(Of DataRow).Sum(Function(dr) If(IsDBNull(dr(CStr(f.@Name))), 0D, CDec(dr(CStr(f.@Name))))).ToString(If(CStr(f.@Format) <> "", CStr(f.@Format), "n2")),
+                            If(i = 0, "Total", ""))).ToArray()
+                        et.AddRow(totals.Cast(Of Object).ToArray(), totals)
+                    End If
                     lines.AddRange(et.TextLines())
                 End If
                 lines.Add("")
@@ -111,12 +118,17 @@ Namespace DevExpress.XtraReports.UI
         End Function
 
         ''' <summary>
-        ''' Draws lines from nNext on in a monospaced font, as large as the widest line allows, until
-        ''' the page is full, and returns the first line left for the next page.
+        ''' Draws lines from nNext on in a monospaced font, 10 points or as large as the widest line
+        ''' measured on this page allows, until the page is full, and returns the first line left for
+        ''' the next page.
         ''' </summary>
         Private Shared Function DrawPage(g As Graphics, rc As Rectangle, lines As List(Of String), nNext As Integer) As Integer
-            Dim nMax As Integer = Math.Max(1, lines.Select(Function(l) l.Length).DefaultIfEmpty(1).Max())
-            Dim size As Single = CSng(Math.Max(4, Math.Min(10, rc.Width / (nMax * 0.6) * 0.75)))
+            Dim szWidest As String = lines.OrderByDescending(Function(l) l.Length).DefaultIfEmpty("").First()
+            Dim size As Single = 10
+            Using f10 As New Font(FontFamily.GenericMonospace, 10, GraphicsUnit.Point)
+                Dim nWidth As Single = g.MeasureString(szWidest, f10).Width
+                If nWidth > rc.Width Then size = CSng(Math.Max(4, 10 * rc.Width / nWidth))
+            End Using
             Using f As New Font(FontFamily.GenericMonospace, size, GraphicsUnit.Point)
                 Dim lineH As Single = f.GetHeight(g)
                 Dim y As Single = rc.Top
