@@ -55,17 +55,17 @@ Partial Public Class clsPrintPOS
             End If
 
             If nReceiptType = mdConst.enumReceiptPaperType.Mobile_58mm Then
-                Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer"
+                If Type.GetType("Mono.Runtime") Is Nothing Then Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer" ' Mono has no such printer: its default one
                 ' Paper size is in hundredths of an inch, so width 188 is 1.88 in. Mobile receipts
                 ' go to the XPS writer, and no printer-existence check is made.
                 Prndoc.DefaultPageSettings.PaperSize = New PaperSize("Custom Size", 188, 12898)
                 Prndoc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
             ElseIf nReceiptType = mdConst.enumReceiptPaperType.Mobile_80mm Then
-                Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer"
+                If Type.GetType("Mono.Runtime") Is Nothing Then Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer" ' Mono has no such printer: its default one
                 Prndoc.DefaultPageSettings.PaperSize = New PaperSize("Custom Size", 284, 12898)
                 Prndoc.DefaultPageSettings.Margins = New Margins(5, 5, 15, 5)
             ElseIf nReceiptType = mdConst.enumReceiptPaperType.Mobile_SunmiV2 Then
-                Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer"
+                If Type.GetType("Mono.Runtime") Is Nothing Then Prndoc.PrinterSettings.PrinterName = "Microsoft XPS Document Writer" ' Mono has no such printer: its default one
                 Prndoc.DefaultPageSettings.PaperSize = New PaperSize("Custom Size", 188, 12898)
                 Prndoc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
             Else
@@ -83,6 +83,14 @@ Partial Public Class clsPrintPOS
             End If
 
             _nTotalPage = 0
+            ' A mobile receipt is drawn in memory and handed back as images (PrintDoc_EndPrint).
+            If szBmpFile <> "" Then
+                _szExportImgFileName = szBmpFile
+                _nReceiptType = nReceiptType
+                _bNeedActualHeight = True
+                Prndoc.PrintController = ppc
+                AddHandler Prndoc.EndPrint, AddressOf PrintDoc_EndPrint
+            End If
 
             ' With a preview form attached, the document is only handed to its control and is
             ' neither printed nor disposed here.
@@ -284,7 +292,11 @@ Partial Public Class clsPrintPOS
             newImagePart.UnlockBits(bmdNewImagePart)
             ' The two-digit strip number is appended directly to the export name, giving names
             ' ending 01, 02 and so on.
-            newImagePart.Save(_szExportImgFileName & (nLoop + 1).ToString("00"), System.Drawing.Imaging.ImageFormat.Bmp)
+            ' Saved through a stream, so the file is found where the callers look (Mono maps their
+            ' backslash paths only for streams and File).
+            Using fs As New System.IO.FileStream(_szExportImgFileName & (nLoop + 1).ToString("00"), System.IO.FileMode.Create)
+                newImagePart.Save(fs, System.Drawing.Imaging.ImageFormat.Bmp)
+            End Using
             newImagePart.Dispose()
 
             If bIsLastPage Then Exit Do
