@@ -1,0 +1,86 @@
+Imports Xunit
+
+' Printing from the POS screens: the receipt of a cash sale, the F&B bill and the kitchen ticket go to
+' the shop's printers through the program's own print path (clsPrintShare, clsPrintPOS). The printer
+' is the CUPS PDF queue made the default printer (README); each test reads the PDF it printed back as
+' text (pdftotext).
+Public Class PrintingTests
+
+    ' The default printer: the PDF queue.
+    Private Shared ReadOnly Printer As String = New Drawing.Printing.PrinterSettings().PrinterName
+
+    ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written.
+    Private Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
+        Dim szDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim lstFile As New List(Of IO.FileInfo)
+        For i As Integer = 1 To 100
+            If IO.Directory.Exists(szDir) Then lstFile = New IO.DirectoryInfo(szDir).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= dtFrom AndAlso f.Length > 0).OrderBy(Function(f) f.LastWriteTime).ToList()
+            If lstFile.Count >= nDocs Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Threading.Thread.Sleep(500) ' the queue may still be writing the last one
+        Return lstFile.Take(nDocs).Select(Function(fi)
+                                              Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & fi.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                                  Dim szText As String = p.StandardOutput.ReadToEnd()
+                                                  p.WaitForExit()
+                                                  Return Text.RegularExpressions.Regex.Replace(szText, " +", " ")
+                                              End Using
+                                          End Function).ToList()
+    End Function
+
+    ' This PC's receipt printer, as the back office's Advance Setting saves it (piType 1 for this PC).
+    Private Shared Sub SetReceiptPrinter()
+        mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptPrintsItemsTotalTenderedAndChange()
+        StartPos("mPosPrintReceiptTest", enumStartUpType.POS_RetailBarcode)
+        AddStockItem("9555011", "Nasi Lemak", 6.5D)
+        SetReceiptPrinter()
+        LogIn("1234")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = SellForCash(_fOrder_Retail, "2+9555011", "20")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim szText As String = PrintedTexts(dtFrom, 1).DefaultIfEmpty("").First()
+        Assert.Contains("RECEIPT", szText)
+        Assert.Contains("Nasi Lemak 13.00", szText)
+        Assert.Contains("13.00", szText.Substring(szText.IndexOf("Total")))
+        Assert.Contains("Tendered: 20.00", szText)
+        Assert.Contains("Change: 7.00", szText)
+    End Sub
+
+    ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
+    ' department prints its tickets on the PDF queue.
+    Private Shared Function FnbOrder() As frmOrder_Main_1
+        StartPos("mPosPrintFnbTest", enumStartUpType.POS_Barcode)
+        AddStockItem("9555012", "Mee Goreng", 7D)
+        SetReceiptPrinter()
+        ' Department Setup (mPosBack's dlgEditList) is the program's path for a department's printer;
+        ' the POS tests can't open it, so its printer is written as that screen saves it.
+        mdSqlComm.mdSQLFillParam(" UPDATE TKitchen SET ktnPrinter=@p0 WHERE ktnid=1 ", Printer)
+        Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        f.txtBarcode.Text = "9555012+2"
+        f.btFormReturn.PerformClick()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub BillPrintsTheOrderAndItsTotal()
+        Dim f As frmOrder_Main_1 = FnbOrder()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = RunJob(Sub() f.btBill.PerformClick())
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        ' The bill sends the order first, so its kitchen ticket prints too.
+        Dim lstText As List(Of String) = PrintedTexts(dtFrom, 2)
+        Assert.Equal(2, lstText.Count)
+        Dim szTicket As String = lstText.Single(Function(t) t.Contains("Ticket no"))
+        Dim szBill As String = lstText.Single(Function(t) t.Contains("BILL"))
+        Assert.Contains("2x Mee Goreng", szTicket)
+        Assert.Contains("UNFINALIZED BILL", szBill)
+        Assert.Contains("Mee Goreng 14.00", szBill)
+        Assert.Contains("Grand Total", szBill)
+    End Sub
+
+End Class
