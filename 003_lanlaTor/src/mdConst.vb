@@ -504,9 +504,11 @@ Public Module mdConst
         ReturnItemRefundMn = 15
         SellToSupplierFromPosRefund = 15
         DineOutRefund = 15
-        StoIssueVoid = 16
-        StoPosRecvVoidOnVSeller = 16
-        PurchVoid = 16
+        ' 16 is the opening stock a new item is given (dlgStoItmInfo), which clearing the transactions
+        ' keeps (dlgDBManage): no void.
+        StoIssueVoid = 27
+        StoPosRecvVoidOnVSeller = 27
+        PurchVoid = 27
         StoRecvVoid = 17
         StoPosRecvVoidOnVBuyer = 17
         SalesTakeInAdd = 17
@@ -945,7 +947,7 @@ Public Module mdConst
         PropPriceInGrid = 217
         ShowNoKtn = 218
         AlwayCheckKtnBeforePay = 219
-        OpenCheckNoBatch = 221
+        OpenCheckNoBatch = 14
     End Enum
 
     Public Enum enumComID

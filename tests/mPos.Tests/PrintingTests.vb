@@ -83,4 +83,16 @@ Public Class PrintingTests
         Assert.Contains("Grand Total", szBill)
     End Sub
 
+    ' POS Report > Log: the print log of a date range, on the receipt printer.
+    <Fact>
+    Public Sub LogReportPrints()
+        StartPos("mPosPrintLogTest", enumStartUpType.POS_RetailBarcode)
+        SetReceiptPrinter()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Assert.Empty(RunJob(Sub() Call New clsPrintPOS(enumSendPostchatType.NoSendPostchat).Rpt_PntLog(Nothing, 11, "Date: today", Today, Today)))
+        Dim szText As String = PrintedTexts(dtFrom, 1).DefaultIfEmpty("").First()
+        Assert.Contains("Log List", szText)
+        Assert.Contains("--End--", szText)
+    End Sub
+
 End Class
