@@ -262,8 +262,8 @@ Partial Public Class dlgStoItmInfo
             mdDBInstString(szSQLFld, szSQLVal, "ktnid", _nKtnId, , False)
             mdDBInstString(szSQLFld, szSQLVal, "stoitmCatName", cbCat.Text.Trim, , False)
             ' The display index starts out equal to the new id.
-            mdDBInstString(szSQLFld, szSQLVal, "stoitmCatIndex", "@stoitmCatid")
-            mdDBInstString(szSQLFld, szSQLVal, "stoitmCatid", "@stoitmCatid")
+            mdDBInstString(szSQLFld, szSQLVal, "stoitmCatIndex", "@stoitmCatid", , True)
+            mdDBInstString(szSQLFld, szSQLVal, "stoitmCatid", "@stoitmCatid", , True)
             mdDBInstString(szSQLFld, szSQLVal, "stoitmCatDesp", cbCat.Text.Trim, , False)
             If gnBchid = 9999 Then
                 '---Select all outlet

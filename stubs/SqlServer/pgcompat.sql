@@ -346,10 +346,11 @@ CREATE OR REPLACE FUNCTION tsql.identity_columns(db text) RETURNS TABLE(object_i
 CREATE OR REPLACE FUNCTION tsql.sys_objects(db text) RETURNS TABLE(name citext, object_id integer, type citext, type_desc citext)
   LANGUAGE sql STABLE AS $$
   SELECT s.name, s.id, s.xtype, (CASE s.xtype WHEN 'V' THEN 'VIEW' ELSE 'USER_TABLE' END)::citext FROM tsql.sysobjects(db) s $$;
-CREATE OR REPLACE FUNCTION tsql.sys_columns(db text) RETURNS TABLE(object_id integer, name citext, column_id integer, is_identity integer, is_nullable integer)
+DROP FUNCTION IF EXISTS tsql.sys_columns(text); -- its columns grew
+CREATE OR REPLACE FUNCTION tsql.sys_columns(db text) RETURNS TABLE(object_id integer, name citext, column_id integer, is_identity integer, is_nullable integer, default_object_id integer)
   LANGUAGE sql STABLE AS $$
   SELECT c.oid::bigint::integer, coalesce(split_part(col_description(c.oid, a.attnum), ':', 1), a.attname)::citext, a.attnum::integer,
-    (a.attidentity <> '')::integer, (NOT a.attnotnull)::integer
+    (a.attidentity <> '')::integer, (NOT a.attnotnull)::integer, a.atthasdef::integer
   FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace JOIN pg_attribute a ON a.attrelid = c.oid AND a.attnum > 0 AND NOT a.attisdropped
   WHERE n.nspname = db AND c.relkind IN ('r', 'v', 'p') $$;
 

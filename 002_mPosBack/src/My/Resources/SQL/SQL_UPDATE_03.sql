@@ -1,1 +1,4 @@
--- SQL_UPDATE_03: nothing to do after the base schema
+-- SQL_UPDATE_03: what databases made before need of the base schema
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDpstHdr') AND name='cstid') ALTER TABLE TDpstHdr ADD cstid int
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatBackColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatBackColor
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatForeColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatForeColor
