@@ -2,6 +2,7 @@ Imports Xunit
 
 ' Invoice > Credit Note List → New: a credit note against a customer's invoice, its line taken from
 ' the customer's purchase history (dlgStoItmHistoryInfo) and knocked off the invoice.
+' It posts to the 'Knock Off' and 'Refund' payment types that a new database holds.
 Public Class CreditNoteTests
 
     Public Sub New()
@@ -12,8 +13,6 @@ Public Class CreditNoteTests
     Public Sub CreditNoteReturnsAnInvoicedItemAndKnocksItOffTheInvoice()
         AddStoItem(1, "TEA", "Tea", 3D, 1D)
         ExecSQL(" INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(2,N'Alice',N'Alice',1,0,0) ")
-        ' The payment types the credit note posts to, as Payment Type adds them.
-        ExecSQL(" INSERT INTO TPymType(pymtypeid,pymtypeName,pymtypeIndex,pymtypeActive,pymtypeInternalUse,bchid) VALUES(30,N'Knock Off',30,1,1,0),(31,N'Refund',31,1,1,0) ")
         ' An unpaid invoice of 4 teas at 3.
         AddSale(1, 4, Now.AddHours(-1), 2, 1, 4D, 3D, 1D, "SR", 0D, 0D, 19)
         ExecSQL(" DELETE FROM TTrnPym WHERE trnhdrid=1; INSERT INTO TDocName(docnameid,docName,bchid) VALUES(2,N'Tea',0); UPDATE TTrnDtl SET trndtlDesp1id=2, ktnid=1 WHERE trnhdrid=1; UPDATE TStoItmAcc SET stoitmRcpName=N'Tea' ")
@@ -35,7 +34,7 @@ Public Class CreditNoteTests
         Assert.Equal(1, CInt(dr(1)))
         Assert.Equal(-3D, CDec(dr(2)))
         ' The 3 is knocked off the invoice, and the tea goes back into store.
-        Assert.Equal(3D, CDec(Query("SELECT SUM(trnpymAmt) FROM TTrnPym WHERE trnhdrid=1 AND pymtypeid=30").Rows(0)(0)))
+        Assert.Equal(3D, CDec(Query("SELECT SUM(trnpymAmt) FROM TTrnPym WHERE trnhdrid=1 AND pymtypeid=(SELECT pymtypeid FROM TPymType WHERE pymtypeName=N'Knock Off')").Rows(0)(0)))
         Assert.Equal(1D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=1").Rows(0)(0)))
     End Sub
 
