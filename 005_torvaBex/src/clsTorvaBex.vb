@@ -1669,7 +1669,7 @@ ErrorExit:
 
                 If hdrDtlDs.Tables(0).Rows(0)("odrhdrOrderNo") = "" Then
                     clsCommon.LogException("Error subSendItem clsTorvaBex.vb: odrhdrOrderNo=0 -Cmd:" & szCmd & vbCrLf & xmlData, Nothing)
-                    Return CStr(sErr = "Error: odrhdrOrderNo=0")
+                    Return "Error: odrhdrOrderNo=0"
                 End If
 
                 t = Now
@@ -2845,13 +2845,6 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         InitCashierVal()
 
-        'Clear the open orders before the end of day
-        ds = New DataTable
-        sSQL = " delete from TOdrHdr;"
-        sSQL = sSQL & " delete from TOdrDtl;"
-        mdSqlComm.mdSQLFillData(sSQL, ds)
-
-
         If clsChrCtrl.GetEODLastTransid(mnLastTransid, nLastNo, bEODClose) = False Then
             Return "Error: " + mdTools.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
 
@@ -2901,6 +2894,12 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
             Return "Error: " & strErr
 
         End If
+
+        'Clear the open orders once the end of day is done (after the checks that may refuse it)
+        ds = New DataTable
+        sSQL = " delete from TOdrHdr;"
+        sSQL = sSQL & " delete from TOdrDtl;"
+        mdSqlComm.mdSQLFillData(sSQL, ds)
 
         Return dBatch.ToString
 
