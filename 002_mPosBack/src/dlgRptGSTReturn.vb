@@ -34,22 +34,8 @@ Public Class dlgRptGSTReturn
         ' Both bounds are written as "yyyy-MM-dd HH:mm:ss" text into the query format string.
         sSQL = String.Format(frmAccGAF._szTransactionByDate, Format(clsCommon.GetDayShiftedTime(dpFrom.Value, True), "yyyy-MM-dd HH:mm:ss"), _
                                                          Format(clsCommon.GetDayShiftedTime(dpTo.Value, False), "yyyy-MM-dd HH:mm:ss"))
-        sSQL &= vbCrLf
-        sSQL &= " SELECT * FROM TGSTAcc WHERE gstaccIsPurchaseCode=0 AND gstaccPercent=0 AND bchid=" & mdConst.gnBchid & vbCrLf
 
         mdSqlComm.mdSQLFillData(sSQL, dsData, Nothing)
-
-        ' This builds an OR filter of every zero-percent sales code from TGSTAcc, which is used
-        ' for the printed SumCodeZRL total.
-        Dim tSQL As String = ""
-        ' Tables(3) is the TGSTAcc query appended to the SQL above, so the transaction query must
-        ' return exactly three result sets ahead of it, or every table index here shifts.
-        For i As Integer = 0 To dsData.Tables(3).Rows.Count - 1
-            If tSQL <> "" Then
-                tSQL &= " OR "
-            End If
-            tSQL += "trndtlGSTCode='" & dsData.Tables(3)(i).Item("gstaccCode") & "'"
-        Next i
 
         ' Purchase GST also counts AJP and sales GST also counts AJS, which the matching amount
         ' totals leave out, so a tax total can be non-zero with no base amount.
@@ -121,7 +107,7 @@ Public Class dlgRptGSTReturn
         nRow.Item("TotalGSTAmt") = TotalSalesGST.ToString("#,##0.00;-#,##0.00")
 
         '1b.Zero-rated Supplies 'ZRL
-        nGSTCodeValue = mdUtil.mdVal(dsData.Tables(2).Compute("SUM(trndtlLineAmt)", tSQL))
+        nGSTCodeValue = mdUtil.mdVal(dsData.Tables(2).Compute("SUM(trndtlLineAmt)", "trndtlGSTCode='ZRL'"))
         nRow.Item("SumCodeZRL") = nGSTCodeValue.ToString("#,##0.00;-#,##0.00")
 
         '1c.Exempted Supplies 'ZRE
@@ -180,8 +166,6 @@ Public Class dlgRptGSTReturn
             szLine &= "0|"
             '1b.Zero-rated Supplies
             nGSTCodeValue = mdUtil.mdVal(dsData.Tables(2).Compute("SUM(trndtlLineAmt)", "trndtlGSTCode='ZRL'"))
-            ' Unlike the printed SumCodeZRL, which sums every zero-percent code from TGSTAcc, this
-            ' field counts only lines coded 'ZRL'.
             szLine &= nGSTCodeValue.ToString("#,##0.00;-#,##0.00") & "|"
 
             '1c.Exempted Supplies 'ZRE

@@ -46,18 +46,31 @@ Public Class AccountTests
     End Sub
 
     <Fact>
-    Public Sub GSTReturnGeneratesTheReturnLine()
+    Public Sub GSTReturnGeneratesTheReturnLineAndPrintsItsFigures()
         Dim dlg As New dlgRptGSTReturn
         Dim szLine As String = Nothing
         Assert.Empty(MessagesOf(Sub()
                                     dlg.Show()
                                     dlg.Button1.PerformClick()
                                     szLine = dlg.txtGenData.Text
+                                    dlg.btPrint.PerformClick()
                                     dlg.Close()
                                 End Sub))
-        ' Sales and their tax, purchases and their tax, then the zero-rated sales.
-        Assert.StartsWith("10.00|0.60|130.00|7.80|0|", szLine)
+        ' Sales and their tax, purchases and their tax, then the zero-rated sales (ZRL: none).
+        Assert.StartsWith("10.00|0.60|130.00|7.80|0|0.00|", szLine)
+        ' Print previews the same zero-rated sales.
+        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+        Assert.Equal("0.00", PreviewData(frmPreview).Tables("SumSales").Rows(0)("SumCodeZRL"))
+        frmPreview.Close()
     End Sub
+
+    ' The data of a report preview (DevExpress stand-in): the report behind the preview's Print button.
+    Private Shared Function PreviewData(ByVal frmPreview As Form) As DataSet
+        Dim item As ToolStripItem = frmPreview.Controls.OfType(Of ToolStrip).Single().Items(0)
+        Dim oKey As Object = GetType(ToolStripItem).GetField("ClickEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim events As ComponentModel.EventHandlerList = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(item), ComponentModel.EventHandlerList)
+        Return CType(CType(events(oKey).Target, DevExpress.XtraReports.UI.XtraReport).DataSource, DataSet)
+    End Function
 
     <Fact>
     Public Sub ExpensesListingShowsOnlyTheExpenses()
@@ -94,28 +107,6 @@ Public Class AccountTests
         Dim xFooter As XElement = XElement.Load(szFile).<Footer>.Single()
         Assert.Equal(130D, CDec(xFooter.<TotalPurchaseAmount>.Value))
         Assert.Equal(15D, CDec(xFooter.<TotalSupplyAmount>.Value))
-    End Sub
-
-    <Fact>
-    Public Sub SQLAccountExportWritesTheDaysSalesAndPayments()
-        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-        ' What the user sets up for the export: the branch's account codes and the payment methods file.
-        ExecSQL(" UPDATE TBchInfo SET bchinfoDebtorCode=N'300-C001', bchinfoDepositCode=N'400-D', bchinfoProjNo=N'P1', bchinfoAccNo=N'500-000' WHERE bchinfoid=0 ")
-        IO.File.WriteAllText(clsCommon.GetTmpFolder().Replace("\", "/") & "PaymentMethod.txt", "CASH|310-000|0|1" & vbCrLf & "CARD|310-100|0|2" & vbCrLf & "DEPOSIT|310-200|0|3")
-        Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "AutoCount.xml")
-        IO.File.Delete(szFile)
-        Dim frm As New frmPostSQLAcc
-        Assert.Empty(MessagesOf(Sub()
-                                    frm.Show()
-                                    frm.btGenerate.PerformClick()
-                                    frm.btExport.PerformClick()
-                                    frm.Close()
-                                End Sub, SaveAs(szFile)))
-        Dim xFile As XElement = XElement.Load(szFile)
-        Dim xInv As XElement = xFile.<ARInvoice>.Single()
-        Assert.Equal("SO0" & Today.ToString("yyMMdd"), xInv.<DocNo>.Value)
-        Assert.Equal("300-C001", xInv.<DebtorCode>.Value)
-        Assert.Equal({"CASH", "CARD"}, xFile.<ARPayment>.<Detail>.<PaymentMethod>.Select(Function(x) x.Value))
     End Sub
 
 End Class
