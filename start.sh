@@ -15,6 +15,7 @@ esac
 bash stubs/SqlServer/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
+[ -f "$work/PaymentMethod.txt" ] || cp 002_mPosBack/src/bin/Debug/PaymentMethod.txt "$work/"  # the account exports' payment methods
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
 foreach (var v in new[] { new[] {\"Server\", \"(local)\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);

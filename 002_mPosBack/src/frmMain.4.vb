@@ -1285,7 +1285,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ExportToSQLAccountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToSQLAccountToolStripMenuItem.Click
-        DoShowMdi("Export To SQL Account", Function() New frmPostSQLAcc)
+        DoShowMdi("Export To SQL Account", Function() New frmPostAutoCount With {._nFormType = frmPostAutoCount.enumFormType.SQLAccount})
     End Sub
 
     Private Sub ExpensesListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpensesListingToolStripMenuItem.Click

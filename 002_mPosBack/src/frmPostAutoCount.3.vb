@@ -25,8 +25,9 @@ Partial Public Class frmPostAutoCount
             End If
 
             ' The zip tool is checked before asking for a save path, so the user is not prompted
-            ' when zipping cannot run.
-            strPKZipCExe = System.IO.Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName) & "\PKZIPC.exe"
+            ' when zipping cannot run. The program's folder (under Mono the process's main module is
+            ' the runtime).
+            strPKZipCExe = Application.StartupPath & "\PKZIPC.exe"
             If Not IO.File.Exists(strPKZipCExe) Then
                 MsgBox(mdTools.mdGetLangString("Global", "PKZIPCexeNotFound", "") & strPKZipCExe & "'", MsgBoxStyle.Critical)
                 Exit Sub
@@ -192,7 +193,7 @@ Partial Public Class frmPostAutoCount
             Try
                 Dim startInfo As New ProcessStartInfo
                 startInfo.UseShellExecute = False
-                startInfo.WorkingDirectory = System.IO.Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName)
+                startInfo.WorkingDirectory = Application.StartupPath
 
                 startInfo.FileName = strPKZipCExe
                 startInfo.Arguments = " -add """ & _szSQLSavePath & """ " & szSqlAccXmlPath

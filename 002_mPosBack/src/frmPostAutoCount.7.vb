@@ -253,7 +253,7 @@ Partial Public Class frmPostAutoCount
 
         Dim szPkzipFilePath As String = ""
         ' PKZIPC.exe must sit in the same folder as the running executable.
-        szPkzipFilePath = Path.GetDirectoryName(Process.GetCurrentProcess.MainModule.FileName) & "\PKZIPC.exe"
+        szPkzipFilePath = Application.StartupPath & "\PKZIPC.exe"
 
         If Not File.Exists(szPkzipFilePath) Then
             MsgBox(mdGetLangString("Global", "PKZIPCexeNotFound", "") & szPkzipFilePath & "'", MsgBoxStyle.Critical)
@@ -277,7 +277,7 @@ Partial Public Class frmPostAutoCount
             Try
 
                 processStartInfo.UseShellExecute = False
-                processStartInfo.WorkingDirectory = Path.GetDirectoryName(Process.GetCurrentProcess.MainModule.FileName)
+                processStartInfo.WorkingDirectory = Application.StartupPath
                 processStartInfo.FileName = szPkzipFilePath
                 processStartInfo.Arguments = " -add " & szSavePath & " " & szCommandLine
 

@@ -216,8 +216,8 @@ Public Class AutoCountExportTests
         Assert.True(cChr.SaveOpen(Nothing, 0D, "", Nothing, mdConst.enumChrType.TypeOpen))
         AddSale(1, 1, Now, 1, 1, 2D, 3D, 1D, "SR", 0D, 0D, 1)
         Assert.Empty(MessagesOf(Sub() Assert.True(cChr.SaveCloseChr(Nothing, 6D, "", Nothing, mdConst.enumChrType.TypeClose, False))))
-        ' The user's own mapping in the work folder: method|account|branch|type (1 cash, 2 card, 3 deposit).
-        IO.File.WriteAllLines(clsCommon.GetTmpFolder() & "PaymentMethod.txt", {"CASH|320-000|0|1", "CARD|320-001|0|2", "DEPOSIT|320-002|0|3"})
+        ' The payment methods file the program ships, in the work folder as start.sh puts it there.
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmPostAutoCount).Assembly.Location), "PaymentMethod.txt"), clsCommon.GetTmpFolder() & "PaymentMethod.txt", True)
         ' The program reads the data file from the folder it is started in, its own (start.sh).
         Dim szOldDir As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = IO.Path.GetDirectoryName(GetType(frmPostAutoCount).Assembly.Location)
@@ -242,7 +242,7 @@ Public Class AutoCountExportTests
         Assert.Equal("500-000", dtl.Element("AccNo").Value)
         Assert.Equal(6D, CDec(dtl.Element("Amount").Value))
         Dim pym As XElement = Assert.Single(doc.Root.Element("ARPayment").Elements("Detail"))
-        Assert.Equal("CASH", pym.Element("PaymentMethod").Value)
+        Assert.Equal("Cash", pym.Element("PaymentMethod").Value)
         Assert.Equal(6D, CDec(pym.Element("PaymentAmt").Value))
     End Sub
 
