@@ -3,6 +3,24 @@
 ''' </summary>
 Public Class clsSQLColumn
     ''' <summary>
+    ''' The fields a grid shows while no layout of it is saved, as "field=Caption"; a field with no
+    ''' caption is one its window reads from the rows (an id to open, a value to work out another)
+    ''' without showing it. Grids not named here show every column of their table.
+    ''' </summary>
+    Private Shared ReadOnly _aStoItm As String() = {"stoitmid=", "stoitmCode=Code", "stoitmName=Name", "stoitmBarCode=Barcode", "stoitmCatName=Category", "itmtypeName=Type", "itmgrpName=Group", "cstsprDisp=Supplier", "unitName=Unit", "stoitmCostPrice=Cost", "stoitmPrice=Price"}
+    Private Shared ReadOnly _htDefault As New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase) From {
+        {"frmSprList", {"cstsprid=", "cstsprName=Name", "cstsprDisp=Display", "cstsprDebtorCode=Debtor Code", "cstsprCmpRegNo=Registration No", "cstsprGSTNo=GST No", "cstsprTel=Tel", "cstsprFax=Fax", "cstsprEmail=E-mail",
+                        "cstsprInvAddr1=Address 1", "cstsprInvAddr2=Address 2", "cstsprInvAddr3=Address 3", "cstsprInvAddr4=Address 4", "cstsprInvAddr5=Address 5", "cstsprActive=Active"}},
+        {"frmSalesReport", {"trnhdrid=", "bchid=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receipt No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "Creator=Cashier", "trnhdrGrossAmt=Gross Amount", "trnhdrMinusAmtBeforeTax=Discount",
+                            "trnhdrServiceFee=Service Charge", "trnhdrTaxFee=GST", "trnhdrTotalAmt=Total Amount", "trnhdrRounding=Rounding", "trnhdrRoundAmt=Rounded Amount", "trnhdrPymRecvAmt=Paid", "trnhdrPymChgAmt=Change", "trnhdrVoidDate=Void Date"}},
+        {"frmSalesItemReport", {"trndtlLineType=", "trndtlPropAddAmt=", "trndtlPropMinusAmt=", "trndtlPropMinusPercent=", "trnhdrCstSchType=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receipt No", "stoitmCode=Code", "trndtlDesp1=Description",
+                                "CatName=Category", "CreatedUserName=Cashier", "trndtlQty=Qty", "trndtlPrice=Price", "trndtlLineAmt=Amount", "trndtlSvcAmt=Service Charge", "trndtlGSTAmt=GST", "trndtlRcpLineAmt=Net Amount",
+                                "trndtlCost=Cost", "trndtlProfit=Profit", "trndtlCommission=Commission"}},
+        {"frmInvBalReportByTrans", {"trnhdrCreateDate=Date", "trnhdrRcpStr=Invoice No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "trnhdrRoundAmt=Amount"}},
+        {"frmRptClosingReport", {"chrtrnCreateTime=Date", "chrtrnType=Type", "chrtrnBatch=Batch", "chrtrnUserName=Cashier", "MachineName=Machine", "chrtrnAmount=Amount", "chrtrnMemo=Memo"}},
+        {"frmStockItemsReport", _aStoItm}, {"frmStockItemsQtyReport", _aStoItm}, {"frmStockNegativeReport", _aStoItm}}
+
+    ''' <summary>
     ''' Shows the sum of the column in the grid's footer, formatted with szFormat ("{0:c2}").
     ''' </summary>
     Public Shared Sub SetSumColumnFooter(ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal szFieldName As String, ByVal szFormat As String)
@@ -11,25 +29,39 @@ Public Class clsSQLColumn
     End Sub
 
     ''' <summary>
-    ''' Gives the fields the grid szGridName shows from the table or view szTable: the columns of it
-    ''' that the grid's layout in TSqlCol names, or each column when it has none, as field name to
-    ''' caption in htField, the caption being the column name. No extra user fields
-    ''' (lstUserField) or field formats (htFormat) are kept for the grids, so those stay as given.
+    ''' Gives the fields the grid szGridName shows from the table or view szTable, as field name to
+    ''' caption in htField: the columns of it that the grid's layout in TSqlCol names, or with no
+    ''' layout saved the grid's default ones (each column when it has none). The fields its window
+    ''' reads without showing them go into lstUserField. No field formats (htFormat) are kept.
     ''' </summary>
     Public Shared Sub GetField(ByVal szTable As String, ByVal htField As Hashtable, ByVal szGridName As String, _
                                ByVal lstUserField As List(Of String), Optional ByVal htFormat As Hashtable = Nothing)
-        Dim dt As New DataTable
+        Dim ds As New DataSet
         Using conn As New SqlClient.SqlConnection(mdConst.mdGetSQLConnectString)
-            Using cmd As New SqlClient.SqlCommand("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@table AND (NOT EXISTS(SELECT * FROM TSqlCol WHERE sqlcolGridCtrlName=@grid) OR COLUMN_NAME IN (SELECT sqlcolTblColName FROM TSqlCol WHERE sqlcolGridCtrlName=@grid)) ORDER BY ORDINAL_POSITION", conn)
+            Using cmd As New SqlClient.SqlCommand("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@table ORDER BY ORDINAL_POSITION; SELECT sqlcolTblColName FROM TSqlCol WHERE sqlcolGridCtrlName=@grid", conn)
                 cmd.Parameters.AddWithValue("@table", szTable)
                 cmd.Parameters.AddWithValue("@grid", szGridName)
                 Using da As New SqlClient.SqlDataAdapter(cmd)
-                    da.Fill(dt)
+                    da.Fill(ds)
                 End Using
             End Using
         End Using
-        For Each dr As DataRow In dt.Rows
-            htField(dr("COLUMN_NAME")) = dr("COLUMN_NAME")
+        Dim lstLayout As List(Of String) = ds.Tables(1).AsEnumerable().Select(Function(r) CStr(r(0)).ToLower()).ToList()
+        Dim htCaption As New Hashtable(StringComparer.OrdinalIgnoreCase)
+        Dim aDefault As String() = Nothing
+        If _htDefault.TryGetValue(szGridName, aDefault) Then
+            For Each szField As String In aDefault
+                htCaption(szField.Split("="c)(0)) = szField.Split("="c)(1)
+            Next
+        End If
+        For Each dr As DataRow In ds.Tables(0).Rows
+            Dim szCol As String = dr("COLUMN_NAME")
+            Dim szCaption As String = If(htCaption(szCol), szCol)
+            If szCaption = "" Then
+                lstUserField.Add(szCol)
+            ElseIf If(lstLayout.Count > 0, lstLayout.Contains(szCol.ToLower()), aDefault Is Nothing OrElse htCaption.ContainsKey(szCol)) Then
+                htField(szCol) = szCaption
+            End If
         Next
     End Sub
 End Class

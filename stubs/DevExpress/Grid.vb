@@ -950,6 +950,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub Binding_ListChanged(sender As Object, e As ListChangedEventArgs)
             _Sums.Clear()
+            ' A table bound before it was filled gains its fields now: the columns of those fields bind to them.
+            If e.ListChangedType = ListChangedType.PropertyDescriptorAdded AndAlso _Grid IsNot Nothing AndAlso
+               _Grid.Columns.Cast(Of DataGridViewColumn).Any(Function(c) c.DataPropertyName = "" AndAlso String.Equals(c.Name, e.PropertyDescriptor?.Name, StringComparison.OrdinalIgnoreCase)) Then BuildColumns()
         End Sub
 #End Region
 

@@ -92,6 +92,13 @@ Friend Module BackOfficeDialogs
         CType(dg.DataSource, DataView).Table.Rows.Add(values)
     End Sub
 
+    ''' <summary>The texts a DevExpress grid shows in the column captioned szCaption, one a row.</summary>
+    Public Function ShownTexts(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal szCaption As String) As String()
+        Dim dg As DataGridView = gc.Controls.OfType(Of DataGridView).Single()
+        Dim col As DataGridViewColumn = dg.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.Visible AndAlso c.HeaderText = szCaption)
+        Return dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col.Index).FormattedValue)).ToArray()
+    End Function
+
     ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
     Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable
         ' Not through mdSqlComm, whose error message box would wait for a click: an error fails the test.

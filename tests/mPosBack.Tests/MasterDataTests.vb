@@ -229,6 +229,9 @@ Public Class MasterDataTests
                                          dlg.txtTel.Text = "03-1234"
                                          dlg.btOK.PerformClick()
                                      End Sub, Sub() frm.btAdd.PerformClick())
+            ' The list, bound before its first fill gives the table its fields, shows the row under its captions.
+            Dim nRow As Integer = Array.IndexOf(ShownTexts(frm.gcList, "Name"), "Borong Sdn Bhd")
+            Assert.Equal("03-1234", ShownTexts(frm.gcList, "Tel")(nRow))
         End Using
         Dim dr As DataRow = Query("SELECT cstsprDisp, cstsprTel, cstsprActive FROM TCstSpr WHERE cstsprName=N'Borong Sdn Bhd'").Rows(0)
         Assert.Equal("Borong Sdn Bhd", dr(0))

@@ -133,5 +133,3 @@ EXEC('CREATE VIEW VOdrTmSsn AS SELECT s.*, d.odrtmschdDate FROM TOdrTmSsn s LEFT
 EXEC('CREATE VIEW VOdrTrnFull AS SELECT h.* FROM TOdrTrnHdr h')
 EXEC('CREATE VIEW VOdrTrnHdrMapPym AS SELECT h.* FROM TOdrTrnHdr h')
 EXEC('CREATE VIEW VGRBuffHdr AS SELECT h.* FROM TGRBuffHdr h')
--- The Sales Analysis grid's first layout: the columns of its view that the report's query gives
-IF NOT EXISTS(SELECT * FROM TSqlCol WHERE sqlcolGridCtrlName=N'frmSalesItemReport') INSERT INTO TSqlCol(sqlcolGridCtrlName,sqlcolSortIndex,sqlcolTblColName,sqlcolVisible,usrLoginName,bchid) SELECT N'frmSalesItemReport', ORDINAL_POSITION, COLUMN_NAME, N'1', N'', 0 FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=N'VTrnFullMapStoItm' AND COLUMN_NAME NOT IN (N'Desp1',N'Desp2',N'Desp3',N'mapMnItmStoItmQty',N'mapStoItmid',N'OrderByUser',N'ReceiptNo',N'trndtlCNRefid',N'trndtlPaidQty',N'trndtlPointPrice',N'trndtlSvcTaxAmt',N'trndtlSvcTaxPercent',N'trndtlSyncFlag',N'trndtlUOM',N'trndtlUOMDocid',N'trndtlUomRate',N'VerifyUser')
