@@ -639,9 +639,10 @@ Quit_Err:
 
     Private Sub btItmDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btItmDelete.Click
         If dgLV.SelectedCells.Count = 0 Then Exit Sub
-        ' Removes the current row only. The data row stays as Deleted until Save or the template
-        ' calls AcceptChanges.
-        dgLV.Rows.Remove(dgLV.CurrentRow)
+        ' Deletes the current line from the table, not only from the grid (Mono's grid removes a bound
+        ' row from itself alone). A loaded line stays as Deleted until Save or the template calls
+        ' AcceptChanges.
+        CType(dgLV.CurrentRow.DataBoundItem, DataRowView).Delete()
         Call CalTotal()
     End Sub
 

@@ -1098,7 +1098,8 @@ Partial Public Class frmMain
 
     Private Sub MnMainStockControlStockAdjustmentByDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentByDetails.Click
         If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
-        DoShowMdi("Stock Adjustment by Details", Function() New frmStoAdjustDetailList)
+        ' The adjustments entered line by line (dlgStoAdjInfo), listed with New Adjustment and View.
+        DoShowMdi("Stock Adjustment by Details", Function() New frmStoAdjustList)
     End Sub
 
     Private Sub MnMainStockControlPhysicalStockWorksheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPhysicalStockWorksheet.Click
@@ -1110,7 +1111,8 @@ Partial Public Class frmMain
 
     Private Sub MnMainStockControlStockAdjustmentList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentList.Click
         If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
-        DoShowMdi("Stock Adjustment List", Function() New frmStoAdjustList)
+        ' The documents of Stock Adjustment (dlgStoAdj), with their lines.
+        DoShowMdi("Stock Adjustment List", Function() New frmStoAdjList)
     End Sub
 
     Private Sub MnMainStockControlSalesInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlSalesInvoice.Click

@@ -21,7 +21,7 @@ Public Class MenuJobTests
     End Sub
 
     ' Runs job on the main window as mdMain makes it after the login, then closes the window.
-    Private Shared Sub OnMain(ByVal job As Action(Of frmMain))
+    Friend Shared Sub OnMain(ByVal job As Action(Of frmMain))
         Dim main As New frmMain
         mdMain.fMain = main
         main.Show()
@@ -33,7 +33,7 @@ Public Class MenuJobTests
     End Sub
 
     ' Clicks the menu item; returns the window it opened in the main window, with its caption checked.
-    Private Shared Function Opened(Of T As Form)(ByVal main As frmMain, ByVal item As ToolStripMenuItem) As T
+    Friend Shared Function Opened(Of T As Form)(ByVal main As frmMain, ByVal item As ToolStripMenuItem) As T
         item.PerformClick()
         Dim frm As T = Assert.IsType(Of T)(Assert.Single(main.MdiChildren))
         Assert.Equal(item.Text, frm.Text)
@@ -41,7 +41,7 @@ Public Class MenuJobTests
     End Function
 
     ' Stock control is offered to the retail shop types only (clsPkgCtrl.GetPkgVal); runs job as one.
-    Private Shared Sub AsRetailShop(ByVal job As Action)
+    Friend Shared Sub AsRetailShop(ByVal job As Action)
         Dim nOld As enumStartUpType = mdConst.gStartUpType
         mdConst.gStartUpType = enumStartUpType.POS_RetailBarcode
         Try

@@ -9,7 +9,7 @@ Public Class StockTests
     End Sub
 
     ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level), as Stock Items saves one.</summary>
-    Private Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
+    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
         Dim nId As Integer = 0
         Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
         Using frm As New frmStoItmList
@@ -106,16 +106,22 @@ Public Class StockTests
     <Fact>
     Public Sub AdjustmentDocumentIsListedWithItsLine()
         Dim nId As Integer = NewStockItem("Sardin Tin", 10D)
+        Dim nDropped As Integer = NewStockItem("Sardin Besar", 10D)
         Using frm As New frmStoAdjustList
             frm.Show()
             WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
-                                            WhenShown(Of dlgItmListSel)(Sub(dlgSel)
-                                                                            dlgSel.txtSearch.Text = "Sardin"
-                                                                            dlgSel.btSch.PerformClick()
-                                                                            dlgSel.dgLV.ClearSelection()
-                                                                            dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Selected = True
-                                                                            dlgSel.OK_Button.PerformClick()
-                                                                        End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                            For Each nAdd As Integer In {nDropped, nId}
+                                                WhenShown(Of dlgItmListSel)(Sub(dlgSel)
+                                                                                dlgSel.txtSearch.Text = "Sardin"
+                                                                                dlgSel.btSch.PerformClick()
+                                                                                dlgSel.dgLV.ClearSelection()
+                                                                                dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nAdd).Selected = True
+                                                                                dlgSel.OK_Button.PerformClick()
+                                                                            End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                            Next
+                                            ' The first line is deleted again before the document is saved.
+                                            dlg.dgLV.CurrentCell = dlg.dgLV.Rows(0).Cells("stoitmCode")
+                                            dlg.btItmDelete.PerformClick()
                                             EditCell(dlg.dgLV, 0, "stoadtdtlQty", "-3")
                                             dlg.OK_Button.PerformClick()
                                         End Sub, Sub() frm.btAddRecv.PerformClick())
@@ -123,6 +129,7 @@ Public Class StockTests
             Assert.Equal(1, frm.gvList.DataRowCount)
         End Using
         Assert.Equal(7D, QtyInStore(nId))
+        Assert.Empty(Query("SELECT * FROM TStoAdtDtl WHERE stoitmid=@p0", nDropped).Rows)
         Using frm As New frmStoAdjustDetailList
             frm.Show()
             frm.btSch.PerformClick()
