@@ -22,9 +22,10 @@ Partial Public Class dlgMnItmInfo
         ' and saved again.
         If Save() = False Then Exit Sub
         MsgBox(mdTools.mdGetLangString("Global", "SaveSuccessful", ""), MsgBoxStyle.Exclamation)
-        ' Only the id is cleared here. The controls keep their values and the dialog stays open
-        ' with no DialogResult set, so the next item is entered over the fields of the one just
-        ' saved.
+        ' The dialog stays open with no DialogResult set for the next item: its id and the names
+        ' and PLU of the item just saved are cleared (Save fills an empty receipt name with the
+        ' name), while its prices, categories and properties stay to be entered over.
         _nId = 0
+        txtName.Text = "" : txtRcpName.Text = "" : txtKtnName.Text = "" : txtPLU.Text = ""
     End Sub
 End Class

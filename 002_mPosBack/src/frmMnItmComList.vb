@@ -641,9 +641,10 @@ Public Class frmMnItmComList
 
             dlgMnItmInfo._nId = 0
             dlgMnItmInfo._nKtnId = _htKtn.Item(cbKitchen.Text)
-            If dlgMnItmInfo.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                DispDetail_MnItem(dlgMnItmInfo._nId)
-            End If
+            ' Items stored by Save And New before the last one, or before Cancel, are listed too:
+            ' the whole list is read again.
+            dlgMnItmInfo.ShowDialog(Me)
+            DispDetail_MnItem(0)
 
         ElseIf _FormType = enumFormType.TypeStoItem Then
             Dim dlgStoItmInfo As New dlgStoItmInfo

@@ -745,10 +745,8 @@ Public Class frmTimeAttList
         End If
         Dim dtTmAtt As DateTime, dtDateS As Date, dtDateE As Date
         szUserName = dgLV.Rows(dgLV.SelectedCells(0).RowIndex).Cells("UserName").Value
-        ' The grids are unbound while both tables are cleared and refilled, then rebound once at
-        ' the end.
-        dgDtlList.DataSource = Nothing
-        dgDtlFull.DataSource = Nothing
+        ' The grids stay bound to their views while both tables are cleared and refilled: Mono's
+        ' grid drops the columns made when they were first bound on any new data source.
         _dtDtlList.Clear()
         _dtDtlFull.Clear()
         If szUserName = "(All)" Then
@@ -811,8 +809,6 @@ Public Class frmTimeAttList
             End If
             _dtDtlFull.Rows(i).Item("Type") = szTypeUpper
         Next
-        dgDtlList.DataSource = _dtDtlList
-        dgDtlFull.DataSource = _dtDtlFull
     End Sub
 
     ''' <summary>

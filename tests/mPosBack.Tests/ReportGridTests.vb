@@ -44,4 +44,39 @@ Public Class ReportGridTests
                                   End Sub)
     End Sub
 
+    <Fact>
+    Public Sub MenuItemsSavedAndNewAreListedUnderTheirOwnNames()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnPrice}, Sub(dlg)
+                                                                                                        dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells(dlg.dgLV.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index).Selected = True
+                                                                                                        WhenShown(Of dlgMnPriceEdit)(Sub(d)
+                                                                                                                                         d.txtName.Text = "Biasa"
+                                                                                                                                         d.OK_Button.PerformClick()
+                                                                                                                                     End Sub, Sub() dlg.btEdit.PerformClick())
+                                                                                                        ShowBoundRows(dlg.dgLV)
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Dim items = {Tuple.Create("Mee Rebus", 6D), Tuple.Create("Soto Ayam", 7D), Tuple.Create("Roti Jala", 5D)}
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
+            frm.Show()
+            WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                           WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                        dlgMap.lcdtList.Select("mnPriceName='Biasa'")(0)("Active") = True
+                                                                        dlgMap.OK_Button.PerformClick()
+                                                                    End Sub, Sub() dlg.btAddItmPrice.PerformClick())
+                                           For i As Integer = 0 To 2
+                                               dlg.txtName.Text = items(i).Item1
+                                               EditCell(dlg.dgLVItmPrice, 0, "mapItmPricePrice", items(i).Item2.ToString())
+                                               If i < 2 Then AnswerMessageBoxes(Sub() dlg.btSaveAndNew.PerformClick()) Else dlg.OK_Button.PerformClick()
+                                           Next
+                                       End Sub, Sub() frm.btAdd.PerformClick())
+            Dim lstShown = frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) Tuple.Create(CStr(r.Cells("mnitmName").Value), CStr(r.Cells("DefaultPrice").FormattedValue))).ToList()
+            For Each it In items
+                Assert.Contains(Tuple.Create(it.Item1, it.Item2.ToString("#,##0.00")), lstShown)
+            Next
+        End Using
+        For Each it In items
+            Assert.Equal(it.Item1, Query("SELECT mnitmRcpName FROM TMnItem WHERE mnitmName=@p0", it.Item1).Rows(0)(0))
+        Next
+    End Sub
+
 End Class

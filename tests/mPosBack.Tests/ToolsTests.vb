@@ -86,6 +86,8 @@ Public Class ToolsTests
                                                        frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(g) CStr(g.Cells("UserName").Value) = "bob").Selected = True
                                                    End Sub, Sub(f) punch(f))
         Dim r As DataRow = frm._dtDtlList.Select("Day=" & Today.Day)(0)
+        ' The day grid, filled again for the user picked, still shows its columns and values.
+        Assert.Equal("09:00 AM **", frm.dgDtlList.Rows(frm._dtDtlList.Rows.IndexOf(r)).Cells("TimeInStr").FormattedValue)
         frm.Close()
         Assert.Equal(2, lstMsg.Count)
         Assert.Equal("09:00 AM **", r("TimeInStr"))
