@@ -17,7 +17,8 @@ Public Class clsSQLColumn
                                 "CatName=Category", "CreatedUserName=Cashier", "trndtlQty=Qty", "trndtlPrice=Price", "trndtlLineAmt=Amount", "trndtlSvcAmt=Service Charge", "trndtlGSTAmt=GST", "trndtlRcpLineAmt=Net Amount",
                                 "trndtlCost=Cost", "trndtlProfit=Profit", "trndtlCommission=Commission"}},
         {"frmInvBalReportByTrans", {"trnhdrCreateDate=Date", "trnhdrRcpStr=Invoice No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "trnhdrRoundAmt=Amount"}},
-        {"frmRptClosingReport", {"chrtrnCreateTime=Date", "chrtrnType=Type", "chrtrnBatch=Batch", "chrtrnUserName=Cashier", "MachineName=Machine", "chrtrnAmount=Amount", "chrtrnMemo=Memo"}},
+        {"frmReportClosingReport", {"chrtrnCreateTime=Date", "chrtrnType=Type", "chrtrnBatch=Batch", "chrtrnUserName=Cashier", "MachineName=Machine", "chrtrnAmount=Amount", "chrtrnMemo=Memo"}},
+        {"frmStoAdjustList", {"stoadthdrDocDate=Date", "stoadthdrRefDocNo=Document No", "stoadthdrRefNo=Ref No", "stoadthdrMemo=Memo", "stoadthdrAmt=Amount"}},
         {"frmStockItemsReport", _aStoItm}, {"frmStockItemsQtyReport", _aStoItm}, {"frmStockNegativeReport", _aStoItm}}
 
     ''' <summary>
