@@ -106,16 +106,22 @@ Public Class StockTests
     <Fact>
     Public Sub AdjustmentDocumentIsListedWithItsLine()
         Dim nId As Integer = NewStockItem("Sardin Tin", 10D)
+        Dim nDropped As Integer = NewStockItem("Sardin Besar", 10D)
         Using frm As New frmStoAdjustList
             frm.Show()
             WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
-                                            WhenShown(Of dlgItmListSel)(Sub(dlgSel)
-                                                                            dlgSel.txtSearch.Text = "Sardin"
-                                                                            dlgSel.btSch.PerformClick()
-                                                                            dlgSel.dgLV.ClearSelection()
-                                                                            dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Selected = True
-                                                                            dlgSel.OK_Button.PerformClick()
-                                                                        End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                            For Each nAdd As Integer In {nDropped, nId}
+                                                WhenShown(Of dlgItmListSel)(Sub(dlgSel)
+                                                                                dlgSel.txtSearch.Text = "Sardin"
+                                                                                dlgSel.btSch.PerformClick()
+                                                                                dlgSel.dgLV.ClearSelection()
+                                                                                dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nAdd).Selected = True
+                                                                                dlgSel.OK_Button.PerformClick()
+                                                                            End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                            Next
+                                            ' The first line is deleted again before the document is saved.
+                                            dlg.dgLV.CurrentCell = dlg.dgLV.Rows(0).Cells("stoitmCode")
+                                            dlg.btItmDelete.PerformClick()
                                             EditCell(dlg.dgLV, 0, "stoadtdtlQty", "-3")
                                             dlg.OK_Button.PerformClick()
                                         End Sub, Sub() frm.btAddRecv.PerformClick())
@@ -123,6 +129,7 @@ Public Class StockTests
             Assert.Equal(1, frm.gvList.DataRowCount)
         End Using
         Assert.Equal(7D, QtyInStore(nId))
+        Assert.Empty(Query("SELECT * FROM TStoAdtDtl WHERE stoitmid=@p0", nDropped).Rows)
         Using frm As New frmStoAdjustDetailList
             frm.Show()
             frm.btSch.PerformClick()
