@@ -1098,7 +1098,8 @@ Partial Public Class frmMain
 
     Private Sub MnMainStockControlStockAdjustmentByDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentByDetails.Click
         If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
-        DoShowMdi("Stock Adjustment by Details", Function() New frmStoAdjustDetailList)
+        ' The adjustments entered line by line (dlgStoAdjInfo), listed with New Adjustment and View.
+        DoShowMdi("Stock Adjustment by Details", Function() New frmStoAdjustList)
     End Sub
 
     Private Sub MnMainStockControlPhysicalStockWorksheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlPhysicalStockWorksheet.Click
@@ -1110,7 +1111,8 @@ Partial Public Class frmMain
 
     Private Sub MnMainStockControlStockAdjustmentList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlStockAdjustmentList.Click
         If Not clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.InventoryFeature, True) Then Exit Sub
-        DoShowMdi("Stock Adjustment List", Function() New frmStoAdjustList)
+        ' The documents of Stock Adjustment (dlgStoAdj), with their lines.
+        DoShowMdi("Stock Adjustment List", Function() New frmStoAdjList)
     End Sub
 
     Private Sub MnMainStockControlSalesInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainStockControlSalesInvoice.Click
@@ -1260,6 +1262,24 @@ Partial Public Class frmMain
         objMemb.MMMchtSendPushMsg("0.0.0.0", "", "", clsCommon.GetMchtCode(), szMsg)
     End Sub
 
+    ''' <summary>
+    ''' Sends the activation request of this copy to the member service, with the keys the program
+    ''' keeps for it (this PC's hardware key and value, the saved keys of clsMbCom), and shows the
+    ''' answer.
+    ''' </summary>
+    Private Sub mnMainLoyaltyActivateProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyActivateProduct.Click
+        Try
+            Dim objMemb As New MemberWebSvc.Service1
+            objMemb.Url = mdConst.mdGetMemberWebSvcURL(objMemb.Url)
+            Dim szRes As String = objMemb.MMActivation("0.0.0.0", clsMbCom.GetCompName(), clsCommon.GetMchtCode(), clsHWUniqueCode.GetHash(), clsMbCom.GetHWKey(), clsCommon.GetHWValue(), clsMbCom.GetRegKey())
+            MsgBox(szRes, MsgBoxStyle.Information)
+        Catch ex As Exception
+            ' The hardware key is read through WMI, which Mono lacks; then no request is sent.
+            clsCommon.LogException("frmMain.ActivateProduct.Error : ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
     Private Sub mnMainLoyaltyReceiptMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnMainLoyaltyReceiptMessage.Click
         Dim dlg As New dlgMbRcpMsg
         dlg.Text = "Receipt Message"
@@ -1285,7 +1305,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ExportToSQLAccountToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToSQLAccountToolStripMenuItem.Click
-        DoShowMdi("Export To SQL Account", Function() New frmPostSQLAcc)
+        DoShowMdi("Export To SQL Account", Function() New frmPostAutoCount With {._nFormType = frmPostAutoCount.enumFormType.SQLAccount})
     End Sub
 
     Private Sub ExpensesListingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpensesListingToolStripMenuItem.Click

@@ -1669,7 +1669,7 @@ ErrorExit:
 
                 If hdrDtlDs.Tables(0).Rows(0)("odrhdrOrderNo") = "" Then
                     clsCommon.LogException("Error subSendItem clsTorvaBex.vb: odrhdrOrderNo=0 -Cmd:" & szCmd & vbCrLf & xmlData, Nothing)
-                    Return CStr(sErr = "Error: odrhdrOrderNo=0")
+                    Return "Error: odrhdrOrderNo=0"
                 End If
 
                 t = Now
@@ -2845,13 +2845,6 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         InitCashierVal()
 
-        'Clear the open orders before the end of day
-        ds = New DataTable
-        sSQL = " delete from TOdrHdr;"
-        sSQL = sSQL & " delete from TOdrDtl;"
-        mdSqlComm.mdSQLFillData(sSQL, ds)
-
-
         If clsChrCtrl.GetEODLastTransid(mnLastTransid, nLastNo, bEODClose) = False Then
             Return "Error: " + mdTools.mdGetLangString("Global", "PleaseClosingAllTheCashier", "")
 
@@ -2902,6 +2895,12 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
         End If
 
+        'Clear the open orders once the end of day is done (after the checks that may refuse it)
+        ds = New DataTable
+        sSQL = " delete from TOdrHdr;"
+        sSQL = sSQL & " delete from TOdrDtl;"
+        mdSqlComm.mdSQLFillData(sSQL, ds)
+
         Return dBatch.ToString
 
     End Function
@@ -2917,6 +2916,7 @@ SELECT odrdtlDesp1 as Item,odrdtlDesp2 AS Prop,odrdtlDesp3 as PriceProp,odrdtlPr
 
 
         RetStr = ""
+        clsCommon.GetModuleStartupType()
         VelvodorPrinter = New clsPrintESCPOS(Nothing)
 
         If (clsCommon.UseESCPOS(szMerchantCode) = True) Then

@@ -69,6 +69,10 @@ Namespace DevExpress.XtraGrid
         Private Sub Grid_Leave(sender As Object, e As EventArgs)
             Grid.EndEdit()
             Binding.EndEdit()
+            ' The row typed in may not be the current one: Mono's grid adds its rows around it.
+            For Each drv As DataRowView In Binding.List.OfType(Of DataRowView)().ToArray()
+                drv.EndEdit()
+            Next
             For Each drv As DataRowView In _UserRows
                 Dim dr As DataRow = drv.Row
                 If dr.RowState = DataRowState.Added AndAlso
@@ -904,9 +908,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If col.UnboundType <> UnboundColumnType.Bound Then
                 e.Value = UnboundValue(e.RowIndex, col)
                 e.FormattingApplied = TypeOf e.Value Is String
-            ElseIf TypeOf e.Value Is Byte() AndAlso TypeOf _Grid.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
-                Try
-                    e.Value = Image.FromStream(New MemoryStream(CType(e.Value, Byte())))
+            ElseIf (TypeOf e.Value Is Byte() OrElse e.Value Is DBNull.Value) AndAlso TypeOf _Grid.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
+                Try ' Mono's image cell fails to format DBNull (no picture)
+                    e.Value = If(e.Value Is DBNull.Value, Nothing, Image.FromStream(New MemoryStream(CType(e.Value, Byte()))))
                 Catch ex As ArgumentException
                     e.Value = Nothing
                 End Try
@@ -950,6 +954,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub Binding_ListChanged(sender As Object, e As ListChangedEventArgs)
             _Sums.Clear()
+            ' A table bound before it was filled gains its fields now: the columns of those fields bind to them.
+            If e.ListChangedType = ListChangedType.PropertyDescriptorAdded AndAlso _Grid IsNot Nothing AndAlso
+               _Grid.Columns.Cast(Of DataGridViewColumn).Any(Function(c) c.DataPropertyName = "" AndAlso String.Equals(c.Name, e.PropertyDescriptor?.Name, StringComparison.OrdinalIgnoreCase)) Then BuildColumns()
         End Sub
 #End Region
 

@@ -7,6 +7,7 @@ INSERT INTO TCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) V
 SET @i=@i+1
 END
 UPDATE TCommon SET comInt32=1 WHERE comid IN (44,127,177) -- 44, 127: the close-cash and EOD slips print the first report type
+UPDATE TCommon SET comInt32=50000 WHERE comid=124 -- 124: a printout stops at 500 inches of paper (Advance Setting, Report Max Roll)
 UPDATE TCommon SET comDateTime='1900-01-01' WHERE comid IN (4,90,91,141) -- 90, 91, 141: Advance Setting shows the attendance times and the transaction date lock
 UPDATE TCommon SET comString=N'RM' WHERE comid=118 -- 118: the currency symbol the login and the back office take for none (NULL), as text that Advance Setting reads
 END
@@ -30,3 +31,6 @@ IF NOT EXISTS(SELECT * FROM TPymType) INSERT INTO TPymType(pymtypeid,pymtypeName
 IF NOT EXISTS(SELECT * FROM TDocName) INSERT INTO TDocName(docnameid,docName,bchid) VALUES(1,N'',0)
 IF NOT EXISTS(SELECT * FROM TUnit) INSERT INTO TUnit(unitID,unitName,unitIndex,bchid) VALUES(1,N'Unit',1,0)
 IF NOT EXISTS(SELECT * FROM TKitchen) INSERT INTO TKitchen(ktnid,ktnName,ktnIndex,ktnActive,ktnOpen,ktnOpenItem,ktnPrinter,ktnPrinter2,bchid) VALUES(1,N'Kitchen',1,1,1,0,N'',N'',0) -- the department lists select the first department; open, so its items sell, with no printer
+-- the credit note and the statement find these two by name; ids follow on as Payment Type numbers a new type
+IF NOT EXISTS(SELECT * FROM TPymType WHERE pymtypeName=N'Knock Off') INSERT INTO TPymType(pymtypeid,pymtypeName,pymtypeIndex,pymtypeActive,pymtypeCash,pymtypeOpenDrw,pymtypeGovTax,pymtypeSvcTax,pymtypeAllowMultipym,pymtypeInternalUse,pymtypeIsSystemCtrl,pymtypeSignBill,pymtypeShowCardName,pymtypeExpenses,pymtypeValue,pymtypeExFee,pymtypeAccCode,pymtypeOthersText,pymtypeCardPrefixNo,pymtypeSyncFlag,cmpid,bchid) SELECT ISNULL(MAX(pymtypeid),0)+1,N'Knock Off',ISNULL(MAX(pymtypeIndex),0)+1,1,0,0,1,1,0,1,1,0,0,0,0,0,N'',N'',N'',0,1,0 FROM TPymType
+IF NOT EXISTS(SELECT * FROM TPymType WHERE pymtypeName=N'Refund') INSERT INTO TPymType(pymtypeid,pymtypeName,pymtypeIndex,pymtypeActive,pymtypeCash,pymtypeOpenDrw,pymtypeGovTax,pymtypeSvcTax,pymtypeAllowMultipym,pymtypeInternalUse,pymtypeIsSystemCtrl,pymtypeSignBill,pymtypeShowCardName,pymtypeExpenses,pymtypeValue,pymtypeExFee,pymtypeAccCode,pymtypeOthersText,pymtypeCardPrefixNo,pymtypeSyncFlag,cmpid,bchid) SELECT ISNULL(MAX(pymtypeid),0)+1,N'Refund',ISNULL(MAX(pymtypeIndex),0)+1,1,0,0,1,1,0,1,1,0,0,0,0,0,N'',N'',N'',0,1,0 FROM TPymType
