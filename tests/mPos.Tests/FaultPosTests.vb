@@ -38,7 +38,7 @@ Public Class FaultPosFnbTests
             _bStarted = True
         End If
         Dim f As frmOrder_Main_1 = _fOrder_Main
-        If f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString <> szTable Then Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), OpenTable(szTable)))
+        If f._dtOdrHdr.Rows.Count = 0 OrElse f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString <> szTable Then Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), OpenTable(szTable)))
         For Each szCode As String In {"9555004", "9555005"}
             f.txtBarcode.Text = szCode
             f.btFormReturn.PerformClick()
@@ -90,6 +90,25 @@ Public Class FaultPosFnbTests
         Assert.Equal(mdTools.mdGetLangString("Global", "AreYouSureToDeleteThisItem", ""), lstMsg.Single())
         Assert.Equal(nCount - 1, f._dtOdrDtl.Rows.Count)
         Assert.Equal(nCount - 1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
+    End Sub
+
+    ' Multi-table cash (the tables the table plan hands on) saves the sale with the pax the sales
+    ' reports sum: 0 where the order has none.
+    <Fact>
+    Public Sub MultiTableCashSaleCountsInTheHourlySales()
+        Dim f As frmOrder_Main_1 = OrderScreen("7")
+        Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), OpenTable("7")))
+        Dim lstHdrid As New List(Of Integer) From {CInt(f._dtOdrHdr.Rows(0)("odrhdrid"))}
+        Dim lstMsg = RunJob(Sub() f.GetType().GetMethod("subSaveMultiTbl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {lstHdrid}),
+                            Answer(Sub(d As dlgOrder_CashRecv)
+                                       d.txtPaymentAmt.Text = "10"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim ds As DataSet = Nothing
+        Assert.Empty(RunJob(Sub() ds = clsPrintPOS.GetSalesItemTrans(11, 0, 0, Today, Today, "", False, False)))
+        Assert.Equal(0D, CDec(ds.Tables("OnHour").AsEnumerable().Sum(Function(r) CDec(r("Pax")))))
     End Sub
 
     ' Finance > Open Cash on a POS screen with the amount keyed; returns the messages shown.

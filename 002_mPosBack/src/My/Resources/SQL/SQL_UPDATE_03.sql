@@ -9,3 +9,4 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceBase') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceBase money
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceUnit') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceUnit nvarchar(250)
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='mnitmKtnIndex') ALTER TABLE TKtnDtl ADD mnitmKtnIndex int
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TTrnHdr') AND name='trnhdrPax' AND default_object_id=0) ALTER TABLE TTrnHdr ADD DEFAULT 0 FOR trnhdrPax
