@@ -114,7 +114,7 @@ Public Class FaultPosFnbTests
     ' Finance > Open Cash on a POS screen with the amount keyed; returns the messages shown.
     Friend Shared Function OpenCash(ByVal btFinance As CButtonLib.CButton, ByVal szAmt As String) As List(Of String)
         btFinance.PerformClick()
-        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First()
+        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First(Function(d) d.Visible)
         Return RunJob(Sub() dlgPopup.btCashOpen.PerformClick(),
                       Answer(Sub(d As dlgChrOpen)
                                  d.txtAmt.Text = szAmt
@@ -231,7 +231,7 @@ Public Class FaultPosTouchRetailTests
         Assert.Empty(FaultPosFnbTests.OpenCash(f.btFinance, "80"))
         Dim decListed As Decimal = 0
         f.btFinance.PerformClick()
-        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First()
+        Dim dlgPopup As dlgPopupMain = Application.OpenForms.OfType(Of dlgPopupMain).First(Function(d) d.Visible)
         Dim lstMsg = RunJob(Sub() dlgPopup.btCashList.PerformClick(),
                         Answer(Sub(d As dlgChsList)
                                    decListed = CDec(d.dgLVCashIn.Rows(0).Cells("chrtrnAmount").Value)
