@@ -13,6 +13,7 @@ case "$prog" in
 esac
 [ -f "$exe" ] || dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
 bash stubs/SqlServer/start.sh
+bash stubs/EOrderApi/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");

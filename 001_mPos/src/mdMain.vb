@@ -185,6 +185,9 @@ Module mdMain
                 ElseIf sArgs(i).ToLower() = "-kitchen" Then
                     DoMainKitchen()
                     Exit Sub
+                ElseIf sArgs(i).ToLower().StartsWith("-eorderautosend") Then
+                    DoMainEOrderAutoSend()
+                    Exit Sub
                 ElseIf sArgs(i).ToLower().StartsWith("-newdb") Then
                     Dim fPkgCofig As New dlgProgramModule
                     fPkgCofig._bGenNewDB = True
@@ -606,6 +609,30 @@ Precess:
       gbNotShowConnMsg = True
     End If
   End Sub
+
+    ''' <summary>
+    ''' The e-order auto-send window, beside an open POS: it takes the shop's e-order merchant code
+    ''' and tax settings as the POS start does, then sends each online order to its table.
+    ''' </summary>
+    Private Sub DoMainEOrderAutoSend()
+        Call DoStartupLog()
+        If mdRegGetLocalMachineString("WorkFolder", "") = "" Then
+            clsCommon.LogException("Error on working folder", Nothing)
+            Exit Sub
+        End If
+        clsPkgCtrl.SetModuleStartupType()
+        Call clsCommon.GetSSTTax()
+
+        fMain = New frmEOrder_AutoSend()
+        fMain.Icon = My.Resources.icoMain
+        System.Windows.Forms.Application.EnableVisualStyles()
+        Try
+            System.Windows.Forms.Application.Run(fMain)
+        Catch ex As Exception
+            mdExceptionHandler.mdLogException(ex, True, True, "")
+        End Try
+        gbNotShowConnMsg = True
+    End Sub
 
     Private Sub DoMainTimeAtt()
         DoStartupLog()

@@ -101,11 +101,12 @@ Public Class clsCommon
 
     ''' <summary>
     ''' Any failure, whether DNS, timeout or an HTTP error status, gives False.
+    ''' The page is the vendor's unless the TestConnectionURL setting names another.
     ''' </summary>
     Public Shared Function CheckForInternetConnection() As Boolean
         Try
             Using client = New Net.WebClient()
-                Using stream = client.OpenRead("http://www.posvendor.example/testconnection.html")
+                Using stream = client.OpenRead(mdRegistry.mdRegGetLocalMachineString("TestConnectionURL", "http://www.posvendor.example/testconnection.html"))
                     Return True
                 End Using
             End Using

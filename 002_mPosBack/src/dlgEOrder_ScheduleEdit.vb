@@ -28,7 +28,7 @@ Public Class dlgEOrder_ScheduleEdit
 
         daTable = New DataTable
         Try
-            Using SQLConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sqlserver.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using SQLConn As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 SQLConn.FillData(szSQL, daTable, Nothing)
             End Using
             If daTable.Rows.Count = 0 Then
@@ -74,7 +74,7 @@ CloseForm:
             Dim cmd As New SqlClient.SqlCommand("UPDATE TOdrTrnHdr SET odrtrnhdrSchdDate=@odrtrnhdrSchdDate WHERE odrtrnhdrid=@odrtrnhdrid")
             cmd.Parameters.AddWithValue("@odrtrnhdrSchdDate", _dateNewSchd)
             cmd.Parameters.AddWithValue("@odrtrnhdrid", _lID)
-            Using SQLConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sqlserver.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using SQLConn As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 Return SQLConn.ExecuteCommand(cmd)
             End Using
         Catch ex As Exception

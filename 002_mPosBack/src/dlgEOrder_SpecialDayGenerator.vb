@@ -43,7 +43,7 @@ Public Class dlgEOrder_SpecialDayGenerator
                 "WHERE odrmchhdrActive=1 " &
                 "AND odrmchhdrCode='" & Replace(gszEOderMchtCode, "'", "''") & "'"
 
-        Using conn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.example" & "," & "56990", "gatethis", mdGetSQLSaPw(enumSQLConnType.Cloud)))
+        Using conn As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
             conn.FillData(szSQL, _dtComp, Nothing)
 
             If _dtComp.Rows.Count = 0 Then
@@ -116,7 +116,7 @@ Public Class dlgEOrder_SpecialDayGenerator
                      " AND odrtmschdDate=" & mdDBUtil.mdSQLDateTime(CDate(dpSchdDate.EditValue), False) &
                      szWhere
 
-            Using conn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.example" & "," & "56990", "gatethis", mdGetSQLSaPw(enumSQLConnType.Cloud)))
+            Using conn As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 conn.FillData(szSQL, dtSsn, Nothing)
 
                 ' With no sessions the list stays empty and the link blank.

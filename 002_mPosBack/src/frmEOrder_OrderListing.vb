@@ -292,7 +292,7 @@ Public Class frmEOrder_OrderListing
         ' searches.
         _dtList.Clear()
         Try
-            Using _sqlConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.posvendor.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using _sqlConn As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 _sqlConn.FillData(szSQL, _dtList, Nothing)
             End Using
         Catch ex As Exception

@@ -154,7 +154,7 @@ Public Class frmEOrder_Sorting
 
         Try
 
-            Using dbMyOweAPI As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using dbMyOweAPI As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 dbMyOweAPI.FillData(szSQL, ds, Nothing)
             End Using
 
@@ -189,7 +189,7 @@ Public Class frmEOrder_Sorting
         lcdtList.Clear()
 
         Try
-            Using dbMyOweAPI As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using dbMyOweAPI As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 dbMyOweAPI.FillData(szSQL, ds, Nothing)
             End Using
         Catch ex As Exception
@@ -354,7 +354,7 @@ EndMove:
             End If
             szSQL &= " COMMIT TRANSACTION " & vbCrLf
 
-            Using db As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "sql.example,56990", "gatethis", mdConst.mdGetSQLSaPw(mdConst.enumSQLConnType.Cloud)))
+            Using db As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 db.ExecString(szSQL)
             End Using
 

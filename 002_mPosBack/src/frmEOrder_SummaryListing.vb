@@ -322,7 +322,7 @@ Public Class frmEOrder_SummaryListing
         _dtList.Clear()
 
         Try
-            SQLConn = New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "db.example,56990", "gatethis", mdGetSQLSaPw(enumSQLConnType.Cloud)))
+            SQLConn = New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
 
             ' Using disposes the connection even when FillData throws.
             Using SQLConn

@@ -147,7 +147,7 @@ Public Class frmEOrder_TimeSsn
 
             lszSql &= " SELECT 1 " & vbCrLf
 
-            Using loConn As New clsSQLConn(String.Format("Server={0};Database={1};User ID=sa;Password={2}", "db.example,56990", "lanremex", mdGetSQLSaPw(enumSQLConnType.Cloud)))
+            Using loConn As New clsSQLConn(mdGetEOrderSQLConnectString("lanremex"))
                 loConn.FillData(lszSql, ldtTmp, Nothing)
 
                 ' The batch ends with either SELECT 1 (an integer) or the merchant text, so the

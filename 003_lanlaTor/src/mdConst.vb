@@ -832,9 +832,13 @@ Public Module mdConst
         Cloud
     End Enum
 
+    ' Numbered as the e-order lists name them (frmEOrder_OrderListing, the POS e-order list's filter).
     Public Enum enumEOrder_SchdType
         Non = 0
-        ScanAndOrder = 1
+        DineIn = 1
+        TakeAway = 2
+        Delivery = 3
+        ScanAndOrder = 4
     End Enum
 
     Public Enum enumEOrder_TranHdrSchType
@@ -1354,6 +1358,12 @@ Public Module mdConst
 
     Public Function mdGetEOrderURL() As String
         Return mdRegistry.mdRegGetLocalMachineString("EOrderURL", "")
+    End Function
+
+    ' The e-order server's own databases, which its screens read directly: on EOrderSQLServer, or
+    ' by default on this shop's server, where the e-order stand-in keeps them.
+    Public Function mdGetEOrderSQLConnectString(ByVal szDBName As String) As String
+        Return mdSQLConnStr(mdRegistry.mdRegGetLocalMachineString("EOrderSQLServer", mdGetSQLInst()), szDBName, enumSQLConnType.Local)
     End Function
 
     Public Function mdGetImageURL() As String
