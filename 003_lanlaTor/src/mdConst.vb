@@ -572,9 +572,9 @@ Public Module mdConst
     End Enum
 
     Public Enum enumMnItmPriceType
-        UseRate = 0
-        CustomPrice = 1
-        MultiplePrice = 2
+        UseRate = 1
+        CustomPrice = 2
+        MultiplePrice = 0
     End Enum
 
     Public Enum enumPmtPricingType
