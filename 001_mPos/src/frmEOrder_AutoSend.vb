@@ -141,6 +141,8 @@ Public Class frmEOrder_AutoSend
         Do While bgwkWork.IsBusy
             Call btStop.PerformClick()
             Thread.Sleep(500)
+            ' The worker's messages (Invoke) and its end, which clears IsBusy, run on this thread.
+            Application.DoEvents()
         Loop
         Me.Close()
     End Sub
