@@ -9,6 +9,7 @@ bash stubs/MemberWebSvc/start.sh
 bash stubs/MessageHub/start.sh
 HQ_DBNAME=mPosBackHqOffice bash stubs/HQWebSvc/start.sh  # the HQ database of the HQ sync tests
 export http_proxy=http://127.0.0.1:8112 no_proxy=127.0.0.1,localhost  # the vendor's fixed addresses: the SMS hub and chat stand-in, which hands the upload pages on to the HQ stand-in
+bash stubs/EOrderApi/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do

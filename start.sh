@@ -16,6 +16,7 @@ bash stubs/SqlServer/start.sh
 bash stubs/MemberWebSvc/start.sh
 bash stubs/MessageHub/start.sh
 bash stubs/HQWebSvc/start.sh
+bash stubs/EOrderApi/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 [ -f "$work/PaymentMethod.txt" ] || cp 002_mPosBack/src/bin/Debug/PaymentMethod.txt "$work/"  # the account exports' payment methods
