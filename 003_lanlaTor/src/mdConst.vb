@@ -573,10 +573,11 @@ Public Module mdConst
         SalesInvoice = 9
     End Enum
 
+    ' TMapItmPrice.mapItmPriceType: the index of the price type list of Menu Items (dlgMnItmInfo)
     Public Enum enumMnItmPriceType
-        UseRate = 0
-        CustomPrice = 1
-        MultiplePrice = 2
+        UseRate = 1
+        CustomPrice = 2
+        MultiplePrice = 0
     End Enum
 
     Public Enum enumPmtPricingType
