@@ -573,6 +573,7 @@ Public Module mdConst
         SalesInvoice = 9
     End Enum
 
+    ' TMapItmPrice.mapItmPriceType: the index of the price type list of Menu Items (dlgMnItmInfo)
     Public Enum enumMnItmPriceType
         UseRate = 1
         CustomPrice = 2
