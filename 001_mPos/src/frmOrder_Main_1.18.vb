@@ -388,7 +388,7 @@ lbEnableBtn:
         If clsCommon.IsServer Then
             Try
                 ' Only the server instance starts the service, passing the current database name.
-                If Process.GetProcessesByName("lanlaTor").Length = 0 Then
+                If clsCommon.GetProcessesByName("lanlaTor").Length = 0 Then
                     clsCommon.LogException("tmSignalR.lanlaTor Not run", Nothing)
                     Process.Start("lanlaTor.exe", "-dbname:" & mdGetSQLDBName())
                 End If
@@ -415,7 +415,7 @@ lbEnableBtn:
         ' timeout, so the UI thread waits here until each process exits.
         If clsCommon.IsServer AndAlso dateDisconnected <> Nothing AndAlso DateDiff(DateInterval.Minute, dateDisconnected, Now) > 5 Then
             Try
-                For Each p As Process In Process.GetProcessesByName("lanlaTor")
+                For Each p As Process In clsCommon.GetProcessesByName("lanlaTor")
                     p.Kill()
                     p.WaitForExit()
                 Next

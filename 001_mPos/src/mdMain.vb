@@ -395,7 +395,7 @@ Precess:
                     End Try
                     Try
                         Dim myProcess As System.Diagnostics.Process
-                        For Each myProcess In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                        For Each myProcess In clsCommon.GetProcessesByName("lanlaTor")
                             myProcess.Kill()
                             myProcess.WaitForExit()
                         Next
@@ -526,7 +526,7 @@ Precess:
             Try
                 ' lanlaTor is started only when it is not already running, with the same database
                 ' name.
-                If System.Diagnostics.Process.GetProcessesByName("lanlaTor").Length = 0 Then
+                If clsCommon.GetProcessesByName("lanlaTor").Length = 0 Then
                     System.Diagnostics.Process.Start("lanlaTor.exe", "-dbname:" & mdGetSQLDBName())
                 End If
             Catch ex As Exception
@@ -564,7 +564,7 @@ Precess:
             If System.Diagnostics.Process.GetProcessesByName("mPosBack").Length = 0 Then
                 Try
                     Dim myProcess As System.Diagnostics.Process
-                    For Each myProcess In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                    For Each myProcess In clsCommon.GetProcessesByName("lanlaTor")
                         myProcess.Kill()
                         myProcess.WaitForExit()
                     Next

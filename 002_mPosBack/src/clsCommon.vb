@@ -3250,4 +3250,22 @@ ret:
             Return "Disconnected"
         End If
     End Function
+
+    ''' <summary>
+    ''' Process.GetProcessesByName. Mono names every program that it runs after itself (mono-sgen), so
+    ''' there a program is found by the "name.exe" that its command line runs.
+    ''' </summary>
+    Public Shared Function GetProcessesByName(ByVal szName As String) As Process()
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return Process.GetProcessesByName(szName)
+        Dim lstProcess As New List(Of Process)
+        For Each szDir As String In IO.Directory.GetDirectories("/proc")
+            Try
+                Dim szExe As String = IO.File.ReadAllText(szDir & "/cmdline").Split(ChrW(0)).FirstOrDefault(Function(s) s.ToLower.EndsWith(".exe"))
+                If szExe IsNot Nothing AndAlso IO.Path.GetFileName(szExe).ToLower = szName.ToLower & ".exe" Then lstProcess.Add(Process.GetProcessById(CInt(IO.Path.GetFileName(szDir))))
+            Catch ex As Exception
+                ' not a process, or it has ended
+            End Try
+        Next
+        Return lstProcess.ToArray
+    End Function
 End Class

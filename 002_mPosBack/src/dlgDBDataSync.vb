@@ -1172,7 +1172,7 @@ EndComplete:
                         End Try
 
                         Try
-                            For Each p As Process In Process.GetProcessesByName("lanlaTor")
+                            For Each p As Process In clsCommon.GetProcessesByName("lanlaTor")
                                 p.Kill()
                                 p.WaitForExit()
                             Next

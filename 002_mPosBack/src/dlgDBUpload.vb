@@ -672,7 +672,7 @@ ErrTag:
                     End Try
                     Try
 
-                        For Each nt As Process In Process.GetProcessesByName("lanlaTor")
+                        For Each nt As Process In clsCommon.GetProcessesByName("lanlaTor")
 
                             nt.Kill()
                             nt.WaitForExit()

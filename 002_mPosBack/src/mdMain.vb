@@ -517,7 +517,7 @@ EndFunc:
                 End Try
 
                 Try
-                    For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                    For Each proc As System.Diagnostics.Process In clsCommon.GetProcessesByName("lanlaTor")
                         proc.Kill()
                         proc.WaitForExit()
                     Next
@@ -614,7 +614,7 @@ EndFunc:
 
             If Not gbRunHQMode AndAlso gnBchid <> 9999 Then
                 Try
-                    If System.Diagnostics.Process.GetProcessesByName("lanlaTor").Length = 0 Then
+                    If clsCommon.GetProcessesByName("lanlaTor").Length = 0 Then
                         Diagnostics.Process.Start("lanlaTor.exe", "-dbname:" & mdGetSQLDBName())
                     End If
                 Catch ex As Exception
@@ -659,7 +659,7 @@ EndFunc:
         If gLoginType <> enumLoginType.TypeMain Then
             If System.Diagnostics.Process.GetProcessesByName("mPos").Length = 0 Then
                 Try
-                    For Each proc As System.Diagnostics.Process In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                    For Each proc As System.Diagnostics.Process In clsCommon.GetProcessesByName("lanlaTor")
                         proc.Kill()
                         proc.WaitForExit()
                     Next
