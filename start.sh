@@ -15,6 +15,7 @@ esac
 bash stubs/SqlServer/start.sh
 bash stubs/MemberWebSvc/start.sh
 bash stubs/MessageHub/start.sh
+bash stubs/EOrderApi/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
