@@ -101,12 +101,11 @@ Public Class clsCommon
 
     ''' <summary>
     ''' Any failure, whether DNS, timeout or an HTTP error status, gives False.
-    ''' The page is the vendor's unless the TestConnectionURL setting names another.
     ''' </summary>
     Public Shared Function CheckForInternetConnection() As Boolean
         Try
             Using client = New Net.WebClient()
-                Using stream = client.OpenRead(mdRegistry.mdRegGetLocalMachineString("TestConnectionURL", "http://www.posvendor.example/testconnection.html"))
+                Using stream = client.OpenRead("http://www.posvendor.example/testconnection.html")
                     Return True
                 End Using
             End Using
@@ -2898,6 +2897,7 @@ ret:
         sqlstr = " Select comInt32 from TCommon where comid=" & mdConst.enumComID.comidStartUpType & ";"
         sqlstr = sqlstr + " Select comInt32 from TCommon where comid=" & mdConst.enumComID.comidPkgModule & ";"
         sqlstr = sqlstr + " Select * from TCompany; "
+        sqlstr = sqlstr + " Select comInt32 from TCommon where comid=" & mdConst.enumTCommon.ReportMaxRoll & ";"
 
         mdSqlComm.mdSQLFillData(sqlstr, ds, Nothing)
 
@@ -2913,6 +2913,8 @@ ret:
                 gszEOderMchtCode = If(ds.Tables(2).Rows(0).Item("cmpEOrderMchtCode") Is DBNull.Value, "", ds.Tables(2).Rows(0).Item("cmpEOrderMchtCode"))
             End If
         End If
+        ' The paper length after which a printout stops (Advance Setting's Report Max Roll).
+        If ds.Tables(3).Rows.Count > 0 Then gnReportMaxRoll = mdVal(ds.Tables(3).Rows(0).Item(0))
 
         clsKeyCode.PresetPkgModule()
     End Sub

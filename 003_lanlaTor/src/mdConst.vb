@@ -504,9 +504,11 @@ Public Module mdConst
         ReturnItemRefundMn = 15
         SellToSupplierFromPosRefund = 15
         DineOutRefund = 15
-        StoIssueVoid = 16
-        StoPosRecvVoidOnVSeller = 16
-        PurchVoid = 16
+        ' 16 is the opening stock a new item is given (dlgStoItmInfo), which clearing the transactions
+        ' keeps (dlgDBManage): no void.
+        StoIssueVoid = 27
+        StoPosRecvVoidOnVSeller = 27
+        PurchVoid = 27
         StoRecvVoid = 17
         StoPosRecvVoidOnVBuyer = 17
         SalesTakeInAdd = 17
@@ -572,9 +574,9 @@ Public Module mdConst
     End Enum
 
     Public Enum enumMnItmPriceType
-        UseRate = 0
-        CustomPrice = 1
-        MultiplePrice = 2
+        UseRate = 1
+        CustomPrice = 2
+        MultiplePrice = 0
     End Enum
 
     Public Enum enumPmtPricingType
@@ -676,8 +678,8 @@ Public Module mdConst
         KtnPnt = 3
         KtnStickerPnt
         KtnStickerPnt_2
-        RcpPnt2
-        BillPnt
+        RcpPnt2 = 7
+        BillPnt = 7
         PCKtnPrint
         KitchenList
         MoveTablePrint
@@ -707,9 +709,9 @@ Public Module mdConst
         CommissionByCaptainDetail
         CommissionByCaptainSum
         BillByUser
-        FinancialEODSalesS
+        FinancialEODSalesS = 1
         FinancialEODSalesM
-        FinancialDateSalesS
+        FinancialDateSalesS = 11
         FinancialDateSalesM
     End Enum
 
@@ -730,7 +732,7 @@ Public Module mdConst
     ' TPntHdr type
     Public Enum enumPntHdrType
         NewItem = 1
-        AddOn = 2
+        AddOn = 6
         ChangeItem = 3
         RemoveItem = 4
         MoveTable = 5
@@ -949,7 +951,7 @@ Public Module mdConst
         PropPriceInGrid = 217
         ShowNoKtn = 218
         AlwayCheckKtnBeforePay = 219
-        OpenCheckNoBatch = 221
+        OpenCheckNoBatch = 14
     End Enum
 
     Public Enum enumComID

@@ -2,7 +2,7 @@
 # Starts the e-order stand-in (this folder's EOrderApi.exe under Mono) on 127.0.0.1:8120 (EORDER_PORT),
 # keeping its data in the SQL Server stand-in (SQLSERVER_PORT, which must run), and waits until it
 # answers; it builds itself when its sources change. Then writes, where missing, the settings the
-# programs reach it by (EOrderURL, ImageURL, TestConnectionURL under Software\Fenleria\mPos\1.0).
+# programs reach it by (EOrderURL, ImageURL under Software\Fenleria\mPos\1.0).
 # `start.sh stop` ends it.
 set -e
 HERE="$(cd "$(dirname "$0")" && pwd)"
@@ -16,7 +16,7 @@ if [ "$1" = stop ]; then
 fi
 settings() {
     csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
-foreach (var v in new[] { new[] {\"EOrderURL\", \"http://127.0.0.1:$PORT\"}, new[] {\"ImageURL\", \"http://127.0.0.1:$PORT/img/\"}, new[] {\"TestConnectionURL\", \"http://127.0.0.1:$PORT/testconnection.html\"} })
+foreach (var v in new[] { new[] {\"EOrderURL\", \"http://127.0.0.1:$PORT\"}, new[] {\"ImageURL\", \"http://127.0.0.1:$PORT/img/\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);
 k.Close();"
 }

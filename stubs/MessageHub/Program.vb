@@ -11,7 +11,8 @@ Imports System.Text
 ''' programs call. Mono's web classes send those calls through the web proxy that http_proxy names, so
 ''' this program is that proxy: a CONNECT to one of those hosts is answered here over TLS with a
 ''' certificate of the local CA that start.sh makes and Mono trusts; a plain request for the vendor's
-''' connection test page (http://www.…/testconnection.html) is answered too; anything else gets 404.
+''' connection test page (http://www.…/testconnection.html) is answered too, and any other plain request
+''' (the cloud server's upload pages) is handed on to the HQ web service stand-in; anything else gets 404.
 ''' What it gets is queued as text in its data folder (sms.txt, chat.txt, chat-N.html), where a user
 ''' can read it. The SMS balance of a key code is its credit (credit.txt: "CODE AMOUNT" lines, 100
 ''' when the code has none) less the sends queued for it.
@@ -52,14 +53,31 @@ Module Program
                         aLine = aHead(0).Split(" "c)
                         Answer(ssl, aLine(0), szHost, aLine(1), ReadBody(ssl, aHead))
                     End Using
-                Else
+                ElseIf New Uri(aLine(1)).AbsolutePath.ToLower() = "/testconnection.html" Then
                     Dim uri As New Uri(aLine(1))
                     Answer(stream, aLine(0), uri.Host.ToLower(), uri.PathAndQuery, ReadBody(stream, aHead))
+                Else
+                    Relay(stream, aHead)
                 End If
             End Using
         Catch ex As Exception
             Console.Error.WriteLine(Now.ToString("s") & " " & ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Hands a plain request on to the HQ web service stand-in (127.0.0.1:8100), which keeps the cloud
+    ''' server's upload pages, and its answer back; the connection ends with the answer.
+    ''' </summary>
+    Private Sub Relay(ByVal stream As Stream, ByVal aHead() As String)
+        Using hq As New TcpClient("127.0.0.1", 8100), up As Stream = hq.GetStream()
+            Dim lstHead As List(Of String) = aHead.Where(Function(s) Not s.ToLower().StartsWith("connection:") AndAlso Not s.ToLower().StartsWith("proxy-connection:")).ToList()
+            lstHead.Add("Connection: close")
+            Dim bHead() As Byte = Encoding.ASCII.GetBytes(String.Join(vbCrLf, lstHead) & vbCrLf & vbCrLf)
+            up.Write(bHead, 0, bHead.Length)
+            stream.CopyToAsync(up)
+            up.CopyTo(stream)
+        End Using
     End Sub
 
     Private Function ReadHead(ByVal stream As Stream) As String()
