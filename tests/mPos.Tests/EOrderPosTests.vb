@@ -131,4 +131,21 @@ Public Class EOrderPosTests
         Assert.DoesNotContain(clsApiSvc.GetOrderList(0, 0, 0, enumEOrder_TranHdrSchType.ScheduleDate).Tables("ListOfTrnHdr").Rows.Cast(Of DataRow), Function(r) CLng(r("lf")) = lOrder)
     End Sub
 
+    ' lanlaTor, which the POS starts beside itself: each round tells the server that the shop listens,
+    ' writes "Connected" where the F&B screen reads the link's state, and prints a new order once.
+    <Fact>
+    Public Sub LanlaTorKeepsTheLinkAndPrintsANewOrderOnce()
+        PrintingTests.SetReceiptPrinter()
+        lanlaTor.mdConst.gszDBName = mdConst.gszDBName
+        lanlaTor.mdMain.KeepLink()
+        Assert.Equal("Connected", clsCommon.SignalrStatus())
+        Assert.Equal(1, CInt(clsApiSvc.GetShopStatus()("ti")))
+
+        OrderAtTable("15")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        lanlaTor.mdMain.KeepLink()
+        lanlaTor.mdMain.KeepLink()
+        Assert.Equal(1, PrintingTests.PrintedTexts(dtFrom, 3).Where(Function(t) t.Contains("Table : 15")).Count())
+    End Sub
+
 End Class

@@ -10,7 +10,7 @@ Public Class PrintingTests
     Private Shared ReadOnly Printer As String = New Drawing.Printing.PrinterSettings().PrinterName
 
     ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written.
-    Private Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
+    Friend Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
         Dim szDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim lstFile As New List(Of IO.FileInfo)
         For i As Integer = 1 To 100
@@ -29,7 +29,7 @@ Public Class PrintingTests
     End Function
 
     ' This PC's receipt printer, as the back office's Advance Setting saves it (piType 1 for this PC).
-    Private Shared Sub SetReceiptPrinter()
+    Friend Shared Sub SetReceiptPrinter()
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
     End Sub
 
