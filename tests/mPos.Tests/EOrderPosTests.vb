@@ -6,6 +6,7 @@ Imports Newtonsoft.Json.Linq
 ' its table, sent to the kitchen and so referenced on the server, printed, deleted), the auto-send
 ' window that mPos -eorderautosend opens, and the order's end date set when the POS is paid.
 Public Class EOrderPosTests
+    Implements IDisposable
 
     Private Shared _lItem As Long
     Private Shared _nMnItm As Integer
@@ -129,6 +130,14 @@ Public Class EOrderPosTests
             Assert.Equal({"Are you sure to Delete this transaction?"}, lstMsg)
         End Using
         Assert.DoesNotContain(clsApiSvc.GetOrderList(0, 0, 0, enumEOrder_TranHdrSchType.ScheduleDate).Tables("ListOfTrnHdr").Rows.Cast(Of DataRow), Function(r) CLng(r("lf")) = lOrder)
+    End Sub
+
+    ' The F&B screen starts lanlaTor beside the POS (its lanlaTor.exe stands beside the tests too): each
+    ' test ends it, as the POS's exit does.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p As Process In clsCommon.GetProcessesByName("lanlaTor")
+            p.Kill()
+        Next
     End Sub
 
     ' lanlaTor, which the POS starts beside itself: each round tells the server that the shop listens,
