@@ -185,6 +185,9 @@ Module mdMain
                 ElseIf sArgs(i).ToLower() = "-kitchen" Then
                     DoMainKitchen()
                     Exit Sub
+                ElseIf sArgs(i).ToLower().StartsWith("-eorderautosend") Then
+                    DoMainEOrderAutoSend()
+                    Exit Sub
                 ElseIf sArgs(i).ToLower().StartsWith("-newdb") Then
                     Dim fPkgCofig As New dlgProgramModule
                     fPkgCofig._bGenNewDB = True
@@ -395,7 +398,7 @@ Precess:
                     End Try
                     Try
                         Dim myProcess As System.Diagnostics.Process
-                        For Each myProcess In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                        For Each myProcess In clsCommon.GetProcessesByName("lanlaTor")
                             myProcess.Kill()
                             myProcess.WaitForExit()
                         Next
@@ -526,7 +529,7 @@ Precess:
             Try
                 ' lanlaTor is started only when it is not already running, with the same database
                 ' name.
-                If System.Diagnostics.Process.GetProcessesByName("lanlaTor").Length = 0 Then
+                If clsCommon.GetProcessesByName("lanlaTor").Length = 0 Then
                     System.Diagnostics.Process.Start("lanlaTor.exe", "-dbname:" & mdGetSQLDBName())
                 End If
             Catch ex As Exception
@@ -564,7 +567,7 @@ Precess:
             If System.Diagnostics.Process.GetProcessesByName("mPosBack").Length = 0 Then
                 Try
                     Dim myProcess As System.Diagnostics.Process
-                    For Each myProcess In System.Diagnostics.Process.GetProcessesByName("lanlaTor")
+                    For Each myProcess In clsCommon.GetProcessesByName("lanlaTor")
                         myProcess.Kill()
                         myProcess.WaitForExit()
                     Next
@@ -606,6 +609,30 @@ Precess:
       gbNotShowConnMsg = True
     End If
   End Sub
+
+    ''' <summary>
+    ''' The e-order auto-send window, beside an open POS: it takes the shop's e-order merchant code
+    ''' and tax settings as the POS start does, then sends each online order to its table.
+    ''' </summary>
+    Private Sub DoMainEOrderAutoSend()
+        Call DoStartupLog()
+        If mdRegGetLocalMachineString("WorkFolder", "") = "" Then
+            clsCommon.LogException("Error on working folder", Nothing)
+            Exit Sub
+        End If
+        clsPkgCtrl.SetModuleStartupType()
+        Call clsCommon.GetSSTTax()
+
+        fMain = New frmEOrder_AutoSend()
+        fMain.Icon = My.Resources.icoMain
+        System.Windows.Forms.Application.EnableVisualStyles()
+        Try
+            System.Windows.Forms.Application.Run(fMain)
+        Catch ex As Exception
+            mdExceptionHandler.mdLogException(ex, True, True, "")
+        End Try
+        gbNotShowConnMsg = True
+    End Sub
 
     Private Sub DoMainTimeAtt()
         DoStartupLog()
