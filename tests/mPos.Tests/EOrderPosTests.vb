@@ -81,7 +81,7 @@ Public Class EOrderPosTests
     Public Sub EOrderListLoadsTheOrderIntoItsTableAndThePaidOrderEndsOnTheServer()
         Dim lOrder As Long = OrderAtTable("13")
         Dim f As frmOrder_Main_1 = _fOrder_Main
-        If f Is Nothing Then
+        If f Is Nothing OrElse f.IsDisposed Then
             Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
             f = _fOrder_Main
         End If
