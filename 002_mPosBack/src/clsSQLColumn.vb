@@ -33,13 +33,15 @@ Public Class clsSQLColumn
     ''' Gives the fields the grid szGridName shows from the table or view szTable, as field name to
     ''' caption in htField: the columns of it that the grid's layout in TSqlCol names, or with no
     ''' layout saved the grid's default ones (each column when it has none). The fields its window
-    ''' reads without showing them go into lstUserField. No field formats (htFormat) are kept.
+    ''' reads without showing them go into lstUserField. No field formats (htFormat) are kept. A
+    ''' rowversion (the HQ sync's, which the views take with their tables' columns) is no field a grid
+    ''' shows, and the report queries built on the views select none (Sales Analysis' #tempfull).
     ''' </summary>
     Public Shared Sub GetField(ByVal szTable As String, ByVal htField As Hashtable, ByVal szGridName As String, _
                                ByVal lstUserField As List(Of String), Optional ByVal htFormat As Hashtable = Nothing)
         Dim ds As New DataSet
         Using conn As New SqlClient.SqlConnection(mdConst.mdGetSQLConnectString)
-            Using cmd As New SqlClient.SqlCommand("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@table ORDER BY ORDINAL_POSITION; SELECT sqlcolTblColName FROM TSqlCol WHERE sqlcolGridCtrlName=@grid", conn)
+            Using cmd As New SqlClient.SqlCommand("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@table AND DATA_TYPE<>'timestamp' ORDER BY ORDINAL_POSITION; SELECT sqlcolTblColName FROM TSqlCol WHERE sqlcolGridCtrlName=@grid", conn)
                 cmd.Parameters.AddWithValue("@table", szTable)
                 cmd.Parameters.AddWithValue("@grid", szGridName)
                 Using da As New SqlClient.SqlDataAdapter(cmd)

@@ -538,7 +538,7 @@ Public Class dlgAxisDeposit
         If dgLV.SelectedRows.Count <> 1 Then Exit Sub
 
         ' Removing a bound row deletes its DataRow; CalTotal then skips it.
-        dgLV.Rows.Remove(dgLV.SelectedRows(0))
+        CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
 
         Call CalTotal()
 

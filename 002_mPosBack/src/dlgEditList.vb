@@ -2419,6 +2419,13 @@ Public Class dlgEditList
 
     End Sub
 
+    Private Sub dgLV_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles dgLV.UserAddedRow
+        ' Mono's grid raises no RowsAdded for the row the user types into the bound list, only this,
+        ' with the fresh placeholder as e.Row (and at a mere click: the lists edited through btEdit
+        ' take that row as their new row while it is blank).
+        If Not dgLV.ReadOnly Then dgLV_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.Row.Index, 1))
+    End Sub
+
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint
         If dgLV.CurrentCellAddress.Y = e.RowIndex Then
             ' Outlines the current row in red. The width is the visible column width minus the

@@ -280,7 +280,7 @@ Partial Public Class dlgGdRcvInfo
             Exit Sub
         End If
 
-        dgLV.Rows.Remove(dgLV.SelectedRows.Item(0))
+        CType(dgLV.SelectedRows.Item(0).DataBoundItem, DataRowView).Delete()
         CalTotal()
     End Sub
 

@@ -172,7 +172,7 @@ Public Class dlgMbPutRdmItmDayOpt
         End If
 
         ' Removing a row from a grid bound to a DataView deletes the matching row in _dtRdmEx.
-        dgLV.Rows.RemoveAt(dgLV.SelectedRows(0).Index)
+        CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub cbType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbType.SelectedIndexChanged

@@ -463,10 +463,10 @@ EndFunction:
 
             'Also seems to handle deletion of the _dtCmb at the same time
             If _dgLV.SelectedRows IsNot Nothing AndAlso _dgLV.SelectedRows.Count > 0 Then
-                _dgLV.Rows.RemoveAt(_dgLV.CurrentRow.Index)
+                CType(_dgLV.CurrentRow.DataBoundItem, DataRowView).Delete()
             End If
             If _dgLV.CurrentRow IsNot Nothing Then
-                _dgLV.Rows.RemoveAt(_dgLV.CurrentRow.Index) 'currentrow delete
+                CType(_dgLV.CurrentRow.DataBoundItem, DataRowView).Delete() 'currentrow delete
             End If
 
             Return True

@@ -51,6 +51,12 @@ Partial Public Class dlgMnItmInfo
         DoDefaultPrice(e)
     End Sub
 
+    Private Sub dgLVItmPrice_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgLVItmPrice.MouseDown
+        ' Under Mono a dialog closed over this one (the prices' Edit) leaves no control focused, and a
+        ' click selects the grid without giving it the keyboard: the typed price would go nowhere.
+        If Not dgLVItmPrice.ContainsFocus Then dgLVItmPrice.Focus()
+    End Sub
+
     Private Sub dgLVItmPrice_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLVItmPrice.CellEndEdit
         If Me.dgLVItmPrice.Columns(e.ColumnIndex).Name = "mapItmPriceCatName" Or Me.dgLVItmPrice.Columns(e.ColumnIndex).Name = "mapItmPriceCommission" Then
             Me._DirtyPrice = True

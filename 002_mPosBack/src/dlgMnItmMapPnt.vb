@@ -281,7 +281,7 @@ Public Class dlgMnItmMapPnt
         End If
         _bDirty = True
         ' Removing a bound row marks its DataRow Deleted, which Save turns into a DELETE.
-        dgLV.Rows.Remove(dgLV.CurrentRow)
+        CType(dgLV.CurrentRow.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub sluBch_EditValueChanged(sender As Object, e As EventArgs) Handles sluBch.EditValueChanged

@@ -345,7 +345,7 @@ Partial Public Class dlgSalesCreditNote
     Private Sub btDel_Click(sender As System.Object, e As System.EventArgs) Handles btDel.Click
         ' Only a single selected row is removed. Totals are then recalculated.
         If (dgLV.SelectedRows.Count = 1) Then
-            dgLV.Rows.Remove(dgLV.SelectedRows(0))
+            CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
             CalTotal()
         End If
 

@@ -12,7 +12,7 @@ Partial Public Class dlgSalesInvoice
 
     Private Sub btItmDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btItmDelete.Click
         If dgLV.SelectedRows.Count <> 1 Then Exit Sub
-        dgLV.Rows.Remove(dgLV.SelectedRows.Item(0))
+        CType(dgLV.SelectedRows.Item(0).DataBoundItem, DataRowView).Delete()
         CalTotal()
     End Sub
 

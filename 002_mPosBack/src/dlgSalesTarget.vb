@@ -226,7 +226,7 @@ Public Class dlgSalesTarget
             If dgLV.SelectedCells.Count = 0 Then Exit Sub
             ' The blank new-row placeholder cannot be removed.
             If dgLV.Rows(dgLV.SelectedCells.Item(0).RowIndex).IsNewRow Then Exit Sub
-            dgLV.Rows.RemoveAt(dgLV.SelectedCells.Item(0).RowIndex)
+            CType(dgLV.Rows(dgLV.SelectedCells.Item(0).RowIndex).DataBoundItem, DataRowView).Delete()
         End If
     End Sub
 End Class

@@ -1371,7 +1371,7 @@ Public Class dlgStoBchStockTrans
         ' Deletes only when exactly one row is selected. Removing the grid row deletes its DataRow
         ' through the view.
         If dgLV.SelectedRows.Count <> 1 Then Exit Sub
-        dgLV.Rows.Remove(dgLV.SelectedRows(0))
+        CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
         CalTotal()
     End Sub
     ''' <summary>

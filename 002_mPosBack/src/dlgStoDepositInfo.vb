@@ -1336,7 +1336,7 @@ Public Class dlgStoDepositInfo
         End If
 
         ' Removing a bound row marks it Deleted in _dtList rather than removing it at once.
-        dgLV.Rows.Remove(dgLV.SelectedRows(0))
+        CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
         CalTotal()
 
     End Sub

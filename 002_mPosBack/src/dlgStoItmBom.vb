@@ -266,7 +266,7 @@ Public Class dlgStoItmBom
         If dgLV.SelectedCells.Count = 0 Then
             Exit Sub
         End If
-        dgLV.Rows.RemoveAt(dgLV.SelectedCells(0).RowIndex)
+        CType(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).DataBoundItem, DataRowView).Delete()
 
     End Sub
 End Class

@@ -406,7 +406,7 @@ Public Class dlgStoItmUom
             MsgBox(mdTools.mdGetLangString("Global", "SelectedItemUsedInBOMCannotDelete", ""), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Me.dgLV.Rows.RemoveAt(Me.dgLV.SelectedCells(0).RowIndex)
+        CType(Me.dgLV.Rows(Me.dgLV.SelectedCells(0).RowIndex).DataBoundItem, DataRowView).Delete()
 
     End Sub
 End Class

@@ -516,7 +516,7 @@ Public Class dlgStoRequestInfo
         ' nothing delivered. Removing a saved row marks it Deleted, and Save turns that into a
         ' DELETE. An unsaved row just disappears.
         If mdUtil.mdVal(row("storeqdtlid")) = 0 OrElse (row("storeqdtlOrderQty") = row("storeqdtlBalQty") AndAlso row("storeqdtlComplete") = False) Then
-            dgLV.Rows.Remove(dgLV.SelectedRows.Item(0))
+            rowView.Delete()
             Call CalTotal()
         Else
             If CBool(row("storeqdtlComplete")) Then

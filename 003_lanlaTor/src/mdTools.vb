@@ -252,7 +252,7 @@ Module mdTools
 
         End If
 
-        dgLVRef.Rows.RemoveAt(nSelRow)
+        CType(dgLVRef.Rows(nSelRow).DataBoundItem, DataRowView).Delete()
 
         ' AcceptChanges commits every pending change in the whole table, not only this removal.
         ' The DataSource must be a DataView, or this cast fails.

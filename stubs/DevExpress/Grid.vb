@@ -46,39 +46,40 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.ColumnWidthChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Scroll, Sub() Footer.Invalidate()
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
-            AddHandler Binding.AddingNew, Sub() _bUserAdding = True
-            AddHandler Binding.ListChanged, AddressOf Binding_ItemAdded
-            AddHandler Grid.Leave, AddressOf Grid_Leave
-        End Sub
-
-        Private _bUserAdding As Boolean
-        Private ReadOnly _UserRows As New List(Of DataRowView)
-
-        Private Sub Binding_ItemAdded(sender As Object, e As ListChangedEventArgs)
-            If Not _bUserAdding OrElse e.ListChangedType <> ListChangedType.ItemAdded Then Return
-            _bUserAdding = False
-            Dim drv As DataRowView = TryCast(Binding(e.NewIndex), DataRowView)
-            If drv IsNot Nothing Then _UserRows.Add(drv)
+            AddHandler Grid.Leave, Sub() EndRowEdits()
+            ' Mono's grid begins a second new row only once the rows it made are put right.
+            AddHandler Grid.CellEndEdit, Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf EndRowEdits))
         End Sub
 
         ''' <summary>
         ''' Mono's grid keeps a typed value in the cell until the edit ends and adds a second row when
-        ''' typing starts in its new row: leaving the grid ends the edit and drops the rows the grid
-        ''' added that were left blank, as DevExpress's new item row commits only a row that was filled.
+        ''' typing starts in its new row: leaving the grid or a cell ends the edit and drops the rows the
+        ''' grid added that were left blank, as DevExpress's new item row commits only a row that was
+        ''' filled. Mono's grid is then told that no new row is being edited (it would begin no other)
+        ''' and shows the rows again under a new placeholder, where typing goes on.
         ''' </summary>
-        Private Sub Grid_Leave(sender As Object, e As EventArgs)
+        Private Sub EndRowEdits()
+            Dim nNewRowCol As Integer = If(Grid.CurrentCell IsNot Nothing AndAlso Grid.CurrentCell.RowIndex = Grid.NewRowIndex, Grid.CurrentCell.ColumnIndex, -1)
+            Dim bAddRows As Boolean = Grid.AllowUserToAddRows
             Grid.EndEdit()
+            Grid.AllowUserToAddRows = False
             Binding.EndEdit()
             ' The row typed in may not be the current one: Mono's grid adds its rows around it.
             For Each drv As DataRowView In Binding.List.OfType(Of DataRowView)().ToArray()
                 drv.EndEdit()
             Next
-            For Each drv As DataRowView In _UserRows
+            For Each drv As DataRowView In Binding.List.OfType(Of DataRowView)().ToArray()
                 Dim dr As DataRow = drv.Row
                 If dr.RowState = DataRowState.Added AndAlso
                    dr.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse Object.Equals(dr(c), c.DefaultValue)) Then dr.Table.Rows.Remove(dr)
             Next
-            _UserRows.Clear()
+            Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If fiNewRowEditing IsNot Nothing AndAlso CBool(fiNewRowEditing.GetValue(Grid)) Then
+                fiNewRowEditing.SetValue(Grid, False)
+                Binding.ResetBindings(False)
+            End If
+            Grid.AllowUserToAddRows = bAddRows
+            If nNewRowCol >= 0 AndAlso Grid.NewRowIndex >= 0 Then Grid.CurrentCell = Grid(nNewRowCol, Grid.NewRowIndex)
         End Sub
 
         Public ReadOnly Property ViewCollection As New ViewRepositoryCollection
@@ -837,7 +838,9 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Friend Sub ApplySort()
             If _Control Is Nothing OrElse Not _Control.Binding.SupportsSorting Then Return
-            Dim sorted = _Columns.Where(Function(c) c.SortOrder <> ColumnSortOrder.None AndAlso c.UnboundType = UnboundColumnType.Bound)
+            ' A column whose field the rows lack (a search that failed) sorts nothing, as in DevExpress.
+            Dim props As PropertyDescriptorCollection = _Control.Binding.GetItemProperties(Nothing)
+            Dim sorted = _Columns.Where(Function(c) c.SortOrder <> ColumnSortOrder.None AndAlso c.UnboundType = UnboundColumnType.Bound AndAlso props.Find(c.FieldName, True) IsNot Nothing)
             Dim sz As String = String.Join(", ", sorted.Select(Function(c) c.FieldName & If(c.SortOrder = ColumnSortOrder.Descending, " DESC", " ASC")))
             If sz <> "" Then _Control.Binding.Sort = sz
         End Sub

@@ -1,0 +1,152 @@
+Imports Xunit
+
+' Back-office grids and lists under Mono's DataGridView and the DevExpress grid stand-in, worked as a
+' user works them: a click on the new-row placeholder, typing, a dialog closed over the grid, OK; then
+' the table read.
+Public Class GridFixTests
+
+    Public Sub New()
+        UseDatabase("mPosBackGridFixTest")
+    End Sub
+
+    ''' <summary>Makes the new-row placeholder's cell current and types text into it, the cell left in edit.</summary>
+    Private Shared Sub TypeIntoNewRow(ByVal dg As DataGridView, ByVal szColumn As String, ByVal szText As String)
+        dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells(szColumn)
+        dg.BeginEdit(True)
+        dg.EditingControl.Text = szText
+    End Sub
+
+    <Fact>
+    Public Sub SalesAnalysisKeepsALayoutThatNamesTheSyncRowVersion()
+        ' The layout the Sales Analysis grid took in a database made before its layout seed went (every
+        ' column of its view; these suffice), the row version the HQ sync added to the sale lines among them.
+        For Each szCol As String In {"trnhdrCreateDate", "trnhdrRcpStr", "trndtlQty", "trndtlLineAmt", "trndtlRcpLineAmt", "trndtlGSTAmt", "trndtlSvcAmt", "trndtlCommission", "trndtlCost", "trndtlProfit", "trndtlRowVer"}
+            ExecSQL(" INSERT INTO TSqlCol(sqlcolGridCtrlName,sqlcolSortIndex,sqlcolTblColName,sqlcolVisible,usrLoginName,bchid) VALUES(N'frmSalesItemReport',0,@p0,N'1',N'',0) ", szCol)
+        Next
+        AddStoItem(901, "NASI", "Nasi Lemak", 6D, 2D)
+        AddSale(901, 1, Today.AddHours(9), 1, 901, 2D, 6D, 2D, "SR", 0D, 1D, 1)
+        Dim frm As New frmSalesItemReport
+        Dim nRows As Integer
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.cbSch.EditValue = "NASI"
+                                    frm.btSch.PerformClick()
+                                    nRows = frm.gvList.DataRowCount
+                                    frm.Close()
+                                End Sub))
+        Assert.Equal(1, nRows)
+    End Sub
+
+    <Fact>
+    Public Sub NewDepartmentTypedIntoTheListStartsActiveAndOpen()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                      Sub(dlg)
+                          TypeIntoNewRow(dlg.dgLV, "ktnName", "Bar")
+                          dlg.OK_Button.PerformClick()
+                      End Sub)
+        Dim dr As DataRow = Query("SELECT ktnActive, ktnOpen FROM TKitchen WHERE ktnName=N'Bar' AND bchid=0").Rows(0)
+        Assert.True(CBool(dr("ktnActive")))
+        Assert.True(CBool(dr("ktnOpen")))
+    End Sub
+
+    <Fact>
+    Public Sub SalesPersonsTypedOneAfterTheOtherAreAllSaved()
+        ShowAndAnswer(New dlgSalesPerson,
+                      Sub(dlg)
+                          Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                          dg.Focus()
+                          dg.CurrentCell = dg.Rows(dg.NewRowIndex).Cells("refvalValue")
+                          For Each szName As String In {"Alice", "Bob"}
+                              ' Typed into the current cell, then Enter: the cell below, the new row.
+                              dg.BeginEdit(True)
+                              dg.EditingControl.Text = szName
+                              dg.CurrentCell = dg.Rows(dg.CurrentCell.RowIndex + 1).Cells("refvalValue")
+                              Application.DoEvents()
+                          Next
+                          dlg.OK_Button.Focus()
+                          dlg.OK_Button.PerformClick()
+                      End Sub)
+        Assert.Equal({"Alice", "Bob"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    ''' <summary>Hands a control a window message as Mono's X driver hands on a click or a key.</summary>
+    Private Shared Sub SendMessage(ByVal ctl As Control, ByVal nMsg As Integer, ByVal nWParam As Integer, ByVal nLParam As Integer)
+        Dim m As Message = Message.Create(ctl.Handle, nMsg, New IntPtr(nWParam), New IntPtr(nLParam))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {m})
+    End Sub
+
+    ''' <summary>The control that has the keyboard, where a typed key goes.</summary>
+    Private Shared Function FocusedControl(ByVal ctlParent As Control) As Control
+        For Each ctl As Control In ctlParent.Controls
+            If ctl.Focused Then Return ctl
+            Dim ctlFocused As Control = FocusedControl(ctl)
+            If ctlFocused IsNot Nothing Then Return ctlFocused
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub MenuItemPriceTakesTypingAfterThePricesAreChosen()
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
+            frm.Show()
+            WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                           dlg.txtName.Text = "Mee Goreng"
+                                           ' Prices > Edit, where New makes the price Regular, ticked.
+                                           WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                        WhenShown(Of dlgMnPriceEdit)(Sub(dlgPrice)
+                                                                                                         dlgPrice.txtName.Text = "Regular"
+                                                                                                         dlgPrice.OK_Button.PerformClick()
+                                                                                                     End Sub, Sub() dlgMap.btAdd.PerformClick())
+                                                                        dlgMap.OK_Button.PerformClick()
+                                                                    End Sub, Sub() dlg.btAddItmPrice.PerformClick())
+                                           ' A click on the price cell, then 6 typed.
+                                           Dim dg As DataGridView = dlg.dgLVItmPrice
+                                           Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns("mapItmPricePrice").Index, 0, False)
+                                           Dim nPoint As Integer = ((rc.Y + rc.Height \ 2) << 16) Or (rc.X + rc.Width \ 2)
+                                           SendMessage(dg, &H201, 1, nPoint)
+                                           SendMessage(dg, &H202, 0, nPoint)
+                                           For Each nMsg As Integer In {&H100, &H102}
+                                               Dim ctl As Control = FocusedControl(dlg)
+                                               If ctl IsNot Nothing Then SendMessage(ctl, nMsg, Asc("6"), 0)
+                                           Next
+                                           Assert.True(dg.IsCurrentCellInEditMode)
+                                           Assert.Equal("6", dg.EditingControl.Text)
+                                           dg.EndEdit()
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Assert.Equal(6D, CDec(Query("SELECT p.mapItmPricePrice FROM TMnItem i JOIN TMapItmPrice p ON p.mnitmid=i.mnitmid WHERE i.mnitmName=N'Mee Goreng'").Rows(0)(0)))
+    End Sub
+
+End Class
+
+' A document's line deleted before the save: Mono's grid removes a bound row from itself alone. On a
+' database of its own, whose stock items Stock Items makes.
+Public Class GridFixDocumentTests
+
+    Public Sub New()
+        UseDatabase("mPosBackGridFixDocs")
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceLineDeletedBeforeTheSaveIsNotSold()
+        Dim nKept As Integer = StockTests.NewStockItem("Milo Tin", 10D)
+        Dim nDropped As Integer = StockTests.NewStockItem("Milo Kotak", 10D)
+        ShowAndAnswer(New dlgSalesInvoice With {._nViewType = dlgSalesInvoice.ViewType.Customer, ._trnhdrid = 0},
+                      Sub(dlg)
+                          StockTests.PickItem(dlg.btItmAdd, "Milo Kotak", nDropped)
+                          StockTests.PickItem(dlg.btItmAdd, "Milo Tin", nKept)
+                          ' The first line is deleted again.
+                          dlg.dgLV.ClearSelection()
+                          dlg.dgLV.Rows(0).Selected = True
+                          dlg.btItmDelete.PerformClick()
+                          WhenShown(Of dlgOrder_CashRecv)(Sub(dlgPay)
+                                                              dlgPay.txtPaymentAmt.Text = "10"
+                                                              dlgPay.btOK.PerformClick()
+                                                          End Sub, Sub() dlg.OK_Button.PerformClick())
+                      End Sub)
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TTrnDtl WHERE stoitmid=@p0", nKept).Rows(0)(0)))
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TTrnDtl WHERE stoitmid=@p0", nDropped).Rows(0)(0)))
+    End Sub
+
+End Class
