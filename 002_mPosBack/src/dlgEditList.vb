@@ -2419,11 +2419,11 @@ Public Class dlgEditList
 
     End Sub
 
-    Private Sub dgLV_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles dgLV.UserAddedRow
-        ' Mono's grid raises no RowsAdded for the row the user types into the bound list, only this,
-        ' with the fresh placeholder as e.Row (and at a mere click: the lists edited through btEdit
-        ' take that row as their new row while it is blank).
-        If Not dgLV.ReadOnly Then dgLV_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.Row.Index, 1))
+    Private Sub dgLV_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgLV.CellBeginEdit
+        ' Mono's grid raises no RowsAdded for the row the user begins typing into in the bound list
+        ' (the rows it makes at a mere click stay blank, see clsLV.LVEndEdit): the defaults come here.
+        Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
+        If drv IsNot Nothing AndAlso clsLV.LVIsBlankNewRow(drv) Then dgLV_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.RowIndex + 1, 1))
     End Sub
 
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint
