@@ -26,8 +26,9 @@ Public Class HqSyncTests
 
     ''' <summary>
     ''' Uses the shop's database, made once per run: a new database whose program start has stamped its
-    ''' version, made part of the company with its branch id in Company Info; then the start's own steps
-    ''' (the settings read, TSyncCtrl moved to the branch id).
+    ''' version, made part of the company with its branch id in Company Info. Then the start's own steps:
+    ''' the settings read, TSyncCtrl moved to the branch id, and the log-in screen, where the shop's
+    ''' user (admin, 1234) logs in, at a head office too.
     ''' </summary>
     Private Shared Sub UseShop(ByVal szDBName As String, ByVal nBchid As Integer)
         Static made As New HashSet(Of String)
@@ -48,14 +49,17 @@ Public Class HqSyncTests
                                                                                       End Sub)
             Assert.Empty(lstMsg)
         Else
-            ' Logged on as the seed user, of branch 0: no screen makes the head office's own users (of 9999).
             mdConst.gszDBName = szDBName
-            gnBchid = 0
-            Assert.True(mdLogon.DoLogon("1234"))
         End If
         clsPkgCtrl.SetModuleStartupType()
         tpMain.GetMethod("CheckSyncCtrl", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         Assert.Equal(nBchid, gnBchid)
+        glUsrName = ""
+        ShowAndAnswer(New dlgLogin, Sub(dlg)
+                                        dlg.txtPassword.Text = "1234"
+                                        dlg.OK_Button.PerformClick()
+                                    End Sub)
+        Assert.Equal("admin", glUsrName)
     End Sub
 
     ''' <summary>Presses the sync dialog's button and waits for its work to end; returns the status shown.</summary>
@@ -69,20 +73,10 @@ Public Class HqSyncTests
     End Function
 
     ''' <summary>
-    ''' A stock item HQ keeps for its branches, with unit Pack, in department Bar and category Drinks
-    ''' (added first as Unit Setup, Department Setup and Stock Category add them), as Stock Items saves one.
+    ''' A stock item HQ keeps for its branches, in category Drinks (added first as Stock Category adds it),
+    ''' as Stock Items saves one.
     ''' </summary>
     Private Shared Function NewHQItem(ByVal szName As String) As Integer
-        If Query("SELECT * FROM TKitchen WHERE ktnName=N'Bar'").Rows.Count = 0 Then
-            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
-                                                                                                         AddGridRow(dlg.dgLV, Nothing, Nothing, "Pack")
-                                                                                                         dlg.OK_Button.PerformClick()
-                                                                                                     End Sub)
-            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
-                                                                                                            AddGridRow(dlg.dgLV, Nothing, Nothing, "Bar", "")
-                                                                                                            dlg.OK_Button.PerformClick()
-                                                                                                        End Sub)
-        End If
         If Query("SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks'").Rows.Count = 0 Then
             ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
                                                                                                               dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
@@ -110,10 +104,9 @@ Public Class HqSyncTests
                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload))
                                              ' The item is the branch's now, and sold there.
                                              Assert.Equal("Kopi HQ", CStr(Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
-                                             ' A sale of the branch, as the POS saves one (SalesData), under its branch id.
-                                             AddSale(7001, 1, Now, 0, nItem, 2D, 3.5D, 2D, "SR", 0D, 0D, 1)
-                                             ExecSQL(" UPDATE TTrnHdr SET bchid=@p0 WHERE trnhdrid=7001 UPDATE TTrnDtl SET bchid=@p0 WHERE trnhdrid=7001 ", BranchId)
-                                             nSale = 7001
+                                             ' Sold at the branch from the Sales Invoice screen, paid in cash.
+                                             StockTests.SellByInvoice("Kopi", nItem)
+                                             nSale = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0", nItem).Rows(0)(0))
                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload))
                                          End Sub)
         UseShop(HQDB, 9999)

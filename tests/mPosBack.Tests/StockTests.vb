@@ -193,17 +193,22 @@ Public Class StockTests
                                     End Sub, Sub() btAdd.PerformClick())
     End Sub
 
-    <Fact>
-    Public Sub SalesInvoiceIsPaidAndTakesTheStock()
-        Dim nId As Integer = NewStockItem("Roti Gardenia", 10D)
+    ''' <summary>Sales Invoice (customer): 2 of the item, paid 10 in cash.</summary>
+    Friend Shared Sub SellByInvoice(ByVal szSearch As String, ByVal nStoItmId As Integer)
         ShowAndAnswer(New dlgSalesInvoice With {._nViewType = dlgSalesInvoice.ViewType.Customer, ._trnhdrid = 0}, Sub(dlg)
-                                                                                                                      PickItem(dlg.btItmAdd, "Roti", nId)
+                                                                                                                      PickItem(dlg.btItmAdd, szSearch, nStoItmId)
                                                                                                                       EditCell(dlg.dgLV, 0, "trndtlQty", "2")
                                                                                                                       WhenShown(Of dlgOrder_CashRecv)(Sub(dlgPay)
                                                                                                                                                           dlgPay.txtPaymentAmt.Text = "10"
                                                                                                                                                           dlgPay.btOK.PerformClick()
                                                                                                                                                       End Sub, Sub() dlg.OK_Button.PerformClick())
                                                                                                                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SalesInvoiceIsPaidAndTakesTheStock()
+        Dim nId As Integer = NewStockItem("Roti Gardenia", 10D)
+        SellByInvoice("Roti", nId)
         Assert.Equal(8D, QtyInStore(nId))
         Dim dr As DataRow = Query("SELECT h.trnhdrTotalAmt, h.trnhdrPymChgAmt FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid WHERE d.stoitmid=@p0", nId).Rows(0)
         Assert.Equal(7D, CDec(dr(0)))
