@@ -524,7 +524,6 @@ Public Class dlgStoBchStockTrans
     End Sub
     Private Sub InitListItem()
         Dim lv As New DataView(_dtList)
-        dgLV.DataSource = lv 'Fix cellvalidate until hit OK button
         'Column name in _dtList
         _dtList.Columns.Add("stoissdtlid", Type.GetType("System.Int32"))
         _dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
@@ -540,6 +539,7 @@ Public Class dlgStoBchStockTrans
         _dtList.Columns.Add("ktnid", Type.GetType("System.Int32"))
 
         _dtList.Columns.Add("stoissdtlUomRate", Type.GetType("System.Decimal"))
+        dgLV.DataSource = lv 'Fix cellvalidate until hit OK button
 
         ' This is set only after the columns above exist. While it was still True, the grid
         ' generated one column per table column, and the lookups by name below depend on those

@@ -119,6 +119,64 @@ Public Class HqSyncTests
                                            End Sub)
     End Sub
 
+    ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
+    Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
+        Using frm As New frmSprList
+            frm.Show()
+            WhenShown(Of dlgSprInfo)(Sub(dlg)
+                                         dlg.txtName.Text = szName
+                                         dlg.btOK.PerformClick()
+                                     End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Return CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=@p0 AND bchid=9999", szName).Rows(0)(0))
+    End Function
+
+    <Fact>
+    Public Sub BranchTakesInWhatHQBoughtAndIssuedForIt()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim nItem As Integer = NewHQItem("Milo HQ")
+        Dim nSpr As Integer = NewHQSupplier("Nestle")
+        ' Stock Control > Branches Purchase In/Out: HQ receives 10 for the branch.
+        Using frm As New frmStoBranchesPurchaseInOut
+            frm.Show()
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluBch.EditValue = BranchId
+                                           dlg.sluSpr.EditValue = nSpr
+                                           dlg.txtInvNo.Text = "HQ-INV-1"
+                                           StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "4")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+        End Using
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))
+        ' Stock Control > Branches Stock Transaction: HQ issues 3 to the branch, a transfer order.
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = BranchId
+                                                  StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                                  EditCell(dlg.dgLV, 0, "stoissdtlQty", "3")
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        Dim szDO As String = CStr(Query("SELECT dotrnhdrRefDocNo FROM TDOTrnHdr WHERE bchid=@p0 AND dotrnhdrType=1", BranchId).Rows(0)(0))
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The purchase is the branch's goods received, in its stock.
+        Assert.Equal(10D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
+        ' Sync > DO Transfer Listing shows HQ's order, to be received.
+        Using frm As New frmDOTrnList
+            frm.Show()
+            Assert.Contains(szDO, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value)))
+        End Using
+        UseShop(HQDB, 9999)
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))
+    End Sub
+
     <Fact>
     Public Sub VersionCheckMatchesTheVersionHQHolds()
         UseShop(HQDB, 9999)

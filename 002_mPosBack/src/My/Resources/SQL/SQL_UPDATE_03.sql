@@ -5,3 +5,9 @@ IF OBJECT_ID('TLogDel_sync') IS NOT NULL AND NOT EXISTS(SELECT * FROM sys.column
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDpstHdr') AND name='cstid') ALTER TABLE TDpstHdr ADD cstid int
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatBackColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatBackColor
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatForeColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatForeColor
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffHdr') AND name='Sprid') ALTER TABLE TGRBuffHdr ADD Sprid int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffDtl') AND name='StoTransid') ALTER TABLE TGRBuffDtl ADD StoTransid int
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffHdr') AND name='grbuffhdrSendRefID') ALTER TABLE TGRBuffHdr ALTER COLUMN grbuffhdrSendRefID bigint
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGdRcvHdr') AND name='gdRcvhdrSendRefID') ALTER TABLE TGdRcvHdr ALTER COLUMN gdRcvhdrSendRefID bigint
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoIssDtl') AND name='StoTransid') ALTER TABLE TStoIssDtl ADD StoTransid int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDOTrnDtl') AND name='StoTransid') ALTER TABLE TDOTrnDtl ADD StoTransid int
