@@ -178,6 +178,67 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub SyncMemberOnlyMergesMembersOnlyForCentralCustomers()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ' Sync > Sync Member Only: only the download, through HQ.
+        ShowAndAnswer(New dlgDBDataSync With {._bIsSyncMemberOnly = True}, Sub(dlg)
+                                                                              Assert.False(dlg.btUpload.Visible)
+                                                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload))
+                                                                          End Sub)
+        ' Members come down only where the licence holds central customers (the start then makes TCst a
+        ' download table); this unregistered copy keeps its members its own.
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TSyncCtrl WHERE syncTblName='TCst' AND syncType=1").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>
+    ''' Starts the back office as a command line does (mPosBack ARGS), on the shop's database as the
+    ''' start reads it (the DBName setting), and waits for it to end.
+    ''' </summary>
+    Private Shared Sub RunBackOffice(ByVal szDBName As String, ByVal szArgs As String)
+        Dim szExe As String = GetType(frmMain).Assembly.Location
+        Dim szPrevDB As String = mdRegistry.mdRegGetLocalMachineString("DBName", "mPos")
+        mdRegistry.mdRegSetLocalMachineString("DBName", szDBName)
+        Try
+            Using p As Process = Process.Start(New ProcessStartInfo("mono", """" & szExe & """ " & szArgs) With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(szExe)})
+                If Not p.WaitForExit(300000) Then
+                    p.Kill()
+                    Assert.Fail("mPosBack " & szArgs & " did not end")
+                End If
+            End Using
+        Finally
+            mdRegistry.mdRegSetLocalMachineString("DBName", szPrevDB)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UploadDbToCloudRestoresTheDatabaseAtHQ()
+        UseShop(HQDB, 9999)
+        Dim szLog As String = clsCommon.GetTmpFolder() & "LogUploadCloud.txt"
+        For Each szArg As String In {"-uploaddbtocloud:", "-bguploaddbtocloud:"}
+            If IO.File.Exists(szLog) Then IO.File.Delete(szLog)
+            ' The backup goes up to the cloud server's upload page, through the web proxy, and HQ restores it.
+            RunBackOffice(HQDB, szArg & Company)
+            Assert.Contains("DoUploadDbToCloud.Completed", IO.File.ReadAllText(szLog))
+        Next
+        Assert.Equal(9999, CInt(Query("SELECT bchid FROM TCompany").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleBackupZipsTheBackupWithTheLogs()
+        UseShop(BranchDB, BranchId)
+        Dim szPattern As String = "mPos_*_" & Company & "_" & BranchId & ".zip"
+        For Each szOld As String In IO.Directory.GetFiles(clsCommon.GetTmpFolder(), szPattern)
+            IO.File.Delete(szOld)
+        Next
+        ' The zip is made; its FTP send goes to a fixed host no setting points here (README).
+        RunBackOffice(BranchDB, "-schedulebackup")
+        Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Assert.Single(IO.Directory.GetFiles(clsCommon.GetTmpFolder(), szPattern)))
+            Assert.Contains(zip.Entries, Function(en) en.Name.EndsWith(".rbak"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub VersionCheckMatchesTheVersionHQHolds()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)
