@@ -239,16 +239,23 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
-    Public Sub VersionCheckMatchesTheVersionHQHolds()
+    Public Sub StartChecksTheVersionHQHolds()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)
-        Assert.True(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
+        Dim fnStartCheck As Func(Of Boolean) = Function() CBool(GetType(frmMain).Assembly.GetType("mPosBack.mdMain").GetMethod("CheckVersion", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing))
+        ' The first start of a newer program on the branch's database (which an older one stamped) stamps
+        ' its version and asks HQ for the one it holds: the same, so the start goes on.
+        ExecSQL(" UPDATE TCommon SET comString=N'0.9.0.0' WHERE comid=10 ")
+        Assert.Equal(0, AnswerMessages(Sub() Assert.True(fnStartCheck()), DialogResult.OK))
+        Assert.Equal(mdTools.mdGetVersion(), CStr(ExecSQL(" SELECT comString FROM TCommon WHERE comid=10 ")))
         Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection("NOSUCH", True))
-        ' HQ holds a newer version: the branch's program is older, and the hidden check (the auto sync's) flags it.
+        ' HQ holds a newer version: the start stops with its message, and the hidden check (the auto sync's) flags it.
         UseShop(HQDB, 9999)
         ExecSQL(" UPDATE TCommon SET comString=N'9.9.9.9' WHERE comid=10 ")
         UseShop(BranchDB, BranchId)
         Try
+            ExecSQL(" UPDATE TCommon SET comString=N'0.9.0.0' WHERE comid=10 ")
+            Assert.Equal(1, AnswerMessages(Sub() Assert.False(fnStartCheck()), DialogResult.OK))
             Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
             Assert.Equal(1, CInt(ExecSQL(" SELECT comInt32 FROM TCommon WHERE comid=129 ")))
         Finally
