@@ -111,8 +111,13 @@ Public Class Service1
                 If szTables IsNot Nothing AndAlso Not szTables.Contains(szTable, StringComparer.OrdinalIgnoreCase) Then Continue For
                 If szTables Is Nothing AndAlso szTable = "TMnStoImg" Then Continue For
                 If Convert.ToString(drSync("syncHqRowVerCol")) = "" Then Continue For
-                Dim dt As DataTable = db.Fill(" SELECT * FROM " & szTable & " WHERE bchid=@p0 AND CAST(" & drSync("syncHqRowVerCol") & " as bigint)>@p1 ", nBranchID, nLastVer)
+                ' HQ's branch list (of HQ's own id) is every branch's, handed on under the branch's id.
+                Dim bBchList As Boolean = szTable.Equals("TBchInfo", StringComparison.OrdinalIgnoreCase)
+                Dim dt As DataTable = db.Fill(" SELECT * FROM " & szTable & " WHERE bchid=@p0 AND CAST(" & drSync("syncHqRowVerCol") & " as bigint)>@p1 ", If(bBchList, db.GetHQBchid(), nBranchID), nLastVer)
                 If dt.Rows.Count = 0 Then Continue For
+                For Each dr As DataRow In If(bBchList, dt.Select(), {})
+                    dr("bchid") = nBranchID
+                Next
                 dt.TableName = szTable
                 ds.Tables.Add(dt)
             Next

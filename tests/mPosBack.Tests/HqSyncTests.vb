@@ -12,6 +12,7 @@ Public Class HqSyncTests
     Private Const BranchDB As String = "mPosBackHqBranch"
     Private Const Company As String = "HQTEST"
     Private Const BranchId As Integer = 1
+    Private Const Branch2DB As String = "mPosBackHqBranch2"
 
     Public Sub New()
         ' The address start.sh writes where none is set.
@@ -132,9 +133,11 @@ Public Class HqSyncTests
     End Function
 
     <Fact>
-    Public Sub BranchTakesInWhatHQBoughtAndIssuedForIt()
+    Public Sub PurchasesAndTransferOrdersGoToTheBranchesThroughHQ()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(Branch2DB, 2)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
         UseShop(HQDB, 9999)
         Dim nItem As Integer = NewHQItem("Milo HQ")
@@ -172,6 +175,25 @@ Public Class HqSyncTests
         Using frm As New frmDOTrnList
             frm.Show()
             Assert.Contains(szDO, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value)))
+        End Using
+        ' The branch passes 4 on to branch 2 (its branch list came down from HQ); Upload sends the order.
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = 2
+                                                  StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                                  EditCell(dlg.dgLV, 0, "stoissdtlQty", "4")
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        Dim szBchDO As String = CStr(Query("SELECT dotrnhdrRefDocNo FROM TDOTrnHdr WHERE bchid=2 AND dotrnhdrType=5").Rows(0)(0))
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        Using frm As New frmDOTrnList
+            frm.Show()
+            Dim row As DataGridViewRow = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value) = szBchDO)
+            Assert.Equal(BranchId, CInt(row.Cells("dotrnhdrBchid").Value))
         End Using
         UseShop(HQDB, 9999)
         Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))

@@ -11,3 +11,4 @@ IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffHdr') AND 
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGdRcvHdr') AND name='gdRcvhdrSendRefID') ALTER TABLE TGdRcvHdr ALTER COLUMN gdRcvhdrSendRefID bigint
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoIssDtl') AND name='StoTransid') ALTER TABLE TStoIssDtl ADD StoTransid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDOTrnDtl') AND name='StoTransid') ALTER TABLE TDOTrnDtl ADD StoTransid int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TBchInfo') AND name='bchinfoRowVer') ALTER TABLE TBchInfo ADD bchinfoRowVer timestamp
