@@ -190,11 +190,13 @@ Public Class HqSyncTests
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
         UseShop(Branch2DB, 2)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
-        Using frm As New frmDOTrnList
-            frm.Show()
-            Dim row As DataGridViewRow = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value) = szBchDO)
-            Assert.Equal(BranchId, CInt(row.Cells("dotrnhdrBchid").Value))
-        End Using
+        ' Branch 2's main window, with HQ's branch list, opens (no message but the closing question) its
+        ' Sync > DO Transfer Listing: branch 1's order.
+        Assert.Equal("Are you sure to close?", String.Join("|", MessagesOf(Sub() MenuJobTests.OnMain(Sub(main)
+                                                                     Dim frm As frmDOTrnList = MenuJobTests.Opened(Of frmDOTrnList)(main, main.DOTransferListingToolStripMenuItem)
+                                                                     Dim row As DataGridViewRow = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value) = szBchDO)
+                                                                     Assert.Equal(BranchId, CInt(row.Cells("dotrnhdrBchid").Value))
+                                                                 End Sub))))
         UseShop(HQDB, 9999)
         Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))
     End Sub
