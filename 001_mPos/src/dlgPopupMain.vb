@@ -203,6 +203,12 @@ Partial Public Class dlgPopupMain
                     lstbt.Add(btEOderList)
                 End If
 
+                ' The member (loyalty) redemption at the F&B screen, whose handlers call it, for a
+                ' shop with a loyalty merchant code (Advance Setting, Loyalty tab).
+                If _fFnbParent IsNot Nothing AndAlso clsCommon.GetMchtCode() <> "" Then
+                    lstbt.AddRange(New CButton() {btRdmPsv, btLastTnsRdmPsv})
+                End If
+
                 If gStartUpType = enumStartUpType.POS_Retail OrElse gStartUpType = enumStartUpType.POS_WithProp Then
                     lstbt.Add(btTblRefNo)
 

@@ -2,9 +2,10 @@ Imports System.IO
 Imports Xunit
 
 ' J8 mPoint at the F&B screen, on the member web service stand-in (stubs/MemberWebSvc): a member's
-' reserved points item redeemed into the order (DoRdmPsv, dlgMbRdmPsvSel), the last redemptions and
-' their reset (frmMbRdmPsvLastTns), and the receipt upload queue (clsMbUploadRcpTrn). The item is put
-' up on the service as the back office's Upload Redeem Item sends it, for the menu item Teh O Ais.
+' reserved points item redeemed into the order (More..., Redeem: dlgMbRdmPsvSel), the last redemptions
+' and their reset (More..., Last Redeem: frmMbRdmPsvLastTns), and the receipt upload queue
+' (clsMbUploadRcpTrn). The item is put up on the service as the back office's Upload Redeem Item sends
+' it, for the menu item Teh O Ais. The pop-up lists the two buttons for a shop with a loyalty merchant code.
 Public Class PointRedeemTests
 
     Private Shared _bStarted As Boolean = False
@@ -59,8 +60,16 @@ Public Class PointRedeemTests
         Return aRes(2).Substring(5)
     End Function
 
+    ' The button of the F&B screen's More... pop-up, opened as the cashier opens it, once it is listed.
+    Private Shared Function MoreButton(ByVal f As frmOrder_Main_1, ByVal fnButton As Func(Of dlgPopupMain, CButtonLib.CButton)) As CButtonLib.CButton
+        f.btMore.PerformClick()
+        Dim bt As CButtonLib.CButton = fnButton(f.OwnedForms.OfType(Of dlgPopupMain)().Single())
+        Assert.True(bt.Visible)
+        Return bt
+    End Function
+
     Private Shared Function RedeemByCode(ByVal f As frmOrder_Main_1, ByVal szCode As String) As List(Of String)
-        Return RunJob(Sub() f.DoRdmPsv(), Answer(Sub(d As dlgMbRdmPsvSel)
+        Return RunJob(Sub() MoreButton(f, Function(p) p.btRdmPsv).PerformClick(), Answer(Sub(d As dlgMbRdmPsvSel)
                                                      d.txtRdmCode.Text = szCode
                                                      d.btOK.PerformClick() ' looks the code up
                                                      d.btOK.PerformClick() ' takes it
@@ -88,7 +97,7 @@ Public Class PointRedeemTests
 
         ' The same code again: the service says it is used, and nothing is added.
         Dim lstText As New List(Of String)
-        RunJob(Sub() f.DoRdmPsv(), Answer(Sub(d As dlgMbRdmPsvSel)
+        RunJob(Sub() MoreButton(f, Function(p) p.btRdmPsv).PerformClick(), Answer(Sub(d As dlgMbRdmPsvSel)
                                               d.txtRdmCode.Text = szCode
                                               d.btOK.PerformClick()
                                               lstText.Add(d.txtItem.Text)
@@ -104,7 +113,7 @@ Public Class PointRedeemTests
         Dim szPhone As String = NewNumber("606")
         Assert.Empty(RedeemByCode(f, Reserve(szPhone)))
         Dim nRows As Integer = -1
-        Dim lstMsg = RunJob(Sub() f.DoLastTnsRdmPsv(), Answer(Sub(d As frmMbRdmPsvLastTns)
+        Dim lstMsg = RunJob(Sub() MoreButton(f, Function(p) p.btLastTnsRdmPsv).PerformClick(), Answer(Sub(d As frmMbRdmPsvLastTns)
                                                                   Dim row As DataGridViewRow = d.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("mbinfPhoneNumber").Value) = szPhone)
                                                                   Assert.Equal(ItemName, row.Cells("mchtrdmpsvItemName").Value)
                                                                   Assert.Equal("admin", row.Cells("mchtrdmpsvTrnUserName").Value)
