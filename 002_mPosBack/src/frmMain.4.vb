@@ -1231,6 +1231,11 @@ Partial Public Class frmMain
     Private Sub cmsUploadRedeemItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsUploadRedeemItem.Click
         Dim dlg As New dlgMbPutRdmItem
         dlg.Text = "Upload Redeem Item"
+        ' The item put up is the one selected in the open Menu Items list: the POS adds its menu item.
+        Dim frmList As frmMnItmComList = TryCast(Me.ActiveMdiChild, frmMnItmComList)
+        If frmList IsNot Nothing AndAlso frmList._FormType = frmMnItmComList.enumFormType.TypeMnItem AndAlso frmList.dgLV.CurrentRow IsNot Nothing Then
+            dlg._mnitmid = frmList.dgLV.CurrentRow.Cells("mnitmid").Value
+        End If
         dlg.ShowDialog(Me)
     End Sub
 

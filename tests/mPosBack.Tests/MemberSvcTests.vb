@@ -75,14 +75,30 @@ Public Class MemberSvcTests
     <Fact>
     Public Sub UploadedRedeemItemIsOfferedToTheMembers()
         Dim szPhone As String = NewNumber("603"), szItem As String = NewNumber("Free coffee ")
-        MenuJobTests.OnMain(Sub(main) WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
-                                                            dlg.txtItemName.Text = szItem
-                                                            dlg.txtPoint.Text = "0"
-                                                            dlg.OK_Button.PerformClick()
-                                                        End Sub, Sub() main.cmsUploadRedeemItem.PerformClick()))
-        ' A member of the shop reserves it in the app and gets the code the cashier keys in.
+        MenuJobTests.OnMain(Sub(main)
+                   ' The item put up is the menu item selected in Catering > Menu Items.
+                   main.MnMainMenuItems.PerformClick()
+                   Dim frm As frmMnItmComList = Assert.IsType(Of frmMnItmComList)(Assert.Single(main.MdiChildren))
+                   WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                                  dlg.txtName.Text = szItem
+                                                  dlg.cbPriceType.SelectedIndex = 2 ' custom price, asked at the POS
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btAdd.PerformClick())
+                   frm.dgLV.CurrentCell = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("mnitmName").Value) = szItem).Cells("mnitmName")
+                   WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
+                                                     Assert.Equal(szItem, dlg.txtItemName.Text)
+                                                     dlg.txtPoint.Text = "0"
+                                                     dlg.OK_Button.PerformClick()
+                                                 End Sub, Sub() main.cmsUploadRedeemItem.PerformClick())
+               End Sub)
+        ' A member of the shop reserves it in the app and gets the code the cashier keys in, which
+        ' brings the POS the menu item to add to the order.
         Dim aRes() As String = MemberApp("join," & _szMcht & "," & szPhone & ",Carol", "reserve," & _szMcht & "," & szPhone & "," & szItem & ",1,no sugar")
         Assert.StartsWith("code ", aRes(1))
+        Dim ws As New MemberWebSvc.Service1
+        ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
+        Dim dr As DataRow = ws.MMMchtGetRdmPsvListByCode("0.0.0.0", _szMcht, aRes(1).Substring(5)).Tables(0).Rows(0)
+        Assert.Equal(Query("SELECT mnitmid FROM TMnItem WHERE mnitmName=@p0", szItem).Rows(0)(0), dr("mnitmid"))
     End Sub
 
     <Fact>
