@@ -133,7 +133,7 @@ Public Class dlgSendLogFile
 
             startInfo.UseShellExecute = False
             startInfo.WorkingDirectory = szFilePath
-            startInfo.FileName = IO.Path.GetDirectoryName(Process.GetCurrentProcess.MainModule.FileName) & "\PKZIPC.exe"
+            startInfo.FileName = Application.StartupPath & "\PKZIPC.exe"
             startInfo.Arguments = " -add """ & szFileZip & """ """ & szFilePath & "\*.*"""
             startInfo.WindowStyle = ProcessWindowStyle.Hidden
             startInfo.CreateNoWindow = True
@@ -241,7 +241,7 @@ Public Class dlgSendLogFile
 
             startInfo.UseShellExecute = False
             startInfo.WorkingDirectory = szFilePath
-            startInfo.FileName = IO.Path.GetDirectoryName(Process.GetCurrentProcess.MainModule.FileName) & "\PKZIPC.exe"
+            startInfo.FileName = Application.StartupPath & "\PKZIPC.exe"
             startInfo.Arguments = " -add """ & szFileZip & """ """ & szFilePath & "\*.*"""
             startInfo.WindowStyle = ProcessWindowStyle.Hidden
             startInfo.CreateNoWindow = True
