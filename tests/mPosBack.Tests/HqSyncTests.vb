@@ -12,6 +12,7 @@ Public Class HqSyncTests
     Private Const BranchDB As String = "mPosBackHqBranch"
     Private Const Company As String = "HQTEST"
     Private Const BranchId As Integer = 1
+    Private Const Branch2DB As String = "mPosBackHqBranch2"
 
     Public Sub New()
         ' The address start.sh writes where none is set.
@@ -26,8 +27,9 @@ Public Class HqSyncTests
 
     ''' <summary>
     ''' Uses the shop's database, made once per run: a new database whose program start has stamped its
-    ''' version, made part of the company with its branch id in Company Info; then the start's own steps
-    ''' (the settings read, TSyncCtrl moved to the branch id).
+    ''' version, made part of the company with its branch id in Company Info. Then the start's own steps:
+    ''' the settings read, TSyncCtrl moved to the branch id, and the log-in screen, where the shop's
+    ''' user (admin, 1234) logs in, at a head office too.
     ''' </summary>
     Private Shared Sub UseShop(ByVal szDBName As String, ByVal nBchid As Integer)
         Static made As New HashSet(Of String)
@@ -48,14 +50,17 @@ Public Class HqSyncTests
                                                                                       End Sub)
             Assert.Empty(lstMsg)
         Else
-            ' Logged on as the seed user, of branch 0: no screen makes the head office's own users (of 9999).
             mdConst.gszDBName = szDBName
-            gnBchid = 0
-            Assert.True(mdLogon.DoLogon("1234"))
         End If
         clsPkgCtrl.SetModuleStartupType()
         tpMain.GetMethod("CheckSyncCtrl", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         Assert.Equal(nBchid, gnBchid)
+        glUsrName = ""
+        ShowAndAnswer(New dlgLogin, Sub(dlg)
+                                        dlg.txtPassword.Text = "1234"
+                                        dlg.OK_Button.PerformClick()
+                                    End Sub)
+        Assert.Equal("admin", glUsrName)
     End Sub
 
     ''' <summary>Presses the sync dialog's button and waits for its work to end; returns the status shown.</summary>
@@ -69,20 +74,10 @@ Public Class HqSyncTests
     End Function
 
     ''' <summary>
-    ''' A stock item HQ keeps for its branches, with unit Pack, in department Bar and category Drinks
-    ''' (added first as Unit Setup, Department Setup and Stock Category add them), as Stock Items saves one.
+    ''' A stock item HQ keeps for its branches, in category Drinks (added first as Stock Category adds it),
+    ''' as Stock Items saves one.
     ''' </summary>
     Private Shared Function NewHQItem(ByVal szName As String) As Integer
-        If Query("SELECT * FROM TKitchen WHERE ktnName=N'Bar'").Rows.Count = 0 Then
-            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
-                                                                                                         AddGridRow(dlg.dgLV, Nothing, Nothing, "Pack")
-                                                                                                         dlg.OK_Button.PerformClick()
-                                                                                                     End Sub)
-            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
-                                                                                                            AddGridRow(dlg.dgLV, Nothing, Nothing, "Bar", "")
-                                                                                                            dlg.OK_Button.PerformClick()
-                                                                                                        End Sub)
-        End If
         If Query("SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks'").Rows.Count = 0 Then
             ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
                                                                                                               dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
@@ -110,10 +105,9 @@ Public Class HqSyncTests
                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload))
                                              ' The item is the branch's now, and sold there.
                                              Assert.Equal("Kopi HQ", CStr(Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
-                                             ' A sale of the branch, as the POS saves one (SalesData), under its branch id.
-                                             AddSale(7001, 1, Now, 0, nItem, 2D, 3.5D, 2D, "SR", 0D, 0D, 1)
-                                             ExecSQL(" UPDATE TTrnHdr SET bchid=@p0 WHERE trnhdrid=7001 UPDATE TTrnDtl SET bchid=@p0 WHERE trnhdrid=7001 ", BranchId)
-                                             nSale = 7001
+                                             ' Sold at the branch from the Sales Invoice screen, paid in cash.
+                                             StockTests.SellByInvoice("Kopi", nItem)
+                                             nSale = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0", nItem).Rows(0)(0))
                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload))
                                          End Sub)
         UseShop(HQDB, 9999)
@@ -126,17 +120,166 @@ Public Class HqSyncTests
                                            End Sub)
     End Sub
 
+    ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
+    Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
+        Using frm As New frmSprList
+            frm.Show()
+            WhenShown(Of dlgSprInfo)(Sub(dlg)
+                                         dlg.txtName.Text = szName
+                                         dlg.btOK.PerformClick()
+                                     End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Return CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=@p0 AND bchid=9999", szName).Rows(0)(0))
+    End Function
+
     <Fact>
-    Public Sub VersionCheckMatchesTheVersionHQHolds()
+    Public Sub PurchasesAndTransferOrdersGoToTheBranchesThroughHQ()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)
-        Assert.True(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim nItem As Integer = NewHQItem("Milo HQ")
+        Dim nSpr As Integer = NewHQSupplier("Nestle")
+        ' Stock Control > Branches Purchase In/Out: HQ receives 10 for the branch.
+        Using frm As New frmStoBranchesPurchaseInOut
+            frm.Show()
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluBch.EditValue = BranchId
+                                           dlg.sluSpr.EditValue = nSpr
+                                           dlg.txtInvNo.Text = "HQ-INV-1"
+                                           StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "4")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+        End Using
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))
+        ' Stock Control > Branches Stock Transaction: HQ issues 3 to the branch, a transfer order.
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = BranchId
+                                                  StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                                  EditCell(dlg.dgLV, 0, "stoissdtlQty", "3")
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        Dim szDO As String = CStr(Query("SELECT dotrnhdrRefDocNo FROM TDOTrnHdr WHERE bchid=@p0 AND dotrnhdrType=1", BranchId).Rows(0)(0))
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The purchase is the branch's goods received, in its stock.
+        Assert.Equal(10D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
+        ' Sync > DO Transfer Listing shows HQ's order, to be received.
+        Using frm As New frmDOTrnList
+            frm.Show()
+            Assert.Contains(szDO, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value)))
+        End Using
+        ' The branch passes 4 on to branch 2 (its branch list came down from HQ); Upload sends the order.
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = 2
+                                                  StockTests.PickItem(dlg.btItmAdd, "Milo", nItem)
+                                                  EditCell(dlg.dgLV, 0, "stoissdtlQty", "4")
+                                                  dlg.OK_Button.PerformClick()
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        Dim szBchDO As String = CStr(Query("SELECT dotrnhdrRefDocNo FROM TDOTrnHdr WHERE bchid=2 AND dotrnhdrType=5").Rows(0)(0))
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' Branch 2's main window, with HQ's branch list, opens (no message but the closing question) its
+        ' Sync > DO Transfer Listing: branch 1's order.
+        Assert.Equal("Are you sure to close?", String.Join("|", MessagesOf(Sub() MenuJobTests.OnMain(Sub(main)
+                                                                     Dim frm As frmDOTrnList = MenuJobTests.Opened(Of frmDOTrnList)(main, main.DOTransferListingToolStripMenuItem)
+                                                                     Dim row As DataGridViewRow = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value) = szBchDO)
+                                                                     Assert.Equal(BranchId, CInt(row.Cells("dotrnhdrBchid").Value))
+                                                                 End Sub))))
+        UseShop(HQDB, 9999)
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TGRBuffHdr WHERE bchid=@p0", BranchId).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub SyncMemberOnlyMergesMembersOnlyForCentralCustomers()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ' Sync > Sync Member Only: only the download, through HQ.
+        ShowAndAnswer(New dlgDBDataSync With {._bIsSyncMemberOnly = True}, Sub(dlg)
+                                                                              Assert.False(dlg.btUpload.Visible)
+                                                                              Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload))
+                                                                          End Sub)
+        ' Members come down only where the licence holds central customers (the start then makes TCst a
+        ' download table); this unregistered copy keeps its members its own.
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TSyncCtrl WHERE syncTblName='TCst' AND syncType=1").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>
+    ''' Starts the back office as a command line does (mPosBack ARGS), on the shop's database as the
+    ''' start reads it (the DBName setting), and waits for it to end.
+    ''' </summary>
+    Private Shared Sub RunBackOffice(ByVal szDBName As String, ByVal szArgs As String)
+        Dim szExe As String = GetType(frmMain).Assembly.Location
+        Dim szPrevDB As String = mdRegistry.mdRegGetLocalMachineString("DBName", "mPos")
+        mdRegistry.mdRegSetLocalMachineString("DBName", szDBName)
+        Try
+            Using p As Process = Process.Start(New ProcessStartInfo("mono", """" & szExe & """ " & szArgs) With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(szExe)})
+                If Not p.WaitForExit(300000) Then
+                    p.Kill()
+                    Assert.Fail("mPosBack " & szArgs & " did not end")
+                End If
+            End Using
+        Finally
+            mdRegistry.mdRegSetLocalMachineString("DBName", szPrevDB)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UploadDbToCloudRestoresTheDatabaseAtHQ()
+        UseShop(HQDB, 9999)
+        Dim szLog As String = clsCommon.GetTmpFolder() & "LogUploadCloud.txt"
+        For Each szArg As String In {"-uploaddbtocloud:", "-bguploaddbtocloud:"}
+            If IO.File.Exists(szLog) Then IO.File.Delete(szLog)
+            ' The backup goes up to the cloud server's upload page, through the web proxy, and HQ restores it.
+            RunBackOffice(HQDB, szArg & Company)
+            Assert.Contains("DoUploadDbToCloud.Completed", IO.File.ReadAllText(szLog))
+        Next
+        Assert.Equal(9999, CInt(Query("SELECT bchid FROM TCompany").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleBackupZipsTheBackupWithTheLogs()
+        UseShop(BranchDB, BranchId)
+        Dim szPattern As String = "mPos_*_" & Company & "_" & BranchId & ".zip"
+        For Each szOld As String In IO.Directory.GetFiles(clsCommon.GetTmpFolder(), szPattern)
+            IO.File.Delete(szOld)
+        Next
+        ' The zip is made; its FTP send goes to a fixed host no setting points here (README).
+        RunBackOffice(BranchDB, "-schedulebackup")
+        Using zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.OpenRead(Assert.Single(IO.Directory.GetFiles(clsCommon.GetTmpFolder(), szPattern)))
+            Assert.Contains(zip.Entries, Function(en) en.Name.EndsWith(".rbak"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartChecksTheVersionHQHolds()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        Dim fnStartCheck As Func(Of Boolean) = Function() CBool(GetType(frmMain).Assembly.GetType("mPosBack.mdMain").GetMethod("CheckVersion", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing))
+        ' The first start of a newer program on the branch's database (which an older one stamped) stamps
+        ' its version and asks HQ for the one it holds: the same, so the start goes on.
+        ExecSQL(" UPDATE TCommon SET comString=N'0.9.0.0' WHERE comid=10 ")
+        Assert.Equal(0, AnswerMessages(Sub() Assert.True(fnStartCheck()), DialogResult.OK))
+        Assert.Equal(mdTools.mdGetVersion(), CStr(ExecSQL(" SELECT comString FROM TCommon WHERE comid=10 ")))
         Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection("NOSUCH", True))
-        ' HQ holds a newer version: the branch's program is older, and the hidden check (the auto sync's) flags it.
+        ' HQ holds a newer version: the start stops with its message, and the hidden check (the auto sync's) flags it.
         UseShop(HQDB, 9999)
         ExecSQL(" UPDATE TCommon SET comString=N'9.9.9.9' WHERE comid=10 ")
         UseShop(BranchDB, BranchId)
         Try
+            ExecSQL(" UPDATE TCommon SET comString=N'0.9.0.0' WHERE comid=10 ")
+            Assert.Equal(1, AnswerMessages(Sub() Assert.False(fnStartCheck()), DialogResult.OK))
             Assert.False(dlgDBDataSync.CheckUpdateAndInternetConnection(Company, True))
             Assert.Equal(1, CInt(ExecSQL(" SELECT comInt32 FROM TCommon WHERE comid=129 ")))
         Finally
