@@ -34,7 +34,8 @@ if [ ! -f "$DLL" ] || [ -n "$(find "$HERE" -maxdepth 1 -newer "$DLL" \( -name '*
     REBUILT=1
 fi
 if [ -f "$BASE/server.pid" ] && kill -0 "$(cat "$BASE/server.pid")" 2>/dev/null; then
-    [ -z "$REBUILT" ] && { echo "SQL Server stand-in already running on 127.0.0.1:$PORT"; exit 0; }
+    # a server older than its build (the solution's build makes one too) would run the old T-SQL built-ins
+    [ -z "$REBUILT" ] && [ ! "$DLL" -nt "$BASE/server.pid" ] && { echo "SQL Server stand-in already running on 127.0.0.1:$PORT"; exit 0; }
     kill "$(cat "$BASE/server.pid")"; sleep 0.5
 fi
 nohup dotnet "$DLL" --port "$PORT" --pg "Host=$SOCK;Username=postgres;Database=postgres" --pgbin "$PGBIN" >"$LOG" 2>&1 &
