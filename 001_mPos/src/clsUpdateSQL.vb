@@ -224,7 +224,9 @@ Public Class clsUpdateSQL
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 ' On a failed script the rest of the scripts and the version stamp are skipped.
                 ' The next start therefore still finds the schema needing an update.
-                Application.Exit()
+                ' The application ends on the dialog's thread: Mono's Application.Exit disposes the open
+                ' forms on the calling thread, and a dialog disposed from this worker never finishes closing.
+                dWaitDlgBox.Invoke(New MethodInvoker(AddressOf Application.Exit))
                 Exit Sub
             End Try
             sqlcomm.Dispose()
