@@ -8,6 +8,11 @@ Public Module TestDatabase
 
     Public Sub UseNewDatabase(ByVal szDBName As String)
 #If MPOS Then
+        ' An earlier test's screens would go on with the new database (its timers save and start
+        ' lanlaTor): they end first. A screen may refuse to close (an order it can't save); the next
+        ' start is a new run all the same.
+        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then RunJob(Sub() fMain.Close())
+        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then fMain.Dispose()
         ' The printer monitor of an earlier test's log-in form queries on the program's shared
         ' connection, which the update pass below uses from its worker thread.
         If _gcPntMon IsNot Nothing Then _gcPntMon.EndRun()

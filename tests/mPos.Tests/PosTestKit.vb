@@ -13,9 +13,6 @@ Public Module PosTestKit
     ''' frmOrder_Login: the update pass, SetModuleStartupType and the tax settings.
     ''' </summary>
     Public Sub StartPos(ByVal szDBName As String, ByVal nStartUpType As enumStartUpType)
-        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then RunJob(Sub() fMain.Close())
-        ' A screen may refuse to close (an order it can't save); the next start is a new run all the same.
-        If fMain IsNot Nothing AndAlso Not fMain.IsDisposed Then fMain.Dispose()
         UseNewDatabase(szDBName)
         mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
         clsPkgCtrl.SetModuleStartupType()
