@@ -30,7 +30,8 @@ fi
 
 DLL="$HERE/bin/SqlServer.dll"
 if [ ! -f "$DLL" ] || [ -n "$(find "$HERE" -maxdepth 1 -newer "$DLL" \( -name '*.vb' -o -name '*.sql' -o -name '*.vbproj' \))" ]; then
-    dotnet build "$HERE/SqlServer.vbproj" -c Release -o "$HERE/bin" -v q -nologo >/dev/null
+    # Debug, as the solution builds it: a build of the other configuration would copy over the DLL each time
+    dotnet build "$HERE/SqlServer.vbproj" -o "$HERE/bin" -v q -nologo >/dev/null
     REBUILT=1
 fi
 if [ -f "$BASE/server.pid" ] && kill -0 "$(cat "$BASE/server.pid")" 2>/dev/null; then
