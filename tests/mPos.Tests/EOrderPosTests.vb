@@ -99,16 +99,7 @@ Public Class EOrderPosTests
         Assert.True(CBool(ServerOrder(lOrder).Tables("ListOfTrnDtl").Rows(0)("ib")))
 
         ' Paid in cash: the order is finished at the POS and ended on the server.
-        lstMsg = RunJob(Sub()
-                            f.btBill.PerformClick()
-                            f.btCash.PerformClick()
-                        End Sub,
-                        Answer(Sub(d As dlgOrder_CashRecv)
-                                   d.txtPaymentAmt.Text = "50"
-                                   d.btOK.PerformClick()
-                               End Sub),
-                        Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()),
-                        Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d)))
+        lstMsg = BillAndPayCash(f, "50")
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.NotEqual(0L, CLng(ServerOrder(lOrder).Tables("ListOfTrnHdr").Rows(0)("lx")))
     End Sub

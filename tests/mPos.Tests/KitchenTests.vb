@@ -11,13 +11,9 @@ Public Class KitchenTests
         If Not _bStarted Then
             StartPos("mPosKitchenTest", enumStartUpType.POS_Barcode)
             AddStockItem("9555004", "Nasi Lemak", 6.5D)
-            Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-            _bStarted = True
         End If
-        Dim f As frmOrder_Main_1 = _fOrder_Main
-        If f._dtOdrDtl.Rows.Count > 0 Then
-            Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-        End If
+        Dim f As frmOrder_Main_1 = TakeAwayScreen(Not _bStarted)
+        _bStarted = True
         Assert.StartsWith("TA", f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString)
         f.txtBarcode.Text = "9555004+2"
         f.btFormReturn.PerformClick()
@@ -59,16 +55,7 @@ Public Class KitchenTests
     Public Sub PaidOrderIsFinishedWithItsReceipt()
         Dim f As frmOrder_Main_1 = OrderScreen()
         Dim szOrderNo As String = f._dtOdrHdr.Rows(0)("odrhdrOrderNo").ToString
-        Dim lstMsg = RunJob(Sub()
-                                f.btBill.PerformClick()
-                                f.btCash.PerformClick()
-                            End Sub,
-                            Answer(Sub(d As dlgOrder_CashRecv)
-                                       d.txtPaymentAmt.Text = "20"
-                                       d.btOK.PerformClick()
-                                   End Sub),
-                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()),
-                            Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d)))
+        Dim lstMsg = BillAndPayCash(f, "20")
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim dt As DataTable = mdSqlComm.mdSQLFillParam( _
             " SELECT h.odrhdrFinish, t.trnhdrRoundAmt, t.trnhdrPymRecvAmt FROM TOdrHdr h JOIN TTrnDtl d ON d.odrhdrid=h.odrhdrid JOIN TTrnHdr t ON t.trnhdrid=d.trnhdrid " & _

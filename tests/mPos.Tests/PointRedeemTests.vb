@@ -38,13 +38,9 @@ Public Class PointRedeemTests
             Dim ws As New MemberWebSvc.Service1
             ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
             Assert.DoesNotContain("Error", ws.MMMchtRdmInfoSet("0.0.0.0", clsCommon.GetMchtCode(), sw.ToString()))
-            Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-            _bStarted = True
         End If
-        Dim f As frmOrder_Main_1 = _fOrder_Main
-        If f._dtOdrDtl.Rows.Count > 0 Then
-            Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-        End If
+        Dim f As frmOrder_Main_1 = TakeAwayScreen(Not _bStarted)
+        _bStarted = True
         Return f
     End Function
 

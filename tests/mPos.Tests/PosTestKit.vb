@@ -113,6 +113,32 @@ Public Module PosTestKit
         d.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
     End Sub
 
+    ' The F&B screen on a take-away order without lines: the log-in (bLogIn) picks Take Away on the
+    ' table plan, and a screen holding lines takes a new take-away order from the plan.
+    Public Function TakeAwayScreen(ByVal bLogIn As Boolean) As frmOrder_Main_1
+        If bLogIn Then Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        If f._dtOdrDtl.Rows.Count > 0 Then
+            Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+        End If
+        Return f
+    End Function
+
+    ' Bills the F&B order and pays it in cash with the amount tendered; the table plan that follows
+    ' takes a new take-away order. Returns the messages shown.
+    Public Function BillAndPayCash(ByVal f As frmOrder_Main_1, ByVal szTender As String) As List(Of String)
+        Return RunJob(Sub()
+                          f.btBill.PerformClick()
+                          f.btCash.PerformClick()
+                      End Sub,
+                      Answer(Sub(d As dlgOrder_CashRecv)
+                                 d.txtPaymentAmt.Text = szTender
+                                 d.btOK.PerformClick()
+                             End Sub),
+                      Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()),
+                      Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d)))
+    End Function
+
     ' Scans the barcode on the retail screen and pays the sale in cash with the amount tendered;
     ' returns the messages shown.
     Public Function SellForCash(ByVal f As frmMainRetail, ByVal szBarcode As String, ByVal szTender As String) As List(Of String)

@@ -99,13 +99,9 @@ Public Class FnbSaleTests
                 " INSERT INTO TMnPrice(mnPriceid,mnPriceName,mnPriceIndex,ktnid,bchid) VALUES(1,N'Normal',1,1,0); " & _
                 " INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceType,mapItmPriceIndex,ktnid,bchid) VALUES(1,1,2.5,1,0,1,1,0); ", _
                 nid, Today.AddDays(-1), Today.AddYears(1), New Date(1900, 1, 1), CInt(enumPmtPricingType.SinglePrice))
-            Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-            _bStarted = True
         End If
-        Dim f As frmOrder_Main_1 = _fOrder_Main
-        If f._dtOdrDtl.Rows.Count > 0 Then
-            Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-        End If
+        Dim f As frmOrder_Main_1 = TakeAwayScreen(Not _bStarted)
+        _bStarted = True
         Return f
     End Function
 

@@ -11,15 +11,7 @@ Public Class StockCardTests
     <Fact>
     Public Sub NewItemsOpeningStockIsInStockNotAVoid()
         Dim nId As Integer = StockTests.NewStockItem("Kopi Tin", 12D)
-        Dim frm As New frmStockTransList
-        Dim dt As DataTable = Nothing
-        Assert.Empty(MessagesOf(Sub()
-                                    frm.Show()
-                                    frm.btSch.PerformClick()
-                                    dt = CType(frm.dgLV.DataSource, DataView).ToTable()
-                                    frm.Close()
-                                End Sub))
-        Dim r As DataRow = dt.Select("stoitmid=" & nId)(0)
+        Dim r As DataRow = StockReportTests.StockCards().Select("stoitmid=" & nId)(0)
         Assert.Equal(12D, CDec(r("BL")))
         ' Counted as a received void (type 16 as StoPosRecvVoidOnVSeller), it showed -12 received.
         Assert.InRange(CDec(r("TransRecvQty")), 0D, 12D)

@@ -81,8 +81,8 @@ Public Class StockReportTests
         Assert.Equal(-4D, CDec(r("QtyStock")))
     End Sub
 
-    <Fact>
-    Public Sub StockCardsTotalTheMovesOfEachItem()
+    ''' <summary>Stock Control > Stock Cards Transaction searched: the rows its list shows.</summary>
+    Friend Shared Function StockCards() As DataTable
         Dim frm As New frmStockTransList
         Dim dt As DataTable = Nothing
         Assert.Empty(MessagesOf(Sub()
@@ -91,7 +91,12 @@ Public Class StockReportTests
                                     dt = CType(frm.dgLV.DataSource, DataView).ToTable()
                                     frm.Close()
                                 End Sub))
-        Dim r As DataRow = dt.Select("stoitmid=1")(0)
+        Return dt
+    End Function
+
+    <Fact>
+    Public Sub StockCardsTotalTheMovesOfEachItem()
+        Dim r As DataRow = StockCards().Select("stoitmid=1")(0)
         Assert.Equal(10D, CDec(r("TransRecvQty")))
         Assert.Equal(8D, CDec(r("BL")))
     End Sub

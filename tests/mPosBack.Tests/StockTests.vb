@@ -111,13 +111,7 @@ Public Class StockTests
             frm.Show()
             WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
                                             For Each nAdd As Integer In {nDropped, nId}
-                                                WhenShown(Of dlgItmListSel)(Sub(dlgSel)
-                                                                                dlgSel.txtSearch.Text = "Sardin"
-                                                                                dlgSel.btSch.PerformClick()
-                                                                                dlgSel.dgLV.ClearSelection()
-                                                                                dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nAdd).Selected = True
-                                                                                dlgSel.OK_Button.PerformClick()
-                                                                            End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                                PickItem(dlg.btItmAdd, "Sardin", nAdd)
                                             Next
                                             ' The first line is deleted again before the document is saved.
                                             dlg.dgLV.CurrentCell = dlg.dgLV.Rows(0).Cells("stoitmCode")
@@ -164,13 +158,7 @@ Public Class StockTests
             WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
                                            dlg.sluSpr.EditValue = nSprId
                                            dlg.txtInvNo.Text = "INV-1"
-                                           WhenShown(Of dlgItmListSel)(Sub(dlgSel)
-                                                                           dlgSel.txtSearch.Text = "Susu"
-                                                                           dlgSel.btSch.PerformClick()
-                                                                           dlgSel.dgLV.ClearSelection()
-                                                                           dlgSel.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Selected = True
-                                                                           dlgSel.OK_Button.PerformClick()
-                                                                       End Sub, Sub() dlg.btItmAdd.PerformClick())
+                                           PickItem(dlg.btItmAdd, "Susu", nId)
                                            EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
                                            EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "4")
                                            dlg.OK_Button.PerformClick()
