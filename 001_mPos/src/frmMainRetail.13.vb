@@ -284,6 +284,14 @@ nextOne:
 
     End Sub
 
+    ' Enter ends a cell edit before the grid handles the key, as a click does. Mono's grid ends it
+    ' inside Enter's move to the next row, whose cell it has already taken, and the AcceptChanges
+    ' of DoEditQty and DoEditPrice rebuilds the grid's rows under that move.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        If keyData = Keys.Enter AndAlso dgOrder.IsCurrentCellInEditMode Then dgOrder.EndEdit()
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub dgLV_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgOrder.CellEndEdit
         If _bLVDirtyRow > 0 Then
             Dim decNewQty As Decimal, decNewPrice As Decimal, iRow As Integer

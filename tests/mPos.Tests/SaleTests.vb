@@ -9,6 +9,7 @@ Public Class SaleTests
         If Not _bStarted Then
             StartPos("mPosSaleTest", enumStartUpType.POS_RetailBarcode)
             AddStockItem("9555001", "Teh Tarik", 3.5D)
+            AddStockItem("9555002", "Kopi O", 2.5D)
             LogIn("1234")
             _bStarted = True
         End If
@@ -55,6 +56,26 @@ Public Class SaleTests
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal(1, f._dtOdrDtl.Rows.Count)
         Assert.Equal(2.5D, f._decRoundAmount)
+    End Sub
+
+    ' F6 on the first of two lines, a new price typed in the grid cell and Enter, handed to the cell's
+    ' editor as the message loop hands it a key: the price is taken and the sale stays open.
+    <Fact>
+    Public Sub PriceEditClosedWithEnterIsTaken()
+        Dim f As frmMainRetail = RetailScreen()
+        For Each szBarcode As String In {"9555001", "9555002"}
+            f.txtBarcode.Text = szBarcode
+            f.btFormReturn.PerformClick()
+        Next
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        f.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {New KeyEventArgs(Keys.F6)})
+        f.dgOrder.EditingControl.Text = "4.20"
+        Dim msg As Message = Message.Create(f.dgOrder.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero) ' WM_KEYDOWN
+        Dim lstMsg = RunJob(Sub() f.dgOrder.EditingControl.PreProcessControlMessage(msg))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(2, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(4.2D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPrice")))
+        Assert.Equal(6.7D, f._decRoundAmount)
     End Sub
 
     ' Purchase History (btStoItmInfo) lists the sales of the selected item.
