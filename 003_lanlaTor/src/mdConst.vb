@@ -896,6 +896,7 @@ Public Module mdConst
         MustEnterPax = 66
         comCombineOrderItem = 70
         comRcpPrefixSales = 80
+        comPrefixCodeForDocumentNumber = 80
         DocPrefix = 80
         comRefundPrefix = 81
         Prefix_Refund = 81
@@ -911,7 +912,6 @@ Public Module mdConst
         GSTInclusive = 100
         comCalCostType = 103
         comInvPrefix = 106
-        comPrefixCodeForDocumentNumber = 106
         comRcpPrefixInvoice = 106
         Prefix_Invoice = 106
         Prefix_Credit_Note = 107

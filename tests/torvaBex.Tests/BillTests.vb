@@ -34,9 +34,13 @@ Public Class BillTests
         Assert.IsType(Of DateTime)(Scalar("SELECT trnhdrVoidDate FROM TTrnHdr WHERE trnhdrid=@p0", nTrnHdrid))
     End Sub
 
+    ' The receipt takes the shop's receipt prefix and its next number.
     <Fact>
     Public Sub WaiterPaysTwoTablesOnOneReceipt()
         AddMenuItem(3, "Satay", 6D)
+        ' The receipt prefix, as Advance Setting's Document Prefix tab saves it.
+        Exec("UPDATE TCommon SET comString=N'R' WHERE comid=@p0", mdConst.enumCommon.comRcpPrefixSales)
+        Dim nRcps As Integer = CInt(Scalar("SELECT COUNT(*) FROM TTrnHdr WHERE trnhdrType=1 AND trnhdrRcpPrfx=N'R'"))
         Dim svc As New Service1()
         Dim szKeyCode As String = clsKeyCode.GetKeyCode()
         Dim aOdrHdrid As New List(Of String)
@@ -49,6 +53,7 @@ Public Class BillTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM TOdrHdr WHERE odrhdrOrderNo IN (N'21',N'22') AND odrhdrFinish=0")))
         Dim nTrnHdrid As Integer = CInt(Scalar("SELECT MAX(trnhdrid) FROM TTrnHdr"))
         Assert.Equal(12D, CDec(Scalar("SELECT SUM(trndtlLineAmt) FROM TTrnDtl WHERE trnhdrid=@p0", nTrnHdrid)))
+        Assert.Equal("R" & (nRcps + 1).ToString("00000000"), Scalar("SELECT trnhdrRcpStr FROM TTrnHdr WHERE trnhdrid=@p0", nTrnHdrid))
     End Sub
 
     ' Where the cash must be open before payment (TCommon 41), no table is paid while it is closed.
