@@ -145,7 +145,7 @@ Public Class EOrderPosTests
         Dim dtFrom As DateTime = Now.AddSeconds(-1)
         lanlaTor.mdMain.KeepLink()
         lanlaTor.mdMain.KeepLink()
-        Assert.Equal(1, PrintingTests.PrintedTexts(dtFrom, 3).Where(Function(t) t.Contains("Table : 15")).Count())
+        Assert.Equal(1, PrintedTexts(dtFrom, 3).Where(Function(t) t.Contains("Table : 15")).Count())
     End Sub
 
 End Class

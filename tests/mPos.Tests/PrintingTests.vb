@@ -9,25 +9,6 @@ Public Class PrintingTests
     ' The default printer: the PDF queue.
     Private Shared ReadOnly Printer As String = New Drawing.Printing.PrinterSettings().PrinterName
 
-    ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written.
-    Friend Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
-        Dim szDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim lstFile As New List(Of IO.FileInfo)
-        For i As Integer = 1 To 100
-            If IO.Directory.Exists(szDir) Then lstFile = New IO.DirectoryInfo(szDir).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= dtFrom AndAlso f.Length > 0).OrderBy(Function(f) f.LastWriteTime).ToList()
-            If lstFile.Count >= nDocs Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Threading.Thread.Sleep(500) ' the queue may still be writing the last one
-        Return lstFile.Take(nDocs).Select(Function(fi)
-                                              Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & fi.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                                                  Dim szText As String = p.StandardOutput.ReadToEnd()
-                                                  p.WaitForExit()
-                                                  Return Text.RegularExpressions.Regex.Replace(szText, " +", " ")
-                                              End Using
-                                          End Function).ToList()
-    End Function
-
     ' This PC's receipt printer, as the back office's Advance Setting saves it (piType 1 for this PC).
     Friend Shared Sub SetReceiptPrinter()
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
