@@ -2,7 +2,8 @@
 ' a report renderer, so this is a plain stand-in: a report keeps the layout text the parts store, and
 ' prints its bound data as text tables. A layout names the tables and fields to print:
 '   <XtraReport Title="..."><Table Name="..."><Field Name="..." Caption="..." Format="n2" Total="Sum"/></Table></XtraReport>
-' With no layout, or no Table in it, every table and field of the data is printed. The end-user designer
+' With no layout, or no Table in it, every table and field of the data is printed. A field with Caption=""
+' prints its value alone, as a bound label does: a value that carries its own label. The end-user designer
 ' edits the layout text and hands Save, Save As and closing to the parts' command handlers.
 Imports System.Drawing.Printing
 Imports System.IO
@@ -92,10 +93,10 @@ Namespace DevExpress.XtraReports.UI
                                If CStr(f.@Format) <> "" AndAlso TypeOf v Is IFormattable Then Return CType(v, IFormattable).ToString(f.@Format, Nothing)
                                Return v.ToString()
                            End Function
-                Dim captions As String() = fields.Select(Function(f) If(CStr(f.@Caption) <> "", f.@Caption, f.@Name)).ToArray()
+                Dim captions As String() = fields.Select(Function(f) If(f.@Caption, f.@Name)).ToArray()
                 If tbl.Rows.Count = 1 Then
                     For i As Integer = 0 To fields.Count - 1
-                        lines.Add(captions(i) & ": " & text(tbl.Rows(0), fields(i)))
+                        lines.Add(If(captions(i) = "", "", captions(i) & ": ") & text(tbl.Rows(0), fields(i)))
                     Next
                 Else
                     Dim et As New ExportTable(captions)

@@ -31,6 +31,29 @@ Public Class PrintingTests
         Assert.Contains("Change: 7.00", szText)
     End Sub
 
+    ' On A4 paper (Advance Setting's Receipt Paper Type, written as that screen saves it) the receipt
+    ' prints through the stored Receipt layout, which the back office's Print Receipt uses too: the
+    ' default layout the update pass imports from beside the program.
+    <Fact>
+    Public Sub A4ReceiptLabelsItsDateAndTableOnce()
+        StartPos("mPosPrintA4Test", enumStartUpType.POS_RetailBarcode)
+        AddStockItem("9555013", "Teh Tarik", 2.5D)
+        SetReceiptPrinter()
+        mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=@p1 ", CInt(enumReceiptPaperType.A4PaperDirectPrint), CInt(enumTCommon.ReceiptPaperType))
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        LogIn("1234")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Try
+            Dim lstMsg = SellForCash(_fOrder_Retail, "9555013", "5")
+            Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Finally
+            gReceiptPaperType = enumReceiptPaperType.ThermalPaper
+        End Try
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Teh Tarik").DefaultIfEmpty("").First()
+        Assert.Matches("(?m)^ ?Date: \d\d/\d\d/\d{4} ", szText)
+        Assert.Matches("(?m)^ ?Table: -1$", szText)
+    End Sub
+
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
     ' department prints its tickets on the PDF queue.
     Private Shared Function FnbOrder() As frmOrder_Main_1

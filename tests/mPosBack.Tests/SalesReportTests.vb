@@ -177,19 +177,22 @@ Public Class SalesReportTests
         Assert.Equal({"Preview"}, lstShown)
     End Sub
 
+    ' Printed from its preview through the default layout, one of those the update pass imports from
+    ' beside the program: the day's sales with their gross, tax and total, the void netting its sale.
     <Fact>
-    Public Sub DailyClosingReportPreviewsTheDays()
+    Public Sub DailyClosingReportPrintsTheDaysSalesAndTheirTotals()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
         Dim dlg As New dlgDailyClosingReport
-        Dim lstShown As New List(Of String)
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
         Assert.Empty(MessagesOf(Sub()
                                     dlg.Show()
                                     dlg.btPrint.PerformClick()
                                     dlg.Close()
                                 End Sub, Sub(f)
-                                             lstShown.Add(f.Text)
+                                             f.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
                                              f.Close()
                                          End Sub))
-        Assert.Equal({"Preview"}, lstShown)
+        Assert.Contains("Total | | 46.00 | 0.96 | 46.96", PrintedTexts(dtFrom, 1, "Daily Closing Report").Single())
     End Sub
 
     <Fact>
