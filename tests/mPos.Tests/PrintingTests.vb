@@ -9,25 +9,6 @@ Public Class PrintingTests
     ' The default printer: the PDF queue.
     Private Shared ReadOnly Printer As String = New Drawing.Printing.PrinterSettings().PrinterName
 
-    ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written.
-    Friend Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
-        Dim szDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim lstFile As New List(Of IO.FileInfo)
-        For i As Integer = 1 To 100
-            If IO.Directory.Exists(szDir) Then lstFile = New IO.DirectoryInfo(szDir).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= dtFrom AndAlso f.Length > 0).OrderBy(Function(f) f.LastWriteTime).ToList()
-            If lstFile.Count >= nDocs Then Exit For
-            Threading.Thread.Sleep(200)
-        Next
-        Threading.Thread.Sleep(500) ' the queue may still be writing the last one
-        Return lstFile.Take(nDocs).Select(Function(fi)
-                                              Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & fi.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                                                  Dim szText As String = p.StandardOutput.ReadToEnd()
-                                                  p.WaitForExit()
-                                                  Return Text.RegularExpressions.Regex.Replace(szText, " +", " ")
-                                              End Using
-                                          End Function).ToList()
-    End Function
-
     ' This PC's receipt printer, as the back office's Advance Setting saves it (piType 1 for this PC).
     Friend Shared Sub SetReceiptPrinter()
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
@@ -48,6 +29,29 @@ Public Class PrintingTests
         Assert.Contains("13.00", szText.Substring(szText.IndexOf("Total")))
         Assert.Contains("Tendered: 20.00", szText)
         Assert.Contains("Change: 7.00", szText)
+    End Sub
+
+    ' On A4 paper (Advance Setting's Receipt Paper Type, written as that screen saves it) the receipt
+    ' prints through the stored Receipt layout, which the back office's Print Receipt uses too: the
+    ' default layout the update pass imports from beside the program.
+    <Fact>
+    Public Sub A4ReceiptLabelsItsDateAndTableOnce()
+        StartPos("mPosPrintA4Test", enumStartUpType.POS_RetailBarcode)
+        AddStockItem("9555013", "Teh Tarik", 2.5D)
+        SetReceiptPrinter()
+        mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=@p1 ", CInt(enumReceiptPaperType.A4PaperDirectPrint), CInt(enumTCommon.ReceiptPaperType))
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        LogIn("1234")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Try
+            Dim lstMsg = SellForCash(_fOrder_Retail, "9555013", "5")
+            Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Finally
+            gReceiptPaperType = enumReceiptPaperType.ThermalPaper
+        End Try
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Teh Tarik").DefaultIfEmpty("").First()
+        Assert.Matches("(?m)^ ?Date: \d\d/\d\d/\d{4} ", szText)
+        Assert.Matches("(?m)^ ?Table: -1$", szText)
     End Sub
 
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
