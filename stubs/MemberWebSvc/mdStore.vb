@@ -157,7 +157,7 @@ Public Module mdStore
         If CInt(drRec("mbptrecPoint")) - CInt(drRec("mbptrecPsvPoint")) < nPoint Then Return "Error: not enough points"
         drRec("mbptrecPsvPoint") = CInt(drRec("mbptrecPsvPoint")) + nPoint
         Dim nID As Integer = NextID(ds.Tables("TMchtRdmPsv"))
-        Dim szCode As String = (100000 + nID).ToString()
+        Dim szCode As String = (10000 + nID).ToString()
         ds.Tables("TMchtRdmPsv").Rows.Add(nID, szMchtCode, drRec("mbptrecid"), drInf("mchtrdminfid"), szCode, nQty, nPoint, szMsg, Now, DBNull.Value, DBNull.Value)
         Return "code " & szCode
     End Function

@@ -64,9 +64,16 @@ Public Class PointRedeemTests
         Return bt
     End Function
 
+    ' The code keyed in on the keyboard, one character a key (the Code box takes its MaxLength).
+    Private Shared Sub KeyIn(ByVal d As dlgMbRdmPsvSel, ByVal szCode As String)
+        For Each ch As Char In szCode
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.txtRdmCode, {Message.Create(d.txtRdmCode.Handle, &H102, New IntPtr(AscW(ch)), IntPtr.Zero)})
+        Next
+    End Sub
+
     Private Shared Function RedeemByCode(ByVal f As frmOrder_Main_1, ByVal szCode As String) As List(Of String)
         Return RunJob(Sub() MoreButton(f, Function(p) p.btRdmPsv).PerformClick(), Answer(Sub(d As dlgMbRdmPsvSel)
-                                                     d.txtRdmCode.Text = szCode
+                                                     KeyIn(d, szCode)
                                                      d.btOK.PerformClick() ' looks the code up
                                                      d.btOK.PerformClick() ' takes it
                                                  End Sub))
@@ -94,7 +101,7 @@ Public Class PointRedeemTests
         ' The same code again: the service says it is used, and nothing is added.
         Dim lstText As New List(Of String)
         RunJob(Sub() MoreButton(f, Function(p) p.btRdmPsv).PerformClick(), Answer(Sub(d As dlgMbRdmPsvSel)
-                                              d.txtRdmCode.Text = szCode
+                                              KeyIn(d, szCode)
                                               d.btOK.PerformClick()
                                               lstText.Add(d.txtItem.Text)
                                               d.btCancel.PerformClick()
