@@ -66,7 +66,7 @@ Namespace DevExpress
             End Using
         End Sub
 
-        ''' <summary>A BIFF2 worksheet: numbers as NUMBER records, everything else as LABEL text.</summary>
+        ''' <summary>A BIFF2 worksheet: numbers and dates (with the date FORMAT 1) as NUMBER records, everything else as LABEL text.</summary>
         Public Sub WriteXls(filePath As String)
             Dim ansi As Encoding = Encoding.GetEncoding(1252)
             Using bw As New BinaryWriter(File.Create(filePath))
@@ -81,21 +81,25 @@ Namespace DevExpress
                     dw.Write(CUShort(0)) : dw.Write(CUShort(Values.Count + 1)) : dw.Write(CUShort(0)) : dw.Write(CUShort(Headers.Length))
                 End Using
                 rec(&H0, dims.ToArray())
+                For Each fmt As String In {"General", "yyyy-mm-dd hh:mm:ss"}
+                    rec(&H1E, {CByte(fmt.Length)}.Concat(ansi.GetBytes(fmt)).ToArray())
+                Next
                 For r As Integer = 0 To Values.Count
                     For c As Integer = 0 To Headers.Length - 1
                         Dim v As Object = If(r = 0, Nothing, Values(r - 1)(c))
+                        Dim bNumber As Boolean = IsNumber(v) OrElse TypeOf v Is Date
                         Dim cell As New MemoryStream
                         Using cw As New BinaryWriter(cell)
-                            cw.Write(CUShort(r)) : cw.Write(CUShort(c)) : cw.Write(New Byte() {0, 0, 0})
-                            If IsNumber(v) Then
-                                cw.Write(Convert.ToDouble(v, CultureInfo.InvariantCulture))
+                            cw.Write(CUShort(r)) : cw.Write(CUShort(c)) : cw.Write(New Byte() {0, If(TypeOf v Is Date, 1, 0), 0})
+                            If bNumber Then
+                                cw.Write(If(TypeOf v Is Date, CDate(v).ToOADate(), Convert.ToDouble(v, CultureInfo.InvariantCulture)))
                             Else
                                 Dim bytes As Byte() = ansi.GetBytes(If(r = 0, Headers(c), Texts(r - 1)(c)))
                                 If bytes.Length > 255 Then ReDim Preserve bytes(254)
                                 cw.Write(CByte(bytes.Length)) : cw.Write(bytes)
                             End If
                         End Using
-                        rec(If(IsNumber(v), &H3, &H4), cell.ToArray())
+                        rec(If(bNumber, &H3, &H4), cell.ToArray())
                     Next
                 Next
                 rec(&HA, New Byte() {})

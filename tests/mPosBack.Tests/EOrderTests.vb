@@ -95,11 +95,11 @@ Public Class EOrderTests
         End Using
     End Sub
 
-    ''' <summary>Runs one of the Import / Export buttons with the file, and waits for its worker's end.</summary>
+    ''' <summary>Runs one of the Import / Export buttons with the file (in .xlsx format for an .xlsx file), and waits for its worker's end.</summary>
     Private Shared Function ImportExport(ByVal getButton As Func(Of dlgEOrder_ImportMenu, Button), ByVal szFile As String) As String
         Dim szMsg As String = ""
         ShowAndAnswer(New dlgEOrder_ImportMenu, Sub(dlg)
-                                                    dlg.ckUseXlsx.Checked = True
+                                                    dlg.ckUseXlsx.Checked = szFile.EndsWith(".xlsx")
                                                     PickingFile(szFile, Sub() getButton(dlg).PerformClick())
                                                     Dim dtEnd As Date = Now.AddSeconds(60)
                                                     Do While Not dlg.txtMsg.Text.Contains("-EXIT-") AndAlso Now < dtEnd
@@ -200,14 +200,15 @@ Public Class EOrderTests
             Dim drLunch As DataRow = CType(CType(frm.dgLV.DataSource, BindingSource).DataSource, DataView).Table.Select("lb='Lunch'")(0)
             Assert.Equal(New DateTime(2000, 1, 1, 15, 0, 0), drLunch("cs"))
 
-            ' No schedule yet: the exported sheet runs each session on the next 30 days; imported back.
-            Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "mPosBackEOrderSchedule.xlsx")
+            ' No schedule yet: the exported sheet runs each session on the next 30 days; imported back
+            ' from the default .xls format.
+            Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "mPosBackEOrderSchedule.xls")
             IO.File.Delete(szFile)
             Assert.Contains("-EXPORT TIME SCHEDULE FINISH-", ImportExport(Function(d) d.btExportSchd, szFile))
             Assert.Contains("-IMPORT TIME SCHEDULE FINISH-", ImportExport(Function(d) d.btImportSchd, szFile))
             Dim dtSchd As New DataTable
             Assert.True(clsApiSvc.GetTimeSchdList(dtSchd))
-            Assert.Equal(30, dtSchd.Select("odrtmssnid=" & drLunch("la")).Length)
+            Assert.Equal(Enumerable.Range(0, 30).Select(Function(n) Today.AddDays(n)), dtSchd.Select("odrtmssnid=" & drLunch("la"), "odrtmschdDate").Select(Function(r) CDate(r("odrtmschdDate"))))
 
             ' The special-day link of today's dine-in lunch.
             ShowAndAnswer(New dlgEOrder_SpecialDayGenerator, Sub(dlg)
