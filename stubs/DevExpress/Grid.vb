@@ -1058,8 +1058,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
         End Sub
 
+        ''' <summary>Fits the column to its caption and the values it shows, measured, with room for the sort glyph (Mono's GetPreferredWidth gave about 20 px).</summary>
         Private Sub col_Fit(gcol As DataGridViewColumn)
-            gcol.Width = Math.Max(gcol.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True), 20)
+            Dim aText = _Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) If(TryCast(r.Cells(gcol.Index).FormattedValue, String), "")).Concat({gcol.HeaderText})
+            gcol.Width = Math.Max(aText.Max(Function(t) TextRenderer.MeasureText(t, _Grid.Font).Width) + 16, 20)
             CType(gcol.Tag, GridColumn).Width = gcol.Width
         End Sub
 

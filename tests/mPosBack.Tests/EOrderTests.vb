@@ -290,6 +290,12 @@ Public Class EOrderTests
             frm.dpTo.Value = Today.AddDays(2)
             frm.btSch.PerformClick()
             Dim dtList As DataTable = frm.gcList.DataSource
+            ' Search fits each column to its caption and the values it shows.
+            Dim dg As DataGridView = frm.gcList.Controls.OfType(Of DataGridView)().Single()
+            For Each col As DataGridViewColumn In dg.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible)
+                Dim aText = dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) If(TryCast(r.Cells(col.Index).FormattedValue, String), "")).Concat({col.HeaderText})
+                Assert.True(col.Width >= aText.Max(Function(t) TextRenderer.MeasureText(t, dg.Font).Width), col.HeaderText & " " & col.Width)
+            Next
             frm.gvList.FocusedRowHandle = dtList.Rows.IndexOf(dtList.Select("odrtrnhdrid=" & lOrder)(0))
             WhenShown(Of dlgEOrder_ScheduleEdit)(Sub(dlg)
                                                      dlg.dpNewSchd.EditValue = dtSchd.AddHours(2)
