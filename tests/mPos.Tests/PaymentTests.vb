@@ -43,29 +43,37 @@ Public Class PaymentTests
     End Sub
 
     ' Picks a payment type's button on the payment dialog, as the cashier taps it.
-    Private Shared Sub PickType(ByVal d As dlgOrder_CashRecv, ByVal szName As String)
+    Friend Shared Sub PickType(ByVal d As dlgOrder_CashRecv, ByVal szName As String)
         d.pnlPymType.Controls.Cast(Of CButtonLib.CButton).First(Function(bt) bt.Text = szName).PerformClick()
     End Sub
+
+    ' Pays the sale on the retail screen: acPay picks the payment types and amounts on the payment
+    ' dialog, a card is number 4111. Returns the messages shown.
+    Friend Shared Function Pay(ByVal f As frmMainRetail, ByVal acPay As Action(Of dlgOrder_CashRecv)) As List(Of String)
+        Return RunJob(Sub() f.btCash.PerformClick(),
+                      Answer(Sub(d As dlgOrder_CashRecv)
+                                 acPay(d)
+                                 d.btOK.PerformClick()
+                             End Sub),
+                      Answer(Sub(d As dlgOrder_PymCardNum)
+                                 d.txtNum.Text = "4111"
+                                 d.btOK.PerformClick()
+                             End Sub),
+                      Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+    End Function
 
     <Fact>
     Public Sub SplitPaymentIsSavedAsMixWithEachTender()
         Dim f As frmMainRetail = RetailScreen()
         f.txtBarcode.Text = "3+9555002"
         f.btFormReturn.PerformClick()
-        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
-                            Answer(Sub(d As dlgOrder_CashRecv)
-                                       PickType(d, "Credit Card")
-                                       d.txtPaymentAmt.Text = "10"
-                                       d.btSplit.PerformClick()
-                                       PickType(d, "Cash")
-                                       d.txtPaymentAmt.Text = "5"
-                                       d.btOK.PerformClick()
-                                   End Sub),
-                            Answer(Sub(d As dlgOrder_PymCardNum)
-                                       d.txtNum.Text = "4111"
-                                       d.btOK.PerformClick()
-                                   End Sub),
-                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+        Dim lstMsg = Pay(f, Sub(d)
+                                PickType(d, "Credit Card")
+                                d.txtPaymentAmt.Text = "10"
+                                d.btSplit.PerformClick()
+                                PickType(d, "Cash")
+                                d.txtPaymentAmt.Text = "5"
+                            End Sub)
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim nTrnHdrid As Integer = CInt(SqlValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
         Assert.Equal(CInt(enumPymType.Mix), CInt(SqlValue(" SELECT trnhdrPymType FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))

@@ -9,23 +9,24 @@ Public Class PrintingTests
     ' The default printer: the PDF queue.
     Private Shared ReadOnly Printer As String = New Drawing.Printing.PrinterSettings().PrinterName
 
-    ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written.
-    Friend Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer) As List(Of String)
+    ' The texts of the first nDocs PDFs the queue writes after dtFrom (into ~/PDF), in the order written;
+    ' with szMark, of those holding it (other runs print into the same folder).
+    Friend Shared Function PrintedTexts(ByVal dtFrom As DateTime, ByVal nDocs As Integer, Optional ByVal szMark As String = "") As List(Of String)
         Dim szDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim lstFile As New List(Of IO.FileInfo)
+        Dim fnTexts As Func(Of List(Of String)) =
+            Function() If(Not IO.Directory.Exists(szDir), New List(Of String), New IO.DirectoryInfo(szDir).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= dtFrom AndAlso f.Length > 0).OrderBy(Function(f) f.LastWriteTime).Select(Function(fi)
+                Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & fi.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Dim szText As String = p.StandardOutput.ReadToEnd()
+                    p.WaitForExit()
+                    Return Text.RegularExpressions.Regex.Replace(szText, " +", " ")
+                End Using
+            End Function).Where(Function(t) t.Contains(szMark)).ToList())
         For i As Integer = 1 To 100
-            If IO.Directory.Exists(szDir) Then lstFile = New IO.DirectoryInfo(szDir).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= dtFrom AndAlso f.Length > 0).OrderBy(Function(f) f.LastWriteTime).ToList()
-            If lstFile.Count >= nDocs Then Exit For
+            If fnTexts().Count >= nDocs Then Exit For
             Threading.Thread.Sleep(200)
         Next
         Threading.Thread.Sleep(500) ' the queue may still be writing the last one
-        Return lstFile.Take(nDocs).Select(Function(fi)
-                                              Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & fi.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                                                  Dim szText As String = p.StandardOutput.ReadToEnd()
-                                                  p.WaitForExit()
-                                                  Return Text.RegularExpressions.Regex.Replace(szText, " +", " ")
-                                              End Using
-                                          End Function).ToList()
+        Return fnTexts().Take(nDocs).ToList()
     End Function
 
     ' This PC's receipt printer, as the back office's Advance Setting saves it (piType 1 for this PC).
@@ -33,14 +34,21 @@ Public Class PrintingTests
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
     End Sub
 
-    <Fact>
-    Public Sub ReceiptPrintsItemsTotalTenderedAndChange()
-        StartPos("mPosPrintReceiptTest", enumStartUpType.POS_RetailBarcode)
-        AddStockItem("9555011", "Nasi Lemak", 6.5D)
+    ' A retail shop (start-up type POS_RetailBarcode) on a database of its own with a stock item and
+    ' this PC's receipt printer, the cashier logged in: its retail screen.
+    Private Shared Function RetailShop(ByVal szDBName As String, ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As frmMainRetail
+        StartPos(szDBName, enumStartUpType.POS_RetailBarcode)
+        AddStockItem(szCode, szName, decPrice)
         SetReceiptPrinter()
         LogIn("1234")
+        Return _fOrder_Retail
+    End Function
+
+    <Fact>
+    Public Sub ReceiptPrintsItemsTotalTenderedAndChange()
+        Dim f As frmMainRetail = RetailShop("mPosPrintReceiptTest", "9555011", "Nasi Lemak", 6.5D)
         Dim dtFrom As DateTime = Now.AddSeconds(-1)
-        Dim lstMsg = SellForCash(_fOrder_Retail, "2+9555011", "20")
+        Dim lstMsg = SellForCash(f, "2+9555011", "20")
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim szText As String = PrintedTexts(dtFrom, 1).DefaultIfEmpty("").First()
         Assert.Contains("RECEIPT", szText)
@@ -48,6 +56,20 @@ Public Class PrintingTests
         Assert.Contains("13.00", szText.Substring(szText.IndexOf("Total")))
         Assert.Contains("Tendered: 20.00", szText)
         Assert.Contains("Change: 7.00", szText)
+    End Sub
+
+    ' A card sale: its receipt goes on past the payment line, to the footer a cash receipt ends with.
+    <Fact>
+    Public Sub CardReceiptPrintsWhole()
+        Dim f As frmMainRetail = RetailShop("mPosPrintCardTest", "9555013", "Roti Canai", 3.5D)
+        f.txtBarcode.Text = "9555013"
+        f.btFormReturn.PerformClick()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = PaymentTests.Pay(f, Sub(d) PaymentTests.PickType(d, "Credit Card"))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Roti Canai").DefaultIfEmpty("").First()
+        Assert.Contains("Credit Card : 4111 : 3.50", szText)
+        Assert.Contains("Power by", szText.Substring(szText.IndexOf("Credit Card")))
     End Sub
 
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
