@@ -811,14 +811,15 @@ Public Module mdConst
     End Enum
 
     ''' <summary>
-    ''' trnhdrType values that the reports keep apart from sales, as the cashier totals leave out
-    ''' types 4 (invoice, paid later) and 8.
+    ''' trnhdrType values of the close-cash and end-of-day reports: the deposit received (2) and
+    ''' refunded (6), which their Deposit section sums apart from sales, and the invoice (4) and
+    ''' credit note (8), which their Invoice section takes off the sales as not paid in cash.
     ''' </summary>
     Public Enum enumTrnhdrTerminateOrder
-        TypeUnBilled = 4
-        TypeTerminate = 8
-        TypeMixed = 2
-        TypeOthers = 3
+        TypeUnBilled = 2
+        TypeTerminate = 6
+        TypeMixed = 8
+        TypeOthers = 4
     End Enum
 
     <Flags()> Public Enum enumBrowse

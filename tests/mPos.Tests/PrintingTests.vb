@@ -72,6 +72,30 @@ Public Class PrintingTests
         Assert.Contains("Power by", szText.Substring(szText.IndexOf("Credit Card")))
     End Sub
 
+    ' Close Cash after a cash sale and an invoice at the POS: the slip takes the unpaid invoice off the
+    ' sales, as the screen leaves it out of the cash, so both show no difference for the counted drawer.
+    <Fact>
+    Public Sub CloseCashSlipShowsTheScreensDifference()
+        Dim f As frmMainRetail = RetailShop("mPosPrintCloseTest", "9555014", "Kopi", 10D)
+        AddStockItem("9555015", "Kuih", 5.9D)
+        TillTests.OpenChr(enumChrType.TypeOpen, "100", "")
+        Assert.Empty(SellForCash(f, "9555014", "10"))
+        f.txtBarcode.Text = "9555015"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(RunJob(Sub() f.btInvoice.PerformClick(),
+                            Answer(Sub(d As dlgCstListSel)
+                                       d.dgLV.Rows(0).Selected = True
+                                       d.OK_Button.PerformClick()
+                                   End Sub),
+                            Answer(Sub(fPreview As Form) If fPreview.Text = "Preview" Then fPreview.Close())))
+        Dim dtFrom As DateTime = Now
+        Dim szSummary As String = TillTests.CloseCash(f, 11, 8)(1) ' one 100 and one 10 note
+        Dim szSlip As String = PrintedTexts(dtFrom, 1, "Closing Cash").DefaultIfEmpty("").First()
+        Assert.Contains(mdTools.mdGetLangString("Global", "TotalDifferent") & "0.00", szSummary)
+        Assert.Contains("- Invoice: 5.90", szSlip)
+        Assert.Contains("Cash Over (+) / Short (-) 0.00", szSlip)
+    End Sub
+
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
     ' department prints its tickets on the PDF queue.
     Private Shared Function FnbOrder() As frmOrder_Main_1

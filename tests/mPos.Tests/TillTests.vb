@@ -16,7 +16,7 @@ Public Class TillTests
     End Sub
 
     ' The cashier keys the amount and memo into dlgChrOpen and presses OK; returns the messages shown.
-    Private Shared Function OpenChr(ByVal nType As mdConst.enumChrType, ByVal szAmt As String, ByVal szMemo As String) As List(Of String)
+    Friend Shared Function OpenChr(ByVal nType As mdConst.enumChrType, ByVal szAmt As String, ByVal szMemo As String) As List(Of String)
         Return RunJob(Sub() Call New clsChrCtrl().DoOpenChr(nType),
                       Answer(Sub(dlg As dlgChrOpen)
                                  dlg.txtAmt.Text = szAmt
@@ -25,6 +25,26 @@ Public Class TillTests
                                  ' A refused save keeps the dialog open.
                                  If dlg.Visible Then dlg.btCancel.PerformClick()
                              End Sub))
+    End Function
+
+    ' Closes the cash (dlgPopupMain.CashClose), counting one note of each box given of dlgOrder_CashCount
+    ' (0 to 11: 0.01 up to 100); returns the cash the count dialog expects and dlgChrSumClose's summary.
+    Friend Shared Function CloseCash(ByVal fParent As Form, ByVal ParamArray aBox() As Integer) As String()
+        Dim aRet(1) As String
+        RunJob(Sub() Assert.True(dlgPopupMain.CashClose(fParent, False)),
+               Answer(Sub(dlg As dlgOrder_CashCount)
+                          aRet(0) = dlg.txtTtlCash.Text
+                          Dim lstTxt As List(Of TextBox) = dlg.Controls.OfType(Of TextBox).Where(Function(t) t IsNot dlg.txtTtlCash AndAlso t IsNot dlg.txtCashRcv).ToList()
+                          For Each n As Integer In aBox
+                              lstTxt(n).Text = "1"
+                          Next
+                          dlg.btOK.PerformClick()
+                      End Sub),
+               Answer(Sub(dlg As dlgChrSumClose)
+                          aRet(1) = dlg.lbMsg.Text
+                          dlg.Close()
+                      End Sub))
+        Return aRet
     End Function
 
     ' A paid sale of this machine: the header and its cash payment.
@@ -72,23 +92,11 @@ Public Class TillTests
     Public Sub CloseCashSavesTheCountAndShowsTheDifference()
         OpenChr(mdConst.enumChrType.TypeOpen, "100", "")
         CashSale(1, 25.5D)
-        Dim szSummary As String = Nothing
-        Dim szExpected As String = Nothing
         Dim fParent As New Form
-        RunJob(Sub() Assert.True(dlgPopupMain.CashClose(fParent, False)),
-               Answer(Sub(dlg As dlgOrder_CashCount)
-                          szExpected = dlg.txtTtlCash.Text
-                          Dim lstTxt As List(Of TextBox) = dlg.Controls.OfType(Of TextBox).Where(Function(t) t IsNot dlg.txtTtlCash AndAlso t IsNot dlg.txtCashRcv).ToList()
-                          lstTxt(11).Text = "1"  ' one 100 note
-                          lstTxt(9).Text = "1"   ' one 20 note
-                          dlg.btOK.PerformClick()
-                      End Sub),
-               Answer(Sub(dlg As dlgChrSumClose)
-                          szSummary = dlg.lbMsg.Text
-                          dlg.Close()
-                      End Sub))
+        Dim aClose() As String = CloseCash(fParent, 11, 9) ' one 100 and one 20 note
+        Dim szSummary As String = aClose(1)
 
-        Assert.Equal("125.50", szExpected)
+        Assert.Equal("125.50", aClose(0))
         Dim dr As DataRow = Sql("SELECT chrtrnAmount, chrtrn100d00, chrtrn20d00, chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnType=2").Rows(0)
         Assert.Equal(-120D, CDec(dr("chrtrnAmount")))
         Assert.Equal(1, dr("chrtrn100d00"))
