@@ -1279,7 +1279,6 @@ Partial Public Class frmMain
             Dim szRes As String = objMemb.MMActivation("0.0.0.0", clsMbCom.GetCompName(), clsCommon.GetMchtCode(), clsHWUniqueCode.GetHash(), clsMbCom.GetHWKey(), clsCommon.GetHWValue(), clsMbCom.GetRegKey())
             MsgBox(szRes, MsgBoxStyle.Information)
         Catch ex As Exception
-            ' The hardware key is read through WMI, which Mono lacks; then no request is sent.
             clsCommon.LogException("frmMain.ActivateProduct.Error : ", ex)
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try

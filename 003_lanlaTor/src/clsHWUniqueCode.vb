@@ -97,11 +97,17 @@ Public Class clsHWUniqueCode
     ''' <summary>
     ''' Returns the property of the first instance whose value converts to a string. A null value
     ''' throws on ToString, is swallowed, and the next instance is tried. Returns "" if none
-    ''' succeeds.
+    ''' succeeds, and where there is no WMI (Mono's System.Management), as for a class without
+    ''' instances.
     ''' </summary>
     Private Shared Function identifier(ByVal wmiClass As String, ByVal wmiProperty As String) As String
         Dim result As String = ""
-        Dim mc As System.Management.ManagementClass = New System.Management.ManagementClass(wmiClass)
+        Dim mc As System.Management.ManagementClass
+        Try
+            mc = New System.Management.ManagementClass(wmiClass)
+        Catch ex As NotImplementedException
+            Return result
+        End Try
         Dim moc As System.Management.ManagementObjectCollection = mc.GetInstances()
         For Each mo As System.Management.ManagementObject In moc
             If (result = "") Then

@@ -126,32 +126,22 @@ Public Class PointRedeemTests
     End Sub
 
     <Fact>
-    Public Sub UnsentReceiptBatchIsKeptForTheNextUpload()
-        ' The clock timer's upload (clsMbUploadRcpTrn.Run): the queue becomes one pending batch, which
-        ' is deleted only when the service takes it. Under Mono the hardware key of the request can't
-        ' be read (no WMI), so the batch stays, and receipts queued later wait behind it.
+    Public Sub QueuedReceiptReachesTheMemberService()
+        ' The clock timer's upload (clsMbUploadRcpTrn.Run): the queue becomes one batch, sent with this
+        ' PC's hardware key and deleted once the service takes it; the member then scans the receipt.
         OrderScreen()
         Dim szMb As String = Path.Combine(clsCommon.GetTmpFolder().Replace("\", "/"), "mb")
         Directory.CreateDirectory(szMb)
-        Try
-            clsMbUploadRcpTrn.SaveMbRcpTrn(_szMcht, 7001, "R000801;5.00;5")
-            ' The worker takes the queue into the batch once the connection test page answers.
-            Dim dtEnd As Date = Now.AddSeconds(10)
-            While File.Exists(Path.Combine(szMb, "mbuploadrcptrn.txt")) AndAlso Now < dtEnd
-                Application.DoEvents()
-                Threading.Thread.Sleep(100)
-            End While
-            Threading.Thread.Sleep(500)
-            clsMbUploadRcpTrn.SaveMbRcpTrn(_szMcht, 7002, "R000802;6.00;6")
-            Assert.Equal({_szMcht, "7001", "R000801;5.00;5"}, File.ReadAllLines(Path.Combine(szMb, "tmpmbuploadrcptrn.txt")))
-            Dim lstKey As New List(Of String)
-            clsMbUploadRcpTrn.GetAllUniqueKey(lstKey)
-            Assert.Equal({"7002", "7001"}, lstKey)
-        Finally
-            For Each szFile As String In Directory.GetFiles(szMb)
-                File.Delete(szFile)
-            Next
-        End Try
+        clsMbUploadRcpTrn.SaveMbRcpTrn(_szMcht, 7001, "R000801;5.00;5")
+        ' The worker takes the queue once the connection test page answers.
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        While Directory.GetFiles(szMb).Length > 0 AndAlso Now < dtEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        End While
+        Assert.Empty(Directory.GetFiles(szMb))
+        Dim szPhone As String = NewNumber("607")
+        Assert.Equal({"OK", "5 points"}, MemberApp("join," & _szMcht & "," & szPhone & ",Fay", "scan," & _szMcht & "," & szPhone & ",7001"))
     End Sub
 
 End Class

@@ -58,6 +58,18 @@ Public Class PrintingTests
         Assert.Contains("Change: 7.00", szText)
     End Sub
 
+    ' With the loyalty programme on (Advance Setting's Loyalty tab: Active and a merchant code, which it
+    ' saves in TCommon 62) the receipt still prints: this PC's copy is not activated, so without points.
+    <Fact>
+    Public Sub ReceiptPrintsWithTheLoyaltyProgrammeOn()
+        Dim f As frmMainRetail = RetailShop("mPosPrintLoyaltyTest", "9555016", "Teh O", 2.5D)
+        mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=1, comString=@p0 WHERE comid=62 ", "L1")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = SellForCash(f, "9555016", "5")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Single(PrintedTexts(dtFrom, 1, "Teh O 2.50"))
+    End Sub
+
     ' A card sale: its receipt goes on past the payment line, to the footer a cash receipt ends with.
     <Fact>
     Public Sub CardReceiptPrintsWhole()

@@ -104,8 +104,7 @@ Public Class MemberSvcTests
     <Fact>
     Public Sub MemberTransactionHistoryShowsTheScannedReceipt()
         Dim szPhone As String = NewNumber("604"), szKey As String = NewNumber("")
-        ' The receipt as the POS's upload queue (clsMbUploadRcpTrn) sends it; under Mono the queue
-        ' can't send it itself, lacking the hardware key (see PointRedeemTests). The member scans it.
+        ' The receipt as the POS's upload queue (clsMbUploadRcpTrn) sends it; the member scans it.
         Dim ws As New MemberWebSvc.Service1
         ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
         Assert.Equal("OK", ws.MMMchtTrnRcp("0.0.0.0", _szMcht, "", szKey, "R000123;15.00;15"))
@@ -125,12 +124,10 @@ Public Class MemberSvcTests
 
     <Fact>
     Public Sub ActivateProductLeavesTheProductUnactivated()
-        ' The service refuses; under Mono the hardware key can't even be read (no WMI), and the
-        ' program says so instead of sending. Either way one message, and no key is kept.
+        ' The request goes to the service, which refuses it: its one message, and no key is kept.
         Dim lstMsg As List(Of String) = Nothing
         MenuJobTests.OnMain(Sub(main) lstMsg = MessagesOf(Sub() main.mnMainLoyaltyActivateProduct.PerformClick()))
-        Dim szMsg As String = Assert.Single(lstMsg)
-        Assert.True(szMsg.StartsWith("Error: Activation refused") OrElse szMsg = New NotImplementedException().Message, szMsg)
+        Assert.StartsWith("Error: Activation refused", Assert.Single(lstMsg))
         Assert.Equal("", clsMbCom.GetHWKey())
     End Sub
 
