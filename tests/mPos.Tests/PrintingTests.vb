@@ -14,14 +14,21 @@ Public Class PrintingTests
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
     End Sub
 
-    <Fact>
-    Public Sub ReceiptPrintsItemsTotalTenderedAndChange()
-        StartPos("mPosPrintReceiptTest", enumStartUpType.POS_RetailBarcode)
-        AddStockItem("9555011", "Nasi Lemak", 6.5D)
+    ' A retail shop (start-up type POS_RetailBarcode) on a database of its own with a stock item and
+    ' this PC's receipt printer, the cashier logged in: its retail screen.
+    Private Shared Function RetailShop(ByVal szDBName As String, ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As frmMainRetail
+        StartPos(szDBName, enumStartUpType.POS_RetailBarcode)
+        AddStockItem(szCode, szName, decPrice)
         SetReceiptPrinter()
         LogIn("1234")
+        Return _fOrder_Retail
+    End Function
+
+    <Fact>
+    Public Sub ReceiptPrintsItemsTotalTenderedAndChange()
+        Dim f As frmMainRetail = RetailShop("mPosPrintReceiptTest", "9555011", "Nasi Lemak", 6.5D)
         Dim dtFrom As DateTime = Now.AddSeconds(-1)
-        Dim lstMsg = SellForCash(_fOrder_Retail, "2+9555011", "20")
+        Dim lstMsg = SellForCash(f, "2+9555011", "20")
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim szText As String = PrintedTexts(dtFrom, 1).DefaultIfEmpty("").First()
         Assert.Contains("RECEIPT", szText)
@@ -52,6 +59,56 @@ Public Class PrintingTests
         Dim szText As String = PrintedTexts(dtFrom, 1, "Teh Tarik").DefaultIfEmpty("").First()
         Assert.Matches("(?m)^ ?Date: \d\d/\d\d/\d{4} ", szText)
         Assert.Matches("(?m)^ ?Table: -1$", szText)
+    End Sub
+
+    ' With the loyalty programme on (Advance Setting's Loyalty tab: Active and a merchant code, which it
+    ' saves in TCommon 62) the receipt still prints: this PC's copy is not activated, so without points.
+    <Fact>
+    Public Sub ReceiptPrintsWithTheLoyaltyProgrammeOn()
+        Dim f As frmMainRetail = RetailShop("mPosPrintLoyaltyTest", "9555016", "Teh O", 2.5D)
+        mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=1, comString=@p0 WHERE comid=62 ", "L1")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = SellForCash(f, "9555016", "5")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Single(PrintedTexts(dtFrom, 1, "Teh O 2.50"))
+    End Sub
+
+    ' A card sale: its receipt goes on past the payment line, to the footer a cash receipt ends with.
+    <Fact>
+    Public Sub CardReceiptPrintsWhole()
+        Dim f As frmMainRetail = RetailShop("mPosPrintCardTest", "9555013", "Roti Canai", 3.5D)
+        f.txtBarcode.Text = "9555013"
+        f.btFormReturn.PerformClick()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = PaymentTests.Pay(f, Sub(d) PaymentTests.PickType(d, "Credit Card"))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Roti Canai").DefaultIfEmpty("").First()
+        Assert.Contains("Credit Card : 4111 : 3.50", szText)
+        Assert.Contains("Power by", szText.Substring(szText.IndexOf("Credit Card")))
+    End Sub
+
+    ' Close Cash after a cash sale and an invoice at the POS: the slip takes the unpaid invoice off the
+    ' sales, as the screen leaves it out of the cash, so both show no difference for the counted drawer.
+    <Fact>
+    Public Sub CloseCashSlipShowsTheScreensDifference()
+        Dim f As frmMainRetail = RetailShop("mPosPrintCloseTest", "9555014", "Kopi", 10D)
+        AddStockItem("9555015", "Kuih", 5.9D)
+        TillTests.OpenChr(enumChrType.TypeOpen, "100", "")
+        Assert.Empty(SellForCash(f, "9555014", "10"))
+        f.txtBarcode.Text = "9555015"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(RunJob(Sub() f.btInvoice.PerformClick(),
+                            Answer(Sub(d As dlgCstListSel)
+                                       d.dgLV.Rows(0).Selected = True
+                                       d.OK_Button.PerformClick()
+                                   End Sub),
+                            Answer(Sub(fPreview As Form) If fPreview.Text = "Preview" Then fPreview.Close())))
+        Dim dtFrom As DateTime = Now
+        Dim szSummary As String = TillTests.CloseCash(f, 11, 8)(1) ' one 100 and one 10 note
+        Dim szSlip As String = PrintedTexts(dtFrom, 1, "Closing Cash").DefaultIfEmpty("").First()
+        Assert.Contains(mdTools.mdGetLangString("Global", "TotalDifferent") & "0.00", szSummary)
+        Assert.Contains("- Invoice: 5.90", szSlip)
+        Assert.Contains("Cash Over (+) / Short (-) 0.00", szSlip)
     End Sub
 
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
