@@ -284,8 +284,9 @@ Public Class dlgCompInfo
         szCmd &= " COMMIT TRANSACTION " & vbCrLf
         tos = mdSQLTransEndRet(szCmd)
         ' A new branch id takes the shop's setup rows with it, stamped as Manage DB's clear stamps them: its
-        ' users then log in at a head office (9999, which logs in only its own) and its payment types are offered.
-        If _nPrevBchid <> mdVal(txtBranchId.Text) Then mdSqlComm.mdSQLFillParam(" UPDATE TUnit SET bchid=@p0 UPDATE TUser SET bchid=@p0 UPDATE TXmlSto SET bchid=@p0 UPDATE TTblPos SET bchid=@p0 UPDATE TRefVal SET bchid=@p0 UPDATE TPymType SET bchid=@p0 UPDATE TPntInfo SET bchid=@p0 UPDATE TLang SET bchid=@p0 UPDATE TKitchen SET bchid=@p0 UPDATE TCommon SET bchid=@p0 ", CInt(mdVal(txtBranchId.Text)))
+        ' users then log in at a head office (9999, which logs in only its own), its payment types are offered and
+        ' the POS finds the settings it reads by branch (TSyncCommon).
+        If _nPrevBchid <> mdVal(txtBranchId.Text) Then mdSqlComm.mdSQLFillParam(" UPDATE TUnit SET bchid=@p0 UPDATE TUser SET bchid=@p0 UPDATE TXmlSto SET bchid=@p0 UPDATE TTblPos SET bchid=@p0 UPDATE TRefVal SET bchid=@p0 UPDATE TPymType SET bchid=@p0 UPDATE TPntInfo SET bchid=@p0 UPDATE TLang SET bchid=@p0 UPDATE TKitchen SET bchid=@p0 UPDATE TCommon SET bchid=@p0 UPDATE TSyncCommon SET bchid=@p0 ", CInt(mdVal(txtBranchId.Text)))
 
         ' Images are written on their own connection after the commit, outside the transaction. A
         ' Nothing stream writes NULL and clears the column.

@@ -43,6 +43,25 @@ Public Module TestDatabase
         Xunit.Assert.True(mdLogon.DoLogon("1234"))
     End Sub
 
+    ''' <summary>
+    ''' The back office's Company Information (mPosBack's dlgCompInfo) on the test's database, as the README's
+    ''' HQ section makes a head office or a branch: the shop's name, merchant id and branch id saved with OK.
+    ''' Returns how many message boxes were shown.
+    ''' </summary>
+    Public Function SaveCompanyInfo(ByVal szName As String, ByVal szMchtId As String, ByVal nBchid As Integer) As Integer
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Return AnswerMessageBoxes(Sub()
+                                      Dim dlg As New Global.mPosBack.dlgCompInfo
+                                      AddHandler dlg.Shown, Sub()
+                                                                dlg.txtName.Text = szName
+                                                                dlg.txtMerchantId.Text = szMchtId
+                                                                dlg.txtBranchId.Text = nBchid.ToString
+                                                                dlg.OK_Button.PerformClick()
+                                                            End Sub
+                                      Xunit.Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+                                  End Sub)
+    End Function
+
     ' Runs the job while a timer answers every message box with OK; returns how many were shown.
     Public Function AnswerMessageBoxes(ByVal job As Action) As Integer
         Dim nAsked As Integer = 0

@@ -40,12 +40,12 @@ Public Module PosTestKit
         Return fLogin
     End Function
 
-    ''' <summary>A sellable stock item in the new database's department; returns its stoitmid.</summary>
+    ''' <summary>A sellable stock item in the new database's department, of the shop's branch; returns its stoitmid.</summary>
     Public Function AddStockItem(ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As Integer
         Dim ds As DataSet = mdSqlComm.mdSQLFillParam( _
             " DECLARE @id int = ISNULL((SELECT MAX(stoitmid) FROM TStoItmAcc WHERE stoitmid<CAST(0x7FFFFBFF as int)),0)+1; " & _
             " INSERT INTO TStoItmAcc(stoitmid,stoitmCode,stoitmBarCode,stoitmPLU,stoitmName,stoitmRcpName,stoitmKtnName,stoitmPrice,stoitmActive,stoitmCanSell,stoitmCanPrint,stoitmHide,stoitmType,stoitmIndex,stoitmBackColor,stoitmForeColor,stoitmUnitID,ktnid,stoitmCatid,itmgrpid,itmtypeid,mnitmid,bchid) " & _
-            " VALUES(@id,@p0,@p0,@p0,@p1,@p1,@p1,@p2,1,1,1,0,1,@id,@p3,@p4,1,1,0,0,0,0,0); SELECT @id; ", szCode, szName, decPrice, Color.White.ToArgb, Color.Black.ToArgb)
+            " VALUES(@id,@p0,@p0,@p0,@p1,@p1,@p1,@p2,1,1,1,0,1,@id,@p3,@p4,1,1,0,0,0,0,@p5); SELECT @id; ", szCode, szName, decPrice, Color.White.ToArgb, Color.Black.ToArgb, gnBchid)
         Return CInt(ds.Tables(0).Rows(0)(0))
     End Function
 

@@ -158,3 +158,28 @@ Public Class TouchSaleTests
     End Sub
 
 End Class
+
+' J2 at a branch: a shop made a branch of its company in the back office's Company Information (README,
+' HQ section) sells at its POS after the start.
+Public Class BranchSaleTests
+    Implements IDisposable
+
+    ''' <summary>The other tests' shops are of no branch, as each start of the program reads it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gnBchid = 0
+        gszSyncMchtCode = ""
+    End Sub
+
+    <Fact>
+    Public Sub RetailSaleAtTheBranchIsPaid()
+        StartPos("mPosBranchSaleTest", enumStartUpType.POS_RetailBarcode)
+        Assert.Equal(0, SaveCompanyInfo("mPosBranchSaleTest", "HQTEST", 1))
+        ' The start reads the shop's branch before its log-in form.
+        GetType(mdMain).GetMethod("GetBchID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        AddStockItem("9555011", "Kopi O", 2.5D)
+        Assert.Empty(RunJob(Sub() LogIn("1234")))
+        Assert.Empty(SellForCash(_fOrder_Retail, "9555011", "5"))
+        Assert.Equal(2.5D, CDec(SqlValue(" SELECT SUM(trndtlLineAmt) FROM TTrnDtl WHERE bchid=1 ")))
+    End Sub
+
+End Class

@@ -41,14 +41,7 @@ Public Class HqSyncTests
             gszSyncMchtCode = ""
             clsPkgCtrl.SetModuleStartupType()
             tpMain.GetMethod("CheckVersion", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
-            Dim lstMsg As List(Of String) = MessagesOf(Sub() Call New dlgCompInfo().ShowDialog(), Sub(f)
-                                                                                          Dim dlg As dlgCompInfo = CType(f, dlgCompInfo)
-                                                                                          dlg.txtName.Text = szDBName
-                                                                                          dlg.txtMerchantId.Text = Company
-                                                                                          dlg.txtBranchId.Text = nBchid.ToString
-                                                                                          dlg.OK_Button.PerformClick()
-                                                                                      End Sub)
-            Assert.Empty(lstMsg)
+            Assert.Equal(0, SaveCompanyInfo(szDBName, Company, nBchid))
         Else
             mdConst.gszDBName = szDBName
         End If
