@@ -113,6 +113,28 @@ Public Class HqSyncTests
                                            End Sub)
     End Sub
 
+    <Fact>
+    Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
+        UseShop(HQDB, 9999)
+        ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        ' HQ's Unit and Department Setup, for all its branches.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
+                                                                                                     AddGridRow(dlg.dgLV, Nothing, Nothing, "Carton")
+                                                                                                     dlg.OK_Button.PerformClick()
+                                                                                                 End Sub)
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Bakery", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TUnit WHERE unitName=N'Carton' AND bchid=2").Rows(0)(0)))
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnName=N'Bakery' AND bchid=2").Rows(0)(0)))
+    End Sub
+
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
     Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
         Using frm As New frmSprList

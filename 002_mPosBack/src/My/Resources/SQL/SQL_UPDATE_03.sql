@@ -15,3 +15,5 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffDtl') 
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoIssDtl') AND name='StoTransid') ALTER TABLE TStoIssDtl ADD StoTransid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDOTrnDtl') AND name='StoTransid') ALTER TABLE TDOTrnDtl ADD StoTransid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TBchInfo') AND name='bchinfoRowVer') ALTER TABLE TBchInfo ADD bchinfoRowVer timestamp
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TUnit') AND name='unitRowVer') ALTER TABLE TUnit ADD unitRowVer timestamp
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKitchen') AND name='ktnRowVer') ALTER TABLE TKitchen ADD ktnRowVer timestamp
