@@ -41,14 +41,7 @@ Public Class HqSyncTests
             gszSyncMchtCode = ""
             clsPkgCtrl.SetModuleStartupType()
             tpMain.GetMethod("CheckVersion", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
-            Dim lstMsg As List(Of String) = MessagesOf(Sub() Call New dlgCompInfo().ShowDialog(), Sub(f)
-                                                                                          Dim dlg As dlgCompInfo = CType(f, dlgCompInfo)
-                                                                                          dlg.txtName.Text = szDBName
-                                                                                          dlg.txtMerchantId.Text = Company
-                                                                                          dlg.txtBranchId.Text = nBchid.ToString
-                                                                                          dlg.OK_Button.PerformClick()
-                                                                                      End Sub)
-            Assert.Empty(lstMsg)
+            Assert.Equal(0, SaveCompanyInfo(szDBName, Company, nBchid))
         Else
             mdConst.gszDBName = szDBName
         End If
@@ -118,6 +111,28 @@ Public Class HqSyncTests
                                                Assert.Equal(Today, CDate(row.Cells("bchinfoLastDownloadDate").Value).Date)
                                                Assert.Equal(Today, CDate(row.Cells("bchinfoLastUploadDate").Value).Date)
                                            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
+        UseShop(HQDB, 9999)
+        ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        ' HQ's Unit and Department Setup, for all its branches.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit}, Sub(dlg)
+                                                                                                     AddGridRow(dlg.dgLV, Nothing, Nothing, "Carton")
+                                                                                                     dlg.OK_Button.PerformClick()
+                                                                                                 End Sub)
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Bakery", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TUnit WHERE unitName=N'Carton' AND bchid=2").Rows(0)(0)))
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnName=N'Bakery' AND bchid=2").Rows(0)(0)))
     End Sub
 
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
