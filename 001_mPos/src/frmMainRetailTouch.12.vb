@@ -259,6 +259,13 @@ Partial Public Class frmMainRetailTouch
             End If
         End If
     End Sub
+    ' Enter ends a cell edit before the grid moves, as a click does (frmMainRetail's ProcessCmdKey tells
+    ' why): DoEditQty and DoEditPrice rebuild the rows that Mono's move has already picked from.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        If keyData = Keys.Enter AndAlso dgOrder.IsCurrentCellInEditMode Then dgOrder.EndEdit()
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgOrder.CellEndEdit
         Dim val As Decimal
         Dim UnitAmt As Decimal

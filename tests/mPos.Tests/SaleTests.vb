@@ -178,6 +178,28 @@ Public Class TouchSaleTests
         Assert.Equal(2.0, CDbl(SqlValue(" SELECT SUM(trndtlQty) FROM TTrnDtl ")))
     End Sub
 
+    ' A quantity typed in the grid cell of the first of two lines, closed with Enter as the message loop
+    ' hands it to the cell's editor: the quantity is taken and the sale stays open.
+    <Fact>
+    Public Sub QtyEditClosedWithEnterIsTaken()
+        StartPos("mPosTouchEditTest", enumStartUpType.POS_RetailTouchScreen)
+        AddStockItem("9555009", "Ais Kacang", 5.5D)
+        AddStockItem("9555010", "Cendol", 4D)
+        LogIn("1234")
+        Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        For Each szName As String In {"Ais Kacang", "Cendol"}
+            f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = szName)._btBtn.PerformClick()
+        Next
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlQty")
+        f.dgOrder.BeginEdit(True)
+        f.dgOrder.EditingControl.Text = "3"
+        Dim msg As Message = Message.Create(f.dgOrder.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero) ' WM_KEYDOWN
+        Dim lstMsg = RunJob(Sub() f.dgOrder.EditingControl.PreProcessControlMessage(msg))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(2, f._dtOdrDtl.Rows.Count)
+        Assert.Equal(20.5D, f._decRoundAmount)
+    End Sub
+
 End Class
 
 ' J2 at a branch: a shop made a branch of its company in the back office's Company Information (README,
