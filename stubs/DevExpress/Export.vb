@@ -87,12 +87,12 @@ Namespace DevExpress
                 For r As Integer = 0 To Values.Count
                     For c As Integer = 0 To Headers.Length - 1
                         Dim v As Object = If(r = 0, Nothing, Values(r - 1)(c))
-                        Dim bNumber As Boolean = IsNumber(v) OrElse TypeOf v Is Date
+                        Dim bDate As Boolean = TypeOf v Is Date, bNumber As Boolean = bDate OrElse IsNumber(v)
                         Dim cell As New MemoryStream
                         Using cw As New BinaryWriter(cell)
-                            cw.Write(CUShort(r)) : cw.Write(CUShort(c)) : cw.Write(New Byte() {0, If(TypeOf v Is Date, 1, 0), 0})
+                            cw.Write(CUShort(r)) : cw.Write(CUShort(c)) : cw.Write(New Byte() {0, If(bDate, 1, 0), 0})
                             If bNumber Then
-                                cw.Write(If(TypeOf v Is Date, CDate(v).ToOADate(), Convert.ToDouble(v, CultureInfo.InvariantCulture)))
+                                cw.Write(If(bDate, CDate(v).ToOADate(), Convert.ToDouble(v, CultureInfo.InvariantCulture)))
                             Else
                                 Dim bytes As Byte() = ansi.GetBytes(If(r = 0, Headers(c), Texts(r - 1)(c)))
                                 If bytes.Length > 255 Then ReDim Preserve bytes(254)

@@ -139,6 +139,13 @@ Public Module PosTestKit
                       Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d)))
     End Function
 
+    ' Enter on the grid's cell editor, handed to it as the message loop hands it a key (WM_KEYDOWN);
+    ' returns the messages shown.
+    Public Function PressEnterInEdit(ByVal dg As DataGridView) As List(Of String)
+        Dim msg As Message = Message.Create(dg.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        Return RunJob(Sub() dg.EditingControl.PreProcessControlMessage(msg))
+    End Function
+
     ' Scans the barcode on the retail screen and pays the sale in cash with the amount tendered;
     ' returns the messages shown.
     Public Function SellForCash(ByVal f As frmMainRetail, ByVal szBarcode As String, ByVal szTender As String) As List(Of String)

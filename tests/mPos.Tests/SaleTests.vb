@@ -70,8 +70,7 @@ Public Class SaleTests
         f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
         f.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {New KeyEventArgs(Keys.F6)})
         f.dgOrder.EditingControl.Text = "4.20"
-        Dim msg As Message = Message.Create(f.dgOrder.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero) ' WM_KEYDOWN
-        Dim lstMsg = RunJob(Sub() f.dgOrder.EditingControl.PreProcessControlMessage(msg))
+        Dim lstMsg = PressEnterInEdit(f.dgOrder)
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal(2, f._dtOdrDtl.Rows.Count)
         Assert.Equal(4.2D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPrice")))
@@ -193,8 +192,7 @@ Public Class TouchSaleTests
         f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlQty")
         f.dgOrder.BeginEdit(True)
         f.dgOrder.EditingControl.Text = "3"
-        Dim msg As Message = Message.Create(f.dgOrder.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero) ' WM_KEYDOWN
-        Dim lstMsg = RunJob(Sub() f.dgOrder.EditingControl.PreProcessControlMessage(msg))
+        Dim lstMsg = PressEnterInEdit(f.dgOrder)
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal(2, f._dtOdrDtl.Rows.Count)
         Assert.Equal(20.5D, f._decRoundAmount)
