@@ -289,7 +289,7 @@ Public Class dlgStoAdj
                 If mdVal(lcdtList.Rows(dRow)("QtyDiff")) = 0 Then Continue For
                 sSQLs &= " select @stoitmid=(" & lcdtList.Rows(dRow)("stoitmid") & ");" & vbCrLf
                 ' Each transaction is costed at the item's moving average from TStoItmMvg.
-                sSQLs &= " select @Cost=(select stoitmMvAvg from TStoItmMvg where stoitmid=@stoitmid);" & vbCrLf
+                sSQLs &= " select @Cost=(select stoitmMvAvg from TStoItmMvg where bchid=" & gnBchid & " and stoitmid=@stoitmid);" & vbCrLf
                 ' The quantity stored is the difference, not the count. Stock 10 counted as 7
                 ' inserts -3.
                 sSQLs &= " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType," & _
@@ -375,7 +375,7 @@ Public Class dlgStoAdj
 
         Dim otb As DataTable = New DataTable
         If _htDept.Contains(cbKtn.Text) = False Then Exit Sub
-        Dim sSQL As String = "select * from TStoItmCat where ktnid=" & _htDept(cbKtn.Text) & " Order by stoitmCatName"
+        Dim sSQL As String = "select * from TStoItmCat where ktnid=" & _htDept(cbKtn.Text) & " and bchid=" & gnBchid & " Order by stoitmCatName"
         mdSQLFillData(sSQL, otb, Nothing)
         Dim oRow As DataRow
         _htCat.Clear()

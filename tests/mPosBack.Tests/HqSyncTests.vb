@@ -217,6 +217,28 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQStockAdjustmentWithBranchesListedSavesOnceAtTheMovingAverage()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        ' HQ's Category and Stock Item screens keep a row of each for HQ and both branches.
+        Dim nItem As Integer = NewHQItem("Ovaltine HQ")
+        Assert.Equal(3, CInt(Query("SELECT COUNT(*) FROM TStoItmMvg WHERE stoitmid=@p0", nItem).Rows(0)(0)))
+        ' Stock Control > Stock Adjustment: three more counted than in stock, no message.
+        Assert.Equal(0, ShowAndAnswer(New dlgStoAdj, Sub(dlg)
+                                                         Dim row As DataGridViewRow = dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nItem)
+                                                         EditCell(dlg.dgLV, row.Index, "QtyNew", (CDec(row.Cells("QtyStock").Value) + 3D).ToString)
+                                                         dlg.btOK.PerformClick()
+                                                     End Sub))
+        Dim dr As DataRow = Assert.Single(Query("SELECT t.StoTransQty, t.StoTransCost, a.stoadjAmtDiff FROM TStoTrans t JOIN TStoAdj a ON a.stoadjid=t.stoadjid WHERE t.stoitmid=@p0 AND t.bchid=9999 AND a.bchid=9999", nItem).Rows.Cast(Of DataRow))
+        Dim decMvAvg As Decimal = CDec(Query("SELECT stoitmMvAvg FROM TStoItmMvg WHERE stoitmid=@p0 AND bchid=9999", nItem).Rows(0)(0))
+        Assert.Equal({3D, decMvAvg, 3D * decMvAvg}, {CDec(dr(0)), CDec(dr(1)), CDec(dr(2))})
+    End Sub
+
+    <Fact>
     Public Sub SyncMemberOnlyMergesMembersOnlyForCentralCustomers()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)
