@@ -8,9 +8,12 @@ Imports Xunit
 Public Module ServiceDatabase
 
     Private ReadOnly gMade As New HashSet(Of String)
+    ' The runner's display, which the back office's screens need (MenuPriceTests).
+    Public gszDisplay As String
 
     Public Sub UseNewDatabase(ByVal szDBName As String)
         ' The service runs without a display, as under its FastCGI host.
+        If gszDisplay Is Nothing Then gszDisplay = Environment.GetEnvironmentVariable("DISPLAY")
         Environment.SetEnvironmentVariable("DISPLAY", Nothing)
         ' The service keeps its log and the slips it prints for the app in the work folder; where none is
         ' set, the one start.sh writes.
