@@ -512,6 +512,27 @@ Namespace DevExpress.XtraEditors
 
         Protected Sub New()
             Format = DateTimePickerFormat.Custom
+            FitCalendarFont()
+        End Sub
+
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            FitCalendarFont()
+        End Sub
+
+        ''' <summary>
+        ''' Mono's calendar makes a day's cell one Font.Height high and draws no line that does not fit
+        ''' in it whole: where the font's line is taller (DejaVu Sans 8.25 pt, 14 px in 13) the days and
+        ''' their names stay blank. The calendar takes the editor's font at the nearest size whose line fits.
+        ''' </summary>
+        Private Sub FitCalendarFont()
+            Dim fnt As Font = Font
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                Do While g.MeasureString("30", fnt, PointF.Empty, StringFormat.GenericTypographic).Height > fnt.Height AndAlso fnt.Size < Font.Size * 2
+                    fnt = New Font(Font.FontFamily, fnt.Size + 0.25F, Font.Style)
+                Loop
+            End Using
+            CalendarFont = fnt
         End Sub
 
         Protected MustOverride ReadOnly Property EditProperties As RepositoryItemTextEdit
@@ -529,6 +550,8 @@ Namespace DevExpress.XtraEditors
             Try
                 If _Value Is Nothing Then
                     CustomFormat = " "
+                    ' The calendar of an empty box opens on today with no time of day, which a day picked keeps.
+                    Value = Today
                 Else
                     Dim d As Date = CDate(_Value)
                     Value = If(d < MinDate, MinDate, If(d > MaxDate, MaxDate, d))

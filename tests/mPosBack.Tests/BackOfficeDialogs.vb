@@ -92,6 +92,12 @@ Friend Module BackOfficeDialogs
         CType(dg.DataSource, DataView).Table.Rows.Add(values)
     End Sub
 
+    ''' <summary>Hands a control a window message as Mono's X driver hands on a click or a key.</summary>
+    Public Sub SendMessage(ByVal ctl As Control, ByVal nMsg As Integer, ByVal nWParam As Integer, ByVal nLParam As Integer)
+        Dim m As Message = Message.Create(ctl.Handle, nMsg, New IntPtr(nWParam), New IntPtr(nLParam))
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {m})
+    End Sub
+
     ''' <summary>The texts a DevExpress grid shows in the column captioned szCaption, one a row.</summary>
     Public Function ShownTexts(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal szCaption As String) As String()
         Dim dg As DataGridView = gc.Controls.OfType(Of DataGridView).Single()

@@ -298,7 +298,28 @@ Public Class EOrderTests
             Next
             frm.gvList.FocusedRowHandle = dtList.Rows.IndexOf(dtList.Select("odrtrnhdrid=" & lOrder)(0))
             WhenShown(Of dlgEOrder_ScheduleEdit)(Sub(dlg)
-                                                     dlg.dpNewSchd.EditValue = dtSchd.AddHours(2)
+                                                     ' A click on the box's button opens its calendar (Mono's, the box's own), where the day's number shows and a click on it takes it.
+                                                     Dim dp As DevExpress.XtraEditors.DateEdit = dlg.dpNewSchd
+                                                     SendMessage(dp, &H201, 1, (dp.Height \ 2 << 16) Or (dp.Width - 8))
+                                                     SendMessage(dp, &H202, 0, (dp.Height \ 2 << 16) Or (dp.Width - 8))
+                                                     Dim mc As MonthCalendar = GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dp)
+                                                     Assert.True(mc.Visible)
+                                                     Dim aDay As Point() = (From y In Enumerable.Range(0, mc.Height) From x In Enumerable.Range(0, mc.Width)
+                                                                            Let hit = mc.HitTest(x, y) Where hit.Time = dtSchd.Date AndAlso hit.HitArea <> MonthCalendar.HitArea.TitleMonth
+                                                                            Select New Point(x, y)).ToArray()
+                                                     Using bmp As New Bitmap(mc.Width, mc.Height)
+                                                         mc.DrawToBitmap(bmp, New Rectangle(Point.Empty, mc.Size))
+                                                         Assert.Contains(aDay, Function(pt) bmp.GetPixel(pt.X, pt.Y).GetBrightness() < 0.8F)
+                                                     End Using
+                                                     Dim ptDay As Point = aDay(aDay.Length \ 2)
+                                                     SendMessage(mc, &H201, 1, (ptDay.Y << 16) Or ptDay.X)
+                                                     SendMessage(mc, &H202, 0, (ptDay.Y << 16) Or ptDay.X)
+                                                     Assert.Equal(dtSchd.Date, CDate(dp.EditValue))
+                                                     ' The time typed into the box (the day was taken at 00:00): Right to the hour, 14, Right, 00.
+                                                     For Each nKey As Integer In {Keys.Right, Keys.Right, Keys.Right, Keys.Right, Asc("1"), Asc("4"), Keys.Right, Asc("0"), Asc("0")}
+                                                         SendMessage(dp, &H100, nKey, 0)
+                                                         If nKey <> Keys.Right Then SendMessage(dp, &H102, nKey, 0)
+                                                     Next
                                                      dlg.OK_Button.PerformClick()
                                                  End Sub, Sub() frm.btChgSchd.PerformClick())
             Assert.Equal(dtSchd.AddHours(2), CDate(dtList.Select("odrtrnhdrid=" & lOrder)(0)("odrtrnhdrSchdDate")))

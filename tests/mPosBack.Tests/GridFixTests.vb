@@ -69,12 +69,6 @@ Public Class GridFixTests
         Assert.Equal({"Alice", "Bob"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))))
     End Sub
 
-    ''' <summary>Hands a control a window message as Mono's X driver hands on a click or a key.</summary>
-    Private Shared Sub SendMessage(ByVal ctl As Control, ByVal nMsg As Integer, ByVal nWParam As Integer, ByVal nLParam As Integer)
-        Dim m As Message = Message.Create(ctl.Handle, nMsg, New IntPtr(nWParam), New IntPtr(nLParam))
-        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {m})
-    End Sub
-
     ''' <summary>The control that has the keyboard, where a typed key goes.</summary>
     Private Shared Function FocusedControl(ByVal ctlParent As Control) As Control
         For Each ctl As Control In ctlParent.Controls
