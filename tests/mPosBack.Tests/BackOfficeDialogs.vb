@@ -112,6 +112,15 @@ Friend Module BackOfficeDialogs
         Return ds.Tables.Cast(Of DataTable).FirstOrDefault()
     End Function
 
+    ''' <summary>
+    ''' Puts the PKZIPC.exe built beside mPosBack.exe in the program's folder, Application.StartupPath,
+    ''' where the program runs it from: under the test runner, the runner's folder.
+    ''' </summary>
+    Public Sub PutPKZIPC()
+        Dim szPKZIPC As String = IO.Path.Combine(Application.StartupPath, "PKZIPC.exe")
+        If Not IO.File.Exists(szPKZIPC) Then IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "PKZIPC.exe"), szPKZIPC)
+    End Sub
+
     ''' <summary>Makes the named database once per run, and uses it (logged in as admin) after.</summary>
     Public Sub UseDatabase(ByVal szDBName As String)
         Static made As New HashSet(Of String)

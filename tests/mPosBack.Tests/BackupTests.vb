@@ -13,10 +13,7 @@ Public Class BackupTests
     <Fact>
     Public Sub RestoreBringsBackTheRowsOfTheBackup()
         UseNewDatabase(DBName)
-        ' The worker runs PKZIPC.exe from the program's folder, Application.StartupPath, which under the
-        ' test runner is the runner's: the PKZIPC.exe built beside mPosBack.exe is put there.
-        Dim szPKZIPC As String = Path.Combine(Application.StartupPath, "PKZIPC.exe")
-        If Not File.Exists(szPKZIPC) Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(clsSQLBackupRestore).Assembly.Location), "PKZIPC.exe"), szPKZIPC)
+        PutPKZIPC() ' the worker runs it
         AddStoItem(1, "TEA", "Tea", 3D, 1D)
         Dim szFile As String = clsCommon.GetTmpFolder() & "mPos_BackupTest.rbak"
         Call New clsSQLBackupRestore().Backup(szFile, IntPtr.Zero, False, DBName)

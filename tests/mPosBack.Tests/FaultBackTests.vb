@@ -75,10 +75,7 @@ Public Class FaultBackTests
         Assert.Empty(MessagesOf(Sub() Assert.True(cChr.SaveCloseChr(Nothing, 6D, "", Nothing, mdConst.enumChrType.TypeClose, False))))
         ' The branch's accounts, as the head office's branch list brings them.
         ExecSQL(" UPDATE TBchInfo SET bchinfoDebtorCode=N'300-C001', bchinfoAccNo=N'500-000', bchinfoInvoiceAccNo=N'500-100', bchinfoPurchaseAccNo=N'600-000', bchinfoRndAdjCode=N'530-000', bchinfoProjNo=N'0' WHERE bchinfoid=0 ")
-        ' The export zips with PKZIPC.exe from the program's folder, Application.StartupPath, which under
-        ' the test runner is the runner's: the PKZIPC.exe built beside mPosBack.exe is put there.
-        Dim szPKZIPC As String = Path.Combine(Application.StartupPath, "PKZIPC.exe")
-        If Not File.Exists(szPKZIPC) Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmPostAutoCount).Assembly.Location), "PKZIPC.exe"), szPKZIPC)
+        PutPKZIPC() ' the export zips with it
         Dim szZip As String = Path.Combine(Path.GetTempPath(), "mPosFaultBackSQLACC.zip")
         File.Delete(szZip)
 

@@ -23,6 +23,7 @@ Public Class SendLogFileTests
         Dim dtStart As Date = Now.AddSeconds(-1)
         Dim szLine As String = NewNumber("Send Log File test ")
         clsCommon.LogException(szLine, Nothing)
+        PutPKZIPC() ' the logs are zipped with it
         Dim szError As String = Nothing
         Dim nMsg As Integer = 0
         MenuJobTests.OnMain(Sub(main)
