@@ -2280,7 +2280,8 @@ Public Class dlgEditList
         If _bInit = False Then Exit Sub
         If _DialogType <> dlgEditList.enumDialogType.TypeKitchen Then Exit Sub
         ' At most one department has ktnOpenItem set. The clicked row is toggled from its pending
-        ' edit value and every other row is cleared.
+        ' edit value and every other row that has it set is cleared; the rest are left alone, the
+        ' grid's new-row placeholder included, which under Mono has no data row to take a value.
         If dgLV.Columns(e.ColumnIndex).Name = "ktnOpenItem" AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
             Dim row As DataGridViewRow
             ' Iterate through the GridRows
@@ -2288,7 +2289,7 @@ Public Class dlgEditList
                 ' Unselect other rows
                 If row.Index = e.RowIndex Then
                     row.Cells("ktnOpenItem").Value = Not System.Convert.ToBoolean(row.Cells("ktnOpenItem").EditedFormattedValue)
-                Else
+                ElseIf Object.Equals(row.Cells("ktnOpenItem").Value, True) Then
                     row.Cells("ktnOpenItem").Value = False
                 End If
             Next row

@@ -71,6 +71,32 @@ Public Class SetupListTests
         Assert.True(CBool(dr(1)))
     End Sub
 
+    ''' <summary>Clicks a grid cell as the mouse does: pressed and let go over its middle.</summary>
+    Private Shared Sub ClickCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String)
+        Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns(szColumn).Index, nRow, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
+        For Each szOn As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            GetType(DataGridView).GetMethod(szOn, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dg, {e})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentOpenItemIsTickedOnOneDepartmentOnly()
+        ' A department typed into the clicked new row, then each tick clears the others; the grid's
+        ' new-row placeholder is shown meanwhile.
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", "Bar")
+                                          dlg.dgLV.EndEdit()
+                                          For Each szName As String In {"Bar", "Kitchen"}
+                                              ClickCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) Object.Equals(r.Cells("ktnName").Value, szName)).Index, "ktnOpenItem")
+                                          Next
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Kitchen True", "Bar False"}, Query("SELECT ktnName, ktnOpenItem FROM TKitchen WHERE bchid=0 ORDER BY ktnid").AsEnumerable().Select(Function(r) CStr(r(0)) & " " & CBool(r(1)).ToString()))
+    End Sub
+
     <Fact>
     Public Sub FirstCustomerIsEnteredModifiedAndFound()
         Using frm As New frmCustInfo
