@@ -327,13 +327,15 @@ Module mdUtil
 
     ''' <summary>
     ''' The wait count is raised and lowered around the show. The size set here fits inside the main
-    ''' client area and becomes the restore size once the form is maximized.
+    ''' window's MDI area (its client area less the bars docked beside it), where the form's Load
+    ''' sizes its list columns, and becomes the restore size once the form is maximized.
     ''' </summary>
     Public Function mdMdiShow(ByVal fMdi As Windows.Forms.Form) As Windows.Forms.Form
         mdWait()
         fMdi.MdiParent = fMain
-        fMdi.Height = fMain.ClientSize.Height - 8
-        fMdi.Width = fMain.ClientSize.Width - 8
+        Dim szArea As Drawing.Size = fMain.Controls.OfType(Of Windows.Forms.MdiClient)().First().ClientSize
+        fMdi.Height = szArea.Height - 8
+        fMdi.Width = szArea.Width - 8
         fMdi.Icon = My.Resources.icoMain
         fMdi.WindowState = FormWindowState.Minimized
         fMdi.Show()

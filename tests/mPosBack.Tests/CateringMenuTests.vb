@@ -81,6 +81,45 @@ Public Class CateringMenuTests
         Assert.True(CBool(dr(3)))
     End Sub
 
+    <Fact>
+    Public Sub MenuItemsListShowsTheDefaultPricesOnOpening()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnPrice}, Sub(dlg)
+                                                                                                        EditNewRow(Of dlgMnPriceEdit)(dlg, Sub(dlgPrice)
+                                                                                                                                               dlgPrice.txtName.Text = "Plate"
+                                                                                                                                               dlgPrice.OK_Button.PerformClick()
+                                                                                                                                           End Sub)
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Dim items As New Dictionary(Of String, Decimal) From {{"Nasi Lemak", 7.5D}, {"Teh Tarik", 2.8D}}
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
+            frm.Show()
+            For Each item As KeyValuePair(Of String, Decimal) In items
+                WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                               dlg.txtName.Text = item.Key
+                                               WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                            dlgMap.lcdtList.Select("mnPriceName='Plate'")(0)("Active") = True
+                                                                            dlgMap.OK_Button.PerformClick()
+                                                                        End Sub, Sub() dlg.btAddItmPrice.PerformClick())
+                                               EditCell(dlg.dgLVItmPrice, 0, "mapItmPricePrice", item.Value.ToString())
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub, Sub() frm.btAdd.PerformClick())
+            Next
+        End Using
+        ' Opened again from the main window's menu, as on a shop that already has the items: each
+        ' price is filled in and its cell lies within the grid's width (the price stands at its right).
+        Dim fMain As New frmMain
+        mdMain.fMain = fMain
+        fMain.Show()
+        fMain.MnMainMenuItems.PerformClick()
+        Dim dg As DataGridView = Assert.IsType(Of frmMnItmComList)(Assert.Single(fMain.MdiChildren)).dgLV
+        For Each item As KeyValuePair(Of String, Decimal) In items
+            Dim cell As DataGridViewCell = dg.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("mnitmName").Value) = item.Key).Cells("DefaultPrice")
+            Assert.Equal(item.Value.ToString("0.00"), cell.FormattedValue)
+            Assert.InRange(dg.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False).Right, 0, dg.ClientSize.Width)
+        Next
+        Assert.Equal(1, AnswerMessageBoxes(Sub() fMain.Close()))
+    End Sub
+
     ''' <summary>Two menu items, Satay then Rojak, with a price each; returns their ids.</summary>
     Private Shared Function TwoItems(ByVal nFirstId As Integer) As Integer()
         For Each nId As Integer In {nFirstId, nFirstId + 1}
