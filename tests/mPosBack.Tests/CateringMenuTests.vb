@@ -9,7 +9,7 @@ Public Class CateringMenuTests
     End Sub
 
     ''' <summary>Opens the list's own editor for a new row, as selecting the new row and Edit does.</summary>
-    Private Shared Sub EditNewRow(Of T As Form)(ByVal dlg As dlgEditList, ByVal fill As Action(Of T))
+    Friend Shared Sub EditNewRow(Of T As Form)(ByVal dlg As dlgEditList, ByVal fill As Action(Of T))
         dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells(dlg.dgLV.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index).Selected = True
         WhenShown(Of T)(fill, Sub() dlg.btEdit.PerformClick())
         ShowBoundRows(dlg.dgLV)

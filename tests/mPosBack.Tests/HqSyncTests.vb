@@ -135,6 +135,58 @@ Public Class HqSyncTests
         Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnName=N'Bakery' AND bchid=2").Rows(0)(0)))
     End Sub
 
+    <Fact>
+    Public Sub DownloadBringsHQsMenuItemWithItsCategoryAndPrices()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        UseShop(HQDB, 9999)
+        ' HQ's menu category and two prices, kept for each listed branch.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat}, Sub(dlg)
+                                                                                                      CateringMenuTests.EditNewRow(Of dlgCatInfo)(dlg, Sub(dlgCat)
+                                                                                                                                                           dlgCat.txtName.Text = "Noodles HQ"
+                                                                                                                                                           dlgCat.OK_Button.PerformClick()
+                                                                                                                                                       End Sub)
+                                                                                                      dlg.OK_Button.PerformClick()
+                                                                                                  End Sub)
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnPrice}, Sub(dlg)
+                                                                                                        ShowBoundRows(dlg.dgLV)
+                                                                                                        Dim dt As DataTable = CType(dlg.dgLV.DataSource, DataView).Table
+                                                                                                        For Each szPrice As String In {"Small HQ", "Large HQ"}
+                                                                                                            dt.Rows.Add(dt.NewRow())
+                                                                                                            For Each szCol As String In {"mnPriceName", "mnPriceDespKtn", "mnPriceDespRcp"}
+                                                                                                                dt.Rows(dt.Rows.Count - 1)(szCol) = szPrice
+                                                                                                            Next
+                                                                                                        Next
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        ' The menu item, for the branches of group ALL: HQ's Menu Items list hands its item screen no
+        ' group (HQ's alone), so the screen is opened with one, as Stock Items hands its own.
+        ShowAndAnswer(New dlgMnItmInfo With {._nId = 0, ._nKtnId = 1, ._szGrpEditName = "ALL"}, Sub(dlg)
+                                                                                                  dlg.txtName.Text = "Mee HQ"
+                                                                                                  WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                                                                               dlgMap.lcdtList.Select("mncatHierachyName='Noodles HQ'")(0)("Active") = True
+                                                                                                                               dlgMap.OK_Button.PerformClick()
+                                                                                                                           End Sub, Sub() dlg.btAddMnCat.PerformClick())
+                                                                                                  WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                                                                               For Each dr As DataRow In dlgMap.lcdtList.Select("mnPriceName LIKE '* HQ'")
+                                                                                                                                   dr("Active") = True
+                                                                                                                               Next
+                                                                                                                               dlgMap.OK_Button.PerformClick()
+                                                                                                                           End Sub, Sub() dlg.btAddItmPrice.PerformClick())
+                                                                                                  EditCell(dlg.dgLVItmPrice, 0, "mapItmPricePrice", "6")
+                                                                                                  EditCell(dlg.dgLVItmPrice, 1, "mapItmPricePrice", "8")
+                                                                                                  dlg.OK_Button.PerformClick()
+                                                                                              End Sub)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The F&B order screen's own reads (001's frmOrder_Main_1 InitItem and MnCatClick, and
+        ' dlgOrder_Prop): the category's button, the item under it, and its two prices to choose from.
+        Dim nCat As Integer = CInt(Query(" Select * from VMnCatOrder where mncatActive<>0 Order by mncatIndex; ").Select("mncatName='Noodles HQ'").Single()("mncatid"))
+        Dim drItm As DataRow = Query(" Select * from VMapCatItmOrder where mncatid=@p0 and mnitmActive<>0 and mnitmHide=0 Order by mnitmSortOrder; ", nCat).Select("mnitmName='Mee HQ'").Single()
+        Assert.Equal({"Large HQ 8", "Small HQ 6"}, Query(" Select * from VMapItmPrice where mnitmid=@p0 Order by mnPriceName ", drItm("mnitmid")).AsEnumerable().Select(Function(r) r("mnPriceName") & " " & CDec(r("mapItmPricePrice")).ToString("0")))
+    End Sub
+
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
     Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
         Using frm As New frmSprList
@@ -186,11 +238,14 @@ Public Class HqSyncTests
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
         ' The purchase is the branch's goods received, in its stock.
         Assert.Equal(10D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
-        ' Sync > DO Transfer Listing shows HQ's order, to be received.
+        ' Sync > DO Transfer Listing shows HQ's order; its View, with the supplier HQ keeps for the
+        ' branch come down, takes the 3 in.
         Using frm As New frmDOTrnList
             frm.Show()
-            Assert.Contains(szDO, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value)))
+            frm.dgLV.CurrentCell = frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("dotrnhdrRefDocNo").Value) = szDO).Cells(0)
+            Assert.Empty(MessagesOf(Sub() frm.btView.PerformClick(), Sub(dlg) CType(dlg, dlgGdRcvInfo).OK_Button.PerformClick()))
         End Using
+        Assert.Equal(13D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
         ' The branch passes 4 on to branch 2 (its branch list came down from HQ); Upload sends the order.
         Using frm As New frmStoIssList
             frm.Show()
