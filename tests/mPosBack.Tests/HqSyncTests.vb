@@ -56,6 +56,16 @@ Public Class HqSyncTests
         Assert.Equal("admin", glUsrName)
     End Sub
 
+    ''' <summary>HQ with branches 1 and 2 listed, each by its first Sync; HQ's database is the one in use.</summary>
+    Private Shared Sub UseHQWithTwoBranches()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+    End Sub
+
     ''' <summary>Presses the sync dialog's button and waits for its work to end; returns the status shown.</summary>
     Private Shared Function RunSync(ByVal dlg As dlgDBDataSync, ByVal bt As Button) As String
         bt.PerformClick()
@@ -201,12 +211,7 @@ Public Class HqSyncTests
 
     <Fact>
     Public Sub PurchasesAndTransferOrdersGoToTheBranchesThroughHQ()
-        UseShop(HQDB, 9999)
-        UseShop(BranchDB, BranchId)
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
-        UseShop(Branch2DB, 2)
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
-        UseShop(HQDB, 9999)
+        UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Milo HQ")
         Dim nSpr As Integer = NewHQSupplier("Nestle")
         ' Stock Control > Branches Purchase In/Out: HQ receives 10 for the branch.
@@ -273,12 +278,7 @@ Public Class HqSyncTests
 
     <Fact>
     Public Sub HQStockAdjustmentWithBranchesListedSavesOnceAtTheMovingAverage()
-        UseShop(HQDB, 9999)
-        UseShop(BranchDB, BranchId)
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
-        UseShop(Branch2DB, 2)
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
-        UseShop(HQDB, 9999)
+        UseHQWithTwoBranches()
         ' HQ's Category and Stock Item screens keep a row of each for HQ and both branches.
         Dim nItem As Integer = NewHQItem("Ovaltine HQ")
         Assert.Equal(3, CInt(Query("SELECT COUNT(*) FROM TStoItmMvg WHERE stoitmid=@p0", nItem).Rows(0)(0)))
