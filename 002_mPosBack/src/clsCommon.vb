@@ -1798,7 +1798,7 @@ end;
         ' With bIsStoBal the movement tables stay empty, and the movement columns are not
         ' selected.
         If Not bIsStoBal Then
-            sqlstr = sqlstr & " INSERT INTO @TrnTbl (odrdtlPrice,odrdtlid,stoitmid)  (select  trndtlPrice,odrdtlid,stoitmid from VTrnFull where bchid=@bchid and " & szCritMainVoid & If(nKtnid = -1, "", " and  ktnid=" & nKtnid) & " and trnhdrVoidDate is null)  " & vbCrLf
+            sqlstr = sqlstr & " INSERT INTO @TrnTbl (odrdtlPrice,odrdtlid,stoitmid)  (select  trndtlRcpLineAmt,odrdtlid,stoitmid from VTrnFull where bchid=@bchid and " & szCritMainVoid & If(nKtnid = -1, "", " and  ktnid=" & nKtnid) & " and trnhdrVoidDate is null)  " & vbCrLf
             sqlstr = sqlstr & " INSERT INTO @OutTbl (StoTransQty, StoTransCost,StoTransType,StoTransCreateDate,stoitmid,stoadjid,mnitmid) " & vbCrLf
             sqlstr = sqlstr & " (select StoTransQty, StoTransCost,StoTransType,StoTransCreateDate,stoitmid,stoadjid,mnitmid from TStoTrans where bchid=@bchid and " & szCritMain & If(nKtnid = -1, "", " and  ktnid=" & nKtnid) & ")" & vbCrLf
         End If

@@ -462,6 +462,14 @@ Public Class frmStockTransList
         cmLV.Tag = e.RowIndex
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid raises no RowContextMenuStripNeeded: the right button pressed on a row notes it
+    ''' the same way, before the menu opens.
+    ''' </summary>
+    Private Sub dgLV_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDown
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then cmLV.Tag = e.RowIndex
+    End Sub
+
 
     ''' <summary>
     ''' A right-click off any row leaves Tag Nothing, and the menu is cancelled.
@@ -487,7 +495,12 @@ Public Class frmStockTransList
     Private Sub cmLVPrintList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmLVPrintList.Click
         PrintData(mdConst.enumPntDrw.StockTransaction)
     End Sub
+    ''' <summary>
+    ''' Prints the listed items on this PC's receipt printer with their quantities, and with
+    ''' StockTransactionTotalSellingPrice their total selling prices, under the period and department.
+    ''' </summary>
     Private Function PrintData(ByVal PntDrw As mdConst.enumPntDrw) As Boolean
+        clsPrintDoc.StockTransaction(Me, lcdtList, dpFrom.Text & " - " & dpTo.Text & " " & cbKtn.Text, PntDrw)
         Return True
     End Function
 End Class

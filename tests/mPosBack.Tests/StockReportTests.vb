@@ -101,6 +101,80 @@ Public Class StockReportTests
         Assert.Equal(8D, CDec(r("BL")))
     End Sub
 
+    ''' <summary>
+    ''' Kopi Tin (20 in store at 3.50) sold on two lines of a Sales Invoice, 3 and 12, and this PC's
+    ''' receipt printer (the PDF queue) set in Advance Setting, each through its screen; made once.
+    ''' </summary>
+    Private Shared Function SoldOnTwoLines() As Integer
+        Static nId As Integer
+        If nId <> 0 Then Return nId
+        nId = StockTests.NewStockItem("Kopi Tin", 20D)
+        StockTests.SellByInvoice("Kopi", nId, "60", {"3", "12"})
+        ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                             dlg.txtDocPrefixRcp.Text = "R"
+                                             dlg.txtDocPrefixDeposit.Text = "D"
+                                             dlg.txtDocPrefixReturnSales.Text = "C"
+                                             AddGridRow(dlg.dgRcpPnt, Environment.MachineName, "PDF", "")
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub)
+        Return nId
+    End Function
+
+    ''' <summary>
+    ''' Stock Control > Stock Transaction Enquiry opened from the main window and searched; with a
+    ''' menu item, the list's first row is right-clicked and the item clicked on the menu that opens.
+    ''' Returns the rows listed.
+    ''' </summary>
+    Private Shared Function Enquiry(Optional ByVal getItem As Func(Of frmStockTransList, ToolStripMenuItem) = Nothing) As DataTable
+        Dim dt As DataTable = Nothing
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(Sub(main)
+                                                                Dim frm = MenuJobTests.Opened(Of frmStockTransList)(main, main.MnMainStockControlStockTransactionList)
+                                                                frm.btSch.PerformClick()
+                                                                dt = CType(frm.dgLV.DataSource, DataView).ToTable()
+                                                                If getItem Is Nothing Then Return
+                                                                Dim rc As Rectangle = frm.dgLV.GetCellDisplayRectangle(frm.dgLV.Columns("stoitmName").Index, 0, False)
+                                                                Dim nPos As Integer = (rc.Top + 5) << 16 Or (rc.Left + 5)
+                                                                SendMessage(frm.dgLV, &H204, 2, nPos)
+                                                                SendMessage(frm.dgLV, &H205, 0, nPos)
+                                                                Assert.True(frm.cmLV.Visible)
+                                                                Assert.Empty(MessagesOf(Sub() getItem(frm).PerformClick()))
+                                                                frm.cmLV.Close()
+                                                            End Sub))
+        Return dt
+    End Function
+
+    ''' <summary>What the enquiry's menu item prints on the PDF queue.</summary>
+    Private Shared Function Printed(ByVal getItem As Func(Of frmStockTransList, ToolStripMenuItem)) As String
+        SoldOnTwoLines()
+        Dim dtFrom As DateTime = Now
+        Enquiry(getItem)
+        Return PrintedTexts(dtFrom, 1, "Stock Transaction").DefaultIfEmpty("").First()
+    End Function
+
+    <Fact>
+    Public Sub StockTransactionEnquiryTotalsTheSellingPriceOfEachLine()
+        Dim nId As Integer = SoldOnTwoLines()
+        Dim r As DataRow = Enquiry().Select("stoitmid=" & nId)(0)
+        Assert.Equal(15D, CDec(r("TransInvQty")))
+        ' 3 and 12 at 3.50 (the unit prices added up gave 7.00).
+        Assert.Equal(52.5D, CDec(r("TransInvSumPrice")))
+    End Sub
+
+    <Fact>
+    Public Sub StockTransactionPrintListPrintsTheQuantities()
+        Dim szText As String = Printed(Function(frm) frm.cmLVPrintList)
+        ' Under the item: CF, In, Out, Void, TF, Adj and BL.
+        Assert.Contains("Kopi Tin" & vbLf & " 0 0 15 0 0 0 5" & vbLf, szText)
+        Assert.DoesNotContain("Total Selling Price", szText)
+    End Sub
+
+    <Fact>
+    Public Sub StockTransactionPrintSalesPrintsTheTotalSellingPrices()
+        Dim szText As String = Printed(Function(frm) frm.cmLVPrintSales)
+        Assert.Contains("Kopi Tin" & vbLf & " 0 0 15 0 0 0 5" & vbLf & " 52.50" & vbLf, szText)
+        Assert.Contains("Total Selling Price 52.50", szText)
+    End Sub
+
     <Fact>
     Public Sub PurchaseHistoryListsTheGoodsReceived()
         Dim frm As New frmGdRcvList

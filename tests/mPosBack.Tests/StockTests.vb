@@ -181,13 +181,16 @@ Public Class StockTests
                                     End Sub, Sub() btAdd.PerformClick())
     End Sub
 
-    ''' <summary>Sales Invoice (customer): 2 of the item, paid 10 in cash.</summary>
-    Friend Shared Sub SellByInvoice(ByVal szSearch As String, ByVal nStoItmId As Integer)
+    ''' <summary>Sales Invoice (customer): the item on a line of each quantity given (one of 2 if none), paid szPaid in cash.</summary>
+    Friend Shared Sub SellByInvoice(ByVal szSearch As String, ByVal nStoItmId As Integer, Optional ByVal szPaid As String = "10", Optional ByVal aQty As String() = Nothing)
+        Dim aLineQty As String() = If(aQty, {"2"})
         ShowAndAnswer(New dlgSalesInvoice With {._nViewType = dlgSalesInvoice.ViewType.Customer, ._trnhdrid = 0}, Sub(dlg)
-                                                                                                                      PickItem(dlg.btItmAdd, szSearch, nStoItmId)
-                                                                                                                      EditCell(dlg.dgLV, 0, "trndtlQty", "2")
+                                                                                                                      For i As Integer = 0 To aLineQty.Length - 1
+                                                                                                                          PickItem(dlg.btItmAdd, szSearch, nStoItmId)
+                                                                                                                          EditCell(dlg.dgLV, i, "trndtlQty", aLineQty(i))
+                                                                                                                      Next
                                                                                                                       WhenShown(Of dlgOrder_CashRecv)(Sub(dlgPay)
-                                                                                                                                                          dlgPay.txtPaymentAmt.Text = "10"
+                                                                                                                                                          dlgPay.txtPaymentAmt.Text = szPaid
                                                                                                                                                           dlgPay.btOK.PerformClick()
                                                                                                                                                       End Sub, Sub() dlg.OK_Button.PerformClick())
                                                                                                                   End Sub)
