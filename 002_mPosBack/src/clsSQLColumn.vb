@@ -19,6 +19,13 @@ Public Class clsSQLColumn
         {"frmInvBalReportByTrans", {"trnhdrCreateDate=Date", "trnhdrRcpStr=Invoice No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "trnhdrRoundAmt=Amount"}},
         {"frmReportClosingReport", {"chrtrnCreateTime=Date", "chrtrnType=Type", "chrtrnBatch=Batch", "chrtrnUserName=Cashier", "MachineName=Machine", "chrtrnAmount=Amount", "chrtrnMemo=Memo"}},
         {"frmStoAdjustList", {"stoadthdrDocDate=Date", "stoadthdrRefDocNo=Document No", "stoadthdrRefNo=Ref No", "stoadthdrMemo=Memo", "stoadthdrAmt=Amount"}},
+        {"frmCustList", {"cstid=", "cstCardNum=Card No.", "cstName=Name", "cstDispName=Display Name", "cstIC=IC No.", "cstTel=Tel", "cstAddr4=City", "cstActive=Active"}},
+        {"frmStoPurchaseInOutTransaction", {"gdRcvhdrid=", "gdRcvhdrLineType=", "bchid=", "gdRcvhdrDocDate=Date", "gdRcvhdrRcpStr=Receive No.", "gdRcvhdrRefNo=Ref No.", "gdRcvhdrInvNo=Inv No.", "cstsprDisp=Supplier",
+                                            "gdRcvhdrMemo=Memo", "gdRcvhdrQty=Qty", "gdRcvhdrGSTAmt=GST", "gdRcvhdrAmt=Total", "gdRcvhdrVoidDate=Void Date"}},
+        {"frmSalesTransactionReport", {"trnhdrid=", "bchid=", "cstPriceGroup=", "trnhdrCstSchType=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receipt No", "trnhdrRefNo=Ref No", "cstDispName=Customer",
+                                       "trnhdrGrossAmt=Gross Amount", "trnhdrServiceFee=Service Charge", "trnhdrTaxFee=GST", "trnhdrTotalAmt=Total Amount", "trnhdrRounding=Rounding", "trnhdrRoundAmt=Rounded Amount",
+                                       "trnhdrPymRecvAmt=Paid", "trnhdrPymChgAmt=Change"}},
+        {"frmAxisDpstList", {"trnhdrid=", "bchid=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receive No.", "trnhdrRefNo=Ref No.", "cstDispName=Customer", "trnhdrRoundAmt=Deposit", "trnhdrTotalAmt=Balance"}},
         {"frmStockItemsReport", _aStoItm}, {"frmStockItemsQtyReport", _aStoItm}, {"frmStockNegativeReport", _aStoItm}}
 
     ''' <summary>

@@ -79,4 +79,60 @@ Public Class ReportGridTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub ListsWithNoSavedLayoutShowTheirColumnsUnderCaptionsAndAmountsWhole()
+        ' A sale as the POS saves it; a customer, a supplier and a goods receipt through their screens.
+        AddSale(1, 1, Now, 1, 1, 100D, 12.34D, 1D, "SR", 74.04D, 0D, 1)
+        MenuJobTests.AsRetailShop(Sub()
+                                      Dim nStoItmId As Integer = StockTests.NewStockItem("Susu Pekat", 0D)
+                                      MenuJobTests.OnMain(Sub(main)
+                                                              Dim frmCst = MenuJobTests.Opened(Of frmCustInfo)(main, main.CustomerInfoToolStripMenuItem)
+                                                              frmCst.btNew.PerformClick()
+                                                              frmCst.ctlCustInfo.txtName.Text = "Kavitha a/p Ramasamy"
+                                                              frmCst.ctlCustInfo.txtTel.Text = "012-3456789"
+                                                              AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
+                                                              frmCst.Close()
+                                                              Dim frmSpr As frmSprList = MenuJobTests.Opened(Of frmSprList)(main, main.MnMainStockControlSupplier)
+                                                              WhenShown(Of dlgSprInfo)(Sub(dlg)
+                                                                                           dlg.txtName.Text = "Borong Sdn Bhd"
+                                                                                           dlg.btOK.PerformClick()
+                                                                                       End Sub, Sub() frmSpr.btAdd.PerformClick())
+                                                              frmSpr.Close()
+                                                              Dim frmPur = MenuJobTests.Opened(Of frmStoPurchaseInOutTransaction)(main, main.MnMainStockControlPurchaseInOutTransaction)
+                                                              WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                                                                             dlg.sluSpr.EditValue = CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=N'Borong Sdn Bhd'").Rows(0)(0))
+                                                                                             StockTests.PickItem(dlg.btItmAdd, "Susu", nStoItmId)
+                                                                                             EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
+                                                                                             EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "45.67")
+                                                                                             dlg.OK_Button.PerformClick()
+                                                                                         End Sub, Sub() frmPur.btAddRecv.PerformClick())
+                                                              frmPur.Close()
+                                                              ' Each list, searched, shows its columns under their captions, a value entered above, and each
+                                                              ' amount whole in its column's width (the deposits' lists have no rows here); what is not is listed.
+                                                              Dim lstFault As New List(Of String)
+                                                              For Each it In {Tuple.Create(main.CustomerListToolStripMenuItem, {"Name", "Tel"}, "Kavitha a/p Ramasamy"),
+                                                                              Tuple.Create(main.MnMainStockControlPurchaseInOutTransaction, {"Supplier", "Total"}, "Borong Sdn Bhd"),
+                                                                              Tuple.Create(main.ExpensesListingToolStripMenuItem, {"Supplier", "Total"}, CStr(Nothing)),
+                                                                              Tuple.Create(main.MnMainSalesReport2, {"Receipt No", "Total Amount"}, "R00001"),
+                                                                              Tuple.Create(main.CreditNoteToolStripMenuItem, {"Receipt No", "Total Amount"}, CStr(Nothing)),
+                                                                              Tuple.Create(main.AxisDepositSummaryToolStripMenuItem, {"Customer", "Deposit"}, CStr(Nothing)),
+                                                                              Tuple.Create(main.AxisDepositDetailsToolStripMenuItem, {"Customer", "Deposit"}, CStr(Nothing))}
+                                                                  it.Item1.PerformClick()
+                                                                  Dim frm As Form = Assert.Single(main.MdiChildren)
+                                                                  Assert.Empty(MessagesOf(Sub() CType(frm.Controls.Find("btSch", True)(0), Button).PerformClick()))
+                                                                  Dim dg As DataGridView = frm.Controls.Find("gcList", True)(0).Controls.OfType(Of DataGridView).Single()
+                                                                  Dim cols = dg.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).ToList()
+                                                                  Dim shown = dg.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) cols.Select(Function(c) Tuple.Create(c, r.Cells(c.Index)))).ToList()
+                                                                  lstFault.AddRange(cols.Where(Function(c) c.HeaderText = c.DataPropertyName).Select(Function(c) it.Item1.Text & ": raw " & c.HeaderText))
+                                                                  lstFault.AddRange(it.Item2.Except(cols.Select(Function(c) c.HeaderText)).Select(Function(sz) it.Item1.Text & ": no " & sz))
+                                                                  If it.Item3 IsNot Nothing AndAlso Not shown.Any(Function(t) CStr(t.Item2.FormattedValue) = it.Item3) Then lstFault.Add(it.Item1.Text & ": no " & it.Item3)
+                                                                  lstFault.AddRange(shown.Where(Function(t) TypeOf t.Item2.Value Is Decimal AndAlso TextRenderer.MeasureText(CStr(t.Item2.FormattedValue), dg.Font).Width >= t.Item1.Width).
+                                                                                    Select(Function(t) it.Item1.Text & ": cut " & CStr(t.Item2.FormattedValue) & " in " & t.Item1.Width))
+                                                                  frm.Close()
+                                                              Next
+                                                              Assert.Empty(lstFault)
+                                                          End Sub)
+                                  End Sub)
+    End Sub
+
 End Class
