@@ -702,6 +702,14 @@ Public Class frmStoItmList
     End Sub
 
     ''' <summary>
+    ''' Mono's grid raises no RowContextMenuStripNeeded: the right button pressed on a row notes it
+    ''' the same way, before the menu opens.
+    ''' </summary>
+    Private Sub dgLV_CellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDown
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then cmsLV.Tag = e.RowIndex
+    End Sub
+
+    ''' <summary>
     ''' Handles the Delete key. e.Handled is set on No or on a blocked item so the grid's own Delete
     ''' handling does not run.
     ''' </summary>

@@ -98,6 +98,14 @@ Friend Module BackOfficeDialogs
         GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {m})
     End Sub
 
+    ''' <summary>Right-clicks a grid's cell: the right button pressed and let go on it.</summary>
+    Public Sub RightClickCell(ByVal dg As DataGridView, ByVal szColumn As String, ByVal nRow As Integer)
+        Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns(szColumn).Index, nRow, False)
+        Dim nPos As Integer = (rc.Top + 5) << 16 Or (rc.Left + 5)
+        SendMessage(dg, &H204, 2, nPos)
+        SendMessage(dg, &H205, 0, nPos)
+    End Sub
+
     ''' <summary>The texts a DevExpress grid shows in the column captioned szCaption, one a row.</summary>
     Public Function ShownTexts(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal szCaption As String) As String()
         Dim dg As DataGridView = gc.Controls.OfType(Of DataGridView).Single()

@@ -132,10 +132,7 @@ Public Class StockReportTests
                                                                 frm.btSch.PerformClick()
                                                                 dt = CType(frm.dgLV.DataSource, DataView).ToTable()
                                                                 If getItem Is Nothing Then Return
-                                                                Dim rc As Rectangle = frm.dgLV.GetCellDisplayRectangle(frm.dgLV.Columns("stoitmName").Index, 0, False)
-                                                                Dim nPos As Integer = (rc.Top + 5) << 16 Or (rc.Left + 5)
-                                                                SendMessage(frm.dgLV, &H204, 2, nPos)
-                                                                SendMessage(frm.dgLV, &H205, 0, nPos)
+                                                                RightClickCell(frm.dgLV, "stoitmName", 0)
                                                                 Assert.True(frm.cmLV.Visible)
                                                                 Assert.Empty(MessagesOf(Sub() getItem(frm).PerformClick()))
                                                                 frm.cmLV.Close()
