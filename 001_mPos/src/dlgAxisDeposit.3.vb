@@ -8,7 +8,7 @@ Partial Public Class dlgAxisDeposit
     Dim _decTotalAmt As Decimal
     Dim _decTaxAmt As Decimal
     Private bItemFound As Boolean
-    Private _dtAddItem As DataTable
+    Private _dtAddItem As New DataTable
 
     Private Sub btItmAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btItmAdd.Click
         Dim frm As New dlgItmListSel
