@@ -1193,7 +1193,8 @@ Public Class dlgEditList
             End If
             If (dgLV.Rows(i).Cells("ktnName").Value Is DBNull.Value) OrElse CStr(dgLV.Rows(i).Cells("ktnName").Value).Trim = "" Then
                 If (dgLV.Rows(i).Cells("InUses").Value Is DBNull.Value) OrElse (dgLV.Rows(i).Cells("InUses").Value = "") Then
-                    dgLV.Rows.Remove(dgLV.Rows(i))
+                    ' Mono's Rows.Remove leaves the table's row (and, on the current row, enters the new row).
+                    clsLV.LVEndEdit(dgLV, dgLV.Rows(i).DataBoundItem)
                     Continue For
                 End If
             End If
@@ -1894,6 +1895,7 @@ Public Class dlgEditList
                 If IsNewRow(dgLV.SelectedCells(0).RowIndex) Then
                     drItm = lcdtList.NewRow
                     drItm("mncatid") = dlgCatName._nCatid
+                    drItm("mncatParentid") = dlgCatName._idParent
                     drItm("mncatName") = dlgCatName.txtName.Text
                     drItm("mncatActive") = dlgCatName.ckActive.Checked
                     ' If the button still has the form's own colors, 0 is stored, meaning no
@@ -2425,6 +2427,18 @@ Public Class dlgEditList
         ' (the rows it makes at a mere click stay blank, see clsLV.LVEndEdit): the defaults come here.
         Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
         If drv IsNot Nothing AndAlso clsLV.LVIsBlankNewRow(drv) Then dgLV_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.RowIndex + 1, 1))
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid, entering its placeholder from a row above the list's last one (as on a fresh open), leaves
+    ''' the list's new row, still pending, as its own last row, which it and clsLV.LVEndEdit then take for the
+    ''' placeholder: ending an edit there (Enter, Close), the grid enters a placeholder anew, which cancels the
+    ''' row with the name typed and leaves the current cell on a removed row ("Index was out of range", then at
+    ''' every click and Close). The row is committed at once, as the grid itself does when the placeholder is
+    ''' entered from the last row: a row then stands under it, and clsLV.LVEndEdit drops it if left blank.
+    ''' </summary>
+    Private Sub dgLV_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles dgLV.UserAddedRow
+        If e.Row.DataBoundItem IsNot Nothing Then CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).EndCurrentEdit()
     End Sub
 
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint

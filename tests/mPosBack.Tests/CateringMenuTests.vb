@@ -30,6 +30,24 @@ Public Class CateringMenuTests
     End Sub
 
     <Fact>
+    Public Sub MenuCategoryJustAddedOpensInEdit()
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat},
+                      Sub(dlg)
+                          dlg.dgLV.CurrentCell = dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("mncatName")
+                          WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                       dlgCat.txtName.Text = "Drinks"
+                                                       dlgCat.OK_Button.PerformClick()
+                                                   End Sub, Sub() dlg.btEdit.PerformClick())
+                          ' Selected and edited before the list is closed and opened again.
+                          dlg.dgLV.CurrentCell = dlg.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) Object.Equals(r.Cells("mncatName").Value, "Drinks")).Cells("mncatName")
+                          Dim szName As String = Nothing
+                          WhenShown(Of dlgCatInfo)(Sub(dlgCat) szName = dlgCat.txtName.Text, Sub() dlg.btEdit.PerformClick())
+                          Assert.Equal("Drinks", szName)
+                          dlg.OK_Button.PerformClick()
+                      End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ItemPropertyIsAdded()
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnProp}, Sub(dlg)
                                                                                                        EditNewRow(Of dlgMnPropAddNew)(dlg, Sub(dlgProp)

@@ -94,7 +94,45 @@ Public Class SetupListTests
                                           Next
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
-        Assert.Equal({"Kitchen True", "Bar False"}, Query("SELECT ktnName, ktnOpenItem FROM TKitchen WHERE bchid=0 ORDER BY ktnid").AsEnumerable().Select(Function(r) CStr(r(0)) & " " & CBool(r(1)).ToString()))
+        Assert.Equal({"Kitchen True", "Bar False"}, Query("SELECT ktnName, ktnOpenItem FROM TKitchen WHERE bchid=0 AND ktnName IN (N'Kitchen', N'Bar') ORDER BY ktnid").AsEnumerable().Select(Function(r) CStr(r(0)) & " " & CBool(r(1)).ToString()))
+    End Sub
+
+    ''' <summary>Enter in the cell being edited, handed to its editor as the message loop hands a key.</summary>
+    Private Shared Sub PressEnter(ByVal dg As DataGridView)
+        Dim msg As Message = Message.Create(dg.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        dg.EditingControl.PreProcessControlMessage(msg)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentsAreAddedOneAfterAnotherThroughTheNewRow()
+        ' Each opened afresh, its current cell on the first department, so that from the second on the
+        ' click on the new row comes from a row above the last one.
+        Dim szNames As New List(Of String)
+        For Each szName As String In {"Satay Stall", "Roti Canai", "Kopi Tiam", ""}
+            Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                          Sub(dlg)
+                                              Assert.Equal(szNames, Shown(dlg.dgLV, "ktnName").Intersect(szNames))
+                                              If szName <> "" Then
+                                                  ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
+                                                  TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", szName)
+                                                  PressEnter(dlg.dgLV)
+                                              End If
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub))
+            szNames.Add(szName)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentRowWithAPrinterAndNoNameIsDropped()
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnPrinter")
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnPrinter", "Counter")
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnPrinter=N'Counter'").Rows(0)(0)))
     End Sub
 
     <Fact>
