@@ -241,7 +241,8 @@ Public Class SqlType
                     End If
                     Return If(ToDec(v) <> 0D, 1S, 0S)
                 Case TKind.Decimal, TKind.Money, TKind.SmallMoney
-                    Dim d = ToDec(v)
+                    ' to money, not to decimal, a string may group its digits with commas
+                    Dim d = ToDec(If(Kind <> TKind.Decimal AndAlso TypeOf v Is String, CStr(v).Replace(",", ""), v))
                     Return If(Scale >= 0, Math.Round(d, Scale, MidpointRounding.AwayFromZero), d)
                 Case TKind.Float : Return If(TypeOf v Is String, CDbl(ToDec(v)), System.Convert.ToDouble(v, inv))
                 Case TKind.Real : Return If(TypeOf v Is String, CSng(ToDec(v)), System.Convert.ToSingle(v, inv))

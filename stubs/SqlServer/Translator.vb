@@ -408,6 +408,7 @@ Public Class Translator
             Case TKind.Bit : Return $"tsql.to_bit({x})"
             Case TKind.DateTime, TKind.SmallDateTime, TKind.DateTime2 : Return $"tsql.to_dt({x})"
             Case TKind.Date : Return $"CAST(tsql.to_dt({x}) AS date)"
+            Case TKind.Money, TKind.SmallMoney : Return $"CAST(tsql.to_money({x}) AS {t.PgType()})"
             Case TKind.Time : Return $"tsql.to_time({x})"
             Case TKind.VarBinary, TKind.Binary, TKind.Image : Return $"tsql.to_bin({x})"
             Case TKind.Xml : Return $"CAST({x} AS text)"
@@ -526,7 +527,7 @@ Public Class Translator
         Select Case True
             Case TypeOf b Is BooleanComparisonExpression
                 Dim c = DirectCast(b, BooleanComparisonExpression)
-                Return "(" & Operand(c.FirstExpression) & CompareOp(c.ComparisonType) & Operand(c.SecondExpression) & ")"
+                Return "(" & Operand(c.FirstExpression, c.SecondExpression) & CompareOp(c.ComparisonType) & Operand(c.SecondExpression, c.FirstExpression) & ")"
             Case TypeOf b Is BooleanBinaryExpression
                 Dim c = DirectCast(b, BooleanBinaryExpression)
                 Return "(" & Cond(c.FirstExpression) & If(c.BinaryExpressionType = BooleanBinaryExpressionType.And, " AND ", " OR ") & Cond(c.SecondExpression) & ")"
@@ -556,9 +557,10 @@ Public Class Translator
         Throw Unsupported(b)
     End Function
 
-    ''' <summary>'' compares as a string, so that a number compared with it sees 0, as in SQL Server.</summary>
-    Private Function Operand(e As ScalarExpression) As String
-        If TypeOf e Is StringLiteral AndAlso DirectCast(e, StringLiteral).Value = "" Then Return "CAST('' AS tsql.citext)"
+    ''' <summary>'' compares as a string, so that a number compared with it sees 0, as in SQL Server; so does a string compared
+    ''' with money, which converts it as money.</summary>
+    Private Function Operand(e As ScalarExpression, other As ScalarExpression) As String
+        If TypeOf e Is StringLiteral AndAlso (DirectCast(e, StringLiteral).Value = "" OrElse {TKind.Money, TKind.SmallMoney}.Contains(If(ExprType(other)?.Kind, TKind.Int))) Then Return $"CAST({Expr(e)} AS tsql.citext)"
         Return Expr(e)
     End Function
 

@@ -65,6 +65,10 @@ CREATE OR REPLACE FUNCTION tsql.to_smallint(v numeric) RETURNS smallint LANGUAGE
 CREATE OR REPLACE FUNCTION tsql.to_smallint(v double precision) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT trunc(v)::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_smallint(v bigint) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT v::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_smallint(v text) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN btrim(v) = '''' THEN 0 ELSE btrim(v)::smallint END';
+-- to money (not to decimal) a string may group its digits with commas
+CREATE OR REPLACE FUNCTION tsql.to_money(v text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT tsql.num(pg_catalog.replace(v, '','', ''''))';
+CREATE OR REPLACE FUNCTION tsql.to_money(v numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT v';
+CREATE OR REPLACE FUNCTION tsql.to_money(v double precision) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT v::numeric';
 CREATE OR REPLACE FUNCTION tsql.to_bit(v numeric) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT (CASE WHEN v <> 0 THEN 1 WHEN v = 0 THEN 0 END)::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_bit(v double precision) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT (CASE WHEN v <> 0 THEN 1 WHEN v = 0 THEN 0 END)::smallint';
 CREATE OR REPLACE FUNCTION tsql.to_bit(v bigint) RETURNS smallint LANGUAGE sql IMMUTABLE AS 'SELECT (CASE WHEN v <> 0 THEN 1 WHEN v = 0 THEN 0 END)::smallint';
@@ -128,8 +132,9 @@ CREATE OR REPLACE FUNCTION tsql.str_to_dt(v text, style integer) RETURNS timesta
 -- a string compared with a number is read as a number, as SQL Server converts it
 CREATE OR REPLACE FUNCTION tsql.num(a text) RETURNS numeric LANGUAGE sql IMMUTABLE AS 'SELECT CASE WHEN btrim(a) = '''' THEN 0 ELSE btrim(a)::numeric END';
 DO $$ DECLARE op text; t text; f text; conv text; BEGIN
-  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'double precision', 'real', 'timestamp', 'date', 'time'] LOOP
-    conv := CASE t WHEN 'timestamp' THEN 'tsql.to_dt' WHEN 'date' THEN 'tsql.to_dt' WHEN 'time' THEN 'tsql.to_time' ELSE 'tsql.num' END;
+  FOREACH t IN ARRAY ARRAY['integer', 'numeric', 'bigint', 'smallint', 'double precision', 'real', 'timestamp', 'date', 'time', 'tsql.money', 'tsql.smallmoney'] LOOP
+    conv := CASE t WHEN 'timestamp' THEN 'tsql.to_dt' WHEN 'date' THEN 'tsql.to_dt' WHEN 'time' THEN 'tsql.to_time' WHEN 'tsql.money' THEN 'tsql.to_money'
+      WHEN 'tsql.smallmoney' THEN 'tsql.to_money' ELSE 'tsql.num' END;
     FOREACH op IN ARRAY ARRAY['=', '<>', '<', '>', '<=', '>='] LOOP
       f := 'cmp_' || md5(op || t);
       EXECUTE format('CREATE OR REPLACE FUNCTION tsql.%s(a citext, b %s) RETURNS boolean LANGUAGE sql IMMUTABLE AS %L', f || 'l', t, 'SELECT ' || conv || '(a::text) ' || op || ' b');

@@ -114,8 +114,9 @@ Public Class GridFixTests
 
 End Class
 
-' A document's line deleted before the save: Mono's grid removes a bound row from itself alone. On a
-' database of its own, whose stock items Stock Items makes.
+' Documents typed into their dialogs' grids and saved: a line deleted before the save (Mono's grid
+' removes a bound row from itself alone), a total of 1,000 or more. On a database of its own, whose
+' stock items Stock Items makes.
 Public Class GridFixDocumentTests
 
     Public Sub New()
@@ -141,6 +142,22 @@ Public Class GridFixDocumentTests
                       End Sub)
         Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TTrnDtl WHERE stoitmid=@p0", nKept).Rows(0)(0)))
         Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TTrnDtl WHERE stoitmid=@p0", nDropped).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub GoodsReceiptOfAThousandOrMoreIsSavedAndListed()
+        MenuJobTests.AsRetailShop(Sub()
+                                      Dim nId As Integer = StockTests.NewStockItem("Beras Wangi", 0D)
+                                      MenuJobTests.OnMain(Sub(main)
+                                                              ' 10 at 123.40: the dialog writes its total as it shows it, 1,234.00, into the money column.
+                                                              ReportGridTests.ReceiveFromNewSupplier(main, "Kilang Beras", "Beras", nId, "123.40")
+                                                              Dim frm = MenuJobTests.Opened(Of frmStoPurchaseInOutTransaction)(main, main.MnMainStockControlPurchaseInOutTransaction)
+                                                              frm.btSch.PerformClick()
+                                                              ' Shown as currency ({0:c2}), the sign the culture's.
+                                                              Assert.Contains("1,234.00", Assert.Single(ShownTexts(frm.gcList, "Total")))
+                                                              frm.Close()
+                                                          End Sub)
+                                  End Sub)
     End Sub
 
 End Class

@@ -79,6 +79,25 @@ Public Class ReportGridTests
         Next
     End Sub
 
+    ''' <summary>A supplier (Supplier's Add) and 10 of the stock item at szUnitAmt received from it (Purchase In/Out Transaction's New receive), through frmMain's menu.</summary>
+    Friend Shared Sub ReceiveFromNewSupplier(ByVal main As frmMain, ByVal szSupplier As String, ByVal szSearch As String, ByVal nStoItmId As Integer, ByVal szUnitAmt As String)
+        Dim frmSpr As frmSprList = MenuJobTests.Opened(Of frmSprList)(main, main.MnMainStockControlSupplier)
+        WhenShown(Of dlgSprInfo)(Sub(dlg)
+                                     dlg.txtName.Text = szSupplier
+                                     dlg.btOK.PerformClick()
+                                 End Sub, Sub() frmSpr.btAdd.PerformClick())
+        frmSpr.Close()
+        Dim frmPur = MenuJobTests.Opened(Of frmStoPurchaseInOutTransaction)(main, main.MnMainStockControlPurchaseInOutTransaction)
+        WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                       dlg.sluSpr.EditValue = CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=@p0", szSupplier).Rows(0)(0))
+                                       StockTests.PickItem(dlg.btItmAdd, szSearch, nStoItmId)
+                                       EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
+                                       EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", szUnitAmt)
+                                       dlg.OK_Button.PerformClick()
+                                   End Sub, Sub() frmPur.btAddRecv.PerformClick())
+        frmPur.Close()
+    End Sub
+
     <Fact>
     Public Sub ListsWithNoSavedLayoutShowTheirColumnsUnderCaptionsAndAmountsWhole()
         ' A sale as the POS saves it; a customer, a supplier and a goods receipt through their screens.
@@ -92,21 +111,7 @@ Public Class ReportGridTests
                                                               frmCst.ctlCustInfo.txtTel.Text = "012-3456789"
                                                               AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
                                                               frmCst.Close()
-                                                              Dim frmSpr As frmSprList = MenuJobTests.Opened(Of frmSprList)(main, main.MnMainStockControlSupplier)
-                                                              WhenShown(Of dlgSprInfo)(Sub(dlg)
-                                                                                           dlg.txtName.Text = "Borong Sdn Bhd"
-                                                                                           dlg.btOK.PerformClick()
-                                                                                       End Sub, Sub() frmSpr.btAdd.PerformClick())
-                                                              frmSpr.Close()
-                                                              Dim frmPur = MenuJobTests.Opened(Of frmStoPurchaseInOutTransaction)(main, main.MnMainStockControlPurchaseInOutTransaction)
-                                                              WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
-                                                                                             dlg.sluSpr.EditValue = CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=N'Borong Sdn Bhd'").Rows(0)(0))
-                                                                                             StockTests.PickItem(dlg.btItmAdd, "Susu", nStoItmId)
-                                                                                             EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
-                                                                                             EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "45.67")
-                                                                                             dlg.OK_Button.PerformClick()
-                                                                                         End Sub, Sub() frmPur.btAddRecv.PerformClick())
-                                                              frmPur.Close()
+                                                              ReceiveFromNewSupplier(main, "Borong Sdn Bhd", "Susu", nStoItmId, "45.67")
                                                               ' Each list, searched, shows its columns under their captions, a value entered above, and each
                                                               ' amount whole in its column's width (the deposits' lists have no rows here); what is not is listed.
                                                               Dim lstFault As New List(Of String)
