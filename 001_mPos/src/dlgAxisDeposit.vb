@@ -466,7 +466,7 @@ Partial Public Class dlgAxisDeposit
         Dim strSQL As String
         Dim szBch As String = If(_nBchid = 0, "", " and bchid=" & _nBchid)
         strSQL = " Select * from VTrnHdr where trnhdrid=" & _nTrnhdrid & szBch & "; "
-        strSQL &= " Select * from VTrnDtl where trnhdrid=" & _nTrnhdrid & szBch & " order by trndtlIndex; "
+        strSQL &= " Select *, trndtlUOM AS unitName, VerifyByUser AS ApprovalUser from VTrnDtl where trnhdrid=" & _nTrnhdrid & szBch & " order by trndtlIndex; "
         strSQL &= " Select axiscsteyeid from TAxisCstEye where dpsthdrid=" & _nTrnhdrid & "; "
         mdSQLFillData(strSQL, ds, Nothing)
 

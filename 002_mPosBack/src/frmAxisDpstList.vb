@@ -366,7 +366,7 @@ Public Class frmAxisDpstList
         f._nBchid = bchid
 
         If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            _trnhdrid = trnhdrid
+            _trnhdrid = f._nTrnhdrid ' the dialog's record: a top-up's new deposit, not the one it closed
             If Me.Modal Then Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub

@@ -233,11 +233,11 @@ Public Module mdConst
     Public Enum enumTrnHdrType
         S = 1
         Deposit = 2
-        TypeConversion = 3
+        TypeConversion = 1 ' Convert to Sales (VoidDeposit) closes a deposit by a sales header (HdrLineSales)
         InvCash = 1
         InvInvoice = 4
         VoidDeposit = 6
-        R = 7
+        R = 6 ' VoidDeposit numbers the refund and top-up headers it writes (HdrLineDpstRefund) by it
         InvCreditNote = 7
         InvDebitNote = 8
     End Enum

@@ -60,6 +60,8 @@ Public Class EyewearDepositTests
         StartPos("mPosEyewearDepositTest", enumStartUpType.POS_Eyewear)
         AddStockItem("FR01", "Frame", 250D)
         AddStockItem("LS01", "Lens", 80D)
+        ' The item Convert to Sales sells the deposit as.
+        AddStockItem("VOIDCODE", "Deposit", 0D)
         Sql("INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(2,N'Alice',N'Alice',1,0)")
         ' The salesperson the deposit asks for, from the users other than admin.
         Sql("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(60,N'Ben',N'x',N'',1,0,0,0,0,0)")
@@ -270,6 +272,13 @@ Public Class EyewearDepositTests
         Assert.Equal(-100D, CDec(drClose("trnhdrRoundAmt")))
         Assert.Equal(CInt(drOld("trnhdrid")), CInt(drClose("trnhdrDpstRefid")))
         Assert.Equal(nNew, CInt(SqlValue("SELECT dpsthdrid FROM TAxisCstEye WHERE axiscsteyeRxRef=N'RX-TOPUP'")))
+        ' The lines reloaded for the top-up keep their unit.
+        Dim fnUom As Func(Of Object, String()) = Function(id) Sql("SELECT trndtlUOM FROM VTrnDtl WHERE trnhdrid=@p0 ORDER BY trndtlIndex", id).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray()
+        Assert.DoesNotContain("", fnUom(drOld("trnhdrid")))
+        Assert.Equal(fnUom(drOld("trnhdrid")), fnUom(nNew))
+        ' The list hands the retail screen the deposit the top-up made, not the closed one.
+        Assert.Equal(nNew, CInt(_fOrder_Retail._dtTrnHdr.Rows(0)("trnhdrDpstRefid")))
+        Assert.Equal(150D, _fOrder_Retail._decDepositAmt)
 
         Dim szText As String = PrintPreview(dtFrom, "Lens")
         Assert.Contains(CStr(drNew("trnhdrRcpStr")), szText)
@@ -277,6 +286,20 @@ Public Class EyewearDepositTests
         Dim lstRcp = DepositList(lstMsg, "Bal. Deposit").Select(Function(t) t.Item1).ToList()
         Assert.Contains(CStr(drNew("trnhdrRcpStr")), lstRcp)
         Assert.DoesNotContain(CStr(drOld("trnhdrRcpStr")), lstRcp)
+
+        ' Topped up again, 150 to 170: the second closing header gets the next receipt number.
+        lstAct = New List(Of [Delegate]) From {
+            Shown(Sub(d As dlgAxisDeposit)
+                      d.btTopUp.PerformClick()
+                      d.txtDepositAmt.Text = "170"
+                      d.OK_Button.PerformClick()
+                  End Sub)}
+        lstAct.AddRange(PayAs("20"))
+        DepositList(lstMsg, "Bal. Deposit", CStr(drNew("trnhdrRcpStr")), lstAct.ToArray())
+        Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "Preview").ToList().ForEach(Sub(f) f.Close())
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim lstClose = Sql("SELECT h.trnhdrRcpid FROM TTrnHdr o JOIN TTrnHdr h ON h.trnhdrid=o.trnhdrDpstRefid WHERE o.trnhdrid IN (@p0,@p1) ORDER BY h.trnhdrid", drOld("trnhdrid"), nNew).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
+        Assert.Equal({lstClose(0), lstClose(0) + 1}, lstClose)
     End Sub
 
     <Fact>
@@ -308,6 +331,23 @@ Public Class EyewearDepositTests
         Assert.DoesNotContain(CStr(drHdr("trnhdrRcpStr")), DepositList(lstMsg, "Bal. Deposit").Select(Function(t) t.Item1))
         Assert.Contains(Tuple.Create(CStr(drRefund("trnhdrRcpStr")), -120D, CDec(SqlValue("SELECT trnhdrTotalAmt FROM TTrnHdr WHERE trnhdrid=@p0", drRefund("trnhdrid")))), DepositList(lstMsg, "Void & Refund"))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+    End Sub
+
+    ' Convert to Sales sells the deposit as a sale, which the list shows under Claim Deposit.
+    <Fact>
+    Public Sub ConvertedDepositIsListedUnderClaimDeposit()
+        Dim drHdr As DataRow = PaidDeposit("90", "RX-CLAIM")
+        Dim lstMsg As List(Of String) = Nothing
+        DepositList(lstMsg, "Bal. Deposit", CStr(drHdr("trnhdrRcpStr")), {
+            Shown(Sub(d As dlgAxisDeposit) d.btVoid.PerformClick()),
+            Shown(Sub(d As dlgVoidReasonInput)
+                      d.txtReason.Text = "Collected"
+                      d.btOK.PerformClick()
+                  End Sub)})
+        Assert.Equal({"Are you sure to Convert this deposit to Sales?"}, lstMsg)
+        Assert.Equal(CInt(enumTrnHdrLineType.HdrLineSales), CInt(SqlValue("SELECT h.trnhdrType FROM TTrnHdr o JOIN TTrnHdr h ON h.trnhdrid=o.trnhdrDpstRefid WHERE o.trnhdrid=@p0", drHdr("trnhdrid"))))
+        Assert.Contains(CStr(drHdr("trnhdrRcpStr")), DepositList(lstMsg, "Claim Deposit").Select(Function(t) t.Item1))
+        Assert.DoesNotContain(CStr(drHdr("trnhdrRcpStr")), DepositList(lstMsg, "Bal. Deposit").Select(Function(t) t.Item1))
     End Sub
 
     ' OK on a deposit without items says so and leaves the dialog open; nothing is saved.
