@@ -170,6 +170,29 @@ Public Class StockTests
         Assert.Equal(40D, CDec(Query("SELECT gdRcvhdrAmt FROM TGdRcvHdr WHERE gdRcvhdrInvNo=N'INV-1'").Rows(0)(0)))
     End Sub
 
+    <Fact>
+    Public Sub StockItemsAndIssueToABranchTakeTheMovingAverageOfTheGoodsReceived()
+        MenuJobTests.AsRetailShop(Sub()
+                                      Dim nId As Integer = NewStockItem("Horlicks", 5D)
+                                      MenuJobTests.OnMain(Sub(main)
+                                                              ReportGridTests.ReceiveFromNewSupplier(main, "Nestle Malaysia", "Horlicks", nId, "20")
+                                                              ReportGridTests.ReceiveFromNewSupplier(main, "Cold Storage", "Horlicks", nId, "10")
+                                                              ' 5 at 2.00, 10 at 20.00 and 10 at 10.00 average to 12.40.
+                                                              Dim frm = MenuJobTests.Opened(Of frmStoItmList)(main, main.MnMainStockControlStockItems)
+                                                              frm.txtSearch.Text = "Horlicks"
+                                                              frm.btSearch.PerformClick()
+                                                              Assert.Equal("12.40", Assert.Single(frm.dgLV.Rows.Cast(Of DataGridViewRow)).Cells("stoitmMvAvg").FormattedValue)
+                                                              frm.Close()
+                                                              ' Branches Stock Transaction's New Issue costs the item at it, as HQ's does.
+                                                              Dim frmIss = MenuJobTests.Opened(Of frmStoIssList)(main, main.MnMainStockControlBranchesStockTransaction)
+                                                              WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                                                                    PickItem(dlg.btItmAdd, "Horlicks", nId)
+                                                                                                    Assert.Equal(12.4D, CDec(dlg.dgLV.Rows(0).Cells("stoissdtlUnitAmt").Value))
+                                                                                                End Sub, Sub() frmIss.btAddIssue.PerformClick())
+                                                          End Sub)
+                                  End Sub)
+    End Sub
+
     ''' <summary>Picks the stock item in the item list a document's Add button opens.</summary>
     Friend Shared Sub PickItem(ByVal btAdd As Button, ByVal szSearch As String, ByVal nStoItmId As Integer)
         WhenShown(Of dlgItmListSel)(Sub(dlgSel)
