@@ -859,7 +859,7 @@ Public Class dlgEditList
             ' the save with a message.
             If (dgLV.Rows(i).Cells("mnPriceName").Value Is DBNull.Value) OrElse CStr(dgLV.Rows(i).Cells("mnPriceName").Value).Trim = "" Then
                 If (dgLV.Rows(i).Cells("InUses").Value Is DBNull.Value) OrElse (dgLV.Rows(i).Cells("InUses").Value = "") Then
-                    dgLV.Rows.Remove(dgLV.Rows(i))
+                    clsLV.LVEndEdit(dgLV, dgLV.Rows(i).DataBoundItem)
                     Continue For
                 End If
             End If
@@ -1046,7 +1046,7 @@ Public Class dlgEditList
             End If
             If (dgLV.Rows(i).Cells("mnpropName").Value Is DBNull.Value) OrElse CStr(dgLV.Rows(i).Cells("mnpropName").Value).Trim = "" Then
                 If (dgLV.Rows(i).Cells("InUses").Value Is DBNull.Value) OrElse (dgLV.Rows(i).Cells("InUses").Value = "") Then
-                    dgLV.Rows.Remove(dgLV.Rows(i))
+                    clsLV.LVEndEdit(dgLV, dgLV.Rows(i).DataBoundItem)
                     Continue For
                 End If
             End If
@@ -1488,7 +1488,7 @@ Public Class dlgEditList
             End If
             If (dgLV.Rows(i).Cells("unitName").Value Is DBNull.Value) OrElse CStr(dgLV.Rows(i).Cells("unitName").Value).Trim = "" Then
                 If (dgLV.Rows(i).Cells("InUses").Value Is DBNull.Value) OrElse (dgLV.Rows(i).Cells("InUses").Value = "") Then
-                    dgLV.Rows.Remove(dgLV.Rows(i))
+                    clsLV.LVEndEdit(dgLV, dgLV.Rows(i).DataBoundItem)
                     Continue For
                 End If
             End If

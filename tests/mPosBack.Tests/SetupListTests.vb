@@ -136,6 +136,51 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub UnitTypedAndErasedInTheNewRowIsDropped()
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "unitName")
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "unitName", "Jar")
+                                          dlg.dgLV.EditingControl.Text = ""
+                                          PressEnter(dlg.dgLV)
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Dim szUnits As String() = Query("SELECT unitName FROM TUnit WHERE bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))).ToArray()
+        Assert.Contains("Unit", szUnits)
+        Assert.DoesNotContain("", szUnits)
+    End Sub
+
+    ''' <summary>
+    ''' Adds szName through Edit on the clicked new row and closes; opened again, the new row is clicked and
+    ''' Up pressed, which moves a row with no name above the saved one, and the list is closed.
+    ''' </summary>
+    Private Shared Sub AddThenMoveTheNewRowUp(Of T As Form)(ByVal type As dlgEditList.enumDialogType, ByVal szColumn As String, ByVal szName As String)
+        For Each bUp As Boolean In {False, True}
+            Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = type},
+                                          Sub(dlg)
+                                              ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, szColumn)
+                                              If bUp Then dlg.btUp.PerformClick() Else WhenShown(Of T)(Sub(dlgEdit)
+                                                                                                          dlgEdit.Controls.Find("txtName", True)(0).Text = szName
+                                                                                                          CType(dlgEdit.Controls.Find("OK_Button", True)(0), Button).PerformClick()
+                                                                                                      End Sub, Sub() dlg.btEdit.PerformClick())
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ItemPropertyStaysWhenTheNewRowIsMovedUp()
+        AddThenMoveTheNewRowUp(Of dlgMnPropAddNew)(dlgEditList.enumDialogType.TypeMnProp, "mnpropName", "Less Sugar")
+        Assert.Equal({"Less Sugar"}, Query("SELECT mnpropName FROM TMnProp WHERE bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub PricePropertyStaysWhenTheNewRowIsMovedUp()
+        AddThenMoveTheNewRowUp(Of dlgMnPriceEdit)(dlgEditList.enumDialogType.TypeMnPrice, "mnPriceName", "Takeaway")
+        Assert.Equal({"Takeaway"}, Query("SELECT mnPriceName FROM TMnPrice WHERE bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub FirstCustomerIsEnteredModifiedAndFound()
         Using frm As New frmCustInfo
             frm.Show()
