@@ -339,7 +339,10 @@ Public Class EyewearDepositTests
         Dim drHdr As DataRow = PaidDeposit("90", "RX-CLAIM")
         Dim lstMsg As List(Of String) = Nothing
         DepositList(lstMsg, "Bal. Deposit", CStr(drHdr("trnhdrRcpStr")), {
-            Shown(Sub(d As dlgAxisDeposit) d.btVoid.PerformClick()),
+            Shown(Sub(d As dlgAxisDeposit)
+                      Assert.Equal("Convert Sales", d.btVoid.Text)
+                      d.btVoid.PerformClick()
+                  End Sub),
             Shown(Sub(d As dlgVoidReasonInput)
                       d.txtReason.Text = "Collected"
                       d.btOK.PerformClick()

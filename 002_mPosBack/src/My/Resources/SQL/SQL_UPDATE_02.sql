@@ -18,6 +18,7 @@ WHILE @c<=20 BEGIN
 INSERT INTO TSyncCommon(comid,comInt32,comInt64,comFloat,comMoney,comString,bchid) VALUES(@c,0,0,0,0,N'',0)
 SET @c=@c+1
 END
+UPDATE TSyncCommon SET comString=NULL WHERE comid=5 -- 5: the caption of the deposit's Convert Sales button, which keeps the designer's while none is set
 END
 IF NOT EXISTS(SELECT * FROM TCompany) INSERT INTO TCompany(cmpid,cmpName,cmpBchName,cmpFullAddr,cmpActComName,cmpMchtId,cmpEOrderMchtCode,cmpRegNo,cmpGSTNo,cmpSSTNo,bchid) VALUES(1,N'My Company',N'',N'',N'',N'',N'',N'',N'',N'',0)
 IF NOT EXISTS(SELECT * FROM TUser) INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrMegnaticCard,usrCardNumber,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,usrCommLevel,usrPrinterName,bchid) VALUES(1,N'admin',N'Administrator',N'H8JHKBL7',N'',N'',1,-1,-1,-1,-1,0,N'',0)
