@@ -148,6 +148,59 @@ Public Class FnbSaleTests
         Assert.Equal(6D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))
     End Sub
 
+    ' Teh O Ais made of one Susu Pekat (its stock mapping), an item the back office's Stock Items
+    ' made at cost 2.00 and then received 10 at 20.00 and 10 at 10.00: the sale's line and its stock
+    ' movement are costed at the moving average, 15.00.
+    <Fact>
+    Public Sub MappedMenuItemIsCostedAtTheMovingAverage()
+        Dim f As frmOrder_Main_1 = OrderScreen()
+        Sql(" INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0); INSERT INTO TCstSpr(cstsprid,cstsprName,cstsprDisp,cstsprIsCst,cstsprActive,bchid) VALUES(80,N'Nestle',N'Nestle',0,1,0) ")
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Dim nStoId As Integer = 0
+        Using frm As New Global.mPosBack.frmStoItmList
+            frm.Show()
+            Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(), Answer(Sub(d As Global.mPosBack.dlgStoItmInfo)
+                                                                           d.txtName.Text = "Susu Pekat"
+                                                                           d.cbCat.Text = "Drinks"
+                                                                           d.txtCostPrice.Text = "2"
+                                                                           d.txtSellPrice.Text = "3.50"
+                                                                           d.OK_Button.PerformClick()
+                                                                           nStoId = d._nId
+                                                                       End Sub)))
+        End Using
+        Sql(" INSERT INTO TMapMnItmStoItm(mnitmid,stoitmid,mapMnItmStoItmQty,bchid) VALUES(1,@p0,1,0) ", nStoId)
+        For Each szCost As String In {"20", "10"}
+            Using frm As New Global.mPosBack.frmStoPurchaseInOutTransaction
+                frm.Show()
+                Assert.Empty(RunJob(Sub() frm.btAddRecv.PerformClick(),
+                                    Answer(Sub(d As Global.mPosBack.dlgGdRcvInfo)
+                                               d.sluSpr.EditValue = 80
+                                               d.btItmAdd.PerformClick()
+                                               For Each col In {Tuple.Create("gdRcvdtlQty", "10"), Tuple.Create("gdRcvdtlUnitAmt", szCost)}
+                                                   d.dgLV.CurrentCell = d.dgLV.Rows(0).Cells(col.Item1)
+                                                   d.dgLV.BeginEdit(True)
+                                                   d.dgLV.EditingControl.Text = col.Item2
+                                                   d.dgLV.EndEdit()
+                                               Next
+                                               d.OK_Button.PerformClick()
+                                           End Sub),
+                                    Answer(Sub(d As Global.mPosBack.dlgItmListSel)
+                                               d.txtSearch.Text = "Susu"
+                                               d.btSch.PerformClick()
+                                               d.OK_Button.PerformClick()
+                                           End Sub)))
+            End Using
+        Next
+        Assert.Empty(RunJob(Sub()
+                                f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Drinks")._btBtn.PerformClick()
+                                f.ctlBtnAryItm._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Teh O Ais")._btBtn.PerformClick()
+                            End Sub))
+        Assert.Empty(BillAndPayCash(f, "5"))
+        Assert.Equal(15D, CDec(SqlValue(" SELECT trndtlCost FROM TTrnDtl WHERE mnitmid=1 ")))
+        Assert.Equal(15D, CDec(SqlValue(" SELECT StoTransCost FROM TStoTrans WHERE mnitmid=1 ")))
+    End Sub
+
 End Class
 
 ' J2 and J5 on the touch retail screen: an item button puts the item on the sale, which is paid.
