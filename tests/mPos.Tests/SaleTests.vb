@@ -154,28 +154,47 @@ Public Class FnbSaleTests
     <Fact>
     Public Sub MappedMenuItemIsCostedAtTheMovingAverage()
         Dim f As frmOrder_Main_1 = OrderScreen()
-        Sql(" INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0); INSERT INTO TCstSpr(cstsprid,cstsprName,cstsprDisp,cstsprIsCst,cstsprActive,bchid) VALUES(80,N'Nestle',N'Nestle',0,1,0) ")
         Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
         Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
-        Dim nStoId As Integer = 0
-        Using frm As New Global.mPosBack.frmStoItmList
-            frm.Show()
-            Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(), Answer(Sub(d As Global.mPosBack.dlgStoItmInfo)
-                                                                           d.txtName.Text = "Susu Pekat"
-                                                                           d.cbCat.Text = "Drinks"
-                                                                           d.txtCostPrice.Text = "2"
-                                                                           d.txtSellPrice.Text = "3.50"
-                                                                           d.OK_Button.PerformClick()
-                                                                           nStoId = d._nId
-                                                                       End Sub)))
+        ' Stock Categories adds Drinks; New on Supplier adds Nestle, and on Stock Items Susu Pekat.
+        Using dlg As New Global.mPosBack.dlgEditList With {._DialogType = Global.mPosBack.dlgEditList.enumDialogType.TypeStoItmCat}
+            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgEditList)
+                                                                   d.dgLV.Rows(d.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
+                                                                   d.btEdit.PerformClick()
+                                                                   d.OK_Button.PerformClick()
+                                                               End Sub),
+                                Answer(Sub(d As Global.mPosBack.dlgCatInfo)
+                                           d.txtName.Text = "Drinks"
+                                           d.OK_Button.PerformClick()
+                                       End Sub)))
         End Using
+        Dim nSprId, nStoId As Integer
+        For Each it In {Tuple.Create(Of Form, [Delegate])(New Global.mPosBack.frmSprList, Answer(Sub(d As Global.mPosBack.dlgSprInfo)
+                                                                                                   d.txtName.Text = "Nestle"
+                                                                                                   d.btOK.PerformClick()
+                                                                                                   nSprId = d._id
+                                                                                               End Sub)),
+                        Tuple.Create(Of Form, [Delegate])(New Global.mPosBack.frmStoItmList, Answer(Sub(d As Global.mPosBack.dlgStoItmInfo)
+                                                                                                      d.txtName.Text = "Susu Pekat"
+                                                                                                      d.cbCat.Text = "Drinks"
+                                                                                                      d.txtCostPrice.Text = "2"
+                                                                                                      d.txtSellPrice.Text = "3.50"
+                                                                                                      d.OK_Button.PerformClick()
+                                                                                                      nStoId = d._nId
+                                                                                                  End Sub))}
+            Using frm As Form = it.Item1
+                frm.Show()
+                Assert.Empty(RunJob(Sub() CType(frm.Controls.Find("btAdd", True)(0), Button).PerformClick(), it.Item2))
+            End Using
+        Next
+        ' Menu Items' Stock button (dlgMapMnItmStoItm) is behind the FnbCondiment package check, shut for an F&B shop.
         Sql(" INSERT INTO TMapMnItmStoItm(mnitmid,stoitmid,mapMnItmStoItmQty,bchid) VALUES(1,@p0,1,0) ", nStoId)
         For Each szCost As String In {"20", "10"}
             Using frm As New Global.mPosBack.frmStoPurchaseInOutTransaction
                 frm.Show()
                 Assert.Empty(RunJob(Sub() frm.btAddRecv.PerformClick(),
                                     Answer(Sub(d As Global.mPosBack.dlgGdRcvInfo)
-                                               d.sluSpr.EditValue = 80
+                                               d.sluSpr.EditValue = nSprId
                                                d.btItmAdd.PerformClick()
                                                For Each col In {Tuple.Create("gdRcvdtlQty", "10"), Tuple.Create("gdRcvdtlUnitAmt", szCost)}
                                                    d.dgLV.CurrentCell = d.dgLV.Rows(0).Cells(col.Item1)
