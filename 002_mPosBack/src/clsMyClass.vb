@@ -515,7 +515,8 @@ Public Class clsLV
     ''' when OK is pressed, and its Rows.Remove leaves the table's row. Ends the edit of every row, deletes
     ''' drvDelete, drops the blank new rows and shows the table's rows again under a new placeholder. The
     ''' placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid is told that no new
-    ''' row is being edited (it would add no placeholder again); typing goes on in the new row, where it was.
+    ''' row is being edited (it would add no placeholder again); typing goes on in the new row, where it was:
+    ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited.
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
@@ -531,7 +532,11 @@ Public Class clsLV
             drv.Delete()
         Next
         Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, False)
+        ' Not the placeholder entered: from the list's last row Mono's grid makes two blank rows of the list of it
+        ' and, under them, a third with no row behind it, which takes a click and loses what is typed.
+        Dim bNewRow As Boolean = nNewRowCol >= 0 AndAlso bAddRows AndAlso dv.AllowNew AndAlso fiNewRowEditing IsNot Nothing
+        If bNewRow Then dv.AddNew()
+        If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, bNewRow)
         CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
         dgLV.AllowUserToAddRows = bAddRows
         If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)

@@ -2427,6 +2427,8 @@ Public Class dlgEditList
         ' (the rows it makes at a mere click stay blank, see clsLV.LVEndEdit): the defaults come here.
         Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
         If drv IsNot Nothing AndAlso clsLV.LVIsBlankNewRow(drv) Then dgLV_RowsAdded(sender, New DataGridViewRowsAddedEventArgs(e.RowIndex + 1, 1))
+        ' The list's row begun by clsLV.LVEndEdit as the grid's last is committed once typed into, as dgLV_UserAddedRow does.
+        If drv IsNot Nothing AndAlso drv.IsNew AndAlso e.RowIndex = dgLV.NewRowIndex Then drv.EndEdit()
     End Sub
 
     ''' <summary>

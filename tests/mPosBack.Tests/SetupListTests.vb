@@ -125,6 +125,24 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub DepartmentsAreAddedOneAfterAnotherInOneOpening()
+        ' After Enter the grid shows one blank row, its new row, which the next department is clicked and typed into.
+        Dim szNames As String() = {"Mee Goreng", "Roti Bakar", "Cendol"}
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          For Each szName As String In szNames
+                                              ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
+                                              TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", szName)
+                                              PressEnter(dlg.dgLV)
+                                              Assert.Equal(1, dlg.dgLV.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells("ktnName").Value) = ""))
+                                          Next
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                      Sub(dlg) Assert.Equal(szNames, Shown(dlg.dgLV, "ktnName").Intersect(szNames)))
+    End Sub
+
+    <Fact>
     Public Sub DepartmentRowWithAPrinterAndNoNameIsDropped()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
