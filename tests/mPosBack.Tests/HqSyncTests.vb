@@ -124,6 +124,21 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchSaleAfterDownloadHasEachLineOnceOnItsReceipt()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Teh Tarik HQ")
+        UseShop(BranchDB, BranchId)
+        ' Download brings HQ's list of its shops, each under the branch's own id.
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        StockTests.SellByInvoice("Teh Tarik", nItem, "20", {"1", "2"})
+        Dim nSale As Integer = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0))
+        ' The receipt's read of the sale (clsPrintShare.subPrintRcp, as the Sales Invoice's Print runs it):
+        ' each line once, with the branch's code.
+        Dim dt As DataTable = clsPrintShare.subPrintRcp(nSale, "", "admin", "", False, enumReceiptPaperType.A4PaperShowPreview, BranchId).Tables("VTrnFull")
+        Assert.Equal({"1 1", "1 2"}, dt.AsEnumerable().Select(Function(r) r("bchinfoCode") & " " & CDec(r("trndtlQty")).ToString("0")))
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
