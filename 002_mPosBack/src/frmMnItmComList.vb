@@ -559,7 +559,7 @@ Public Class frmMnItmComList
 
         If sWhere <> "" Then sWhere = sWhere & " AND "
 
-        sWhere += " tmi.ktnid=(select ktnid from TKitchen where ktnName=N'" & mdSQLMkStr(cbKitchen.Text) & "') "
+        sWhere += " tmi.ktnid=(select ktnid from TKitchen where bchid=" & gnBchid & " and ktnName=N'" & mdSQLMkStr(cbKitchen.Text) & "') "
 
         If mnitmid <> 0 Then
             sWhere = sWhere & " AND tmi.mnitmid=" & mnitmid & " "
@@ -580,7 +580,7 @@ Public Class frmMnItmComList
             sOrderType = "tmi.mnitmSortOrder"
         End If
 
-        sSQL = "select *,ktnid, (select top 1 mncatName from VMapItmCat where mnitmid=tmi.mnitmid) as Category,(select mapItmPricePrice from VMapItmPrice where mapItmPriceDefault=1 and mnitmid=tmi.mnitmid) as [DefaultPrice],CAST(tmi.mnitmRowVer  AS bigint) as mnitmRowVer64 from TMnItem tmi where " & sWhere & " Order by " & sOrderType
+        sSQL = "select *,ktnid, (select top 1 mncatName from VMapItmCat where mnitmid=tmi.mnitmid) as Category,(select mapItmPricePrice from VMapItmPrice where mapItmPriceDefault=1 and bchid=tmi.bchid and mnitmid=tmi.mnitmid) as [DefaultPrice],CAST(tmi.mnitmRowVer  AS bigint) as mnitmRowVer64 from TMnItem tmi where " & sWhere & " Order by " & sOrderType
 
         If mnitmid = 0 Then
             ' Sent in the same batch, this second statement comes back as ds.Tables(1). It is

@@ -212,6 +212,33 @@ Public Class HqSyncTests
         Assert.Equal({"Large HQ 8", "Small HQ 6"}, Query(" Select * from VMapItmPrice where mnitmid=@p0 Order by mnPriceName ", drItm("mnitmid")).AsEnumerable().Select(Function(r) r("mnPriceName") & " " & CDec(r("mapItmPricePrice")).ToString("0")))
     End Sub
 
+    <Fact>
+    Public Sub HQListsItsMenuItemsByDepartment()
+        UseHQWithTwoBranches()
+        ' HQ's Department Setup keeps Minuman for each listed branch (sorting after Kitchen, which stays
+        ' first in Stock Items, where NewHQItem adds); a menu item of it for the branches of group ALL, its
+        ' price asked at the POS.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Minuman", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Dim nKtn As Integer = CInt(Query("SELECT ktnid FROM TKitchen WHERE ktnName=N'Minuman' AND bchid=9999").Rows(0)(0))
+        ShowAndAnswer(New dlgMnItmInfo With {._nId = 0, ._nKtnId = nKtn, ._szGrpEditName = "ALL"}, Sub(dlg)
+                                                                                                     dlg.txtName.Text = "Kopi O HQ"
+                                                                                                     dlg.cbPriceType.SelectedIndex = 2
+                                                                                                     dlg.OK_Button.PerformClick()
+                                                                                                 End Sub)
+        ' Catering > Menu Items, department Minuman: the item, with no message.
+        MenuJobTests.OnMain(Sub(main)
+                                Dim frm As frmMnItmComList = Nothing
+                                Assert.Empty(MessagesOf(Sub()
+                                                            frm = MenuJobTests.Opened(Of frmMnItmComList)(main, main.MnMainMenuItems)
+                                                            frm.cbKitchen.SelectedItem = "Minuman"
+                                                        End Sub))
+                                Assert.Contains(frm.dgLV.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells("mnitmName").Value) = "Kopi O HQ")
+                            End Sub)
+    End Sub
+
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
     Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
         Using frm As New frmSprList
