@@ -124,6 +124,21 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchSaleAfterDownloadHasEachLineOnceOnItsReceipt()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Teh Tarik HQ")
+        UseShop(BranchDB, BranchId)
+        ' Download brings HQ's list of its shops, each under the branch's own id.
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        StockTests.SellByInvoice("Teh Tarik", nItem, "20", {"1", "2"})
+        Dim nSale As Integer = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0))
+        ' The receipt's read of the sale (clsPrintShare.subPrintRcp, as the Sales Invoice's Print runs it):
+        ' each line once, with the branch's code.
+        Dim dt As DataTable = clsPrintShare.subPrintRcp(nSale, "", "admin", "", False, enumReceiptPaperType.A4PaperShowPreview, BranchId).Tables("VTrnFull")
+        Assert.Equal({"1 1", "1 2"}, dt.AsEnumerable().Select(Function(r) r("bchinfoCode") & " " & CDec(r("trndtlQty")).ToString("0")))
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
@@ -195,6 +210,33 @@ Public Class HqSyncTests
         Dim nCat As Integer = CInt(Query(" Select * from VMnCatOrder where mncatActive<>0 Order by mncatIndex; ").Select("mncatName='Noodles HQ'").Single()("mncatid"))
         Dim drItm As DataRow = Query(" Select * from VMapCatItmOrder where mncatid=@p0 and mnitmActive<>0 and mnitmHide=0 Order by mnitmSortOrder; ", nCat).Select("mnitmName='Mee HQ'").Single()
         Assert.Equal({"Large HQ 8", "Small HQ 6"}, Query(" Select * from VMapItmPrice where mnitmid=@p0 Order by mnPriceName ", drItm("mnitmid")).AsEnumerable().Select(Function(r) r("mnPriceName") & " " & CDec(r("mapItmPricePrice")).ToString("0")))
+    End Sub
+
+    <Fact>
+    Public Sub HQListsItsMenuItemsByDepartment()
+        UseHQWithTwoBranches()
+        ' HQ's Department Setup keeps Minuman for each listed branch (sorting after Kitchen, which stays
+        ' first in Stock Items, where NewHQItem adds); a menu item of it for the branches of group ALL, its
+        ' price asked at the POS.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Minuman", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        Dim nKtn As Integer = CInt(Query("SELECT ktnid FROM TKitchen WHERE ktnName=N'Minuman' AND bchid=9999").Rows(0)(0))
+        ShowAndAnswer(New dlgMnItmInfo With {._nId = 0, ._nKtnId = nKtn, ._szGrpEditName = "ALL"}, Sub(dlg)
+                                                                                                     dlg.txtName.Text = "Kopi O HQ"
+                                                                                                     dlg.cbPriceType.SelectedIndex = 2
+                                                                                                     dlg.OK_Button.PerformClick()
+                                                                                                 End Sub)
+        ' Catering > Menu Items, department Minuman: the item, with no message.
+        MenuJobTests.OnMain(Sub(main)
+                                Dim frm As frmMnItmComList = Nothing
+                                Assert.Empty(MessagesOf(Sub()
+                                                            frm = MenuJobTests.Opened(Of frmMnItmComList)(main, main.MnMainMenuItems)
+                                                            frm.cbKitchen.SelectedItem = "Minuman"
+                                                        End Sub))
+                                Assert.Contains(frm.dgLV.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells("mnitmName").Value) = "Kopi O HQ")
+                            End Sub)
     End Sub
 
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
