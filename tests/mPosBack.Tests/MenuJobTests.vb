@@ -199,6 +199,39 @@ Public Class MenuJobTests
         Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto WHERE xmlstoName=N'Stock list' ")))
     End Sub
 
+    <Fact>
+    Public Sub InvestorBonusInfoIsAddedThenEdited()
+        Using frmCst As New frmCustInfo
+            frmCst.Show()
+            frmCst.btNew.PerformClick()
+            frmCst.ctlCustInfo.txtName.Text = "Ong Investor"
+            AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
+        End Using
+        Dim szName As String = ""
+        OnMain(Sub(main)
+                   main.IBInfoToolStripMenuItem.PerformClick()
+                   Dim frm = Assert.IsType(Of frmC2B_IbInfoList)(Assert.Single(main.MdiChildren))
+                   WhenShown(Of dlgC2B_IbInfo)(Sub(d)
+                                                   WhenShown(Of dlgCstListSel)(Sub(s)
+                                                                                   s.txtSch.Text = "Ong Investor"
+                                                                                   s.btSearch.PerformClick()
+                                                                                   s.dgLV.Rows(0).Selected = True
+                                                                                   s.OK_Button.PerformClick()
+                                                                               End Sub, Sub() d.btSelCst.PerformClick())
+                                                   d.txtShare.Text = "500"
+                                                   d.btOK.PerformClick()
+                                               End Sub, Sub() frm.btAdd.PerformClick())
+                   frm.gvList.FocusedRowHandle = 0
+                   Assert.Equal(0, WhenShown(Of dlgC2B_IbInfo)(Sub(d)
+                                                                   szName = d.txtName.Text
+                                                                   d.txtShare.Text = "600"
+                                                                   d.btOK.PerformClick()
+                                                               End Sub, Sub() frm.btEdit.PerformClick()))
+               End Sub)
+        Assert.Equal("Ong Investor", szName)
+        Assert.Equal(600D, CDec(ExecSQL(" SELECT i.ibinfoShare FROM TIbInfo i JOIN TCst c ON c.cstid=i.cstid AND c.bchid=i.bchid WHERE c.cstName=N'Ong Investor' ")))
+    End Sub
+
 End Class
 
 ' Account > Export To Auto Count (issue 8): a day's cash sale, between the cashier's opening and closing,
