@@ -223,12 +223,12 @@ Public Class MenuJobTests
                                                End Sub, Sub() frm.btAdd.PerformClick())
                    frm.gvList.FocusedRowHandle = 0
                    Assert.Equal(0, WhenShown(Of dlgC2B_IbInfo)(Sub(d)
-                                                                   szName = d.txtName.Text
+                                                                   szName = d.txtName.Text & "|" & d.txtShare.Text
                                                                    d.txtShare.Text = "600"
                                                                    d.btOK.PerformClick()
                                                                End Sub, Sub() frm.btEdit.PerformClick()))
                End Sub)
-        Assert.Equal("Ong Investor", szName)
+        Assert.Equal("Ong Investor|500", szName)
         Assert.Equal(600D, CDec(ExecSQL(" SELECT i.ibinfoShare FROM TIbInfo i JOIN TCst c ON c.cstid=i.cstid AND c.bchid=i.bchid WHERE c.cstName=N'Ong Investor' ")))
     End Sub
 
