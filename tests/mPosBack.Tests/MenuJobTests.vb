@@ -200,7 +200,7 @@ Public Class MenuJobTests
     End Sub
 
     <Fact>
-    Public Sub InvestorBonusInfoIsAddedThenEdited()
+    Public Sub InvestorBonusIsAddedEditedThenGenerated()
         Using frmCst As New frmCustInfo
             frmCst.Show()
             frmCst.btNew.PerformClick()
@@ -208,6 +208,7 @@ Public Class MenuJobTests
             AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
         End Using
         Dim szName As String = ""
+        Dim dtBal As DataTable = Nothing
         OnMain(Sub(main)
                    main.IBInfoToolStripMenuItem.PerformClick()
                    Dim frm = Assert.IsType(Of frmC2B_IbInfoList)(Assert.Single(main.MdiChildren))
@@ -227,7 +228,15 @@ Public Class MenuJobTests
                                                                    d.txtShare.Text = "600"
                                                                    d.btOK.PerformClick()
                                                                End Sub, Sub() frm.btEdit.PerformClick()))
+                   WhenShown(Of dlgC2B_IbGenBonus)(Sub(d) d.btGenPoint.PerformClick(), Sub() main.IBGenerateBonusToolStripMenuItem.PerformClick())
+                   main.IBBalanceListToolStripMenuItem.PerformClick()
+                   Dim frmBal = Assert.IsType(Of frmC2B_IbBalanceList)(main.ActiveMdiChild)
+                   Assert.Equal(0, AnswerMessages(Sub() frmBal.btSch.PerformClick(), DialogResult.OK))
+                   dtBal = CType(frmBal.gcList.DataSource, DataTable).Copy()
                End Sub)
+        Dim drBal As DataRow = Assert.Single(dtBal.Rows.Cast(Of DataRow))
+        Assert.Equal("Ong Investor", drBal("cstName"))
+        Assert.Equal(600D, CDec(drBal("Balance")))
         Assert.Equal("Ong Investor|500", szName)
         Assert.Equal(600D, CDec(ExecSQL(" SELECT i.ibinfoShare FROM TIbInfo i JOIN TCst c ON c.cstid=i.cstid AND c.bchid=i.bchid WHERE c.cstName=N'Ong Investor' ")))
     End Sub

@@ -133,7 +133,7 @@ EXEC('CREATE VIEW VMapMnCmb AS SELECT c.*, i.gstaccid, i.itmgrpid, i.itmtypeid, 
 EXEC('CREATE VIEW VMnCmb AS SELECT c.* FROM TMnCmb c')
 EXEC('CREATE VIEW VMapItmPnt AS SELECT m.*, g.tblgrpName FROM TMapItmPnt m LEFT JOIN TTblGrp g ON g.tblgrpid=m.tblgrpid AND g.bchid=m.bchid')
 EXEC('CREATE VIEW VIbInfo AS SELECT i.*, c.cstName, c.cstDispName, c.cstTel, c.cstCardNum FROM TIbInfo i LEFT JOIN TCst c ON c.cstid=i.cstid AND c.bchid=i.bchid')
-EXEC('CREATE VIEW VIbTrn AS SELECT t.*, c.cstName, c.cstDispName FROM TIbTrn t LEFT JOIN TCst c ON c.cstid=t.cstid AND c.bchid=t.bchid')
+EXEC('CREATE VIEW VIbTrn AS SELECT t.*, c.cstName, c.cstDispName, c.cstTel, c.cstCardNum, b.bchinfoName FROM TIbTrn t LEFT JOIN TCst c ON c.cstid=t.cstid AND c.bchid=t.bchid LEFT JOIN TBchInfo b ON b.bchinfoid=t.bchid')
 EXEC('CREATE VIEW VCstPoint AS SELECT p.*, c.cstName, c.cstDispName, c.cstCardNum FROM TCstPoint p LEFT JOIN TCst c ON c.cstid=p.cstid AND c.bchid=p.bchid')
 EXEC('CREATE VIEW VDscntPermission AS SELECT p.*, u.usrName, r.dscntrefName, r.dscntrefPercent, r.dscntrefType, r.dscntrefVal FROM TDscntPermission p LEFT JOIN TUser u ON u.usrid=p.usrid AND u.bchid=p.bchid LEFT JOIN TDscntRef r ON r.dscntrefid=p.dscntRefid AND r.bchid=p.bchid')
 EXEC('CREATE VIEW VDscntOption AS SELECT o.dscntoptionid, u.bchinfoCode, u.usrid, u.bchid, u.usrName, o.dscntoptionMaxPercent, o.dscntoptionMaxMoney FROM VUser u LEFT JOIN TDscntOption o ON o.usrid=u.usrid AND o.bchid=u.bchid')
