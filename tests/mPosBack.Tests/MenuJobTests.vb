@@ -199,14 +199,41 @@ Public Class MenuJobTests
         Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto WHERE xmlstoName=N'Stock list' ")))
     End Sub
 
-    <Fact>
-    Public Sub InvestorBonusIsAddedEditedThenGenerated()
+    ' A customer as Customer Info adds one; returns its id.
+    Private Shared Function AddCustomer(ByVal szName As String) As Integer
         Using frmCst As New frmCustInfo
             frmCst.Show()
             frmCst.btNew.PerformClick()
-            frmCst.ctlCustInfo.txtName.Text = "Ong Investor"
+            frmCst.ctlCustInfo.txtName.Text = szName
             AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
         End Using
+        Return CInt(ExecSQL(" SELECT cstid FROM TCst WHERE cstName=@p0 ", szName))
+    End Function
+
+    <Fact>
+    Public Sub MemberBalanceListsTheDepositUnderTheMembersName()
+        Dim nCstid As Integer = AddCustomer("Mei Ling")
+        Dim dt As DataTable = Nothing
+        OnMain(Sub(main)
+                   WhenShown(Of dlgCstPym)(Sub(d)
+                                               d.txtCstId.Text = CStr(nCstid)
+                                               d.cbPymType.SelectedItem = "Deposit"
+                                               d.txtAmt.Text = "80"
+                                               d.OK_Button.PerformClick()
+                                           End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick())
+                   main.BalanceToolStripMenuItem.PerformClick()
+                   Dim frm = Assert.IsType(Of frmMemberBalance)(main.ActiveMdiChild)
+                   frm.btSch.PerformClick()
+                   dt = CType(frm.gcList.DataSource, DataTable).Copy()
+               End Sub)
+        Dim dr As DataRow = dt.AsEnumerable().Single(Function(r) CInt(r("cstid")) = nCstid)
+        Assert.Equal("Mei Ling", dr("CstName").ToString)
+        Assert.Equal(80D, CDec(dr("Balance")))
+    End Sub
+
+    <Fact>
+    Public Sub InvestorBonusIsAddedEditedThenGenerated()
+        AddCustomer("Ong Investor")
         Dim szName As String = ""
         Dim dtBal As DataTable = Nothing
         OnMain(Sub(main)
