@@ -109,10 +109,10 @@ Public Class dlgCstPym
             End If
         End Using
 
-        ' Success requires the batch to return an Integer id greater than 1; anything else returns
+        ' Success requires the batch to return an Integer id (the first is 1); anything else returns
         ' False.
         If TypeOf dtTemp.Rows(0).Item(0) Is Integer Then
-            If dtTemp(0)(0) > 1 Then
+            If dtTemp(0)(0) > 0 Then
                 Return True
             End If
         End If

@@ -109,6 +109,7 @@ Public Class MenuJobTests
                                                      d.cbPymType.SelectedItem = "Deposit"
                                                      d.txtAmt.Text = "50"
                                                      d.OK_Button.PerformClick()
+                                                     Assert.Equal(DialogResult.OK, d.DialogResult)
                                                  End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick()))
         Assert.Equal(50D, CDec(ExecSQL(" SELECT SUM(cstpymDeposit) FROM TCstPym WHERE cstid=2 AND cstpymType=@p0 ", CInt(mdConst.enumCstPymType.Deposit))))
     End Sub
@@ -220,6 +221,8 @@ Public Class MenuJobTests
                                                d.cbPymType.SelectedItem = "Deposit"
                                                d.txtAmt.Text = "80"
                                                d.OK_Button.PerformClick()
+                                               ' The first deposit of the shop too closes the dialog as saved.
+                                               Assert.Equal(DialogResult.OK, d.DialogResult)
                                            End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick())
                    main.BalanceToolStripMenuItem.PerformClick()
                    Dim frm = Assert.IsType(Of frmMemberBalance)(main.ActiveMdiChild)
