@@ -109,6 +109,7 @@ Public Class MenuJobTests
                                                      d.cbPymType.SelectedItem = "Deposit"
                                                      d.txtAmt.Text = "50"
                                                      d.OK_Button.PerformClick()
+                                                     Assert.Equal(DialogResult.OK, d.DialogResult)
                                                  End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick()))
         Assert.Equal(50D, CDec(ExecSQL(" SELECT SUM(cstpymDeposit) FROM TCstPym WHERE cstid=2 AND cstpymType=@p0 ", CInt(mdConst.enumCstPymType.Deposit))))
     End Sub
@@ -197,6 +198,77 @@ Public Class MenuJobTests
                                                     End Sub, Sub() main.ReportMaintainanceToolStripMenuItem.PerformClick()))
         Assert.Equal(nCount - 1, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto ")))
         Assert.Equal(0, CInt(ExecSQL(" SELECT COUNT(*) FROM TXmlSto WHERE xmlstoName=N'Stock list' ")))
+    End Sub
+
+    ' A customer as Customer Info adds one; returns its id.
+    Private Shared Function AddCustomer(ByVal szName As String) As Integer
+        Using frmCst As New frmCustInfo
+            frmCst.Show()
+            frmCst.btNew.PerformClick()
+            frmCst.ctlCustInfo.txtName.Text = szName
+            AnswerMessageBoxes(Sub() frmCst.btSavePrint.PerformClick())
+        End Using
+        Return CInt(ExecSQL(" SELECT cstid FROM TCst WHERE cstName=@p0 ", szName))
+    End Function
+
+    <Fact>
+    Public Sub MemberBalanceListsTheDepositUnderTheMembersName()
+        Dim nCstid As Integer = AddCustomer("Mei Ling")
+        Dim dt As DataTable = Nothing
+        OnMain(Sub(main)
+                   WhenShown(Of dlgCstPym)(Sub(d)
+                                               d.txtCstId.Text = CStr(nCstid)
+                                               d.cbPymType.SelectedItem = "Deposit"
+                                               d.txtAmt.Text = "80"
+                                               d.OK_Button.PerformClick()
+                                               ' The first deposit of the shop too closes the dialog as saved.
+                                               Assert.Equal(DialogResult.OK, d.DialogResult)
+                                           End Sub, Sub() main.MemberAdjustmentToolStripMenuItem.PerformClick())
+                   main.BalanceToolStripMenuItem.PerformClick()
+                   Dim frm = Assert.IsType(Of frmMemberBalance)(main.ActiveMdiChild)
+                   frm.btSch.PerformClick()
+                   dt = CType(frm.gcList.DataSource, DataTable).Copy()
+               End Sub)
+        Dim dr As DataRow = dt.AsEnumerable().Single(Function(r) CInt(r("cstid")) = nCstid)
+        Assert.Equal("Mei Ling", dr("CstName").ToString)
+        Assert.Equal(80D, CDec(dr("Balance")))
+    End Sub
+
+    <Fact>
+    Public Sub InvestorBonusIsAddedEditedThenGenerated()
+        AddCustomer("Ong Investor")
+        Dim szName As String = ""
+        Dim dtBal As DataTable = Nothing
+        OnMain(Sub(main)
+                   main.IBInfoToolStripMenuItem.PerformClick()
+                   Dim frm = Assert.IsType(Of frmC2B_IbInfoList)(Assert.Single(main.MdiChildren))
+                   WhenShown(Of dlgC2B_IbInfo)(Sub(d)
+                                                   WhenShown(Of dlgCstListSel)(Sub(s)
+                                                                                   s.txtSch.Text = "Ong Investor"
+                                                                                   s.btSearch.PerformClick()
+                                                                                   s.dgLV.Rows(0).Selected = True
+                                                                                   s.OK_Button.PerformClick()
+                                                                               End Sub, Sub() d.btSelCst.PerformClick())
+                                                   d.txtShare.Text = "500"
+                                                   d.btOK.PerformClick()
+                                               End Sub, Sub() frm.btAdd.PerformClick())
+                   frm.gvList.FocusedRowHandle = 0
+                   Assert.Equal(0, WhenShown(Of dlgC2B_IbInfo)(Sub(d)
+                                                                   szName = d.txtName.Text & "|" & d.txtShare.Text
+                                                                   d.txtShare.Text = "600"
+                                                                   d.btOK.PerformClick()
+                                                               End Sub, Sub() frm.btEdit.PerformClick()))
+                   WhenShown(Of dlgC2B_IbGenBonus)(Sub(d) d.btGenPoint.PerformClick(), Sub() main.IBGenerateBonusToolStripMenuItem.PerformClick())
+                   main.IBBalanceListToolStripMenuItem.PerformClick()
+                   Dim frmBal = Assert.IsType(Of frmC2B_IbBalanceList)(main.ActiveMdiChild)
+                   Assert.Equal(0, AnswerMessages(Sub() frmBal.btSch.PerformClick(), DialogResult.OK))
+                   dtBal = CType(frmBal.gcList.DataSource, DataTable).Copy()
+               End Sub)
+        Dim drBal As DataRow = Assert.Single(dtBal.Rows.Cast(Of DataRow))
+        Assert.Equal("Ong Investor", drBal("cstName"))
+        Assert.Equal(600D, CDec(drBal("Balance")))
+        Assert.Equal("Ong Investor|500", szName)
+        Assert.Equal(600D, CDec(ExecSQL(" SELECT i.ibinfoShare FROM TIbInfo i JOIN TCst c ON c.cstid=i.cstid AND c.bchid=i.bchid WHERE c.cstName=N'Ong Investor' ")))
     End Sub
 
 End Class
