@@ -537,6 +537,7 @@ Partial Public Class clsDBExec
             CreateUserName = dtOdrHdr.Rows(0)("CreateUserName")
 
             BillUserName = If(IsDBNull(dtOdrHdr.Rows(0)("BillUserName")), "", dtOdrHdr.Rows(0)("BillUserName"))
+            Dim szTableNo As String = If(IsDBNull(dtOdrHdr.Rows(0)("TableNo")), "", dtOdrHdr.Rows(0)("TableNo"))
 
 
             dtOdrHdr.Clear()
@@ -551,7 +552,7 @@ Partial Public Class clsDBExec
 
 
             If szCmd = "SplitTable" Then
-                dtOdrHdr.Rows(0)("TableNo") = If(IsDBNull(dtOdrHdr.Rows(0)("TableNo")), "", dtOdrHdr.Rows(0)("TableNo"))
+                dtOdrHdr.Rows(0)("TableNo") = szTableNo
             Else
                 ' TableNo becomes the first listed table, the full single destination, or the
                 ' generated order number when no destination was given.

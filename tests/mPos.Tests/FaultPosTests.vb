@@ -194,12 +194,7 @@ Public Class FaultPosKitchenDisplayTests
 
     <Fact>
     Public Sub SentOrderShowsAndItsLineIsMarkedDone()
-        StartPos("mPosFaultPosKtn", enumStartUpType.POS_Barcode)
-        AddStockItem("9555004", "Nasi Lemak", 6.5D)
-        Assert.Empty(RunJob(Sub() LogIn("1234"), FaultPosFnbTests.OpenTable("5")))
-        Dim f As frmOrder_Main_1 = _fOrder_Main
-        f.txtBarcode.Text = "9555004+2"
-        f.btFormReturn.PerformClick()
+        Dim f As frmOrder_Main_1 = TableWithTwoItems("mPosFaultPosKtn", "5")
         Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), FaultPosFnbTests.OpenTable("6")))
 
         Using fKtn As New frmKtnMain

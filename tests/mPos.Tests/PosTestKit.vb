@@ -124,6 +124,17 @@ Public Module PosTestKit
         Return f
     End Function
 
+    ' A new run on a new F&B database (POS_Barcode) logged in on table szTable, holding two Nasi Lemak.
+    Public Function TableWithTwoItems(ByVal szDBName As String, ByVal szTable As String) As frmOrder_Main_1
+        StartPos(szDBName, enumStartUpType.POS_Barcode)
+        AddStockItem("9555004", "Nasi Lemak", 6.5D)
+        Assert.Empty(RunJob(Sub() LogIn("1234"), FaultPosFnbTests.OpenTable(szTable)))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        f.txtBarcode.Text = "9555004+2"
+        f.btFormReturn.PerformClick()
+        Return f
+    End Function
+
     ' Bills the F&B order and pays it in cash with the amount tendered; the table plan that follows
     ' takes a new take-away order. Returns the messages shown.
     Public Function BillAndPayCash(ByVal f As frmOrder_Main_1, ByVal szTender As String) As List(Of String)

@@ -34,4 +34,22 @@ Public Class TableTests
         Assert.Equal("1", NewQueueNo(False))
     End Sub
 
+    ' Table control > Split Table moves the picked quantity to an empty table; the screen stays on
+    ' the order's own table.
+    <Fact>
+    Public Sub SplitTableMovesThePickedLinesAndKeepsTheTable()
+        Dim f As frmOrder_Main_1 = TableWithTwoItems("mPosSplitTableTest", "5")
+        Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
+        Dim acts As New List(Of [Delegate])(FaultPosFnbTests.OpenTable("8"))
+        acts.Add(Answer(Sub(d As dlgSplitBillList)
+                            d.dgLV.CurrentCell = d.dgLV.Rows(0).Cells("odrdtlDesp1")
+                            d.btQtyPlus.PerformClick()
+                            d.OK_Button.PerformClick()
+                        End Sub))
+        Assert.Empty(RunJob(Sub() f.DoSplitTable(), acts.ToArray()))
+        Assert.Equal(1D, CDec(SqlValue(" SELECT SUM(d.odrdtlQty) FROM TOdrDtl d JOIN TOdrHdr h ON h.odrhdrid=d.odrhdrid WHERE h.odrhdrOrderNo=@p0 ", "8")))
+        Assert.Equal(1.0, f._dtOdrDtl.Rows(0)("odrdtlQty"))
+        Assert.Equal("Table No: 5", f.lbTableNo.Text)
+    End Sub
+
 End Class
