@@ -426,12 +426,13 @@ Partial Public Class clsDBExec
                 szSqlFieldValues = ""
                 ' The copy's line amount is prorated and its paid quantity starts at 0. For
                 ' example, qty 3 with amount 30, split 1, gives a new row of qty 1 and amount 10,
-                ' and leaves the original at qty 2.
+                ' and leaves the original at qty 2 and amount 20.
                 szSqlM += " insert into TOdrDtl(odrdtlid,odrhdrid,odrdtlIndex,odrdtlQty,odrdtlLineAmt,odrdtlQtyPaid," & szDtlListDtl & ") " & _
                     " (select @dtlid,@DestOdrhdrid,@MaxOdrDtlIndex," & CStr(lstOdrQty(nQtyIdx)) & ",odrdtlLineAmt/odrdtlQty*" & CStr(lstOdrQty(nQtyIdx)) & ",0," & szDtlListDtl & _
                     " FROM TOdrDtl Where odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid") & ")"
 
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlQty", "@Qty-" & CStr(lstOdrQty(nQtyIdx)), szSqlFieldValues, True)
+                mdDBInstString(szSqlF, szSqlFV, "odrdtlLineAmt", "odrdtlLineAmt/odrdtlQty*(@Qty-" & CStr(lstOdrQty(nQtyIdx)) & ")", szSqlFieldValues, True)
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlIndex", " @MaxOdrDtlIndex", szSqlFieldValues, True)
 
                 mdSQLTransSet(szSqlM, "TOdrDtl", szSqlFieldValues, "odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid"))

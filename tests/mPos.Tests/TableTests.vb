@@ -34,11 +34,9 @@ Public Class TableTests
         Assert.Equal("1", NewQueueNo(False))
     End Sub
 
-    ' Table control > Split Table moves the picked quantity to an empty table; the screen stays on
-    ' the order's own table.
-    <Fact>
-    Public Sub SplitTableMovesThePickedLinesAndKeepsTheTable()
-        Dim f As frmOrder_Main_1 = TableWithTwoItems("mPosSplitTableTest", "5")
+    ' Table 5 with two Nasi Lemak, billed; Table control > Split moves one to the empty table 8.
+    Private Shared Function SplitOneToTable8(ByVal szDBName As String) As frmOrder_Main_1
+        Dim f As frmOrder_Main_1 = TableWithTwoItems(szDBName, "5")
         Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
         Dim acts As New List(Of [Delegate])(FaultPosFnbTests.OpenTable("8"))
         acts.Add(Answer(Sub(d As dlgSplitBillList)
@@ -47,9 +45,29 @@ Public Class TableTests
                             d.OK_Button.PerformClick()
                         End Sub))
         Assert.Empty(RunJob(Sub() f.DoSplitTable(), acts.ToArray()))
+        Return f
+    End Function
+
+    ' The split moves the picked quantity; the screen stays on the order's own table.
+    <Fact>
+    Public Sub SplitTableMovesThePickedLinesAndKeepsTheTable()
+        Dim f As frmOrder_Main_1 = SplitOneToTable8("mPosSplitTableTest")
         Assert.Equal(1D, CDec(SqlValue(" SELECT SUM(d.odrdtlQty) FROM TOdrDtl d JOIN TOdrHdr h ON h.odrhdrid=d.odrhdrid WHERE h.odrhdrOrderNo=@p0 ", "8")))
         Assert.Equal(1.0, f._dtOdrDtl.Rows(0)("odrdtlQty"))
         Assert.Equal("Table No: 5", f.lbTableNo.Text)
+    End Sub
+
+    ' After the split each table holds the amount of what it holds: Report > Order List totals
+    ' the open tables at 13.00, as before the split.
+    <Fact>
+    Public Sub SplitTableKeepsTheOpenTotal()
+        Dim f As frmOrder_Main_1 = SplitOneToTable8("mPosSplitAmountTest")
+        Dim szTotal As String = ""
+        Assert.Empty(RunJob(Sub() f.DoRptOrderList(), Answer(Sub(d As dlgRptOrderList)
+                                                                szTotal = d.txtHdrTotal.Text
+                                                                d.Close()
+                                                            End Sub)))
+        Assert.Equal("13.00", szTotal)
     End Sub
 
 End Class
