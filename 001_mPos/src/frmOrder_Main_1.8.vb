@@ -303,7 +303,7 @@ Partial Public Class frmOrder_Main_1
                 For j = 0 To dtDtlModify.Rows.Count - 1
                     drNew = dtDtlModify.Rows(j)
 
-                    decPrice = drNew("odrdtlPrice") + drNew("odrdtlPropAddAmt")
+                    decPrice = drNew("odrdtlPrice") + drNew("odrdtlPropAddAmt") + drNew("odrdtlPropMinusAmt")
 
                     ' A positive odrdtlPropMinusPercent raises the price and a negative one lowers
                     ' it. Example: price 10 + add 2 = 12; at 10 the unit price is 13.2 and at -10

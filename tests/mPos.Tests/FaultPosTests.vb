@@ -92,6 +92,27 @@ Public Class FaultPosFnbTests
         Assert.Equal(nCount - 1, CInt(SqlValue(" SELECT COUNT(*) FROM TOdrDtl WHERE odrhdrid=@p0 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
     End Sub
 
+    ' A sent line with RM1 off each unit gets a new price through Property (Item_Edit): the saved
+    ' line keeps the discount, as the screen does.
+    <Fact>
+    Public Sub NewPriceOfASentDiscountedLineKeepsItsDiscount()
+        Dim f As frmOrder_Main_1 = OrderScreen("8")
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        Assert.Empty(RunJob(Sub() f.DoPriceOverride(), Answer(Sub(d As dlgOrder_Discount)
+                                                                  d.btOneItem.PerformClick()
+                                                                  d.btAmount.PerformClick()
+                                                                  d.txtAmt.Text = "1"
+                                                                  d.btOK.PerformClick()
+                                                              End Sub)))
+        Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        Assert.Empty(RunJob(Sub() f.btEdit.PerformClick(), Answer(Sub(d As dlgOrder_Price)
+                                                                      d.txtPrice.Text = "7"
+                                                                      d.btOK.PerformClick()
+                                                                  End Sub)))
+        Assert.Equal(6D, CDec(SqlValue(" SELECT odrdtlLineAmt FROM TOdrDtl WHERE odrhdrid=@p0 AND odrdtlPrice=7 ", f._dtOdrHdr.Rows(0)("odrhdrid"))))
+    End Sub
+
     ' Multi-table cash (the tables the table plan hands on) saves the sale with the pax the sales
     ' reports sum: 0 where the order has none.
     <Fact>
