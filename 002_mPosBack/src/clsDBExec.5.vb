@@ -426,12 +426,13 @@ Partial Public Class clsDBExec
                 szSqlFieldValues = ""
                 ' The copy's line amount is prorated and its paid quantity starts at 0. For
                 ' example, qty 3 with amount 30, split 1, gives a new row of qty 1 and amount 10,
-                ' and leaves the original at qty 2.
+                ' and leaves the original at qty 2 and amount 20.
                 szSqlM += " insert into TOdrDtl(odrdtlid,odrhdrid,odrdtlIndex,odrdtlQty,odrdtlLineAmt,odrdtlQtyPaid," & szDtlListDtl & ") " & _
                     " (select @dtlid,@DestOdrhdrid,@MaxOdrDtlIndex," & CStr(lstOdrQty(nQtyIdx)) & ",odrdtlLineAmt/odrdtlQty*" & CStr(lstOdrQty(nQtyIdx)) & ",0," & szDtlListDtl & _
                     " FROM TOdrDtl Where odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid") & ")"
 
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlQty", "@Qty-" & CStr(lstOdrQty(nQtyIdx)), szSqlFieldValues, True)
+                mdDBInstString(szSqlF, szSqlFV, "odrdtlLineAmt", "odrdtlLineAmt/odrdtlQty*(@Qty-" & CStr(lstOdrQty(nQtyIdx)) & ")", szSqlFieldValues, True)
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlIndex", " @MaxOdrDtlIndex", szSqlFieldValues, True)
 
                 mdSQLTransSet(szSqlM, "TOdrDtl", szSqlFieldValues, "odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid"))
@@ -537,6 +538,7 @@ Partial Public Class clsDBExec
             CreateUserName = dtOdrHdr.Rows(0)("CreateUserName")
 
             BillUserName = If(IsDBNull(dtOdrHdr.Rows(0)("BillUserName")), "", dtOdrHdr.Rows(0)("BillUserName"))
+            Dim szTableNo As String = If(IsDBNull(dtOdrHdr.Rows(0)("TableNo")), "", dtOdrHdr.Rows(0)("TableNo"))
 
 
             dtOdrHdr.Clear()
@@ -551,7 +553,7 @@ Partial Public Class clsDBExec
 
 
             If szCmd = "SplitTable" Then
-                dtOdrHdr.Rows(0)("TableNo") = If(IsDBNull(dtOdrHdr.Rows(0)("TableNo")), "", dtOdrHdr.Rows(0)("TableNo"))
+                dtOdrHdr.Rows(0)("TableNo") = szTableNo
             Else
                 ' TableNo becomes the first listed table, the full single destination, or the
                 ' generated order number when no destination was given.
