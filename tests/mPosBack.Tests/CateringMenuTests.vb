@@ -184,4 +184,16 @@ Public Class CateringMenuTests
         Assert.Equal("Member Price", Query("SELECT mnpricegrpName FROM TMnPriceGrp WHERE bchid=0").Rows(0)(0))
     End Sub
 
+    <Fact>
+    Public Sub MenuItemsWithStockItemsListSearchesByName()
+        ' Catering > Report: a search text is matched against the menu and stock item names.
+        MenuJobTests.OnMain(Sub(main)
+                                main.MenuItemsWithStockItemsListToolStripMenuItem.PerformClick()
+                                Dim frm As frmRptMnItemMapStoItemList = Assert.Single(main.MdiChildren)
+                                frm.cbSch.Text = "Laksa"
+                                Assert.Empty(MessagesOf(Sub() frm.btSch.PerformClick()))
+                                Assert.Contains("stoitmName", CType(frm.gcList.DataSource, DataTable).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+                            End Sub)
+    End Sub
+
 End Class
