@@ -246,16 +246,19 @@ Public Class EyewearDepositTests
         Dim lstMsg As List(Of String) = Nothing
         Dim dtFrom As DateTime = Now ' after the deposit's own receipt
 
-        ' Opened from the list: Top Up, the deposit raised to 150, OK; 50 is paid.
+        ' Opened from the list: Top Up, the deposit raised to szDeposit, OK; szPaid is paid.
+        Dim fnTopUp = Function(szDeposit As String, szPaid As String, lstPaidDue As List(Of Decimal)) As [Delegate]()
+                          Dim lstAct As New List(Of [Delegate]) From {
+                              Shown(Sub(d As dlgAxisDeposit)
+                                        d.btTopUp.PerformClick()
+                                        d.txtDepositAmt.Text = szDeposit
+                                        d.OK_Button.PerformClick()
+                                    End Sub)}
+                          lstAct.AddRange(PayAs(szPaid, lstPaidDue))
+                          Return lstAct.ToArray()
+                      End Function
         Dim lstDue As New List(Of Decimal)
-        Dim lstAct As New List(Of [Delegate]) From {
-            Shown(Sub(d As dlgAxisDeposit)
-                      d.btTopUp.PerformClick()
-                      d.txtDepositAmt.Text = "150"
-                      d.OK_Button.PerformClick()
-                  End Sub)}
-        lstAct.AddRange(PayAs("50", lstDue))
-        DepositList(lstMsg, "Bal. Deposit", CStr(drOld("trnhdrRcpStr")), lstAct.ToArray())
+        DepositList(lstMsg, "Bal. Deposit", CStr(drOld("trnhdrRcpStr")), fnTopUp("150", "50", lstDue))
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Assert.Equal({50D}, lstDue)
 
@@ -288,14 +291,7 @@ Public Class EyewearDepositTests
         Assert.DoesNotContain(CStr(drOld("trnhdrRcpStr")), lstRcp)
 
         ' Topped up again, 150 to 170: the second closing header gets the next receipt number.
-        lstAct = New List(Of [Delegate]) From {
-            Shown(Sub(d As dlgAxisDeposit)
-                      d.btTopUp.PerformClick()
-                      d.txtDepositAmt.Text = "170"
-                      d.OK_Button.PerformClick()
-                  End Sub)}
-        lstAct.AddRange(PayAs("20"))
-        DepositList(lstMsg, "Bal. Deposit", CStr(drNew("trnhdrRcpStr")), lstAct.ToArray())
+        DepositList(lstMsg, "Bal. Deposit", CStr(drNew("trnhdrRcpStr")), fnTopUp("170", "20", Nothing))
         Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = "Preview").ToList().ForEach(Sub(f) f.Close())
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
         Dim lstClose = Sql("SELECT h.trnhdrRcpid FROM TTrnHdr o JOIN TTrnHdr h ON h.trnhdrid=o.trnhdrDpstRefid WHERE o.trnhdrid IN (@p0,@p1) ORDER BY h.trnhdrid", drOld("trnhdrid"), nNew).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray()
