@@ -17,6 +17,8 @@ Public Module PosTestKit
         mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comInt32=@p0 WHERE comid=43 ", CInt(nStartUpType))
         clsPkgCtrl.SetModuleStartupType()
         clsCommon.GetSSTTax()
+        ' The F&B screen's view as a new install shows it (menu and barcode, not a PLU view kept by an earlier use).
+        mdRegistry.mdRegSetString("LastViewMenuType", "Menu")
     End Sub
 
     ''' <summary>

@@ -8,7 +8,12 @@ Public Class TimeAttTests
     Private Shared _bDB As Boolean = False
 
     Public Sub New()
-        If Not _bDB Then UseNewDatabase("TimeAttTests")
+        If Not _bDB Then
+            UseNewDatabase("TimeAttTests")
+            ' The start-up type of this database, as the program's start reads it before any screen
+            ' (an earlier test's Eyewear type would ask for a late clock-in's reason).
+            clsPkgCtrl.SetModuleStartupType()
+        End If
         _bDB = True
     End Sub
 
