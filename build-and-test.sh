@@ -13,6 +13,8 @@ bash stubs/EOrderApi/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
-    timeout 1200 xvfb-run -a mono "$runner" "$t" -noshadow -parallel none || failed=1  # forms need a display; a hung dialog fails the run
+    # Forms need a display, of a number of its own: an X server of another job on the host can answer the
+    # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run.
+    timeout 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none || failed=1
 done
 exit $failed

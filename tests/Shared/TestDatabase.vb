@@ -41,6 +41,11 @@ Public Module TestDatabase
                                End Using
                            End Sub)
         Xunit.Assert.True(mdLogon.DoLogon("1234"))
+#If MPOS Then
+        ' The database's start-up type, as mdMain reads it before any screen: not the one an earlier
+        ' test's database left (an Eyewear type asks a late clock-in for its reason).
+        clsPkgCtrl.SetModuleStartupType()
+#End If
     End Sub
 
     ''' <summary>

@@ -8,12 +8,7 @@ Public Class TimeAttTests
     Private Shared _bDB As Boolean = False
 
     Public Sub New()
-        If Not _bDB Then
-            UseNewDatabase("TimeAttTests")
-            ' The start-up type of this database, as the program's start reads it before any screen
-            ' (an earlier test's Eyewear type would ask for a late clock-in's reason).
-            clsPkgCtrl.SetModuleStartupType()
-        End If
+        If Not _bDB Then UseNewDatabase("TimeAttTests")
         _bDB = True
     End Sub
 
