@@ -367,6 +367,8 @@ Public Class frmAxisDpstList
 
         If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             _trnhdrid = f._nTrnhdrid ' the dialog's record: a top-up's new deposit, not the one it closed
+            ' Only a deposit still open is a bill for the POS; a refund or Convert Sales record is not.
+            If CInt(mdSQLFillParam(" Select trnhdrType from TTrnHdr where trnhdrid=@p0 ", _trnhdrid).Tables(0).Rows(0)(0)) <> enumTrnHdrType.Deposit Then Exit Sub
             If Me.Modal Then Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub

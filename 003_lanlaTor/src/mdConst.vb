@@ -899,7 +899,7 @@ Public Module mdConst
         comRcpPrefixSales = 80
         comPrefixCodeForDocumentNumber = 80
         DocPrefix = 80
-        comRefundPrefix = 81
+        comRefundPrefix = 89
         Prefix_Refund = 81
         comRcpPrefixDpst = 84
         Prefix_Deposit = 84

@@ -67,6 +67,19 @@ Public Class EyewearDepositTests
         Sql("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(60,N'Ben',N'x',N'',1,0,0,0,0,0)")
         ' The receipt layouts the update pass imports from beside the program.
         clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        ' The back office's Advance Setting: tab Document Prefix, each prefix its own; and this PC's receipt printer.
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Using dlg As New Global.mPosBack.dlgAdvSetting
+            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgAdvSetting)
+                                                                   d.txtDocPrefixRcp.Text = "R"
+                                                                   d.txtDocPrefixReturnSales.Text = "RS"
+                                                                   d.txtDocPrefixDeposit.Text = "DP"
+                                                                   d.txtDocPrefixRefundDpst.Text = "RD"
+                                                                   d.OK_Button.PerformClick()
+                                                               End Sub)))
+        End Using
+        PrintingTests.SetReceiptPrinter()
         LogIn("1234")
         _bShop = True
     End Sub
@@ -169,6 +182,8 @@ Public Class EyewearDepositTests
                       Else
                           d.gvList.FocusedRowHandle = n
                           d.btView.PerformClick()
+                          ' A refund or conversion leaves the list open, as the user then closes it.
+                          If d.DialogResult = DialogResult.None Then d.Close()
                       End If
                   End Sub)}
         If acts IsNot Nothing Then lstAct.AddRange(acts)
@@ -305,6 +320,8 @@ Public Class EyewearDepositTests
         Dim dtFrom As DateTime = Now ' after the deposit's own receipt
 
         ' Opened from the list: Refund, its reason, the 120 paid out in cash.
+        Dim fnScreen As Func(Of String) = Function() _fOrder_Retail._dtOdrDtl.Rows.Count & " " & _fOrder_Retail._decDepositAmt
+        Dim szScreen As String = fnScreen()
         Dim lstDue As New List(Of Decimal)
         DepositList(lstMsg, "Bal. Deposit", CStr(drHdr("trnhdrRcpStr")), {
             Shown(Sub(d As dlgAxisDeposit) d.btRefund.PerformClick()),
@@ -319,6 +336,9 @@ Public Class EyewearDepositTests
         Dim drRefund As DataRow = Sql("SELECT h.trnhdrid, h.trnhdrType, h.trnhdrRcpStr, h.trnhdrRoundAmt, h.trnhdrVoidReasonStr FROM TTrnHdr o JOIN TTrnHdr h ON h.trnhdrid=o.trnhdrDpstRefid WHERE o.trnhdrid=@p0", drHdr("trnhdrid")).Rows(0)
         Assert.Equal(CInt(enumTrnHdrType.VoidDeposit), CInt(drRefund("trnhdrType")))
         Assert.Equal(-120D, CDec(drRefund("trnhdrRoundAmt")))
+        ' Numbered under the Refund Deposit prefix; the sale screen stays as it was, not loaded with the refund.
+        Assert.StartsWith("RD", CStr(drRefund("trnhdrRcpStr")))
+        Assert.Equal(szScreen, fnScreen())
         Assert.Equal("Changed mind", CStr(drRefund("trnhdrVoidReasonStr")))
         Assert.Equal(-120D, CDec(SqlValue("SELECT SUM(trnpymAmt) FROM TTrnPym WHERE trnhdrid=@p0 AND trnpymType=1", drRefund("trnhdrid"))))
         Assert.Contains("-120.00", PrintPreview(dtFrom, "Lens"))
@@ -329,11 +349,13 @@ Public Class EyewearDepositTests
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
     End Sub
 
-    ' Convert to Sales sells the deposit as a sale, which the list shows under Claim Deposit.
+    ' Convert to Sales sells the deposit as a sale, whose receipt prints whole, and which the list
+    ' shows under Claim Deposit.
     <Fact>
     Public Sub ConvertedDepositIsListedUnderClaimDeposit()
         Dim drHdr As DataRow = PaidDeposit("90", "RX-CLAIM")
         Dim lstMsg As List(Of String) = Nothing
+        Dim dtFrom As DateTime = Now
         DepositList(lstMsg, "Bal. Deposit", CStr(drHdr("trnhdrRcpStr")), {
             Shown(Sub(d As dlgAxisDeposit)
                       Assert.Equal("Convert Sales", d.btVoid.Text)
@@ -344,6 +366,10 @@ Public Class EyewearDepositTests
                       d.btOK.PerformClick()
                   End Sub)})
         Assert.Equal({"Are you sure to Convert this deposit to Sales?"}, lstMsg)
+        ' The sale's receipt, paid by the deposit.
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Deposit : " & CStr(drHdr("trnhdrRcpStr"))).DefaultIfEmpty("").First()
+        Assert.Contains("Grand Total (RM): 90.00", szText)
+        Assert.Contains("Deposit : " & CStr(drHdr("trnhdrRcpStr")) & " : 90.00", szText)
         Assert.Equal(CInt(enumTrnHdrLineType.HdrLineSales), CInt(SqlValue("SELECT h.trnhdrType FROM TTrnHdr o JOIN TTrnHdr h ON h.trnhdrid=o.trnhdrDpstRefid WHERE o.trnhdrid=@p0", drHdr("trnhdrid"))))
         Assert.Contains(CStr(drHdr("trnhdrRcpStr")), DepositList(lstMsg, "Claim Deposit").Select(Function(t) t.Item1))
         Assert.DoesNotContain(CStr(drHdr("trnhdrRcpStr")), DepositList(lstMsg, "Bal. Deposit").Select(Function(t) t.Item1))

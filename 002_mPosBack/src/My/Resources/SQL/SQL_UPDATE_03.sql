@@ -10,6 +10,7 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceUnit') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceUnit nvarchar(250)
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='mnitmKtnIndex') ALTER TABLE TKtnDtl ADD mnitmKtnIndex int
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TTrnHdr') AND name='trnhdrPax' AND default_object_id=0) ALTER TABLE TTrnHdr ADD DEFAULT 0 FOR trnhdrPax
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TTrnHdr') AND name='trnhdrPointPrice' AND default_object_id=0) ALTER TABLE TTrnHdr ADD DEFAULT 0 FOR trnhdrPointPrice
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstPym') AND name='bchid' AND default_object_id=0) ALTER TABLE TCstPym ADD DEFAULT 0 FOR bchid
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffHdr') AND name='Sprid') ALTER TABLE TGRBuffHdr ADD Sprid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffDtl') AND name='StoTransid') ALTER TABLE TGRBuffDtl ADD StoTransid int
