@@ -212,6 +212,9 @@ Public Class dlgOrder_CashRecv
             dgPym.Columns("trnpymType").Visible = False
             dgPym.Columns("trnpymPoint").Visible = False
             dgPym.Columns("trnpymAmt").DefaultCellStyle.Format = "#,##0.00"
+            dgPym.Columns("TypeString").HeaderText = mdTools.mdGetLangString(Me.Name, "PaymentType", "Payment type")
+            dgPym.Columns("trnpymNo").HeaderText = mdTools.mdGetLangString(Me.Name, "CardNo", "Card no")
+            dgPym.Columns("trnpymAmt").HeaderText = mdTools.mdGetLangString(Me.Name, "Amount", "Amount")
         End If
         _dtPym.Rows.Add(_PymTypeid, _szPymTypeName, szNo, decAmt, nPoint)
     End Sub

@@ -556,6 +556,7 @@ Partial Public Class dlgSalesCreditNote
 
 
                 mdDBUtil.mdDBInstString(szFld, szVal, "trnknkoffLsUpdateDate", "GETDATE()", szIns, True)
+                mdDBUtil.mdDBInstString(szFld, szVal, "trnknkoffCreateDate", "GETDATE()", szIns, True)
 
                 mdDBUtil.mdDBInstString(szFld, szVal, "trnknkoffLsUpUserDocid", "@docUserNameid", szIns, True)
                 mdDBUtil.mdDBInstString(szFld, szVal, "trnhdrid", "@trnhdrid", szIns, True)

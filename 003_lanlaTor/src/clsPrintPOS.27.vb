@@ -498,11 +498,14 @@ isDONE:
             If PrintDtl_Line(e, nPntTop, fontS, "= Total Cash Sales:", "", decTot) Then Return False
         End If
 
-        ' Every payment type other than cash and expenses is taken off; knock-off cash is added.
+        ' Every payment type other than cash and expenses is taken off; knock-off cash is added. A
+        ' credit note's own payment (Knock Off or Refund, as the back office saves it) is left out: the
+        ' note went off with the invoices, and what a refund paid back in cash is in the knock-off cash.
         If PrintDtl_Title(e, nPntTop, fontS, fontM, "Cash Sales Audit") Then Return False
         If PrintDtl_Line(e, nPntTop, fontS, "Total Sales:", "", decTot) Then Return False
         For Each dr In _dsPnt.Tables("VTrnPymGroup").Rows
             If (dr("pymtypeExpenses") IsNot DBNull.Value AndAlso dr("pymtypeExpenses")) OrElse dr("pymtypeName") = "Cash" Then Continue For
+            If dr("pymtypeName") = "Knock Off" OrElse dr("pymtypeName") = "Refund" Then Continue For
             If PrintDtl_Line(e, nPntTop, fontS, "- " & dr("pymtypeName"), CInt(dr("Qty")), -dr("Amount")) Then Return False
             decTot -= dr("Amount")
         Next

@@ -62,19 +62,23 @@ Public Class PaymentTests
                       Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
     End Function
 
+    ' The split list is headed as the program's payment lists are.
     <Fact>
-    Public Sub SplitPaymentIsSavedAsMixWithEachTender()
+    Public Sub SplitPaymentIsListedAndSavedAsMixWithEachTender()
         Dim f As frmMainRetail = RetailScreen()
         f.txtBarcode.Text = "3+9555002"
         f.btFormReturn.PerformClick()
+        Dim aHeader() As String = Nothing
         Dim lstMsg = Pay(f, Sub(d)
                                 PickType(d, "Credit Card")
                                 d.txtPaymentAmt.Text = "10"
                                 d.btSplit.PerformClick()
+                                aHeader = d.dgPym.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText).ToArray()
                                 PickType(d, "Cash")
                                 d.txtPaymentAmt.Text = "5"
                             End Sub)
         Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal({"Payment type", "Card no", "Amount"}, aHeader)
         Dim nTrnHdrid As Integer = CInt(SqlValue(" SELECT MAX(trnhdrid) FROM TTrnHdr "))
         Assert.Equal(CInt(enumPymType.Mix), CInt(SqlValue(" SELECT trnhdrPymType FROM TTrnHdr WHERE trnhdrid=@p0 ", nTrnHdrid)))
         Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT trnpymType, trnpymAmt, trnpymNo FROM TTrnPym WHERE trnhdrid=@p0 ORDER BY trnpymAmt DESC ", nTrnHdrid).Tables(0)

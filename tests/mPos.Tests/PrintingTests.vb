@@ -87,6 +87,16 @@ Public Class PrintingTests
         Assert.Contains("Power by", szText.Substring(szText.IndexOf("Credit Card")))
     End Sub
 
+    ' Invoices the retail screen's lines to the new database's one customer, CASH; returns the messages shown.
+    Private Shared Function Invoice(ByVal f As frmMainRetail) As List(Of String)
+        Return RunJob(Sub() f.btInvoice.PerformClick(),
+                      Answer(Sub(d As dlgCstListSel)
+                                 d.dgLV.Rows(0).Selected = True
+                                 d.OK_Button.PerformClick()
+                             End Sub),
+                      Answer(Sub(fPreview As Form) If fPreview.Text = "Preview" Then fPreview.Close()))
+    End Function
+
     ' Close Cash after a cash sale and an invoice at the POS: the slip takes the unpaid invoice off the
     ' sales, as the screen leaves it out of the cash, so both show no difference for the counted drawer.
     <Fact>
@@ -97,18 +107,58 @@ Public Class PrintingTests
         Assert.Empty(SellForCash(f, "9555014", "10"))
         f.txtBarcode.Text = "9555015"
         f.btFormReturn.PerformClick()
-        Assert.Empty(RunJob(Sub() f.btInvoice.PerformClick(),
-                            Answer(Sub(d As dlgCstListSel)
-                                       d.dgLV.Rows(0).Selected = True
-                                       d.OK_Button.PerformClick()
-                                   End Sub),
-                            Answer(Sub(fPreview As Form) If fPreview.Text = "Preview" Then fPreview.Close())))
+        Assert.Empty(Invoice(f))
         Dim dtFrom As DateTime = Now
         Dim szSummary As String = TillTests.CloseCash(f, 11, 8)(1) ' one 100 and one 10 note
         Dim szSlip As String = PrintedTexts(dtFrom, 1, "Closing Cash").DefaultIfEmpty("").First()
         Assert.Contains(mdTools.mdGetLangString("Global", "TotalDifferent") & "0.00", szSummary)
         Assert.Contains("- Invoice: 5.90", szSlip)
         Assert.Contains("Cash Over (+) / Short (-) 0.00", szSlip)
+    End Sub
+
+    ' End Of Day after cash sales of 65.60, a card sale of 9.40, an invoice of 10.30 and a credit note
+    ' of 4.40 on it refunded in cash (the back office's Credit Note List → New): the Cash Sales Audit
+    ' counts the credit note once, the cash taken less the cash paid back.
+    <Fact>
+    Public Sub EndOfDaySlipCountsACreditNoteRefundedInCashOnce()
+        Dim f As frmMainRetail = RetailShop("mPosPrintEodTest", "9555017", "Nasi Briyani", 16.4D)
+        AddStockItem("9555018", "Roti John", 9.4D)
+        AddStockItem("9555019", "Kuih", 5.9D)
+        Dim nTeh As Integer = AddStockItem("9555020", "Teh", 4.4D)
+        TillTests.OpenChr(enumChrType.TypeOpen, "100", "")
+        Assert.Empty(SellForCash(f, "4+9555017", "65.60"))
+        f.txtBarcode.Text = "9555018"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(PaymentTests.Pay(f, Sub(d) PaymentTests.PickType(d, "Credit Card")))
+        For Each szCode As String In {"9555019", "9555020"}
+            f.txtBarcode.Text = szCode
+            f.btFormReturn.PerformClick()
+        Next
+        Assert.Empty(Invoice(f))
+        ' The back office, on the shop's database, logged in as its log-in does.
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Using frm As New Global.mPosBack.frmSalesTransactionReport With {._nViewType = Global.mPosBack.frmSalesTransactionReport.enumViewType.CN}
+            frm.Show()
+            Assert.Empty(RunJob(Sub() frm.btNewCn.PerformClick(),
+                                Answer(Sub(dlg As Global.mPosBack.dlgSalesCreditNote)
+                                           dlg.sluCst.EditValue = 1
+                                           dlg.btPurHistory.PerformClick()
+                                           dlg.cbKnkOffType.SelectedIndex = 1 ' Refund
+                                           dlg.sluPymMth.EditValue = CInt(enumPymType.Cash)
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub),
+                                Answer(Sub(dlgHis As Global.mPosBack.dlgStoItmHistoryInfo)
+                                           dlgHis.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("stoitmid").Value) = nTeh).Cells("Tick").Value = True
+                                           dlgHis.btOk.PerformClick()
+                                       End Sub)))
+        End Using
+        Dim dtFrom As DateTime = Now
+        RunJob(Sub() dlgPopupMain.DoEOD(f),
+               Answer(Sub(d As dlgOrder_CashCount) d.btOK.PerformClick()),
+               Answer(Sub(d As dlgChrSumClose) d.Close()))
+        Dim szSlip As String = PrintedTexts(dtFrom, 1, "Closing End Of Day").DefaultIfEmpty("").First()
+        Assert.Contains("= Cash Sales: 61.20", szSlip)
     End Sub
 
     ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
