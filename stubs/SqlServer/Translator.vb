@@ -889,22 +889,23 @@ Public Class Translator
         End Select
     End Function
 
-    ''' <summary>Finds, in a FROM clause, the table that an UPDATE or DELETE names as its target (by alias or name).</summary>
-    Private Shared Function FindTarget(refs As IEnumerable(Of TableReference), name As String) As TableReferenceWithAlias
+    ''' <summary>Finds, in a FROM clause, the table that an UPDATE or DELETE names as its target: by alias or name, or (byTable)
+    ''' as SQL Server does where none is so named, the table of that name under an alias (UPDATE @t SET … FROM @t a JOIN …).</summary>
+    Private Shared Function FindTarget(refs As IEnumerable(Of TableReference), name As String, Optional byTable As Boolean = False) As TableReferenceWithAlias
         For Each t In refs
             Select Case True
                 Case TypeOf t Is NamedTableReference
                     Dim n = DirectCast(t, NamedTableReference)
-                    If If(n.Alias?.Value, n.SchemaObject.BaseIdentifier.Value).Equals(name, StringComparison.OrdinalIgnoreCase) Then Return n
+                    If If(If(byTable, Nothing, n.Alias?.Value), n.SchemaObject.BaseIdentifier.Value).Equals(name, StringComparison.OrdinalIgnoreCase) Then Return n
                 Case TypeOf t Is VariableTableReference
                     Dim v = DirectCast(t, VariableTableReference)
-                    If If(v.Alias?.Value, v.Variable.Name).Equals(name, StringComparison.OrdinalIgnoreCase) Then Return v
+                    If If(If(byTable, Nothing, v.Alias?.Value), v.Variable.Name).Equals(name, StringComparison.OrdinalIgnoreCase) Then Return v
                 Case TypeOf t Is JoinTableReference
                     Dim j = DirectCast(t, JoinTableReference)
-                    Dim r = FindTarget({j.FirstTableReference, j.SecondTableReference}, name)
+                    Dim r = FindTarget({j.FirstTableReference, j.SecondTableReference}, name, byTable)
                     If r IsNot Nothing Then Return r
                 Case TypeOf t Is JoinParenthesisTableReference
-                    Dim r = FindTarget({DirectCast(t, JoinParenthesisTableReference).Join}, name)
+                    Dim r = FindTarget({DirectCast(t, JoinParenthesisTableReference).Join}, name, byTable)
                     If r IsNot Nothing Then Return r
             End Select
         Next
@@ -924,7 +925,7 @@ Public Class Translator
         Dim cte = w?.CommonTableExpressions.FirstOrDefault(Function(c) c.ExpressionName.Value.Equals(tname, StringComparison.OrdinalIgnoreCase))
         If cte IsNot Nothing Then Return UpdateCte(u, w, cte)
         If u.TopRowFilter IsNot Nothing Then Throw Unsupported(u.TopRowFilter)
-        Dim found = If(u.FromClause Is Nothing, Nothing, FindTarget(u.FromClause.TableReferences, tname))
+        Dim found = If(u.FromClause Is Nothing, Nothing, If(FindTarget(u.FromClause.TableReferences, tname), FindTarget(u.FromClause.TableReferences, tname, True)))
         Froms.Add(If(u.FromClause?.TableReferences, New List(Of TableReference)).Concat(If(found Is Nothing, {u.Target}, {})).ToList())
         Dim info = TableOf(TargetName(If(found, u.Target)))
         Dim whereSql = If(u.WhereClause IsNot Nothing, Cond(u.WhereClause.SearchCondition), Nothing)

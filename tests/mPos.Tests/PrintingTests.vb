@@ -111,9 +111,9 @@ Public Class PrintingTests
         Assert.Contains("Cash Over (+) / Short (-) 0.00", szSlip)
     End Sub
 
-    ' The F&B screen (start-up type POS_Barcode) with a take-away order of two of one item, whose
-    ' department prints its tickets on the PDF queue.
-    Private Shared Function FnbOrder() As frmOrder_Main_1
+    ' The F&B screen (start-up type POS_Barcode) on a take-away order, whose department prints its
+    ' tickets on the PDF queue.
+    Private Shared Function FnbShop() As frmOrder_Main_1
         StartPos("mPosPrintFnbTest", enumStartUpType.POS_Barcode)
         AddStockItem("9555012", "Mee Goreng", 7D)
         SetReceiptPrinter()
@@ -121,7 +121,12 @@ Public Class PrintingTests
         ' the POS tests can't open it, so its printer is written as that screen saves it.
         mdSqlComm.mdSQLFillParam(" UPDATE TKitchen SET ktnPrinter=@p0 WHERE ktnid=1 ", Printer)
         Assert.Empty(RunJob(Sub() LogIn("1234"), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
-        Dim f As frmOrder_Main_1 = _fOrder_Main
+        Return _fOrder_Main
+    End Function
+
+    ' FnbShop's order of two Mee Goreng.
+    Private Shared Function FnbOrder() As frmOrder_Main_1
+        Dim f As frmOrder_Main_1 = FnbShop()
         f.txtBarcode.Text = "9555012+2"
         f.btFormReturn.PerformClick()
         Return f
@@ -142,6 +147,40 @@ Public Class PrintingTests
         Assert.Contains("UNFINALIZED BILL", szBill)
         Assert.Contains("Mee Goreng 14.00", szBill)
         Assert.Contains("Grand Total", szBill)
+    End Sub
+
+    ' Three items the back office's Stock Items saves with their Dept. Names (the kitchen's names for
+    ' them), sent to the kitchen on one order: the ticket prints each under its own Dept. Name.
+    <Fact>
+    Public Sub KitchenTicketPrintsEachItemUnderItsDeptName()
+        Dim f As frmOrder_Main_1 = FnbShop()
+        FnbSaleTests.AddStockCategory("Food")
+        Dim aName() As String = {"Nasi Lemak", "Mee Goreng", "Teh Tarik"}
+        Using frm As New Global.mPosBack.frmStoItmList
+            frm.Show()
+            For i As Integer = 0 To 2
+                Dim n As Integer = i
+                Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(), Answer(Sub(d As Global.mPosBack.dlgStoItmInfo)
+                                                                               d.txtName.Text = aName(n)
+                                                                               d.txtKtnName.Text = aName(n).ToUpper()
+                                                                               d.cbCat.Text = "Food"
+                                                                               d.ckCanPrint.Checked = True
+                                                                               d.txtBarcode1.Text = "955510" & n
+                                                                               d.txtSellPrice.Text = "5"
+                                                                               d.OK_Button.PerformClick()
+                                                                           End Sub)))
+            Next
+        End Using
+        For Each szScan As String In {"9555100+2", "9555101+1", "9555102+2"}
+            f.txtBarcode.Text = szScan
+            f.btFormReturn.PerformClick()
+        Next
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), Answer(Sub(d As frmOrder_TableCreate) ClickTakeAway(d))))
+        Dim szTicket As String = PrintedTexts(dtFrom, 1, "Ticket no").DefaultIfEmpty("").First()
+        Assert.Contains("2x NASI LEMAK", szTicket)
+        Assert.Contains("1x MEE GORENG", szTicket)
+        Assert.Contains("2x TEH TARIK", szTicket)
     End Sub
 
     ' POS Report > Log: the print log of a date range, on the receipt printer.

@@ -154,20 +154,8 @@ Public Class FnbSaleTests
     <Fact>
     Public Sub MappedMenuItemIsCostedAtTheMovingAverage()
         Dim f As frmOrder_Main_1 = OrderScreen()
-        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
-        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
         ' Stock Categories adds Drinks; New on Supplier adds Nestle, and on Stock Items Susu Pekat.
-        Using dlg As New Global.mPosBack.dlgEditList With {._DialogType = Global.mPosBack.dlgEditList.enumDialogType.TypeStoItmCat}
-            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgEditList)
-                                                                   d.dgLV.Rows(d.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
-                                                                   d.btEdit.PerformClick()
-                                                                   d.OK_Button.PerformClick()
-                                                               End Sub),
-                                Answer(Sub(d As Global.mPosBack.dlgCatInfo)
-                                           d.txtName.Text = "Drinks"
-                                           d.OK_Button.PerformClick()
-                                       End Sub)))
-        End Using
+        AddStockCategory("Drinks")
         Dim nSprId, nStoId As Integer
         For Each it In {Tuple.Create(Of Form, [Delegate])(New Global.mPosBack.frmSprList, Answer(Sub(d As Global.mPosBack.dlgSprInfo)
                                                                                                    d.txtName.Text = "Nestle"
@@ -218,6 +206,23 @@ Public Class FnbSaleTests
         Assert.Empty(BillAndPayCash(f, "5"))
         Assert.Equal(15D, CDec(SqlValue(" SELECT trndtlCost FROM TTrnDtl WHERE mnitmid=1 ")))
         Assert.Equal(15D, CDec(SqlValue(" SELECT StoTransCost FROM TStoTrans WHERE mnitmid=1 ")))
+    End Sub
+
+    ' The back office logged in on the test's database, its Stock Categories adds a category.
+    Friend Shared Sub AddStockCategory(ByVal szName As String)
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Using dlg As New Global.mPosBack.dlgEditList With {._DialogType = Global.mPosBack.dlgEditList.enumDialogType.TypeStoItmCat}
+            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgEditList)
+                                                                   d.dgLV.Rows(d.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
+                                                                   d.btEdit.PerformClick()
+                                                                   d.OK_Button.PerformClick()
+                                                               End Sub),
+                                Answer(Sub(d As Global.mPosBack.dlgCatInfo)
+                                           d.txtName.Text = szName
+                                           d.OK_Button.PerformClick()
+                                       End Sub)))
+        End Using
     End Sub
 
 End Class
