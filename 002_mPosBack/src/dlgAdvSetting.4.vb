@@ -621,10 +621,17 @@ Partial Public Class dlgAdvSetting
         Next
         ' Table 5 holds piType 2 rows, table 4 piType 1 rows, and table 7 piType 3 rows. Merge
         ' adds them to the form's grid tables; if a target table has no primary key, loading a
-        ' second time appends duplicate rows.
+        ' second time appends duplicate rows. Mono's grid shows no row that comes into its list while
+        ' its new-row placeholder is there (see clsLV.LVEndEdit): the placeholder is off meanwhile.
+        For Each dg As DataGridView In {dgDrw, dgRcpPnt, dgPCKtnPnt}
+            dg.AllowUserToAddRows = False
+        Next
         _dtDrw.Merge(ds.Tables(5))
         _dtRcpPnt.Merge(ds.Tables(4))
         _dtPCKtn.Merge(ds.Tables(7))
+        For Each dg As DataGridView In {dgDrw, dgRcpPnt, dgPCKtnPnt}
+            dg.AllowUserToAddRows = True
+        Next
 
         ' The grid tables are marked unchanged after the merge, so they start with no pending
         ' changes whatever row states the merge left.
