@@ -2443,6 +2443,17 @@ Public Class dlgEditList
         If e.Row.DataBoundItem IsNot Nothing Then CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).EndCurrentEdit()
     End Sub
 
+    ''' <summary>
+    ''' A click or a key (Tab) that moves to another cell of the list's row begun by clsLV.LVEndEdit as the grid's
+    ''' new row, nothing typed in it yet, makes Mono's grid cancel that row on the way and leave its current cell
+    ''' on a row it removed ("Index was out of range", then at every click and Close): the row is committed first,
+    ''' as typing into it does (dgLV_CellBeginEdit).
+    ''' </summary>
+    Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown
+        Dim drv As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
+        If drv IsNot Nothing AndAlso drv.IsNew AndAlso dgLV.CurrentRow.Index = dgLV.NewRowIndex Then drv.EndEdit()
+    End Sub
+
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint
         If dgLV.CurrentCellAddress.Y = e.RowIndex Then
             ' Outlines the current row in red. The width is the visible column width minus the

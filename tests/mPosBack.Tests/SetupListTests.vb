@@ -126,7 +126,8 @@ Public Class SetupListTests
 
     <Fact>
     Public Sub DepartmentsAreAddedOneAfterAnotherInOneOpening()
-        ' After Enter the grid shows one blank row, its new row, which the next department is clicked and typed into.
+        ' After Enter the grid shows one blank row, its new row, which the next department is clicked and typed into;
+        ' at last its Printer cell, another than the one Enter left current, is clicked and a printer typed there.
         Dim szNames As String() = {"Mee Goreng", "Roti Bakar", "Cendol"}
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
@@ -136,6 +137,8 @@ Public Class SetupListTests
                                               PressEnter(dlg.dgLV)
                                               Assert.Equal(1, dlg.dgLV.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells("ktnName").Value) = ""))
                                           Next
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnPrinter")
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnPrinter", "PDF")
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
