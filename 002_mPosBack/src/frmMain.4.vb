@@ -1026,8 +1026,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ExportItemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportItemToolStripMenuItem.Click
-        Dim dlg As New dlgImportMenu
-        dlg._ImportType = dlgImportMenu.enumImportType.Catering
+        ' The menu items are exported (Export Menu) on the e-order import/export dialog, which reads the file back.
+        Dim dlg As New dlgEOrder_ImportMenu
         dlg.Text = "Export Item"
         dlg.ShowDialog(Me)
     End Sub

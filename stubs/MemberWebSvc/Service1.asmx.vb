@@ -223,6 +223,32 @@ Public Class Service1
                            End Function)
     End Function
 
+    ''' <summary>The redemption items the merchant has put up and not deleted.</summary>
+    <WebMethod()>
+    Public Function MMRdmInfoGetList(ByVal szVersion As String, ByVal szMchtCode As String) As DataSet
+        Return mdStore.Run(Function(ds)
+                               Dim dsRet As New DataSet
+                               Dim dt As DataTable = ds.Tables("TMchtRdmInf").Clone()
+                               dt.TableName = "TMchtRdmInfo"
+                               dsRet.Tables.Add(dt)
+                               For Each dr As DataRow In ds.Tables("TMchtRdmInf").Select("mchtCode='" & Esc(szMchtCode) & "' AND mchtrdminfDeleted IS NULL", "mchtrdminfid")
+                                   dt.ImportRow(dr)
+                               Next
+                               Return dsRet
+                           End Function)
+    End Function
+
+    ''' <summary>Takes a redemption item off the merchant's list; the reservations made of it stay.</summary>
+    <WebMethod()>
+    Public Function MMRdmInfoDelete(ByVal szVersion As String, ByVal szMchtCode As String, ByVal szMchtrdminfid As String) As String
+        Return mdStore.Run(Function(ds)
+                               Dim dr As DataRow = ds.Tables("TMchtRdmInf").Select("mchtCode='" & Esc(szMchtCode) & "' AND mchtrdminfid=" & CInt(Val(szMchtrdminfid)) & " AND mchtrdminfDeleted IS NULL").FirstOrDefault()
+                               If dr Is Nothing Then Return "Error: Item deleted."
+                               dr("mchtrdminfDeleted") = True
+                               Return "OK"
+                           End Function)
+    End Function
+
     ''' <summary>The vendor's product activation: a licence server, so its stand-in always refuses.</summary>
     <WebMethod()>
     Public Function MMActivation(ByVal szVersion As String, ByVal szCompanyName As String, ByVal szMchtCode As String, ByVal szHWKey As String, ByVal szSavedHWKey As String, ByVal nHWValue As Integer, ByVal szSavedRegKey As String) As String

@@ -4,8 +4,9 @@ Imports System.IO
 ''' Stand-in for the member service's own database: one DataSet kept as an XML file in the folder
 ''' named by MEMBERSVC_DATA. It holds the members (TMbInf), their point record at each merchant
 ''' (TMbPtRec: points, reserved points, blocked), their point transactions (TMbPtTrn), the redemption
-''' items merchants put up (TMchtRdmInf), the members' reservations of them (TMchtRdmPsv), the
-''' receipts merchants upload (TMchtTrnRcp) and the messages merchants send (TMchtPushMsg).
+''' items merchants put up (TMchtRdmInf; a deleted one stays, flagged, for its reservations), the
+''' members' reservations of them (TMchtRdmPsv), the receipts merchants upload (TMchtTrnRcp) and the
+''' messages merchants send (TMchtPushMsg).
 ''' Members come in the way the member app brings them: files dropped into import\ (see Import).
 ''' </summary>
 Public Module mdStore
@@ -30,7 +31,7 @@ Public Module mdStore
         AddTable(ds, "TMchtRdmInf", "mchtrdminfid:Int32", "mchtCode", "mnitmid:Int32", "stoitmid:Int32", "mchtrdminfType:Int32", "mchtrdminfMaxQtyRedim:Int32",
                  "mchtrdminfItemName", "mchtrdminfDesp", "mchtrdminfPoint:Int32", "mchtrdminfRdmAmt:Decimal", "mchtrdminfDateFrom:DateTime", "mchtrdminfDateTo:DateTime",
                  "mchtrdminfDow1:Boolean", "mchtrdminfDow2:Boolean", "mchtrdminfDow3:Boolean", "mchtrdminfDow4:Boolean", "mchtrdminfDow5:Boolean", "mchtrdminfDow6:Boolean", "mchtrdminfDow7:Boolean",
-                 "szImage", "mchtrdminfOptions")
+                 "szImage", "mchtrdminfOptions", "mchtrdminfDeleted:Boolean")
         AddTable(ds, "TMchtRdmPsv", "mchtrdmpsvid:Int32", "mchtCode", "mbptrecid:Int32", "mchtrdminfid:Int32", "mchtrdmpsvCode", "mchtrdmpsvQtyRedim:Int32", "mchtrdmpsvPoint:Int32",
                  "mchtrdmpsvMsg", "mchtrdmpsvCreateDate:DateTime", "mchtrdmpsvTrnUserName", "mchtrdmpsvTrnDate:DateTime")
         AddTable(ds, "TMchtTrnRcp", "mchttrnrcpid:Int32", "mchtCode", "mchtHWHash", "mchttrnrcpKey", "mchttrnrcpData", "mchttrnrcpCreateDate:DateTime", "mbptrecid:Int32")
@@ -151,7 +152,7 @@ Public Module mdStore
         Dim drRec As DataRow = FindPtRec(ds, szMchtCode, szPhone)
         If drRec Is Nothing Then Return "Error: not a member"
         If CBool(drRec("mbptrecBlock")) Then Return "Error: member blocked"
-        Dim drInf As DataRow = ds.Tables("TMchtRdmInf").Select("mchtCode='" & szMchtCode.Replace("'", "''") & "' AND mchtrdminfItemName='" & szItem.Replace("'", "''") & "'", "mchtrdminfid DESC").FirstOrDefault()
+        Dim drInf As DataRow = ds.Tables("TMchtRdmInf").Select("mchtCode='" & szMchtCode.Replace("'", "''") & "' AND mchtrdminfItemName='" & szItem.Replace("'", "''") & "' AND mchtrdminfDeleted IS NULL", "mchtrdminfid DESC").FirstOrDefault()
         If drInf Is Nothing Then Return "Error: no such item"
         Dim nPoint As Integer = CInt(drInf("mchtrdminfPoint")) * nQty
         If CInt(drRec("mbptrecPoint")) - CInt(drRec("mbptrecPsvPoint")) < nPoint Then Return "Error: not enough points"

@@ -95,19 +95,22 @@ Public Class EOrderTests
         End Using
     End Sub
 
-    ''' <summary>Runs one of the Import / Export buttons with the file (in .xlsx format for an .xlsx file), and waits for its worker's end.</summary>
-    Private Shared Function ImportExport(ByVal getButton As Func(Of dlgEOrder_ImportMenu, Button), ByVal szFile As String) As String
+    ''' <summary>
+    ''' Runs one of the Import / Export buttons with the file (in .xlsx format for an .xlsx file) on
+    ''' the dialog that open shows (eOrder > Import &amp; Export Item unless given); waits for its worker's end.
+    ''' </summary>
+    Private Shared Function ImportExport(ByVal getButton As Func(Of dlgEOrder_ImportMenu, Button), ByVal szFile As String, Optional ByVal open As Action = Nothing) As String
         Dim szMsg As String = ""
-        ShowAndAnswer(New dlgEOrder_ImportMenu, Sub(dlg)
-                                                    dlg.ckUseXlsx.Checked = szFile.EndsWith(".xlsx")
-                                                    PickingFile(szFile, Sub() getButton(dlg).PerformClick())
-                                                    Dim dtEnd As Date = Now.AddSeconds(60)
-                                                    Do While Not dlg.txtMsg.Text.Contains("-EXIT-") AndAlso Now < dtEnd
-                                                        Application.DoEvents()
-                                                        Threading.Thread.Sleep(50)
-                                                    Loop
-                                                    szMsg = dlg.txtMsg.Text
-                                                End Sub)
+        WhenShown(Of dlgEOrder_ImportMenu)(Sub(dlg)
+                                               dlg.ckUseXlsx.Checked = szFile.EndsWith(".xlsx")
+                                               PickingFile(szFile, Sub() getButton(dlg).PerformClick())
+                                               Dim dtEnd As Date = Now.AddSeconds(60)
+                                               Do While Not dlg.txtMsg.Text.Contains("-EXIT-") AndAlso Now < dtEnd
+                                                   Application.DoEvents()
+                                                   Threading.Thread.Sleep(50)
+                                               Loop
+                                               szMsg = dlg.txtMsg.Text
+                                           End Sub, If(open, Sub() Call New dlgEOrder_ImportMenu().ShowDialog()))
         Return szMsg
     End Function
 
@@ -190,6 +193,21 @@ Public Class EOrderTests
         Dim ds As DataSet = clsApiSvc.GetItemInfo(0, nMnItm, 0)
         Assert.Equal(3.2, CDbl(ds.Tables("ListOfPrice").Rows(0)("lp")))
         Assert.True(CBool(ds.Tables("ListOfSession").Select("lb='Breakfast'")(0)("InUsed")))
+    End Sub
+
+    <Fact>
+    Public Sub CateringExportItemWritesTheMenuItemsWithTheirPrices()
+        Using frm As New frmEOrder_TimeSsn
+            frm.Show()
+            AddSession(frm, "Tea Time", 15, 17)
+        End Using
+        Dim nMnItm As Integer = MenuItem("Teh Tarik", 1.8D)
+        Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "mPosBackExportItem.xlsx")
+        IO.File.Delete(szFile)
+        MenuJobTests.OnMain(Sub(main) Assert.Contains("-EXPORT MENU FINISH-", ImportExport(Function(d) d.btExportMenu, szFile, Sub() main.ExportItemToolStripMenuItem.PerformClick())))
+        Dim drTeh As DataRow = clsDevEx.ExcelToDataTable(szFile).Select("ItemID=" & nMnItm)(0)
+        Assert.Equal("Teh Tarik", drTeh("ItemName"))
+        Assert.Equal(1.8, CDbl(drTeh("PricePrice")))
     End Sub
 
     <Fact>

@@ -2,9 +2,9 @@ Imports System.IO
 Imports Xunit
 
 ' The Loyalty menu's jobs on the member web service (its stand-in, stubs/MemberWebSvc): the member list
-' (list, blacklist, message), Send Message, Upload Redeem Item, the member transaction history of an
-' uploaded receipt, and Activate Product, which the service refuses. The shop's loyalty merchant code
-' is set in Advance Setting, as a user sets it.
+' (list, blacklist, message), Send Message, Upload Redeem Item and the Redeem Menu List, the member
+' transaction history of an uploaded receipt, and Activate Product, which the service refuses. The
+' shop's loyalty merchant code is set in Advance Setting, as a user sets it.
 Public Class MemberSvcTests
 
     Private Const DBName As String = "mPosBackMemberTest"
@@ -99,6 +99,32 @@ Public Class MemberSvcTests
         ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
         Dim dr As DataRow = ws.MMMchtGetRdmPsvListByCode("0.0.0.0", _szMcht, aRes(1).Substring(5)).Tables(0).Rows(0)
         Assert.Equal(Query("SELECT mnitmid FROM TMnItem WHERE mnitmName=@p0", szItem).Rows(0)(0), dr("mnitmid"))
+    End Sub
+
+    <Fact>
+    Public Sub RedeemMenuListShowsTheItemsPutUpAndDeletesOne()
+        Dim szTea As String = NewNumber("Free tea "), szCake As String = NewNumber("Free cake ")
+        Dim putUp = Sub(main As frmMain, szItem As String) WhenShown(Of dlgMbPutRdmItem)(Sub(dlg)
+                                                                                          dlg.txtItemName.Text = szItem
+                                                                                          dlg.txtPoint.Text = "0"
+                                                                                          dlg.OK_Button.PerformClick()
+                                                                                      End Sub, Sub() main.cmsUploadRedeemItem.PerformClick())
+        Dim listed = Function(frm As frmMbRdmMenuList) frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("mchtrdminfItemName").Value)).ToArray()
+        MenuJobTests.OnMain(Sub(main)
+                   putUp(main, szTea)
+                   Dim frm As frmMbRdmMenuList = MenuJobTests.Opened(Of frmMbRdmMenuList)(main, main.mnMainLoyeltyRedeemMenuList)
+                   Assert.Equal({szTea}, listed(frm))
+                   ' Search lists again what the service holds: the item put up since.
+                   putUp(main, szCake)
+                   frm.btGO.PerformClick()
+                   Assert.Equal({szTea, szCake}, listed(frm))
+                   frm.dgLV.CurrentCell = frm.dgLV.Rows(0).Cells("mchtrdminfItemName")
+                   Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
+                   Assert.Equal({szCake}, listed(frm))
+               End Sub)
+        ' The members can no longer reserve the item taken off.
+        Dim szPhone As String = NewNumber("605")
+        Assert.Equal({"OK", "Error: no such item"}, MemberApp("join," & _szMcht & "," & szPhone & ",Erin", "reserve," & _szMcht & "," & szPhone & "," & szTea & ",1,"))
     End Sub
 
     <Fact>
