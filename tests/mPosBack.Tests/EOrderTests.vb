@@ -201,13 +201,13 @@ Public Class EOrderTests
             frm.Show()
             AddSession(frm, "Tea Time", 15, 17)
         End Using
-        Dim nMnItm As Integer = MenuItem("Teh Tarik", 1.8D)
+        Dim nMnItm As Integer = MenuItem("Kopi O", 1.8D)
         Dim szFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "mPosBackExportItem.xlsx")
         IO.File.Delete(szFile)
         MenuJobTests.OnMain(Sub(main) Assert.Contains("-EXPORT MENU FINISH-", ImportExport(Function(d) d.btExportMenu, szFile, Sub() main.ExportItemToolStripMenuItem.PerformClick())))
-        Dim drTeh As DataRow = clsDevEx.ExcelToDataTable(szFile).Select("ItemID=" & nMnItm)(0)
-        Assert.Equal("Teh Tarik", drTeh("ItemName"))
-        Assert.Equal(1.8, CDbl(drTeh("PricePrice")))
+        Dim drKopi As DataRow = clsDevEx.ExcelToDataTable(szFile).Select("ItemID=" & nMnItm)(0)
+        Assert.Equal("Kopi O", drKopi("ItemName"))
+        Assert.Equal(1.8, CDbl(drKopi("PricePrice")))
     End Sub
 
     <Fact>
