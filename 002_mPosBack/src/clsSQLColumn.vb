@@ -5,7 +5,8 @@ Public Class clsSQLColumn
     ''' <summary>
     ''' The fields a grid shows while no layout of it is saved, as "field=Caption"; a field with no
     ''' caption is one its window reads from the rows (an id to open, a value to work out another)
-    ''' without showing it. Grids not named here show every column of their table.
+    ''' without showing it, or fills and shows in a column of its own. Grids not named here show
+    ''' every column of their table.
     ''' </summary>
     Private Shared ReadOnly _aStoItm As String() = {"stoitmid=", "stoitmCode=Code", "stoitmName=Name", "stoitmBarCode=Barcode", "stoitmCatName=Category", "itmtypeName=Type", "itmgrpName=Group", "cstsprDisp=Supplier", "unitName=Unit", "stoitmCostPrice=Cost", "stoitmPrice=Price"}
     Private Shared ReadOnly _htDefault As New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase) From {
@@ -26,6 +27,22 @@ Public Class clsSQLColumn
                                        "trnhdrGrossAmt=Gross Amount", "trnhdrServiceFee=Service Charge", "trnhdrTaxFee=GST", "trnhdrTotalAmt=Total Amount", "trnhdrRounding=Rounding", "trnhdrRoundAmt=Rounded Amount",
                                        "trnhdrPymRecvAmt=Paid", "trnhdrPymChgAmt=Change"}},
         {"frmAxisDpstList", {"trnhdrid=", "bchid=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receive No.", "trnhdrRefNo=Ref No.", "cstDispName=Customer", "trnhdrRoundAmt=Deposit", "trnhdrTotalAmt=Balance"}},
+        {"frmC2B_IbInfoList", {"ibinfoid=", "cstid=", "bchid=", "ibinfoLot=Lot", "ibinfoMemo=Memo", "ibinfoShare=Bonus Amt", "cstName=Name", "cstTel=Tel No", "cstCardNum=Card Num"}},
+        {"frmC2B_IbTransList", {"ibtrnType=", "ibtrnCreateDate=Date", "ibtrnCreateUser=Creator", "ibtrnDebit=Amount", "ibtrnRcpNo=Receipt No", "ibtrnRemarks=Remarks", "cstName=Customer Name", "bchinfoName=Company"}},
+        {"frmCustPoint_TransHistory", {"cstpointType=", "cstpointCreateDate=Date", "cstpointCreateuser=Creator", "cstpointCredit=Credit (-)", "cstpointDebit=Debit (+)", "cstpointRcpNo=Receipt No", "cstpointRemarks=Remarks"}},
+        {"frmMemberTransactionHistory", {"cstpymType=", "cstpymCreateDate=Date", "cstpymCreateuser=Creator", "cstpymDeposit=Deposit", "cstpymDocStr=Receipt No", "cstpymPay=Spend"}},
+        {"frmKnockOffList", {"trnknkoffid=", "trnknkoffType=", "bchid=", "trnknkoffDocDate=Doc Date", "trnknkoffDocNo=Doc No", "trnknkoffRemarks=Remarks", "trnknkoffTotalAmt=Pay Amount"}},
+        {"frmStoCommLvlList", {"stocommlvlid=", "stocommlvlActive=Active", "stocommlvlLevel1=Comm. Level 1", "stocommlvlLevel2=Comm. Level 2", "stocommlvlLevel3=Comm. Level 3", "stocommlvlName=Name"}},
+        {"frmStoBranchesPurchaseInOut", {"grbuffhdrid=", "grbuffhdrLineType=", "grbuffhdrLineTypeStr=", "bchid=", "grbuffhdrDocDate=Date", "grbuffhdrRcpStr=Receive No.", "grbuffhdrRefNo=Ref No.", "grbuffhdrInvNo=Inv No.",
+                                         "grbuffhdrMemo=Memo", "grbuffhdrQty=Qty", "grbuffhdrGSTAmt=GST", "grbuffhdrAmt=Total", "grbuffhdrVoidDate=Void Date"}},
+        {"frmStoIssList", {"stoisshdrType=", "stoisshdrRetunType=", "bchid=", "stoisshdrDocDate=Date", "stoisshdrRefDocNo=Auto No.", "stoisshdrRefNo=Ref No.", "stoisshdrRefInvNo=Ref Inv No.", "stoisshdrMemo=Memo",
+                           "stoisshdrQty=Qty", "stoisshdrAmt=Total", "stoisshdrVoidRefNo=Void Ref No."}},
+        {"frmStoIssDtlList", {"stoisshdrType=", "stoisshdrDocDate=Date", "stoisshdrRefDocNo=Auto No.", "stoisshdrRefNo=Ref No.", "stoissdtlItemName=Item Name", "stoissdtlQty=Qty", "stoissdtlUnitAmt=Unit Cost", "stoissdtlLineAmt=Total"}},
+        {"frmStoRequestList", {"storeqhdrid=", "storeqhdrDateCreated=Date", "storeqhdrDocNo=Doc No", "storeqhdrRefNo=Ref No", "storeqhdrMemo=Memo"}},
+        {"frmStoDpstList", {"stodpsthdrid=", "stodpsthdrType=", "stodpsthdrStockType=", "bchid=", "stodpsthdrDocDate=Date", "stodpsthdrDocNo=Auto No.", "stodpsthdrRefNo=Ref No.", "stodpsthdrMemo=Memo",
+                            "stodpsthdrTotalQty=Total Qty", "stodpsthdrDateExpired=Date Expired", "stodpsthdrVoidRefNo=Void Ref No"}},
+        {"frmStoDpstTransactionHistory", {"stodpsttrnType=", "stodpsttrnCreateDate=Date", "stodpsttrnCreateuser=Creator", "stodpsttrnDocStr=Auto No.", "stodpsttrnIn=Deposit", "stodpsttrnOut=Release"}},
+        {"frmPmtSchdSetupList", {"pmtschdrefid=", "pmtschdrefBuyType=", "pmtschdrefFreeType=", "pmtschdrefBuyTypeStr=", "pmtschdrefFreeTypeStr=", "pmtschdrefName=Promotion Name", "pmtschdrefBuyVal=Buy Condition", "pmtschdrefFreeVal=Free Condition"}},
         {"frmStockItemsReport", _aStoItm}, {"frmStockItemsQtyReport", _aStoItm}, {"frmStockNegativeReport", _aStoItm}}
 
     ''' <summary>
