@@ -31,7 +31,7 @@ Public Class clsSQLColumn
         {"frmC2B_IbTransList", {"ibtrnType=", "ibtrnCreateDate=Date", "ibtrnCreateUser=Creator", "ibtrnDebit=Amount", "ibtrnRcpNo=Receipt No", "ibtrnRemarks=Remarks", "cstName=Customer Name", "bchinfoName=Company"}},
         {"frmCustPoint_TransHistory", {"cstpointType=", "cstpointCreateDate=Date", "cstpointCreateuser=Creator", "cstpointCredit=Credit (-)", "cstpointDebit=Debit (+)", "cstpointRcpNo=Receipt No", "cstpointRemarks=Remarks"}},
         {"frmMemberTransactionHistory", {"cstpymType=", "cstpymCreateDate=Date", "cstpymCreateuser=Creator", "cstpymDeposit=Deposit", "cstpymDocStr=Receipt No", "cstpymPay=Spend"}},
-        {"frmKnockOffList", {"trnknkoffid=", "trnknkoffType=", "bchid=", "trnknkoffDocDate=Doc Date", "trnknkoffDocNo=Doc No", "trnknkoffRemarks=Remarks", "trnknkoffTotalAmt=Pay Amount"}},
+        {"frmKnockOffList", {"trnknkoffid=", "trnknkoffType=", "bchid=", "trnknkoffDocDate=Doc Date", "trnknkoffDocNo=Doc No", "cstDispName=Customer", "trnknkoffRemarks=Remarks", "trnknkoffTotalAmt=Pay Amount"}},
         {"frmStoCommLvlList", {"stocommlvlid=", "stocommlvlActive=Active", "stocommlvlLevel1=Comm. Level 1", "stocommlvlLevel2=Comm. Level 2", "stocommlvlLevel3=Comm. Level 3", "stocommlvlName=Name"}},
         {"frmStoBranchesPurchaseInOut", {"grbuffhdrid=", "grbuffhdrLineType=", "grbuffhdrLineTypeStr=", "bchid=", "grbuffhdrDocDate=Date", "grbuffhdrRcpStr=Receive No.", "grbuffhdrRefNo=Ref No.", "grbuffhdrInvNo=Inv No.",
                                          "grbuffhdrMemo=Memo", "grbuffhdrQty=Qty", "grbuffhdrGSTAmt=GST", "grbuffhdrAmt=Total", "grbuffhdrVoidDate=Void Date"}},

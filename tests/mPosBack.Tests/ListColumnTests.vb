@@ -34,4 +34,21 @@ Public Class ListColumnTests
         Assert.Empty(lstFault)
     End Sub
 
+    <Fact>
+    Public Sub KnockOffListSearchesByCustomerOrDocumentNo()
+        ' The search runs on the customer's name as well as the document number.
+        Dim lstMsg As New List(Of String)
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
+            Sub(main)
+                lstMsg.AddRange(MessagesOf(Sub()
+                                               main.KnockOffListToolStripMenuItem.PerformClick()
+                                               Dim frm As frmKnockOffList = Assert.Single(main.MdiChildren.OfType(Of frmKnockOffList))
+                                               frm.cbSch.EditValue = "Bob"
+                                               frm.btSch.PerformClick()
+                                               frm.Close()
+                                           End Sub))
+            End Sub))
+        Assert.Empty(lstMsg)
+    End Sub
+
 End Class
