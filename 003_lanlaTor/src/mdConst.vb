@@ -580,25 +580,30 @@ Public Module mdConst
         MultiplePrice = 0
     End Enum
 
+    ' pmtschdItmPricingType (1 Simple Price, 2 Price Book, dlgPmtSchdDtl) and the buy and free types
+    ' of TPmtSchdRef (frmPmtSchdSetupList.GetPromotionType, the touch screen's buy/free promotion).
     Public Enum enumPmtPricingType
-        SinglePrice
-        Quantity
-        TotalPrice
-        DiscountPrice
-        DiscountPercentage
-        FixedPrice
+        SinglePrice = 1
+        Quantity = 5
+        TotalPrice = 4
+        DiscountPrice = 6
+        DiscountPercentage = 7
+        FixedPrice = 8
     End Enum
 
+    ' pmtschdrefFreeType as the touch screen's buy/free promotion reads it: 5 the bought items' free
+    ' lines, 6 and 7 an amount or a percent off the cheapest line, 8 the set at a price.
     Public Enum enumItemPromoType
-        Discount_RM_Amount
-        Discount_Percentage
-        Percentage_Discount_Of_Minimum_Price_Item
-        Price_Discount_Of_Minimum_Price_Item
+        Discount_RM_Amount = 5
+        Discount_Percentage = 8
+        Percentage_Discount_Of_Minimum_Price_Item = 7
+        Price_Discount_Of_Minimum_Price_Item = 6
     End Enum
 
+    ' pmtschdrefBuyType: 5 a quantity, 4 a price.
     Public Enum enumPromotionType
-        Buy
-        Spend
+        Buy = 5
+        Spend = 4
     End Enum
 
     Public Enum enumKnockOffType

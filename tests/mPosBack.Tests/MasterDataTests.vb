@@ -261,4 +261,25 @@ Public Class MasterDataTests
         Assert.Equal({"1", "2"}, Query("SELECT tblposNum FROM TTblPos ORDER BY tblposid").AsEnumerable().Select(Function(r) CStr(r(0))))
     End Sub
 
+    ' Administration > Promotion > Promotion Setup: a quantity and a price promotion added through its
+    ' dialog are listed with their buy and free types in words.
+    <Fact>
+    Public Sub PromotionSetupListsItsTypesInWords()
+        Using frm As New frmPmtSchdSetupList
+            frm.Show()
+            For Each aVal() As String In {({"Buy 3 Free 1", "3", "Quantity", "1", "Quantity"}), ({"Spend 20 get 10pct", "20", "Price", "10", "Discount(%)"})}
+                Assert.Equal(0, WhenShown(Of dlgPmtSchdSetup)(Sub(dlg)
+                                                                   dlg.txtPmtName.Text = aVal(0)
+                                                                   dlg.txtBuyCond.Text = aVal(1)
+                                                                   dlg.cbBuyType.Text = aVal(2)
+                                                                   dlg.txtFreeCond.Text = aVal(3)
+                                                                   dlg.cbFreeType.Text = aVal(4)
+                                                                   dlg.OK_Button.PerformClick()
+                                                               End Sub, Sub() frm.btAdd.PerformClick()))
+            Next
+            Assert.Equal({"Quantity", "Price"}, ShownTexts(frm.gcList, "Buy type"))
+            Assert.Equal({"Quantity", "Discount(%)"}, ShownTexts(frm.gcList, "Free type"))
+        End Using
+    End Sub
+
 End Class
