@@ -67,3 +67,60 @@ Public Class InvoiceReportTests
     End Sub
 
 End Class
+
+' Invoice > Statement Report printed (Print Report) through the default layout that the update pass
+' imports from XmlSto.xml, on a database of its own: a customer's invoice and the payment knocked off it.
+Public Class StatementPrintTests
+
+    Public Sub New()
+        UseDatabase("mPosBackStatementPrintTest")
+    End Sub
+
+    <Fact>
+    Public Sub PrintedStatementListsTheInvoiceAndThePaymentWithTheirAmounts()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim nCstid As Integer = MenuJobTests.AddCustomer("Ben")
+        AddStoItem(1, "TEA", "Tea", 19.3D, 1D)
+        ' An unpaid invoice of 19.30, as the POS's Invoice saves one (the back office makes none).
+        AddSale(1, 4, Now, nCstid, 1, 1D, 19.3D, 1D, "SR", 0D, 0D, 19)
+        ExecSQL(" DELETE FROM TTrnPym WHERE trnhdrid=1 ")
+        ' 10.00 of it paid through Knock Off List > Add, its document not printed.
+        Using frm As New frmKnockOffList
+            frm.Show()
+            WhenShown(Of dlgKnockoffInv)(Sub(dlg)
+                                             WhenShown(Of dlgCstListSel)(Sub(dlgCst)
+                                                                             dlgCst.dgLV.ClearSelection()
+                                                                             dlgCst.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("cstid").Value) = nCstid).Selected = True
+                                                                             dlgCst.OK_Button.PerformClick()
+                                                                         End Sub, Sub() dlg.btCustomer.PerformClick())
+                                             dlg.txtPayAmt.Text = "10"
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub, Sub() frm.btAdd.PerformClick(), DialogResult.No)
+        End Using
+        Dim frmStmt As New frmRptStatementReport
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Assert.Empty(MessagesOf(Sub()
+                                    frmStmt.Show()
+                                    frmStmt.btCustomer.PerformClick()
+                                    frmStmt.btSch.PerformClick()
+                                    frmStmt.btReportPrint.PerformClick()
+                                    ' Its preview, which Print Report shows beside the report, printed.
+                                    Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+                                    frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
+                                    frmPreview.Close()
+                                    frmStmt.Close()
+                                End Sub, Sub(f)
+                                             Dim dlg As dlgCstListSel = f
+                                             dlg.txtSch.Text = "Ben"
+                                             dlg.btSearch.PerformClick()
+                                             dlg.dgLV.Rows(0).Selected = True
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub))
+        Dim lstLine As String() = PrintedTexts(dtFrom, 1, "Statement").Single().Split({vbLf}, StringSplitOptions.None)
+        Assert.Contains(lstLine, Function(l) l.Contains("| INV |") AndAlso l.Contains("19.30"))
+        Assert.Contains(lstLine, Function(l) l.Contains("| OR |") AndAlso l.Contains("10.00"))
+        ' The query fills no balance (0 on each line): no line reads one.
+        Assert.DoesNotContain(lstLine, Function(l) l.TrimEnd().EndsWith("| 0.00"))
+    End Sub
+
+End Class

@@ -201,7 +201,7 @@ Public Class MenuJobTests
     End Sub
 
     ' A customer as Customer Info adds one; returns its id.
-    Private Shared Function AddCustomer(ByVal szName As String) As Integer
+    Friend Shared Function AddCustomer(ByVal szName As String) As Integer
         Using frmCst As New frmCustInfo
             frmCst.Show()
             frmCst.btNew.PerformClick()
