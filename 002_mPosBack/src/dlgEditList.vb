@@ -1916,6 +1916,8 @@ Public Class dlgEditList
                         drItm("mnstoimgDelete") = False
                     End If
                     lcdtList.Rows.Add(drItm)
+                    ' dlgCatInfo has saved the category: its row stands as a saved one, which Delete deletes.
+                    drItm.AcceptChanges()
                 Else
                     ' The grid row is mapped back to its DataRow so the edit lands in lcdtList and
                     ' changes its row state.
@@ -2004,6 +2006,8 @@ Public Class dlgEditList
                         drItm("mnstoimgDelete") = False
                     End If
                     lcdtList.Rows.Add(drItm)
+                    ' dlgCatInfo has saved the category: its row stands as a saved one, which Delete deletes.
+                    drItm.AcceptChanges()
                 Else
                     drItm = DirectCast(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).DataBoundItem, System.Data.DataRowView).Row
                     drItm("stoitmCatName") = dlgCatName.txtName.Text

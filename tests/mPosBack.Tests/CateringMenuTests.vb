@@ -48,6 +48,26 @@ Public Class CateringMenuTests
     End Sub
 
     <Fact>
+    Public Sub CategoryAddedAndDeletedInOneOpeningIsGoneOnReopening()
+        ' Menu Categories and Stock Categories: the category's dialog saves it, Delete and Close delete it.
+        For Each list As Tuple(Of dlgEditList.enumDialogType, String) In {Tuple.Create(dlgEditList.enumDialogType.TypeMnCat, "mncatName"), Tuple.Create(dlgEditList.enumDialogType.TypeStoItmCat, "stoitmCatName")}
+            ShowAndAnswer(New dlgEditList With {._DialogType = list.Item1}, Sub(dlg)
+                                                                                EditNewRow(Of dlgCatInfo)(dlg, Sub(dlgCat)
+                                                                                                                   dlgCat.txtName.Text = "Snacks"
+                                                                                                                   dlgCat.OK_Button.PerformClick()
+                                                                                                               End Sub)
+                                                                                dlg.dgLV.CurrentCell = dlg.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) Object.Equals(r.Cells(list.Item2).Value, "Snacks")).Cells(list.Item2)
+                                                                                dlg.btDel.PerformClick()
+                                                                                dlg.OK_Button.PerformClick()
+                                                                            End Sub)
+            ShowAndAnswer(New dlgEditList With {._DialogType = list.Item1}, Sub(dlg)
+                                                                                ShowBoundRows(dlg.dgLV)
+                                                                                Assert.DoesNotContain(dlg.dgLV.Rows.Cast(Of DataGridViewRow), Function(r) Object.Equals(r.Cells(list.Item2).Value, "Snacks"))
+                                                                            End Sub)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ItemPropertyIsAdded()
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnProp}, Sub(dlg)
                                                                                                        EditNewRow(Of dlgMnPropAddNew)(dlg, Sub(dlgProp)
