@@ -74,11 +74,8 @@ Public Class dlgStoRequestInfo
 
     Private Sub InitListItem()
         ' The grid columns used below are generated from these table columns while
-        ' AutoGenerateColumns is still on, so the columns must be added after binding and before
-        ' the lookups.
-        Dim dv As DataView = New DataView(_dtList)
-        Me.dgLV.DataSource = dv
-
+        ' AutoGenerateColumns is still on, so the table is bound once it has them (Mono's grid
+        ' makes no columns for those added after binding) and before the lookups.
         Me._dtList.Columns.Add("storeqdtlid", Type.GetType("System.Int32"))
         Me._dtList.Columns.Add("storeqdtlIndex", Type.GetType("System.Int32"))
         Me._dtList.Columns.Add("stoitmid", Type.GetType("System.Int32"))
@@ -89,6 +86,8 @@ Public Class dlgStoRequestInfo
         Me._dtList.Columns.Add("storeqdtlUnitName", Type.GetType("System.String"))
         Me._dtList.Columns.Add("storeqdtlUomRate", Type.GetType("System.Decimal"))
         Me._dtList.Columns.Add("storeqdtlComplete", Type.GetType("System.Decimal"))
+        Dim dv As DataView = New DataView(_dtList)
+        Me.dgLV.DataSource = dv
 
         ' Switching this off keeps the columns and their settings from being regenerated later.
         Me.dgLV.AutoGenerateColumns = False

@@ -239,6 +239,35 @@ Public Class HqSyncTests
                             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub BranchStockRequestIsSavedAtHQAndListed()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim aItem As Integer() = {NewHQItem("Sugar HQ"), NewHQItem("Flour HQ")}
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' Stock Control > Stock Request, New Request: the two items, 3 of the second; no print.
+        Dim aShown As String() = Nothing
+        Using frm As New frmStoRequestList
+            frm.Show()
+            Assert.Equal(1, WhenShown(Of dlgStoRequestInfo)(Sub(dlg)
+                                                                StockTests.PickItem(dlg.btItmAdd, "Sugar", aItem(0))
+                                                                StockTests.PickItem(dlg.btItmAdd, "Flour", aItem(1))
+                                                                EditCell(dlg.dgLV, 1, "storeqdtlOrderQty", "3")
+                                                                dlg.OK_Button.PerformClick()
+                                                            End Sub, Sub() frm.btAdd.PerformClick(), DialogResult.No))
+            frm.btSch.PerformClick()
+            aShown = ShownTexts(frm.gcList, "Doc No")
+        End Using
+        ' Saved at HQ, for the branch.
+        UseShop(HQDB, 9999)
+        Dim dt As DataTable = Query("SELECT h.storeqhdrDocNo, d.stoitmid, d.storeqdtlOrderQty FROM TStoReqHdr h JOIN TStoReqDtl d ON d.storeqhdrid=h.storeqhdrid WHERE h.bchid=@p0 ORDER BY d.storeqdtlIndex", BranchId)
+        Assert.Equal({aItem(0) & " 1", aItem(1) & " 3"}, dt.AsEnumerable().Select(Function(r) r("stoitmid") & " " & CDec(r("storeqdtlOrderQty")).ToString("0")))
+        Assert.Equal({CStr(dt.Rows(0)("storeqhdrDocNo"))}, aShown)
+    End Sub
+
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
     Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
         Using frm As New frmSprList
