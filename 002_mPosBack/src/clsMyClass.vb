@@ -520,7 +520,8 @@ Public Class clsLV
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
-        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
+        Dim nCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
+        Dim bOnNewRow As Boolean = nCol >= 0 AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False
@@ -534,12 +535,14 @@ Public Class clsLV
         Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         ' Not the placeholder entered: from the list's last row Mono's grid makes two blank rows of the list of it
         ' and, under them, a third with no row behind it, which takes a click and loses what is typed.
-        Dim bNewRow As Boolean = nNewRowCol >= 0 AndAlso bAddRows AndAlso dv.AllowNew AndAlso fiNewRowEditing IsNot Nothing
+        Dim bNewRow As Boolean = bOnNewRow AndAlso bAddRows AndAlso dv.AllowNew AndAlso fiNewRowEditing IsNot Nothing
         If bNewRow Then dv.AddNew()
         If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, bNewRow)
         CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
         dgLV.AllowUserToAddRows = bAddRows
-        If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)
+        ' The refresh leaves the current cell in the first column: it goes back to its own (after Tab, the next one).
+        Dim nRow As Integer = If(bOnNewRow, dgLV.NewRowIndex, If(dgLV.CurrentRow Is Nothing OrElse dgLV.CurrentRow.IsNewRow, -1, dgLV.CurrentRow.Index))
+        If nCol >= 0 AndAlso nRow >= 0 Then dgLV.CurrentCell = dgLV.Rows(nRow).Cells(nCol)
     End Sub
 
     ''' <summary>True for a new row (pending, or added to the table) that holds only its columns' defaults.</summary>

@@ -68,6 +68,11 @@ Public Class dlgEditList
     ''' to loaded rows.
     ''' </summary>
     Dim _bdgLVLoading As Boolean = False
+    ''' <summary>
+    ''' The value dgLV_CellValidating puts back into an emptied cell, which dgLV_CellEndEdit writes once Mono's grid
+    ''' has committed the empty text (it takes the text before CellValidating).
+    ''' </summary>
+    Dim _objOldValue As Object = Nothing
 
     Private Sub OK_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OK_Button.Click
         ' The dialog closes only when the save succeeds. Failed validation or a row-version
@@ -2315,6 +2320,7 @@ Public Class dlgEditList
                     If (_DialogType = enumDialogType.TypeKitchen) AndAlso (dgLV.Columns(e.ColumnIndex).Name = "ktnPrinter") Then
                     Else
                         dgLV.EditingControl.Text = dgLV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+                        _objOldValue = dgLV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
                     End If
                 End If
             End If
@@ -2348,6 +2354,8 @@ Public Class dlgEditList
     End Sub
 
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
+        If _objOldValue IsNot Nothing Then dgLV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _objOldValue
+        _objOldValue = Nothing
         ' Mono's grid takes a second new row only once its rows are put right (see clsLV.LVEndEdit).
         BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
     End Sub
@@ -2444,14 +2452,16 @@ Public Class dlgEditList
     End Sub
 
     ''' <summary>
-    ''' A click or a key (Tab) that moves to another cell of the list's row begun by clsLV.LVEndEdit as the grid's
-    ''' new row, nothing typed in it yet, makes Mono's grid cancel that row on the way and leave its current cell
-    ''' on a row it removed ("Index was out of range", then at every click and Close): the row is committed first,
-    ''' as typing into it does (dgLV_CellBeginEdit).
+    ''' A click or a key that moves the current cell while the list holds a pending new row with nothing typed in it
+    ''' (begun by clsLV.LVEndEdit as the grid's new row, or by Mono's grid at a click into an empty list, above its
+    ''' placeholder) makes Mono's grid cancel that row on the way and leave its current cell on a row it removed
+    ''' ("Index was out of range", then at every click and Close): the row is committed first, as typing into it
+    ''' does (dgLV_CellBeginEdit); clsLV.LVEndEdit drops it if left blank.
     ''' </summary>
     Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown
-        Dim drv As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
-        If drv IsNot Nothing AndAlso drv.IsNew AndAlso dgLV.CurrentRow.Index = dgLV.NewRowIndex Then drv.EndEdit()
+        Dim dv As DataView = TryCast(dgLV.DataSource, DataView)
+        Dim drv As DataRowView = If(dv Is Nothing, Nothing, dv.Cast(Of DataRowView).FirstOrDefault(Function(d) d.IsNew))
+        If drv IsNot Nothing Then drv.EndEdit()
     End Sub
 
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint

@@ -80,14 +80,19 @@ Public Class SetupListTests
         Next
     End Sub
 
+    ''' <summary>Clicks the new row's cell in szColumn and types szText into the row Mono's grid makes current.</summary>
+    Private Shared Sub TypeIntoNewRow(ByVal dg As DataGridView, ByVal szColumn As String, ByVal szText As String)
+        ClickCell(dg, dg.NewRowIndex, szColumn)
+        TypeInto(dg, dg.CurrentCell.RowIndex, szColumn, szText)
+    End Sub
+
     <Fact>
     Public Sub DepartmentOpenItemIsTickedOnOneDepartmentOnly()
         ' A department typed into the clicked new row, then each tick clears the others; the grid's
         ' new-row placeholder is shown meanwhile.
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
-                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
-                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", "Bar")
+                                          TypeIntoNewRow(dlg.dgLV, "ktnName", "Bar")
                                           dlg.dgLV.EndEdit()
                                           For Each szName As String In {"Bar", "Kitchen"}
                                               ClickCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) Object.Equals(r.Cells("ktnName").Value, szName)).Index, "ktnOpenItem")
@@ -97,10 +102,11 @@ Public Class SetupListTests
         Assert.Equal({"Kitchen True", "Bar False"}, Query("SELECT ktnName, ktnOpenItem FROM TKitchen WHERE bchid=0 AND ktnName IN (N'Kitchen', N'Bar') ORDER BY ktnid").AsEnumerable().Select(Function(r) CStr(r(0)) & " " & CBool(r(1)).ToString()))
     End Sub
 
-    ''' <summary>Enter in the cell being edited, handed to its editor as the message loop hands a key.</summary>
-    Private Shared Sub PressEnter(ByVal dg As DataGridView)
-        Dim msg As Message = Message.Create(dg.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
-        dg.EditingControl.PreProcessControlMessage(msg)
+    ''' <summary>A key pressed in the cell being edited (or, with none, in the grid), handed on as the message loop hands it.</summary>
+    Private Shared Sub PressKey(ByVal dg As DataGridView, ByVal key As Keys)
+        Dim ctl As Control = If(dg.IsCurrentCellInEditMode, dg.EditingControl, dg)
+        Dim msg As Message = Message.Create(ctl.Handle, &H100, New IntPtr(key), IntPtr.Zero)
+        If ctl.PreProcessControlMessage(msg) <> PreProcessControlState.MessageProcessed Then SendMessage(ctl, &H100, key, 0)
         Application.DoEvents()
     End Sub
 
@@ -114,9 +120,8 @@ Public Class SetupListTests
                                           Sub(dlg)
                                               Assert.Equal(szNames, Shown(dlg.dgLV, "ktnName").Intersect(szNames))
                                               If szName <> "" Then
-                                                  ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
-                                                  TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", szName)
-                                                  PressEnter(dlg.dgLV)
+                                                  TypeIntoNewRow(dlg.dgLV, "ktnName", szName)
+                                                  PressKey(dlg.dgLV, Keys.Enter)
                                               End If
                                               dlg.OK_Button.PerformClick()
                                           End Sub))
@@ -132,13 +137,11 @@ Public Class SetupListTests
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
                                           For Each szName As String In szNames
-                                              ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
-                                              TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", szName)
-                                              PressEnter(dlg.dgLV)
+                                              TypeIntoNewRow(dlg.dgLV, "ktnName", szName)
+                                              PressKey(dlg.dgLV, Keys.Enter)
                                               Assert.Equal(1, dlg.dgLV.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells("ktnName").Value) = ""))
                                           Next
-                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnPrinter")
-                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnPrinter", "PDF")
+                                          TypeIntoNewRow(dlg.dgLV, "ktnPrinter", "PDF")
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
         ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
@@ -146,11 +149,60 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub DepartmentNameThenTabThenPrinterAreSavedTogether()
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          TypeIntoNewRow(dlg.dgLV, "ktnName", "Tea Corner")
+                                          PressKey(dlg.dgLV, Keys.Tab)
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, dlg.dgLV.CurrentCell.OwningColumn.Name, "PDF")
+                                          PressKey(dlg.dgLV, Keys.Enter)
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"PDF"}, Query("SELECT ktnPrinter FROM TKitchen WHERE ktnName=N'Tea Corner' AND bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub EmptiedNameOfASavedDepartmentComesBack()
+        ' Saved in one opening (not in use), its name cleared in the next.
+        For Each szName As String In {"Nasi Lemak", ""}
+            Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                          Sub(dlg)
+                                              If szName = "" Then
+                                                  TypeInto(dlg.dgLV, Array.IndexOf(Shown(dlg.dgLV, "ktnName"), "Nasi Lemak"), "ktnName", "")
+                                              Else
+                                                  TypeIntoNewRow(dlg.dgLV, "ktnName", szName)
+                                                  PressKey(dlg.dgLV, Keys.Enter)
+                                              End If
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub))
+        Next
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnName=N'Nasi Lemak' AND bchid=0").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub MenuCategoryIsAddedAfterEnterAndAClickOnTheRowBelow()
+        ' Department Kitchen with no category yet: a database of its own.
+        UseDatabase("mPosBackListsMnCat")
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat},
+                                      Sub(dlg)
+                                          Dim nRow As Integer = dlg.dgLV.NewRowIndex
+                                          ClickCell(dlg.dgLV, nRow, "mncatName")
+                                          PressKey(dlg.dgLV, Keys.Enter)
+                                          ClickCell(dlg.dgLV, nRow + 1, "mncatName")
+                                          WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                                       dlgCat.txtName.Text = "Drinks"
+                                                                       dlgCat.OK_Button.PerformClick()
+                                                                   End Sub, Sub() dlg.btEdit.PerformClick())
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Drinks"}, Query("SELECT mncatName FROM TMnCat").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub DepartmentRowWithAPrinterAndNoNameIsDropped()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
-                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnPrinter")
-                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnPrinter", "Counter")
+                                          TypeIntoNewRow(dlg.dgLV, "ktnPrinter", "Counter")
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
         Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TKitchen WHERE ktnPrinter=N'Counter'").Rows(0)(0)))
@@ -160,10 +212,9 @@ Public Class SetupListTests
     Public Sub UnitTypedAndErasedInTheNewRowIsDropped()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit},
                                       Sub(dlg)
-                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "unitName")
-                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "unitName", "Jar")
+                                          TypeIntoNewRow(dlg.dgLV, "unitName", "Jar")
                                           dlg.dgLV.EditingControl.Text = ""
-                                          PressEnter(dlg.dgLV)
+                                          PressKey(dlg.dgLV, Keys.Enter)
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
         Dim szUnits As String() = Query("SELECT unitName FROM TUnit WHERE bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))).ToArray()
