@@ -516,11 +516,15 @@ Public Class clsLV
     ''' drvDelete, drops the blank new rows and shows the table's rows again under a new placeholder. The
     ''' placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid is told that no new
     ''' row is being edited (it would add no placeholder again); typing goes on in the new row, where it was:
-    ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited.
+    ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited. In a row
+    ''' that stays, it goes on in the cell where it was: the refresh alone puts it in the row's first cell, so
+    ''' that what is typed after a Tab replaced that cell's value.
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
         Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
+        Dim nCurrentCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
+        Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False
@@ -539,7 +543,8 @@ Public Class clsLV
         If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, bNewRow)
         CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
         dgLV.AllowUserToAddRows = bAddRows
-        If nNewRowCol >= 0 AndAlso dgLV.NewRowIndex >= 0 Then dgLV.CurrentCell = dgLV.Rows(dgLV.NewRowIndex).Cells(nNewRowCol)
+        Dim nCurrentRow As Integer = If(nNewRowCol >= 0, dgLV.NewRowIndex, If(drvCurrent Is Nothing, -1, Array.IndexOf(dv.Cast(Of DataRowView).Select(Function(drv) drv.Row).ToArray(), drvCurrent.Row)))
+        If nCurrentRow >= 0 Then dgLV.CurrentCell = dgLV.Rows(nCurrentRow).Cells(nCurrentCol)
     End Sub
 
     ''' <summary>True for a new row (pending, or added to the table) that holds only its columns' defaults.</summary>

@@ -569,6 +569,18 @@ Partial Public Class dlgAdvSetting
         sender.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid, moving from its last row into its new row (Enter, Tab), cancels the list's current edit: the
+    ''' value just typed into a listed row is lost, and a row typed into the new row is lost at a click in another
+    ''' row. The row is committed as its cell's edit ends, and the grid's rows are put right after, as in
+    ''' dlgEditList (clsLV.LVEndEdit).
+    ''' </summary>
+    Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgRcpPnt.CellEndEdit, dgDrw.CellEndEdit, dgPCKtnPnt.CellEndEdit
+        Dim drv As DataRowView = TryCast(sender.Rows(e.RowIndex).DataBoundItem, DataRowView)
+        If drv IsNot Nothing Then drv.EndEdit()
+        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(sender)))
+    End Sub
+
 #End Region
 
 End Class

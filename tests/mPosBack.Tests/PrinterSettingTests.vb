@@ -3,11 +3,12 @@ Imports mPosBack
 
 ' The shop's receipt printer and cash drawer, as a user sets them in Advance Setting (dlgAdvSetting):
 ' each grid shows its columns on its tab, and the rows entered in it (not the blank ones) are saved in
-' TPntInfo for the PC, and listed when the dialog is opened again.
+' TPntInfo for the PC, and listed when the dialog is opened again, where a listed row edited and a row
+' added, each ended with Enter or Tab, are saved too.
 Public Class PrinterSettingTests
 
     <Fact>
-    Public Sub PrinterAndDrawerTypedOnTheirTabsAreSavedAndListedAgain()
+    Public Sub PrinterAndDrawerTypedOnTheirTabsAreSavedListedAgainAndEdited()
         UseDatabase("mPosBackPrintSetting")
         ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
                                              dlg.txtDocPrefixRcp.Text = "R"
@@ -36,6 +37,23 @@ Public Class PrinterSettingTests
                                              For Each dg As DataGridView In {dlg.dgRcpPnt, dlg.dgDrw}
                                                  Assert.Equal({Environment.MachineName & " PDF"}, dg.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("piPCName").Value & " " & r.Cells("piDevName").Value))
                                              Next
+                                             ' The listed printer's card machine port typed and Enter, which moves into the new row; a printer
+                                             ' added there (Tab, Enter), then the listed one's printer name typed and Enter. Opened again,
+                                             ' the grid lists both.
+                                             dlg.TabMain.SelectedTab = CType(dlg.dgRcpPnt.Parent, TabPage)
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, 0, "piCCPort", "COM3")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             SetupListTests.ClickCell(dlg.dgRcpPnt, dlg.dgRcpPnt.NewRowIndex, "piPCName")
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, dlg.dgRcpPnt.CurrentCell.RowIndex, "piPCName", "till2")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Tab)
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, dlg.dgRcpPnt.CurrentCell.RowIndex, dlg.dgRcpPnt.CurrentCell.OwningColumn.Name, "PDF")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, 0, "piDevName", "PDF2")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub)
+        ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                             Assert.Equal({Environment.MachineName & " PDF2 COM3", "till2 PDF"}, dlg.dgRcpPnt.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) (r.Cells("piPCName").Value & " " & r.Cells("piDevName").Value & " " & r.Cells("piCCPort").Value).Trim()))
                                          End Sub)
     End Sub
 

@@ -9,7 +9,7 @@ Public Class SetupListTests
     End Sub
 
     ''' <summary>Types text into a cell as a user does, the cell left in edit (no EndEdit).</summary>
-    Private Shared Sub TypeInto(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String, ByVal szText As String)
+    Friend Shared Sub TypeInto(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String, ByVal szText As String)
         dg.CurrentCell = dg.Rows(nRow).Cells(szColumn)
         dg.BeginEdit(True)
         dg.EditingControl.Text = szText
@@ -72,7 +72,7 @@ Public Class SetupListTests
     End Sub
 
     ''' <summary>Clicks a grid cell as the mouse does: pressed and let go over its middle.</summary>
-    Private Shared Sub ClickCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String)
+    Friend Shared Sub ClickCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String)
         Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns(szColumn).Index, nRow, False)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
         For Each szOn As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
@@ -99,7 +99,12 @@ Public Class SetupListTests
 
     ''' <summary>Enter in the cell being edited, handed to its editor as the message loop hands a key.</summary>
     Private Shared Sub PressEnter(ByVal dg As DataGridView)
-        Dim msg As Message = Message.Create(dg.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        PressKey(dg, Keys.Enter)
+    End Sub
+
+    ''' <summary>A key (Enter, Tab) in the cell being edited, handed to its editor as the message loop hands a key.</summary>
+    Friend Shared Sub PressKey(ByVal dg As DataGridView, ByVal key As Keys)
+        Dim msg As Message = Message.Create(dg.EditingControl.Handle, &H100, New IntPtr(key), IntPtr.Zero)
         dg.EditingControl.PreProcessControlMessage(msg)
         Application.DoEvents()
     End Sub
