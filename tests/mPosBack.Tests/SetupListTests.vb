@@ -9,7 +9,7 @@ Public Class SetupListTests
     End Sub
 
     ''' <summary>Types text into a cell as a user does, the cell left in edit (no EndEdit).</summary>
-    Private Shared Sub TypeInto(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String, ByVal szText As String)
+    Friend Shared Sub TypeInto(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String, ByVal szText As String)
         dg.CurrentCell = dg.Rows(nRow).Cells(szColumn)
         dg.BeginEdit(True)
         dg.EditingControl.Text = szText
@@ -72,7 +72,7 @@ Public Class SetupListTests
     End Sub
 
     ''' <summary>Clicks a grid cell as the mouse does: pressed and let go over its middle.</summary>
-    Private Shared Sub ClickCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String)
+    Friend Shared Sub ClickCell(ByVal dg As DataGridView, ByVal nRow As Integer, ByVal szColumn As String)
         Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns(szColumn).Index, nRow, False)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
         For Each szOn As String In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
@@ -103,7 +103,7 @@ Public Class SetupListTests
     End Sub
 
     ''' <summary>A key pressed in the cell being edited (or, with none, in the grid), handed on as the message loop hands it.</summary>
-    Private Shared Sub PressKey(ByVal dg As DataGridView, ByVal key As Keys)
+    Friend Shared Sub PressKey(ByVal dg As DataGridView, ByVal key As Keys)
         Dim ctl As Control = If(dg.IsCurrentCellInEditMode, dg.EditingControl, dg)
         Dim msg As Message = Message.Create(ctl.Handle, &H100, New IntPtr(key), IntPtr.Zero)
         If ctl.PreProcessControlMessage(msg) <> PreProcessControlState.MessageProcessed Then SendMessage(ctl, &H100, key, 0)
