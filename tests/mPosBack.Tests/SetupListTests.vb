@@ -199,6 +199,19 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub OnlyUnitRenamedAndEndedWithEnterIsSaved()
+        ' Enter in the last listed row moves into the new row. The new database's one unit: a database of its own.
+        UseDatabase("mPosBackListsMnCat")
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeUnit},
+                                      Sub(dlg)
+                                          TypeInto(dlg.dgLV, 0, "unitName", "Pcs")
+                                          PressKey(dlg.dgLV, Keys.Enter)
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Pcs"}, Query("SELECT unitName FROM TUnit WHERE bchid=0").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub DepartmentRowWithAPrinterAndNoNameIsDropped()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
