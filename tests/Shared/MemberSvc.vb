@@ -1,16 +1,10 @@
 Imports System.IO
 
-' Test helper of the loyalty job tests of mPos and mPosBack (linked into each): points the program at
-' the member web service stand-in (stubs/MemberWebSvc, started by build-and-test.sh) as start.sh does,
-' and brings members in the way the stand-in's own members come: a file of their phone app's actions
+' Test helper of the loyalty job tests of mPos and mPosBack (linked into each), on the member web
+' service stand-in (stubs/MemberWebSvc, started by build-and-test.sh; StartSettings writes its address):
+' brings members in the way the stand-in's own members come: a file of their phone app's actions
 ' dropped into its import folder (see README), whose results it hands back.
 Public Module MemberSvc
-
-    Public Sub UseMemberSvc()
-        If mdRegistry.mdRegGetLocalMachineString("MemberWebSvcURL", "") = "" Then
-            mdRegistry.mdRegSetLocalMachineString("MemberWebSvcURL", "http://127.0.0.1:8110/Service1.asmx")
-        End If
-    End Sub
 
     ' A merchant code or phone number no earlier run has used: the stand-in keeps its data.
     Public Function NewNumber(ByVal szPrefix As String) As String

@@ -23,12 +23,7 @@ Public Module TestDatabase
             oSC.ExecuteCommand(cmd)
         End Using
         mdConst.gszDBName = szDBName
-        ' The programs stop without a work folder; where none is set, the one start.sh writes.
-        If mdRegistry.mdRegGetLocalMachineString("WorkFolder", "") = "" Then
-            Dim szWork As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "mPosWork")
-            IO.Directory.CreateDirectory(szWork)
-            mdRegistry.mdRegSetLocalMachineString("WorkFolder", szWork)
-        End If
+        UseStartSettings()
         AnswerMessageBoxes(Sub()
                                Dim dlg As New dlgProgramModule() With {._bGenNewDB = True, ._bCheckDB = True}
                                AddHandler dlg.Shown, Sub()

@@ -15,7 +15,6 @@ Public Class PointRedeemTests
     Private Shared Function OrderScreen() As frmOrder_Main_1
         If Not _bStarted Then
             StartPos("mPosMemberRedeemTest", enumStartUpType.POS_Barcode)
-            UseMemberSvc()
             _szMcht = NewNumber("P")
             ' The loyalty merchant code (TCommon 62), as the back office's Advance Setting saves it.
             mdSqlComm.mdSQLFillParam(" UPDATE TCommon SET comString=@p0 WHERE comid=62 ", _szMcht)

@@ -14,11 +14,6 @@ Public Class HqSyncTests
     Private Const BranchId As Integer = 1
     Private Const Branch2DB As String = "mPosBackHqBranch2"
 
-    Public Sub New()
-        ' The address start.sh writes where none is set.
-        If mdRegistry.mdRegGetLocalMachineString("HQWebSvcURL", "") = "" Then mdRegistry.mdRegSetLocalMachineString("HQWebSvcURL", "http://127.0.0.1:8100/Service1.asmx")
-    End Sub
-
     ''' <summary>The other tests' shops are of no branch, as each new start of the program reads it.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         gnBchid = 0

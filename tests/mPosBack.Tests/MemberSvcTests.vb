@@ -12,7 +12,6 @@ Public Class MemberSvcTests
 
     Public Sub New()
         UseDatabase(DBName)
-        UseMemberSvc()
         If _szMcht IsNot Nothing Then Return
         _szMcht = NewNumber("M")
         Assert.Equal(0, ShowAndAnswer(New dlgAdvSetting, Sub(dlg)

@@ -15,13 +15,8 @@ Public Module ServiceDatabase
         ' The service runs without a display, as under its FastCGI host.
         If gszDisplay Is Nothing Then gszDisplay = Environment.GetEnvironmentVariable("DISPLAY")
         Environment.SetEnvironmentVariable("DISPLAY", Nothing)
-        ' The service keeps its log and the slips it prints for the app in the work folder; where none is
-        ' set, the one start.sh writes.
-        If mdRegistry.mdRegGetLocalMachineString("WorkFolder", "") = "" Then
-            Dim szWork As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "mPosWork")
-            IO.Directory.CreateDirectory(szWork)
-            mdRegistry.mdRegSetLocalMachineString("WorkFolder", szWork)
-        End If
+        ' The service keeps its log and the slips it prints for the app in the work folder.
+        UseStartSettings()
         mdConst.gszDBName = szDBName
         If Not gMade.Add(szDBName) Then Return
         Run(mdConst.mdGetMasterSQLConnectString(), "IF EXISTS(SELECT * FROM master.dbo.sysdatabases WHERE name=@p0) DROP DATABASE " & szDBName, {szDBName}, False)
