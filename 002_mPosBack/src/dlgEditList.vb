@@ -2360,9 +2360,10 @@ Public Class dlgEditList
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
         If _objOldValue IsNot Nothing Then dgLV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _objOldValue
         _objOldValue = Nothing
-        ' The row is committed now: moving on from the last row into the new row (Enter), Mono's grid cancels its edit.
+        ' A listed row is committed now: moving on from the last row into the new row (Enter), Mono's grid cancels its
+        ' edit. A new row is left to clsLV.LVEndEdit, which goes on in the next new row.
         Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
-        If drv IsNot Nothing Then drv.EndEdit()
+        If drv IsNot Nothing AndAlso Not drv.IsNew Then drv.EndEdit()
         ' Mono's grid takes a second new row only once its rows are put right (see clsLV.LVEndEdit).
         BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
     End Sub

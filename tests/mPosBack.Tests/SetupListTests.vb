@@ -140,6 +140,7 @@ Public Class SetupListTests
                                               TypeIntoNewRow(dlg.dgLV, "ktnName", szName)
                                               PressKey(dlg.dgLV, Keys.Enter)
                                               Assert.Equal(1, dlg.dgLV.Rows.Cast(Of DataGridViewRow).Count(Function(r) Convert.ToString(r.Cells("ktnName").Value) = ""))
+                                              Assert.Equal(dlg.dgLV.NewRowIndex, dlg.dgLV.CurrentCell.RowIndex) ' typing goes on in the new row
                                           Next
                                           TypeIntoNewRow(dlg.dgLV, "ktnPrinter", "PDF")
                                           dlg.OK_Button.PerformClick()
