@@ -265,21 +265,23 @@ Public Class MasterDataTests
     ' dialog are listed with their buy and free types in words.
     <Fact>
     Public Sub PromotionSetupListsItsTypesInWords()
-        Using frm As New frmPmtSchdSetupList
-            frm.Show()
-            For Each aVal() As String In {({"Buy 3 Free 1", "3", "Quantity", "1", "Quantity"}), ({"Spend 20 get 10pct", "20", "Price", "10", "Discount(%)"})}
-                Assert.Equal(0, WhenShown(Of dlgPmtSchdSetup)(Sub(dlg)
-                                                                   dlg.txtPmtName.Text = aVal(0)
-                                                                   dlg.txtBuyCond.Text = aVal(1)
-                                                                   dlg.cbBuyType.Text = aVal(2)
-                                                                   dlg.txtFreeCond.Text = aVal(3)
-                                                                   dlg.cbFreeType.Text = aVal(4)
-                                                                   dlg.OK_Button.PerformClick()
-                                                               End Sub, Sub() frm.btAdd.PerformClick()))
-            Next
-            Assert.Equal({"Quantity", "Price"}, ShownTexts(frm.gcList, "Buy type"))
-            Assert.Equal({"Quantity", "Discount(%)"}, ShownTexts(frm.gcList, "Free type"))
-        End Using
+        ' Opened from the menu of a retail shop, as its edition offers it.
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
+            Sub(main)
+                Dim frm As frmPmtSchdSetupList = MenuJobTests.Opened(Of frmPmtSchdSetupList)(main, main.PromotionSetupToolStripMenuItem)
+                For Each aVal() As String In {({"Buy 3 Free 1", "3", "Quantity", "1", "Quantity"}), ({"Spend 20 get 10pct", "20", "Price", "10", "Discount(%)"})}
+                    Assert.Equal(0, WhenShown(Of dlgPmtSchdSetup)(Sub(dlg)
+                                                                       dlg.txtPmtName.Text = aVal(0)
+                                                                       dlg.txtBuyCond.Text = aVal(1)
+                                                                       dlg.cbBuyType.Text = aVal(2)
+                                                                       dlg.txtFreeCond.Text = aVal(3)
+                                                                       dlg.cbFreeType.Text = aVal(4)
+                                                                       dlg.OK_Button.PerformClick()
+                                                                   End Sub, Sub() frm.btAdd.PerformClick()))
+                Next
+                Assert.Equal({"Quantity", "Price"}, ShownTexts(frm.gcList, "Buy type"))
+                Assert.Equal({"Quantity", "Discount(%)"}, ShownTexts(frm.gcList, "Free type"))
+            End Sub))
     End Sub
 
 End Class
