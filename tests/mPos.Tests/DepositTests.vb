@@ -230,29 +230,21 @@ Public Class EyewearDepositTests
         Assert.Contains(Tuple.Create(CStr(drHdr("trnhdrRcpStr")), 100D, 230D), lstRow)
 
         ' The back office, logged in on the shop's database: Deposit Summary and Deposit Details list it.
-        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
-        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
-        Dim main As New Global.mPosBack.frmMain
-        Global.mPosBack.mdMain.fMain = main
-        main.Show()
-        Try
-            For Each item As ToolStripMenuItem In {main.AxisDepositSummaryToolStripMenuItem, main.AxisDepositDetailsToolStripMenuItem}
-                item.PerformClick()
-                Dim frm As Global.mPosBack.frmAxisDpstList = main.MdiChildren.OfType(Of Global.mPosBack.frmAxisDpstList).Single()
-                Assert.Equal(item.Text, frm.Text)
-                frm.btSch.PerformClick()
-                Dim lstListed As New List(Of Tuple(Of String, Decimal, Decimal))
-                For i As Integer = 0 To frm.gvList.RowCount - 1
-                    Dim dr As DataRow = frm.gvList.GetDataRow(i)
-                    lstListed.Add(Tuple.Create(CStr(dr("trnhdrRcpStr")), CDec(dr("trnhdrRoundAmt")), CDec(dr("trnhdrTotalAmt"))))
-                Next
-                Assert.Contains(Tuple.Create(CStr(drHdr("trnhdrRcpStr")), 100D, 230D), lstListed)
-                frm.Close()
-            Next
-        Finally
-            AnswerMessageBoxes(Sub() main.Close())
-            main.Dispose()
-        End Try
+        OnBackOfficeMain(Sub(main)
+                             For Each item As ToolStripMenuItem In {main.AxisDepositSummaryToolStripMenuItem, main.AxisDepositDetailsToolStripMenuItem}
+                                 item.PerformClick()
+                                 Dim frm As Global.mPosBack.frmAxisDpstList = main.MdiChildren.OfType(Of Global.mPosBack.frmAxisDpstList).Single()
+                                 Assert.Equal(item.Text, frm.Text)
+                                 frm.btSch.PerformClick()
+                                 Dim lstListed As New List(Of Tuple(Of String, Decimal, Decimal))
+                                 For i As Integer = 0 To frm.gvList.RowCount - 1
+                                     Dim dr As DataRow = frm.gvList.GetDataRow(i)
+                                     lstListed.Add(Tuple.Create(CStr(dr("trnhdrRcpStr")), CDec(dr("trnhdrRoundAmt")), CDec(dr("trnhdrTotalAmt"))))
+                                 Next
+                                 Assert.Contains(Tuple.Create(CStr(drHdr("trnhdrRcpStr")), 100D, 230D), lstListed)
+                                 frm.Close()
+                             Next
+                         End Sub)
     End Sub
 
     <Fact>

@@ -159,6 +159,26 @@ Public Module PosTestKit
         Return RunJob(Sub() dg.EditingControl.PreProcessControlMessage(msg))
     End Function
 
+    ' The back office started on the test's database as its mdMain starts it (the start-up type read
+    ' from the database, so its menu's edition checks see the shop; the log-in), its main window
+    ' running job; the start-up type of the back office's globals is put back after.
+    Public Sub OnBackOfficeMain(ByVal job As Action(Of Global.mPosBack.frmMain))
+        Dim nOld = Global.mPosBack.mdConst.gStartUpType
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Global.mPosBack.clsPkgCtrl.SetModuleStartupType()
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Dim main As New Global.mPosBack.frmMain
+        Global.mPosBack.mdMain.fMain = main
+        main.Show()
+        Try
+            job(main)
+        Finally
+            AnswerMessageBoxes(Sub() main.Close())
+            main.Dispose()
+            Global.mPosBack.mdConst.gStartUpType = nOld
+        End Try
+    End Sub
+
     ' Scans the barcode on the retail screen and pays the sale in cash with the amount tendered;
     ' returns the messages shown.
     Public Function SellForCash(ByVal f As frmMainRetail, ByVal szBarcode As String, ByVal szTender As String) As List(Of String)

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J2: building a sale on the retail screen: scanned barcodes, an open item, deleting a line.
+' J2: building a sale on the retail screen: scanned barcodes, a promotion of the shop's schedule, an open item, deleting a line.
 Public Class SaleTests
 
     Private Shared _bStarted As Boolean = False
@@ -10,6 +10,29 @@ Public Class SaleTests
             StartPos("mPosSaleTest", enumStartUpType.POS_RetailBarcode)
             AddStockItem("9555001", "Teh Tarik", 3.5D)
             AddStockItem("9555002", "Kopi O", 2.5D)
+            ' Administration > Promotion > Promotion List > Add: the dialog's defaults (from today for a
+            ' month, all day, every day, Item Price), and an item line of Simple Price for each item.
+            Dim aLine() = {Tuple.Create(AddStockItem("9555003", "Mineral Water", 2D), "Fix Price(RM)", "1.50"),
+                           Tuple.Create(AddStockItem("9555004", "Biscuit", 5D), "Discount(%)", "20")}
+            Dim nLine As Integer = 0
+            OnBackOfficeMain(Sub(main)
+                                 main.PromotionListToolStripMenuItem.PerformClick()
+                                 Dim frm As Global.mPosBack.frmPmtSchd = main.MdiChildren.OfType(Of Global.mPosBack.frmPmtSchd).Single()
+                                 Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(),
+                                                     Answer(Sub(d As Global.mPosBack.dlgPmtSchdInfo)
+                                                                d.txtName.Text = "Happy hour"
+                                                                d.btAdd.PerformClick()
+                                                                d.btAdd.PerformClick()
+                                                                d.OK_Button.PerformClick()
+                                                            End Sub),
+                                                     Answer(Sub(d As Global.mPosBack.dlgPmtSchdDtl)
+                                                                d.sluStoitm.EditValue = aLine(nLine).Item1
+                                                                d.cbSinglePriceType.Text = aLine(nLine).Item2
+                                                                d.txtSinglePrice.Text = aLine(nLine).Item3
+                                                                nLine += 1
+                                                                d.OK_Button.PerformClick()
+                                                            End Sub)))
+                             End Sub)
             LogIn("1234")
             _bStarted = True
         End If
@@ -77,6 +100,18 @@ Public Class SaleTests
         Assert.Equal(6.7D, f._decRoundAmount)
     End Sub
 
+    ' The schedule's Simple Price lines: Mineral Water (2.00) at the fix price 1.50, Biscuit (5.00) 20% off.
+    <Fact>
+    Public Sub PromotionPricesTheScannedItems()
+        Dim f As frmMainRetail = RetailScreen()
+        For Each szScan As String In {"9555003", "9555004"}
+            f.txtBarcode.Text = szScan
+            f.btFormReturn.PerformClick()
+        Next
+        Assert.Equal({1.5D, 4D}, f._dtOdrDtl.AsEnumerable().Select(Function(r) CDec(r("odrdtlPrice"))))
+        Assert.Equal(5.5D, f._decRoundAmount)
+    End Sub
+
     ' Purchase History (btStoItmInfo) lists the sales of the selected item.
     <Fact>
     Public Sub PurchaseHistoryListsTheItemsSales()
@@ -101,42 +136,24 @@ Public Class FnbSaleTests
 
     Private Shared _bStarted As Boolean = False
 
-    ' The F&B screen on a new take-away order. The shop has Milo Ais (4.00) and Biscuit (5.00), at 3.00
-    ' and 20% off all day by a promotion of the back office's Promotion Schedule, and, on the menu under
-    ' Drinks, Teh O Ais at 2.50.
+    ' The F&B screen on a new take-away order. The shop has Milo Ais (4.00, at 3.00 all day by a
+    ' promotion) and, on the menu under Drinks, Teh O Ais at 2.50.
     Private Shared Function OrderScreen() As frmOrder_Main_1
         If Not _bStarted Then
             StartPos("mPosFnbSaleTest", enumStartUpType.POS_Barcode)
-            Dim aLine() = {Tuple.Create(AddStockItem("9555007", "Milo Ais", 4D), "Fix Price(RM)", "3"),
-                           Tuple.Create(AddStockItem("9555008", "Biscuit", 5D), "Discount(%)", "20")}
+            Dim nid As Integer = AddStockItem("9555007", "Milo Ais", 4D)
+            ' Every day of the week (bits 1-64), from yesterday for a year.
             mdSqlComm.mdSQLFillParam( _
+                " INSERT INTO TPmtSchdHdr(pmtschdhdrid,pmtschdhdrActive,pmtschdhdrName,pmtschdhdrDateFrom,pmtschdhdrDateTo,pmtschdhdrTimeFrom,pmtschdhdrTimeTo,pmtschdhdrDOW,pmtschdhdrGender,pmtschdhdrIsMbrPmt,pmtschdrefid,bchid) " & _
+                " VALUES(1,1,N'Happy hour',@p1,@p2,@p3,@p3,127,0,0,0,0); " & _
+                " INSERT INTO TPmtSchdDtl(pmtschddtlid,pmtschdhdrid,stoitmid,pmtschdItmType,pmtschdItmPricingType,pmtschdItmSinglePrice,pmtschdItmSinglePriceUseDiscount,pmtschdItmPriceBookUseDiscount,bchid) " & _
+                " VALUES(1,1,@p0,0,@p4,3,0,0,0); " & _
                 " INSERT INTO TMnCat(mncatid,mncatName,mncatRcpName,mncatActive,mncatParentid,mncatIndex,ktnid,bchid) VALUES(1,N'Drinks',N'Drinks',1,0,1,1,0); " & _
                 " INSERT INTO TMnItem(mnitmid,mnitmName,mnitmRcpName,mnitmKtnName,mnitmPLU,mnitmActive,mnitmHide,mnitmSortOrder,ktnid,bchid) VALUES(1,N'Teh O Ais',N'Teh O Ais',N'Teh O Ais',N'',1,0,1,1,0); " & _
                 " INSERT INTO TMapItmCat(mnitmid,mncatid,ktnid,bchid) VALUES(1,1,1,0); " & _
                 " INSERT INTO TMnPrice(mnPriceid,mnPriceName,mnPriceIndex,ktnid,bchid) VALUES(1,N'Normal',1,1,0); " & _
-                " INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceType,mapItmPriceIndex,ktnid,bchid) VALUES(1,1,2.5,1,0,1,1,0); ")
-            ' Promotion Schedule > Add: the dialog's defaults (from today for a month, all day, every
-            ' day, Item Price), and an item line of Simple Price for each item.
-            Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
-            Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
-            Dim nLine As Integer = 0
-            Using frm As New Global.mPosBack.frmPmtSchd
-                frm.Show()
-                Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(),
-                                    Answer(Sub(d As Global.mPosBack.dlgPmtSchdInfo)
-                                               d.txtName.Text = "Happy hour"
-                                               d.btAdd.PerformClick()
-                                               d.btAdd.PerformClick()
-                                               d.OK_Button.PerformClick()
-                                           End Sub),
-                                    Answer(Sub(d As Global.mPosBack.dlgPmtSchdDtl)
-                                               d.sluStoitm.EditValue = aLine(nLine).Item1
-                                               d.cbSinglePriceType.Text = aLine(nLine).Item2
-                                               d.txtSinglePrice.Text = aLine(nLine).Item3
-                                               nLine += 1
-                                               d.OK_Button.PerformClick()
-                                           End Sub)))
-            End Using
+                " INSERT INTO TMapItmPrice(mnitmid,mnPriceid,mapItmPricePrice,mapItmPriceDefault,mapItmPriceType,mapItmPriceIndex,ktnid,bchid) VALUES(1,1,2.5,1,0,1,1,0); ", _
+                nid, Today.AddDays(-1), Today.AddYears(1), New Date(1900, 1, 1), CInt(enumPmtPricingType.SinglePrice))
         End If
         Dim f As frmOrder_Main_1 = TakeAwayScreen(Not _bStarted)
         _bStarted = True
@@ -157,17 +174,13 @@ Public Class FnbSaleTests
     End Sub
 
     <Fact>
-    Public Sub PromotionPricesTheScannedItems()
+    Public Sub PromotionPricesTheScannedItem()
         Dim f As frmOrder_Main_1 = OrderScreen()
-        For Each szScan As String In {"9555007+2", "9555008"}
-            f.txtBarcode.Text = szScan
-            f.btFormReturn.PerformClick()
-        Next
-        Assert.Equal(2, f._dtOdrDtl.Rows.Count)
+        f.txtBarcode.Text = "9555007+2"
+        f.btFormReturn.PerformClick()
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
         Assert.Equal(-1D, CDec(f._dtOdrDtl.Rows(0)("odrdtlPropMinusAmt")))
         Assert.Equal(6D, CDec(f._dtOdrDtl.Rows(0)("odrdtlLineAmt")))
-        Assert.Equal(-20D, CDec(f._dtOdrDtl.Rows(1)("odrdtlPropMinusPercent")))
-        Assert.Equal(4D, CDec(f._dtOdrDtl.Rows(1)("odrdtlLineAmt")))
     End Sub
 
     ' Teh O Ais made of one Susu Pekat (its stock mapping), an item the back office's Stock Items
