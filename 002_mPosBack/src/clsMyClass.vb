@@ -515,16 +515,17 @@ Public Class clsLV
     ''' when OK is pressed, and its Rows.Remove leaves the table's row. Ends the edit of every row, deletes
     ''' drvDelete, drops the blank new rows and shows the table's rows again under a new placeholder. The
     ''' placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid is told that no new
-    ''' row is being edited (it would add no placeholder again); typing goes on in the new row, where it was:
+    ''' row is being edited (it would add no placeholder again); typing goes on in the new row, in the column where
+    ''' it was (in the new row, or in a blank one Mono's grid made of it at Enter in the last row, which is dropped):
     ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited. In a row
     ''' that stays, it goes on in the cell where it was: the refresh alone puts it in the row's first cell, so
     ''' that what is typed after a Tab replaced that cell's value.
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
-        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex, dgLV.CurrentCell.ColumnIndex, -1)
         Dim nCurrentCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
         Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
+        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse (drvCurrent IsNot Nothing AndAlso LVIsBlankNewRow(drvCurrent))), nCurrentCol, -1)
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False

@@ -76,8 +76,11 @@ Partial Public Class dlgAdvSetting
         gszDateTimeShortFormat = "dd/MM/yyyy " & gszTimeFormat
 
         ' Mono's grids keep the row being typed until their edit ends, and add a blank row when
-        ' typing starts in the new row: the edits are ended and the blank rows dropped.
+        ' typing starts in the new row: the edits are ended and the blank rows dropped. The current
+        ' cell is let go first: left in the new row clsLV.LVEndEdit begins (Enter in the last row),
+        ' Mono's grid would begin a row again as AcceptChanges below resets the list, saved blank.
         For Each dgLV As DataGridView In New DataGridView() {dgRcpPnt, dgDrw, dgPCKtnPnt}
+            dgLV.CurrentCell = Nothing
             BindingContext(dgLV.DataSource).EndCurrentEdit()
             For Each dr As DataRow In CType(dgLV.DataSource, DataView).Table.Select("piPCName IS NULL AND piDevName IS NULL")
                 dr.Delete()

@@ -37,12 +37,13 @@ Public Class PrinterSettingTests
                                              For Each dg As DataGridView In {dlg.dgRcpPnt, dlg.dgDrw}
                                                  Assert.Equal({Environment.MachineName & " PDF"}, dg.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("piPCName").Value & " " & r.Cells("piDevName").Value))
                                              Next
-                                             ' The listed printer's card machine port typed and Enter, which moves into the new row; a printer
-                                             ' added there (Tab, Enter), then the listed one's printer name typed and Enter. Opened again,
-                                             ' the grid lists both.
+                                             ' The listed printer's card machine port typed and Enter, which moves into the new row, same column;
+                                             ' a printer added there (Tab, Enter), then the listed one's printer name typed and Enter, and the
+                                             ' added one's port typed and Enter, OK in the new row after it. Opened again, the grid lists both.
                                              dlg.TabMain.SelectedTab = CType(dlg.dgRcpPnt.Parent, TabPage)
                                              SetupListTests.TypeInto(dlg.dgRcpPnt, 0, "piCCPort", "COM3")
                                              SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             Assert.Same(dlg.dgRcpPnt.Rows(dlg.dgRcpPnt.NewRowIndex).Cells("piCCPort"), dlg.dgRcpPnt.CurrentCell)
                                              SetupListTests.ClickCell(dlg.dgRcpPnt, dlg.dgRcpPnt.NewRowIndex, "piPCName")
                                              SetupListTests.TypeInto(dlg.dgRcpPnt, dlg.dgRcpPnt.CurrentCell.RowIndex, "piPCName", "till2")
                                              SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Tab)
@@ -50,10 +51,12 @@ Public Class PrinterSettingTests
                                              SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
                                              SetupListTests.TypeInto(dlg.dgRcpPnt, 0, "piDevName", "PDF2")
                                              SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, 1, "piCCPort", "COM4")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
                                              dlg.OK_Button.PerformClick()
                                          End Sub)
         ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
-                                             Assert.Equal({Environment.MachineName & " PDF2 COM3", "till2 PDF"}, dlg.dgRcpPnt.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) (r.Cells("piPCName").Value & " " & r.Cells("piDevName").Value & " " & r.Cells("piCCPort").Value).Trim()))
+                                             Assert.Equal({Environment.MachineName & " PDF2 COM3", "till2 PDF COM4"}, dlg.dgRcpPnt.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) (r.Cells("piPCName").Value & " " & r.Cells("piDevName").Value & " " & r.Cells("piCCPort").Value).Trim()))
                                          End Sub)
     End Sub
 

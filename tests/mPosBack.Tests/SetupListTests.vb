@@ -157,6 +157,7 @@ Public Class SetupListTests
                                           PressKey(dlg.dgLV, Keys.Tab)
                                           TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, dlg.dgLV.CurrentCell.OwningColumn.Name, "PDF")
                                           PressKey(dlg.dgLV, Keys.Enter)
+                                          Assert.Same(dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("ktnPrinter"), dlg.dgLV.CurrentCell) ' on in the new row
                                           dlg.OK_Button.PerformClick()
                                       End Sub))
         Assert.Equal({"PDF"}, Query("SELECT ktnPrinter FROM TKitchen WHERE ktnName=N'Tea Corner' AND bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))))
