@@ -243,19 +243,20 @@ Public Class HqSyncTests
         Dim aItem As Integer() = {NewHQItem("Sugar HQ"), NewHQItem("Flour HQ")}
         UseShop(BranchDB, BranchId)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
-        ' Stock Control > Stock Request, New Request: the two items, 3 of the second; no print.
+        ' Stock Control > Stock Request (offered to a retail shop), New Request: the two items, 3 of the second; no print.
         Dim aShown As String() = Nothing
-        Using frm As New frmStoRequestList
-            frm.Show()
-            Assert.Equal(1, WhenShown(Of dlgStoRequestInfo)(Sub(dlg)
-                                                                StockTests.PickItem(dlg.btItmAdd, "Sugar", aItem(0))
-                                                                StockTests.PickItem(dlg.btItmAdd, "Flour", aItem(1))
-                                                                EditCell(dlg.dgLV, 1, "storeqdtlOrderQty", "3")
-                                                                dlg.OK_Button.PerformClick()
-                                                            End Sub, Sub() frm.btAdd.PerformClick(), DialogResult.No))
-            frm.btSch.PerformClick()
-            aShown = ShownTexts(frm.gcList, "Doc No")
-        End Using
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
+            Sub(main)
+                Dim frm As frmStoRequestList = MenuJobTests.Opened(Of frmStoRequestList)(main, main.MnMainStockControlStockRequest)
+                Assert.Equal(1, WhenShown(Of dlgStoRequestInfo)(Sub(dlg)
+                                                                    StockTests.PickItem(dlg.btItmAdd, "Sugar", aItem(0))
+                                                                    StockTests.PickItem(dlg.btItmAdd, "Flour", aItem(1))
+                                                                    EditCell(dlg.dgLV, 1, "storeqdtlOrderQty", "3")
+                                                                    dlg.OK_Button.PerformClick()
+                                                                End Sub, Sub() frm.btAdd.PerformClick(), DialogResult.No))
+                frm.btSch.PerformClick()
+                aShown = ShownTexts(frm.gcList, "Doc No")
+            End Sub))
         ' Saved at HQ, for the branch.
         UseShop(HQDB, 9999)
         Dim dt As DataTable = Query("SELECT h.storeqhdrDocNo, d.stoitmid, d.storeqdtlOrderQty FROM TStoReqHdr h JOIN TStoReqDtl d ON d.storeqhdrid=h.storeqhdrid WHERE h.bchid=@p0 ORDER BY d.storeqdtlIndex", BranchId)

@@ -23,7 +23,8 @@ Public Class MasterDataTests
 
     <Fact>
     Public Sub BranchNameIsRenamed()
-        Query("INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchid) VALUES(@p0,N'B7',N'Old Town',1,0)", 7)
+        ' A branch of the list as HQ keeps it (price group 0): frmMain's start reads the price groups as numbers.
+        Query("INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchinfoPriceGroup,bchid) VALUES(@p0,N'B7',N'Old Town',1,0,0)", 7)
         ShowAndAnswer(New dlgBranchNameEdit, Sub(dlg)
                                                  EditCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("bchinfoid").Value) = 7).Index, "bchinfoName", "New Town")
                                                  dlg.OK_Button.PerformClick()
