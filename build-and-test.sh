@@ -14,7 +14,12 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
     # Forms need a display, of a number of its own: an X server of another job on the host can answer the
-    # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run.
-    timeout 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none || failed=1
+    # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run. A run
+    # whose forms could not open their display (now and then seen in torvaBex.Tests, cause not found) runs once more.
+    for try in 1 2; do
+        rc=0; timeout 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee /tmp/mpos-test-run.log || rc=1
+        [ $rc = 0 ] || ! grep -q "Could not open display" /tmp/mpos-test-run.log && break
+    done
+    [ $rc = 0 ] || failed=1
 done
 exit $failed
