@@ -548,6 +548,16 @@ Public Class clsLV
         If nCurrentRow >= 0 Then dgLV.CurrentCell = dgLV.Rows(nCurrentRow).Cells(nCurrentCol)
     End Sub
 
+    ''' <summary>
+    ''' Commits the list's pending new row, wherever it stands: a click or a key that moves the current cell would
+    ''' make Mono's grid cancel it on the way and leave its current cell on a row it removed ("Index was out of range").
+    ''' </summary>
+    Public Shared Sub LVEndNewRow(ByVal dgLV As DataGridView)
+        Dim dv As DataView = TryCast(dgLV.DataSource, DataView)
+        Dim drv As DataRowView = If(dv Is Nothing, Nothing, dv.Cast(Of DataRowView).FirstOrDefault(Function(d) d.IsNew))
+        If drv IsNot Nothing Then drv.EndEdit()
+    End Sub
+
     ''' <summary>True for a new row (pending, or added to the table) that holds only its columns' defaults.</summary>
     Public Shared Function LVIsBlankNewRow(ByVal drv As DataRowView) As Boolean
         Return (drv.IsNew OrElse drv.Row.RowState = DataRowState.Added) AndAlso drv.Row.Table.Columns.Cast(Of DataColumn).All(Function(c) Object.Equals(drv(c.Ordinal), c.DefaultValue))

@@ -586,8 +586,7 @@ Partial Public Class dlgAdvSetting
     ''' the current cell would make Mono's grid cancel it on the way. It is committed first, as in dlgEditList.
     ''' </summary>
     Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgRcpPnt.MouseDown, dgRcpPnt.PreviewKeyDown, dgDrw.MouseDown, dgDrw.PreviewKeyDown, dgPCKtnPnt.MouseDown, dgPCKtnPnt.PreviewKeyDown
-        Dim drv As DataRowView = CType(sender.DataSource, DataView).Cast(Of DataRowView).FirstOrDefault(Function(d) d.IsNew)
-        If drv IsNot Nothing Then drv.EndEdit()
+        clsLV.LVEndNewRow(sender)
     End Sub
 
 #End Region

@@ -2467,9 +2467,7 @@ Public Class dlgEditList
     ''' does (dgLV_CellBeginEdit); clsLV.LVEndEdit drops it if left blank.
     ''' </summary>
     Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown
-        Dim dv As DataView = TryCast(dgLV.DataSource, DataView)
-        Dim drv As DataRowView = If(dv Is Nothing, Nothing, dv.Cast(Of DataRowView).FirstOrDefault(Function(d) d.IsNew))
-        If drv IsNot Nothing Then drv.EndEdit()
+        clsLV.LVEndNewRow(dgLV)
     End Sub
 
     Private Sub dgLV_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgLV.RowPostPaint
