@@ -78,7 +78,7 @@ Public Class frmPmtSchd
                 ' BranchName comes from a subquery, so a schedule with no matching TBchInfo row
                 ' still lists, with an empty branch.
                 sSql = " SELECT pmtschdhdrid,pmtschdhdrName,pmtschdhdrActive,pmtschdhdrDateFrom,pmtschdhdrDateTo,bchid, " & _
-                       " (SELECT bchinfoName FROM TBchInfo WHERE TBchInfo.bchinfoid=TPmtSchdHdr.bchid AND TBchInfo.bchid=TPmtSchdHdr.bchid)" & _
+                       " (SELECT bchinfoName FROM TBchInfo WHERE TBchInfo.bchinfoid=TPmtSchdHdr.bchid AND TBchInfo.bchid=" & gnBchid & ")" & _
                        " as BranchName FROM TPmtSchdHdr " & sCriteria & " order by pmtschdhdrName"
         mdSQLFillData(sSql, _dtList, Nothing)
         Call LVAutoColumn(dgLV)

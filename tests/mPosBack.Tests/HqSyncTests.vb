@@ -234,6 +234,41 @@ Public Class HqSyncTests
                             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Administration > Promotion > Promotion List's Add at HQ: a schedule of the dialog's defaults (from today, all day,
+    ''' Item Price) for all branches, with a line of Fix Price 2.00 for each item.
+    ''' </summary>
+    Private Shared Sub AddHQSchedule(ByVal frm As frmPmtSchd, ByVal szName As String, ByVal ParamArray aItem() As Integer)
+        WhenShown(Of dlgPmtSchdInfo)(Sub(dlg)
+                                         dlg.txtName.Text = szName
+                                         For Each nItem As Integer In aItem
+                                             WhenShown(Of dlgPmtSchdDtl)(Sub(dlgDtl)
+                                                                             dlgDtl.sluStoitm.EditValue = nItem
+                                                                             dlgDtl.cbSinglePriceType.Text = "Fix Price(RM)"
+                                                                             dlgDtl.txtSinglePrice.Text = "2.00"
+                                                                             dlgDtl.OK_Button.PerformClick()
+                                                                         End Sub, Sub() dlg.btAdd.PerformClick())
+                                         Next
+                                         dlg.OK_Button.PerformClick()
+                                     End Sub, Sub() frm.btAdd.PerformClick())
+    End Sub
+
+    ''' <summary>The Promotion List's rows of the schedule: each one's branch id and the branch name shown.</summary>
+    Private Shared Function ListedBranches(ByVal frm As frmPmtSchd, ByVal szName As String) As String()
+        Return frm.dgLV.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells("pmtschdhdrName").Value) = szName).Select(Function(r) CStr(r.Cells("bchid").Value & " " & r.Cells("BranchName").Value)).OrderBy(Function(x) x).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub HQPromotionListNamesEachBranchsRow()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Kopi Peng HQ")
+        Using frm As New frmPmtSchd
+            frm.Show()
+            AddHQSchedule(frm, "Kopi Peng", nItem)
+            Assert.Equal({"1 1", "2 2", "9999 HQ"}, ListedBranches(frm, "Kopi Peng"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BranchStockRequestIsSavedAtHQAndListed()
         UseShop(HQDB, 9999)
