@@ -43,7 +43,7 @@ Partial Public Class dlgAdvSetting
         If dgTarget.SelectedCells.Count = 0 Then Exit Sub
 
         ' Only the row of the first selected cell is removed, even when several rows are selected.
-        CType(dgTarget.Rows(dgTarget.SelectedCells(0).RowIndex).DataBoundItem, DataRowView).Delete()
+        clsLV.LVEndEdit(dgTarget, dgTarget.Rows(dgTarget.SelectedCells(0).RowIndex).DataBoundItem)
 
 
     End Sub

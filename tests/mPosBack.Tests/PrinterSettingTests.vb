@@ -60,4 +60,25 @@ Public Class PrinterSettingTests
                                          End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LastOfTwoPrintersIsDeleted()
+        UseDatabase("mPosBackPrintDelete")
+        ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                             dlg.txtDocPrefixRcp.Text = "R"
+                                             dlg.txtDocPrefixDeposit.Text = "D"
+                                             dlg.txtDocPrefixReturnSales.Text = "C"
+                                             AddGridRow(dlg.dgRcpPnt, "vm", "PDF", "")
+                                             AddGridRow(dlg.dgRcpPnt, "till2", "PDF", "")
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub)
+        ' Opened again, till2 clicked, Delete and OK.
+        ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                             dlg.TabMain.SelectedTab = CType(dlg.dgRcpPnt.Parent, TabPage)
+                                             SetupListTests.ClickCell(dlg.dgRcpPnt, 1, "piPCName")
+                                             dlg.btPntDel.PerformClick()
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub)
+        Assert.Equal({"vm"}, Query("SELECT piPCName FROM TPntInfo WHERE piType=1").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
 End Class
