@@ -516,7 +516,8 @@ Public Class clsLV
     ''' drvDelete, drops the blank new rows and shows the table's rows again under a new placeholder. The
     ''' placeholder is off meanwhile, so that the grid makes none anew, and Mono's grid is told that no new
     ''' row is being edited (it would add no placeholder again); typing goes on in the new row, in the column where
-    ''' it was (in the new row, or in a blank one Mono's grid made of it at Enter in the last row, which is dropped):
+    ''' it was (in the new row, or in a blank one Mono's grid made of it at Enter in the last row, which is dropped,
+    ''' or in one with no row behind it, where Enter leaves it when Mono's grid put the typed row between its own):
     ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited. In a row
     ''' that stays, it goes on in the cell where it was: the refresh alone puts it in the row's first cell, so
     ''' that what is typed after a Tab replaced that cell's value.
@@ -525,7 +526,7 @@ Public Class clsLV
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
         Dim nCurrentCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
         Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
-        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse (drvCurrent IsNot Nothing AndAlso LVIsBlankNewRow(drvCurrent))), nCurrentCol, -1)
+        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse drvCurrent Is Nothing OrElse LVIsBlankNewRow(drvCurrent)), nCurrentCol, -1)
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False

@@ -214,6 +214,23 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub TwoDepartmentsEndedWithEnterAreAddedToTheOnlyOne()
+        ' A new shop lists Kitchen alone (a database of its own); after Enter the next name is typed where the current cell stands.
+        UseDatabase("mPosBackListsOneKtn")
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
+                                          For Each szName As String In {"Satay", "Noodle"}
+                                              PressKey(dlg.dgLV, CType(Asc(szName(0)), Keys)) ' its first letter's key begins the edit
+                                              TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, dlg.dgLV.CurrentCell.OwningColumn.Name, szName)
+                                              PressKey(dlg.dgLV, Keys.Enter)
+                                          Next
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Kitchen", "Satay", "Noodle"}, Query("SELECT ktnName FROM TKitchen WHERE bchid=0 ORDER BY ktnid").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub DepartmentRowWithAPrinterAndNoNameIsDropped()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
