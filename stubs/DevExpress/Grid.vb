@@ -21,10 +21,27 @@ Namespace DevExpress.XtraGrid
         Public Const InvalidRowHandle As Integer = Integer.MinValue
         Friend ReadOnly Grid As New DataGridView
         Friend ReadOnly Footer As New Panel With {.Dock = DockStyle.Bottom, .Height = 22, .Visible = False}
-        Friend ReadOnly Binding As New BindingSource
+        Friend ReadOnly Binding As New RowBinding With {.Grid = Grid}
         Private _DataSource As Object
         Private _MainView As BaseView
         Private _nUpdate As Integer
+
+        ''' <summary>
+        ''' The bound rows. Mono's grid moves its current cell off a removed last row into its new row, and
+        ''' begins a row there: the new row is left out meanwhile, so that the row above becomes current, as
+        ''' in DevExpress.
+        ''' </summary>
+        Friend Class RowBinding
+            Inherits BindingSource
+            Friend Grid As DataGridView
+
+            Protected Overrides Sub OnListChanged(e As ListChangedEventArgs)
+                Dim bLeaveOut As Boolean = Grid IsNot Nothing AndAlso Grid.AllowUserToAddRows AndAlso e.ListChangedType = ListChangedType.ItemDeleted AndAlso e.NewIndex = Count AndAlso Grid.CurrentCell?.RowIndex = e.NewIndex
+                If bLeaveOut Then Grid.AllowUserToAddRows = False
+                MyBase.OnListChanged(e)
+                If bLeaveOut Then Grid.AllowUserToAddRows = True
+            End Sub
+        End Class
 
         Public Sub New()
             With Grid
@@ -94,6 +111,8 @@ Namespace DevExpress.XtraGrid
                 _DataSource = value
                 Dim src As Object = value
                 If TypeOf src Is DataSet AndAlso CType(src, DataSet).Tables.Count > 0 Then src = CType(src, DataSet).Tables(0)
+                ' New rows begin at the first, as in DevExpress: Mono's grid would keep its current row, past the end of fewer rows.
+                Binding.Position = 0
                 Binding.DataSource = src
                 Dim view As GridView = TryCast(_MainView, GridView)
                 If view IsNot Nothing Then view.OnDataSourceChanged()

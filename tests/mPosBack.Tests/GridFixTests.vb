@@ -161,3 +161,65 @@ Public Class GridFixDocumentTests
     End Sub
 
 End Class
+
+' The last row of a list on the DevExpress grid stand-in deleted, then the list worked on, each window
+' opened from frmMain's menu. On a database of its own.
+Public Class GridFixLastRowTests
+
+    Public Sub New()
+        UseDatabase("mPosBackGridFixLastRow")
+    End Sub
+
+    <Fact>
+    Public Sub LastSalesPersonDeletedThenTheGridClickedAndTheOthersSaved()
+        MenuJobTests.OnMain(Sub(main)
+                                WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                 For Each szName As String In {"Aminah", "Ben", "Chong"}
+                                                                     CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, szName)
+                                                                 Next
+                                                                 dlg.OK_Button.PerformClick()
+                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
+                                Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                                 Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                                                                                 dg.Focus()
+                                                                                 SetupListTests.ClickCell(dg, 2, "refvalValue")
+                                                                                 dlg.btDel.Focus()
+                                                                                 dlg.btDel.PerformClick()
+                                                                                 ' The new row, then a listed one.
+                                                                                 dg.Focus()
+                                                                                 SetupListTests.ClickCell(dg, dg.NewRowIndex, "refvalValue")
+                                                                                 SetupListTests.ClickCell(dg, 0, "refvalValue")
+                                                                                 dlg.OK_Button.Focus()
+                                                                                 dlg.OK_Button.PerformClick()
+                                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
+                            End Sub)
+        Assert.Equal({"Aminah", "Ben"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub LastStockGroupDeletedLeavesTheOtherListedAndCloseCloses()
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
+            Sub(main)
+                ' Only the question before the delete is asked.
+                Assert.Equal(1, WhenShown(Of dlgStockGroup)(Sub(dlg)
+                                                                For Each szName As String In {"Imported", "Local"}
+                                                                    WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
+                                                                                                  dlgInfo.txtName.Text = szName
+                                                                                                  dlgInfo.OK_Button.PerformClick()
+                                                                                              End Sub, Sub() dlg.btAdd.PerformClick())
+                                                                Next
+                                                                Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                                                                SetupListTests.ClickCell(dg, 1, "itmgrpName")
+                                                                dlg.btDelete.Focus()
+                                                                dlg.btDelete.PerformClick()
+                                                                Assert.Equal({"Imported"}, ShownTexts(dlg.gcList, dlg.gvList.Columns("itmgrpName").Caption))
+                                                                SetupListTests.ClickCell(dg, 0, "itmgrpName")
+                                                                dlg.Cancel_Button.Focus()
+                                                                dlg.Cancel_Button.PerformClick()
+                                                                Assert.False(dlg.Visible)
+                                                            End Sub, Sub() main.MnMainStockControlStockGroup.PerformClick(), DialogResult.Yes))
+            End Sub))
+        Assert.Equal({"Imported"}, Query("SELECT itmgrpName FROM TItmGrp WHERE bchid=0").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+End Class
