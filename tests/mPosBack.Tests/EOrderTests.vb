@@ -29,17 +29,17 @@ Public Class EOrderTests
     End Function
 
     ''' <summary>
-    ''' A menu item of the kitchen with one price and the SST code, added on the Menu Items window
-    ''' as CateringMenuTests adds one; returns its id.
+    ''' A menu item of the kitchen with one price and the SST code (none without bSST), added on the
+    ''' Menu Items window as CateringMenuTests adds one; returns its id.
     ''' </summary>
-    Private Shared Function MenuItem(ByVal szName As String, ByVal decPrice As Decimal) As Integer
-        Dim nSST As Integer = SSTCode()
+    Private Shared Function MenuItem(ByVal szName As String, ByVal decPrice As Decimal, Optional ByVal bSST As Boolean = True) As Integer
+        Dim nSST As Integer = If(bSST, SSTCode(), 0)
         Query(" IF NOT EXISTS(SELECT * FROM TMnPrice WHERE mnPriceid=900) INSERT INTO TMnPrice(mnPriceid,ktnid,mnPriceName,mnPriceDespKtn,mnPriceDespRcp,mnPriceIndex,bchid) VALUES(900,1,N'Regular',N'Regular',N'Regular',1,0) ")
         Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
             frm.Show()
             WhenShown(Of dlgMnItmInfo)(Sub(dlg)
                                            dlg.txtName.Text = szName
-                                           dlg.cbSSTCode.EditValue = nSST
+                                           If bSST Then dlg.cbSSTCode.EditValue = nSST
                                            WhenShown(Of dlgMapList)(Sub(dlgMap)
                                                                         dlgMap.lcdtList.Select("mnPriceid=900")(0)("Active") = True
                                                                         dlgMap.OK_Button.PerformClick()
@@ -167,6 +167,14 @@ Public Class EOrderTests
                 Assert.Equal(img.Width, img.Height)
             End Using
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ItemWithoutSSTCodeIsPublished()
+        ' A shop that doesn't use SST: the menu item has no SST code, eOrder Item opens and publishes it without it.
+        Dim nMnItm As Integer = MenuItem("Air Sirap", 1.5D, False)
+        Publish(nMnItm, "Rose Syrup", 1.8D)
+        Assert.Equal("Rose Syrup", clsApiSvc.GetItemInfo(0, nMnItm, 0).Tables("ListOfPrice").Rows(0)("kz"))
     End Sub
 
     <Fact>
