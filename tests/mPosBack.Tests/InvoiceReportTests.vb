@@ -119,6 +119,8 @@ Public Class StatementPrintTests
         Dim lstLine As String() = PrintedTexts(dtFrom, 1, "Statement").Single().Split({vbLf}, StringSplitOptions.None)
         Assert.Contains(lstLine, Function(l) l.Contains("| INV |") AndAlso l.Contains("19.30"))
         Assert.Contains(lstLine, Function(l) l.Contains("| OR |") AndAlso l.Contains("10.00"))
+        ' The page names the customer.
+        Assert.Contains(lstLine, Function(l) l.Contains("Ben |") AndAlso l.Contains("| INV |"))
         ' The query fills no balance (0 on each line): no line reads one.
         Assert.DoesNotContain(lstLine, Function(l) l.TrimEnd().EndsWith("| 0.00"))
     End Sub
