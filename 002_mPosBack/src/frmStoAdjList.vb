@@ -388,6 +388,20 @@ Public Class frmStoAdjList
             Exit Sub
         End If
 
+        Dim oDesign As New clsRptDesigner(Me, clsXmlSto.enumXmlStoType.TypeRptStockAdjustment, 0)
+        If oDesign.SelectReportid(dlgRptSelect.enumAction.Print) = False Then Exit Sub
+        Dim rpt As DevExpress.XtraReports.UI.XtraReport = oDesign.LoadRpt()
+
+        ' The selected adjustment, then its lines, as the two grids show them.
+        Dim dtHdr As DataTable = lcdtList.Clone()
+        dtHdr.ImportRow(CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Row)
+        Dim ds As DataSet = clsRptDesigner.CreateDataSet(dtHdr, "VStoAdjHdr", True)
+        Dim dtDtl As DataTable = _dtDtl.Copy()
+        dtDtl.TableName = "VStoAdjDtl"
+        ds.Tables.Add(dtDtl)
+
+        rpt.DataSource = ds
+        DevExpress.XtraReports.UI.XtraReportExtensions.ShowPreview(rpt)
     End Sub
 
     Private Sub cbView_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cbView.SelectedIndexChanged

@@ -104,6 +104,33 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub AdjustmentListPrintsTheSelectedAdjustmentWithItsLines()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim aId() As Integer = {NewStockItem("Kicap Manis", 10D), NewStockItem("Sos Cili", 10D)}
+        ShowAndAnswer(New dlgStoAdj, Sub(dlg)
+                                         For Each nId As Integer In aId
+                                             EditCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Index, "QtyNew", "7")
+                                         Next
+                                         dlg.btOK.PerformClick()
+                                     End Sub)
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Using frm As New frmStoAdjList
+            frm.Show()
+            ' The newest adjustment, listed first, printed from its preview.
+            frm.dgLV.Rows(0).Selected = True
+            frm.btPrint.PerformClick()
+            Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+            frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
+            frmPreview.Close()
+        End Using
+        Dim lstLine As String() = PrintedTexts(dtFrom, 1, "Stock Adjustment List").Single().Split({vbLf}, StringSplitOptions.None)
+        ' Each line with its quantity of -3 valued at the cost of 2.
+        For Each szItem As String In {"Kicap Manis", "Sos Cili"}
+            Assert.Contains(lstLine, Function(l) l.Contains("| " & szItem & " | -3 | -6.00"))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AdjustmentDocumentIsListedWithItsLine()
         Dim nId As Integer = NewStockItem("Sardin Tin", 10D)
         Dim nDropped As Integer = NewStockItem("Sardin Besar", 10D)
