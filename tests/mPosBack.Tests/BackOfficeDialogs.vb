@@ -113,6 +113,13 @@ Friend Module BackOfficeDialogs
         Return dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col.Index).FormattedValue)).ToArray()
     End Function
 
+    ''' <summary>Selects the list's row whose szKey is value and opens it with View; its dialog goes to answer. Returns how many message boxes came.</summary>
+    Public Function ViewListed(Of T As Form)(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal btView As Button, ByVal szKey As String, ByVal value As Object, ByVal answer As Action(Of T)) As Integer
+        Dim dt As DataTable = CType(gc.DataSource, DataTable)
+        gv.FocusedRowHandle = dt.Rows.IndexOf(dt.AsEnumerable().First(Function(r) r(szKey).Equals(value)))
+        Return WhenShown(Of T)(answer, Sub() btView.PerformClick())
+    End Function
+
     ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
     Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable
         ' Not through mdSqlComm, whose error message box would wait for a click: an error fails the test.

@@ -73,9 +73,9 @@ Public Class HqSyncTests
 
     ''' <summary>
     ''' A stock item HQ keeps for its branches, in category Drinks (added first as Stock Category adds it),
-    ''' as Stock Items saves one.
+    ''' as Stock Items saves one (with its code, if given).
     ''' </summary>
-    Private Shared Function NewHQItem(ByVal szName As String) As Integer
+    Private Shared Function NewHQItem(ByVal szName As String, Optional ByVal szCode As String = "") As Integer
         If Query("SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks'").Rows.Count = 0 Then
             ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
                                                                                                               dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName").Selected = True
@@ -86,7 +86,7 @@ Public Class HqSyncTests
                                                                                                               dlg.OK_Button.PerformClick()
                                                                                                           End Sub)
         End If
-        Return StockTests.NewStockItem(szName, 5D)
+        Return StockTests.NewStockItem(szName, 5D, szCode:=szCode)
     End Function
 
     <Fact>
@@ -262,6 +262,81 @@ Public Class HqSyncTests
         Dim dt As DataTable = Query("SELECT h.storeqhdrDocNo, d.stoitmid, d.storeqdtlOrderQty FROM TStoReqHdr h JOIN TStoReqDtl d ON d.storeqhdrid=h.storeqhdrid WHERE h.bchid=@p0 ORDER BY d.storeqdtlIndex", BranchId)
         Assert.Equal({aItem(0) & " 1", aItem(1) & " 3"}, dt.AsEnumerable().Select(Function(r) r("stoitmid") & " " & CDec(r("storeqdtlOrderQty")).ToString("0")))
         Assert.Equal({CStr(dt.Rows(0)("storeqhdrDocNo"))}, aShown)
+    End Sub
+
+    ''' <summary>The item codes a document's grid shows, one a line.</summary>
+    Private Shared Function ShownCodes(ByVal dg As DataGridView) As String()
+        Return dg.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("stoitmCode").FormattedValue)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SavedRequestPurchaseAndAdjustmentShowTheirItemCodes()
+        ' Branch 2's request, so branch 1's requests stay those BranchStockRequestIsSavedAtHQAndListed lists.
+        UseHQWithTwoBranches()
+        Dim aItem As Integer() = {NewHQItem("Garam HQ", "GRM-1"), NewHQItem("Cuka HQ", "CKA-1")}
+        Dim aName As String() = {"Garam", "Cuka"}
+        Dim aCode As String() = {"GRM-1", "CKA-1"}
+        Dim aShown As New List(Of String())
+        ' HQ's Purchase In/Out Transaction: a receive of both, then its View.
+        Dim nSpr As Integer = NewHQSupplier("Ajinomoto")
+        Using frm As New frmStoPurchaseInOutTransaction
+            frm.Show()
+            Dim nRcv As Integer = 0
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluSpr.EditValue = nSpr
+                                           dlg.txtInvNo.Text = "AJI-1"
+                                           For i As Integer = 0 To 1
+                                               StockTests.PickItem(dlg.btItmAdd, aName(i), aItem(i))
+                                               EditCell(dlg.dgLV, i, "gdRcvdtlQty", "5")
+                                               EditCell(dlg.dgLV, i, "gdRcvdtlUnitAmt", "1")
+                                           Next
+                                           dlg.OK_Button.PerformClick()
+                                           nRcv = dlg._gdRcvHdrid
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+            Assert.Equal(0, ViewListed(Of dlgGdRcvInfo)(frm.gcList, frm.gvList, frm.btView, "gdRcvhdrid", nRcv, Sub(dlg) aShown.Add(ShownCodes(dlg.dgLV))))
+        End Using
+        ' HQ's Stock Adjustment: one less of each, then its View.
+        Using frm As New frmStoAdjustList
+            frm.Show()
+            Dim szAdj As String = ""
+            WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
+                                            For i As Integer = 0 To 1
+                                                StockTests.PickItem(dlg.btItmAdd, aName(i), aItem(i))
+                                                EditCell(dlg.dgLV, i, "stoadtdtlQty", "-1")
+                                            Next
+                                            dlg.OK_Button.PerformClick()
+                                            szAdj = dlg._stoadthdrRefDocNo
+                                        End Sub, Sub() frm.btAddRecv.PerformClick())
+            Assert.Equal(0, ViewListed(Of dlgStoAdjInfo)(frm.gcList, frm.gvList, frm.btView, "stoadthdrRefDocNo", szAdj, Sub(dlg) aShown.Add(ShownCodes(dlg.dgLV))))
+        End Using
+        UseShop(Branch2DB, 2)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The branch's Stock Request: New Request of both, then its View/Edit.
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
+            Sub(main)
+                Dim frm As frmStoRequestList = MenuJobTests.Opened(Of frmStoRequestList)(main, main.MnMainStockControlStockRequest)
+                Dim nReq As Integer = 0
+                WhenShown(Of dlgStoRequestInfo)(Sub(dlg)
+                                                    For i As Integer = 0 To 1
+                                                        StockTests.PickItem(dlg.btItmAdd, aName(i), aItem(i))
+                                                    Next
+                                                    aShown.Add(ShownCodes(dlg.dgLV))
+                                                    dlg.OK_Button.PerformClick()
+                                                    nReq = dlg._nId
+                                                End Sub, Sub() frm.btAdd.PerformClick(), DialogResult.No)
+                Assert.Equal(0, ViewListed(Of dlgStoRequestInfo)(frm.gcList, frm.gvList, frm.btView, "storeqhdrid", nReq, Sub(dlg) aShown.Add(ShownCodes(dlg.dgLV))))
+            End Sub))
+        ' HQ's New Delivery for the branch lists the request's open lines.
+        UseShop(HQDB, 9999)
+        Using frm As New frmStoRequestList
+            frm.Show()
+            WhenShown(Of dlgStoRequestIssue)(Sub(dlg)
+                                                 dlg.sluBch.EditValue = 2
+                                                 aShown.Add(dlg.dgLV.Rows.Cast(Of DataGridViewRow).Where(Function(r) aItem.Contains(CInt(r.Cells("stoitmid").Value))).Select(Function(r) CStr(r.Cells("stoitmCode").FormattedValue)).ToArray())
+                                             End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        ' Purchase, adjustment, the new request, its View/Edit, HQ's delivery.
+        Assert.Equal({aCode, aCode, aCode, aCode, aCode}, aShown.ToArray())
     End Sub
 
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>

@@ -8,8 +8,8 @@ Public Class StockTests
         UseDatabase("mPosBackStockTest")
     End Sub
 
-    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level), as Stock Items saves one.</summary>
-    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
+    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level, code), as Stock Items saves one.</summary>
+    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0, Optional ByVal szCode As String = "") As Integer
         Dim nId As Integer = 0
         Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
         Using frm As New frmStoItmList
@@ -21,6 +21,7 @@ Public Class StockTests
                                             dlg.txtCostPrice.Text = decCost.ToString
                                             dlg.txtSellPrice.Text = "3.50"
                                             If nReOrder > 0 Then dlg.txtReOrder.Text = nReOrder.ToString
+                                            If szCode <> "" Then dlg.txtCode.Text = szCode
                                             dlg.OK_Button.PerformClick()
                                             nId = dlg._nId
                                         End Sub, Sub() frm.btAdd.PerformClick())
