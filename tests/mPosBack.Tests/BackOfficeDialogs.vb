@@ -120,6 +120,13 @@ Friend Module BackOfficeDialogs
         Return WhenShown(Of T)(answer, Sub() btView.PerformClick())
     End Function
 
+    ''' <summary>Prints the report preview a document's print left open (its Print button), and closes it.</summary>
+    Public Sub PrintShownPreview()
+        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+        frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
+        frmPreview.Close()
+    End Sub
+
     ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
     Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable
         ' Not through mdSqlComm, whose error message box would wait for a click: an error fails the test.

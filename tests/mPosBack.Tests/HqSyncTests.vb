@@ -339,6 +339,43 @@ Public Class HqSyncTests
         Assert.Equal({aCode, aCode, aCode, aCode, aCode}, aShown.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub IssueToABranchShowsAndPrintsItsItemsCodesNamesAndUnits()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim aItem As Integer() = {NewHQItem("Kicap HQ", "KCP-1"), NewHQItem("Sos HQ", "SOS-1")}
+        Dim szUnit As String = CStr(Query("SELECT u.unitName FROM TStoItmAcc s JOIN TUnit u ON u.unitID=s.stoitmUnitID AND u.bchid=s.bchid WHERE s.stoitmid=@p0 AND s.bchid=9999", aItem(0)).Rows(0)(0))
+        Dim aLine As String() = {"KCP-1|Kicap HQ|" & szUnit, "SOS-1|Sos HQ|" & szUnit}
+        Dim aShown As String() = Nothing
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        ' Stock Control > Branches Stock Transaction: New Issue of both to the branch, saved with Print
+        ' (its preview's Print), then its View.
+        Using frm As New frmStoIssList
+            frm.Show()
+            Dim szDoc As String = ""
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = BranchId
+                                                  StockTests.PickItem(dlg.btItmAdd, "Kicap", aItem(0))
+                                                  StockTests.PickItem(dlg.btItmAdd, "Sos", aItem(1))
+                                                  EditCell(dlg.dgLV, 0, "stoissdtlQty", "2")
+                                                  EditCell(dlg.dgLV, 1, "stoissdtlQty", "3")
+                                                  dlg.btPrint.PerformClick()
+                                                  szDoc = dlg._stoisshdrRefDocNo
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+            PrintShownPreview()
+            Assert.Equal(0, ViewListed(Of dlgStoBchStockTrans)(frm.gcList, frm.gvList, frm.btView, "stoisshdrRefDocNo", szDoc,
+                                                              Sub(dlg) aShown = dlg.dgLV.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("stoitmCode").FormattedValue & "|" & r.Cells("stoissdtlItemName").FormattedValue & "|" & r.Cells("unitName").FormattedValue)).ToArray()))
+        End Using
+        Assert.Equal(aLine, aShown)
+        ' The printed issue: each line's code, item and unit with its quantity.
+        Dim szPrinted As String = PrintedTexts(dtFrom, 1, "Stock Issue").Single()
+        Assert.Contains(vbLf & "KCP-1 | Kicap HQ | 2 | " & szUnit & " |", szPrinted)
+        Assert.Contains(vbLf & "SOS-1 | Sos HQ | 3 | " & szUnit & " |", szPrinted)
+    End Sub
+
     ''' <summary>A supplier HQ keeps for each listed branch, as Supplier's New adds one.</summary>
     Private Shared Function NewHQSupplier(ByVal szName As String) As Integer
         Using frm As New frmSprList
@@ -380,7 +417,7 @@ Public Class HqSyncTests
                                                   dlg.OK_Button.PerformClick()
                                               End Sub, Sub() frm.btAddIssue.PerformClick())
         End Using
-        Dim szDO As String = CStr(Query("SELECT dotrnhdrRefDocNo FROM TDOTrnHdr WHERE bchid=@p0 AND dotrnhdrType=1", BranchId).Rows(0)(0))
+        Dim szDO As String = CStr(Query("SELECT h.dotrnhdrRefDocNo FROM TDOTrnHdr h WHERE h.bchid=@p0 AND h.dotrnhdrType=1 AND EXISTS(SELECT * FROM TDOTrnDtl d WHERE d.dotrnhdrRefDocNo=h.dotrnhdrRefDocNo AND d.bchid=h.bchid AND d.stoitmid=@p1)", BranchId, nItem).Rows(0)(0))
         UseShop(BranchDB, BranchId)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
         ' The purchase is the branch's goods received, in its stock.
