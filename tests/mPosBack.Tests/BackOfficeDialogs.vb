@@ -15,6 +15,9 @@ Friend Module BackOfficeDialogs
         ' raise a message box.
         Using tmrDialog As New Timer With {.Interval = 100}, tmrMsgBox As New Timer With {.Interval = 100}
             AddHandler tmrDialog.Tick, Sub()
+                                           ' A message box the dialog raised while it loads is answered first: the
+                                           ' dialog is answered once its load has ended.
+                                           If Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm" AndAlso m.Visible) Then Return
                                            For Each f As T In Application.OpenForms.OfType(Of T).ToArray()
                                                If f.Visible AndAlso seen.Add(f) Then
                                                    Try

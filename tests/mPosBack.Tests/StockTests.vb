@@ -254,6 +254,42 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub StockDepositIsPrintedAndViewedWithItsItemUnitAndCaptain()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim nId As Integer = NewStockItem("Chivas Regal", 5D, szCode:="CHV-12")
+        Dim szUnit As String = CStr(Query("SELECT u.unitName FROM TStoItmAcc s JOIN TUnit u ON u.unitID=s.stoitmUnitID AND u.bchid=s.bchid WHERE s.stoitmid=@p0", nId).Rows(0)(0))
+        Query("INSERT INTO TCstStoDpst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(8,N'Carol',N'Carol',1,0)")
+        ' The captain who takes the deposit, from the users.
+        Query("IF NOT EXISTS(SELECT * FROM TUser WHERE usrName=N'captain') INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(60,N'captain',N'x',N'',1,0,0,0,0,0)")
+        Dim szCaptain As String = "", szShown As String = ""
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Using frm As New frmStoDpstList
+            frm.Show()
+            ' New Deposit of 3, printed (the question answered OK, its preview's Print), then its View.
+            Dim nDpst As Integer = 0
+            WhenShown(Of dlgStoDepositInfo)(Sub(dlg)
+                                                dlg.sluCst.EditValue = 8
+                                                dlg.txtRcvTblNo.Text = "T8"
+                                                dlg.dateExpired.DateTime = Today.AddDays(30)
+                                                PickItem(dlg.btItmAdd, "Chivas", nId)
+                                                EditCell(dlg.dgLV, 0, "stodpstdtlQty", "3")
+                                                szCaptain = CStr(dlg.cbRcvCaptain.SelectedItem)
+                                                dlg.OK_Button.PerformClick()
+                                                nDpst = dlg._stodpsthdrid
+                                            End Sub, Sub() frm.btNewDeposit.PerformClick())
+            PrintShownPreview()
+            Assert.Equal(0, ViewListed(Of dlgStoDepositInfo)(frm.gcList, frm.gvList, frm.btView, "stodpsthdrid", nDpst,
+                                                            Sub(dlg)
+                                                                Dim r As DataGridViewRow = dlg.dgLV.Rows(0)
+                                                                szShown = r.Cells("stoitmCode").FormattedValue & "|" & r.Cells("stodpstdtlItemName").FormattedValue & "|" & r.Cells("stodpstdtlUnitName").FormattedValue & "|" & dlg.txtRcvCaptain.Text
+                                                            End Sub))
+        End Using
+        Assert.Equal("CHV-12|Chivas Regal|" & szUnit & "|" & szCaptain, szShown)
+        ' The printed slip: the item and its unit with the quantity.
+        Assert.Contains("Item: Chivas Regal" & vbLf & "Qty: 3" & vbLf & "Unit: " & szUnit & vbLf, PrintedTexts(dtFrom, 1, "Stock Deposit").Single())
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
         Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
         AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)
