@@ -15,6 +15,9 @@ Friend Module BackOfficeDialogs
         ' raise a message box.
         Using tmrDialog As New Timer With {.Interval = 100}, tmrMsgBox As New Timer With {.Interval = 100}
             AddHandler tmrDialog.Tick, Sub()
+                                           ' A message box the dialog raised while it loads is answered first: the
+                                           ' dialog is answered once its load has ended.
+                                           If Application.OpenForms.Cast(Of Form).Any(Function(m) m.GetType().Name = "MessageBoxForm" AndAlso m.Visible) Then Return
                                            For Each f As T In Application.OpenForms.OfType(Of T).ToArray()
                                                If f.Visible AndAlso seen.Add(f) Then
                                                    Try
@@ -112,6 +115,20 @@ Friend Module BackOfficeDialogs
         Dim col As DataGridViewColumn = dg.Columns.Cast(Of DataGridViewColumn).Single(Function(c) c.Visible AndAlso c.HeaderText = szCaption)
         Return dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col.Index).FormattedValue)).ToArray()
     End Function
+
+    ''' <summary>Selects the list's row whose szKey is value and opens it with View; its dialog goes to answer. Returns how many message boxes came.</summary>
+    Public Function ViewListed(Of T As Form)(ByVal gc As DevExpress.XtraGrid.GridControl, ByVal gv As DevExpress.XtraGrid.Views.Grid.GridView, ByVal btView As Button, ByVal szKey As String, ByVal value As Object, ByVal answer As Action(Of T)) As Integer
+        Dim dt As DataTable = CType(gc.DataSource, DataTable)
+        gv.FocusedRowHandle = dt.Rows.IndexOf(dt.AsEnumerable().First(Function(r) r(szKey).Equals(value)))
+        Return WhenShown(Of T)(answer, Sub() btView.PerformClick())
+    End Function
+
+    ''' <summary>Prints the report preview a document's print left open (its Print button), and closes it.</summary>
+    Public Sub PrintShownPreview()
+        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+        frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
+        frmPreview.Close()
+    End Sub
 
     ''' <summary>The first table (if any) of a batch whose values are @p0, @p1, …</summary>
     Public Function Query(ByVal szSQL As String, ByVal ParamArray prms() As Object) As DataTable

@@ -8,8 +8,8 @@ Public Class StockTests
         UseDatabase("mPosBackStockTest")
     End Sub
 
-    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level), as Stock Items saves one.</summary>
-    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0) As Integer
+    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level, code), as Stock Items saves one.</summary>
+    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0, Optional ByVal szCode As String = "") As Integer
         Dim nId As Integer = 0
         Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
         Using frm As New frmStoItmList
@@ -21,6 +21,7 @@ Public Class StockTests
                                             dlg.txtCostPrice.Text = decCost.ToString
                                             dlg.txtSellPrice.Text = "3.50"
                                             If nReOrder > 0 Then dlg.txtReOrder.Text = nReOrder.ToString
+                                            If szCode <> "" Then dlg.txtCode.Text = szCode
                                             dlg.OK_Button.PerformClick()
                                             nId = dlg._nId
                                         End Sub, Sub() frm.btAdd.PerformClick())
@@ -277,6 +278,42 @@ Public Class StockTests
         Assert.Equal(2D, CDec(Query("SELECT d.stodpstdtlQty FROM TStoDpstDtl d JOIN TStoDpstHdr h ON h.stodpsthdrid=d.stodpsthdrid WHERE h.stodpsthdrCstid=7 AND d.stoitmid=@p0", nId).Rows(0)(0)))
         ' Deposited as Count Stock, the 2 bottles are held in store.
         Assert.Equal(7D, QtyInStore(nId))
+    End Sub
+
+    <Fact>
+    Public Sub StockDepositIsPrintedAndViewedWithItsItemUnitAndCaptain()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim nId As Integer = NewStockItem("Chivas Regal", 5D, szCode:="CHV-12")
+        Dim szUnit As String = CStr(Query("SELECT u.unitName FROM TStoItmAcc s JOIN TUnit u ON u.unitID=s.stoitmUnitID AND u.bchid=s.bchid WHERE s.stoitmid=@p0", nId).Rows(0)(0))
+        Query("INSERT INTO TCstStoDpst(cstid,cstName,cstDispName,cstActive,bchid) VALUES(8,N'Carol',N'Carol',1,0)")
+        ' The captain who takes the deposit, from the users.
+        Query("IF NOT EXISTS(SELECT * FROM TUser WHERE usrName=N'captain') INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(60,N'captain',N'x',N'',1,0,0,0,0,0)")
+        Dim szCaptain As String = "", szShown As String = ""
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Using frm As New frmStoDpstList
+            frm.Show()
+            ' New Deposit of 3, printed (the question answered OK, its preview's Print), then its View.
+            Dim nDpst As Integer = 0
+            WhenShown(Of dlgStoDepositInfo)(Sub(dlg)
+                                                dlg.sluCst.EditValue = 8
+                                                dlg.txtRcvTblNo.Text = "T8"
+                                                dlg.dateExpired.DateTime = Today.AddDays(30)
+                                                PickItem(dlg.btItmAdd, "Chivas", nId)
+                                                EditCell(dlg.dgLV, 0, "stodpstdtlQty", "3")
+                                                szCaptain = CStr(dlg.cbRcvCaptain.SelectedItem)
+                                                dlg.OK_Button.PerformClick()
+                                                nDpst = dlg._stodpsthdrid
+                                            End Sub, Sub() frm.btNewDeposit.PerformClick())
+            PrintShownPreview()
+            Assert.Equal(0, ViewListed(Of dlgStoDepositInfo)(frm.gcList, frm.gvList, frm.btView, "stodpsthdrid", nDpst,
+                                                            Sub(dlg)
+                                                                Dim r As DataGridViewRow = dlg.dgLV.Rows(0)
+                                                                szShown = r.Cells("stoitmCode").FormattedValue & "|" & r.Cells("stodpstdtlItemName").FormattedValue & "|" & r.Cells("stodpstdtlUnitName").FormattedValue & "|" & dlg.txtRcvCaptain.Text
+                                                            End Sub))
+        End Using
+        Assert.Equal("CHV-12|Chivas Regal|" & szUnit & "|" & szCaptain, szShown)
+        ' The printed slip: the item and its unit with the quantity.
+        Assert.Contains("Item: Chivas Regal" & vbLf & "Qty: 3" & vbLf & "Unit: " & szUnit & vbLf, PrintedTexts(dtFrom, 1, "Stock Deposit").Single())
     End Sub
 
     <Fact>
