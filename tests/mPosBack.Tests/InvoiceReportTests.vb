@@ -105,9 +105,7 @@ Public Class StatementPrintTests
                                     frmStmt.btSch.PerformClick()
                                     frmStmt.btReportPrint.PerformClick()
                                     ' Its preview, which Print Report shows beside the report, printed.
-                                    Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
-                                    frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
-                                    frmPreview.Close()
+                                    PrintShownPreview()
                                     frmStmt.Close()
                                 End Sub, Sub(f)
                                              Dim dlg As dlgCstListSel = f

@@ -120,9 +120,7 @@ Public Class StockTests
             ' The newest adjustment, listed first, printed from its preview.
             frm.dgLV.Rows(0).Selected = True
             frm.btPrint.PerformClick()
-            Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
-            frmPreview.Controls.OfType(Of ToolStrip).Single().Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Print").PerformClick()
-            frmPreview.Close()
+            PrintShownPreview()
         End Using
         Dim lstLine As String() = PrintedTexts(dtFrom, 1, "Stock Adjustment List").Single().Split({vbLf}, StringSplitOptions.None)
         ' Each line with its quantity of -3 valued at the cost of 2.
