@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft SQL Server (see Program.vb): the DDL that schema scripts and the program use:
-' databases (PostgreSQL schemas) with their BACKUP and RESTORE (pg_dump and psql), tables, views, indexes,
-' ALTER TABLE and DROP.
+' databases (PostgreSQL schemas) with their BACKUP and RESTORE (pg_dump and psql), tables, views, triggers,
+' indexes, ALTER TABLE and DROP.
 Imports Microsoft.SqlServer.TransactSql.ScriptDom
 Imports Npgsql
 
@@ -59,6 +59,8 @@ Friend Module Ddl
             Case TypeOf st Is AlterTableConstraintModificationStatement, TypeOf st Is AlterTableTriggerModificationStatement
             Case TypeOf st Is ViewStatementBody
                 CreateView(s, DirectCast(st, ViewStatementBody), tr)
+            Case TypeOf st Is CreateTriggerStatement
+                CreateTrigger(s, DirectCast(st, CreateTriggerStatement), tr)
             Case TypeOf st Is CreateIndexStatement
                 Dim c = DirectCast(st, CreateIndexStatement)
                 Dim t = tr.ObjectName(c.OnName)
@@ -171,6 +173,31 @@ Friend Module Ddl
         s.Exec("INSERT INTO master.sysdatabases(name, filename) VALUES ($1, $2)",
                New List(Of NpgsqlParameter) From {New NpgsqlParameter With {.Value = name, .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext},
                                                   New NpgsqlParameter With {.Value = name & ".mdf", .NpgsqlDbType = NpgsqlTypes.NpgsqlDbType.Citext}})
+    End Sub
+
+    ''' <summary>CREATE TRIGGER … AFTER (or FOR) INSERT, UPDATE, DELETE: a PL/pgSQL function of the database holding the body's
+    ''' statements, run once a statement as in SQL Server by a trigger for each event, which sees the rows the statement took away
+    ''' or put in as the transition tables deleted and inserted.</summary>
+    Private Sub CreateTrigger(s As Session, t As CreateTriggerStatement, tr As Translator)
+        If t.TriggerType = TriggerType.InsteadOf OrElse t.TriggerObject.TriggerScope <> TriggerScope.Normal Then Throw New SqlError(40000, "The SQL Server stand-in supports only AFTER triggers on a table.")
+        Dim body As New List(Of String)
+        For Each b In t.StatementList.Statements
+            Select Case True
+                Case TypeOf b Is InsertStatement : body.Add(tr.Ctes(DirectCast(b, InsertStatement).WithCtesAndXmlNamespaces) & tr.Insert(DirectCast(b, InsertStatement).InsertSpecification))
+                Case TypeOf b Is UpdateStatement : body.Add(tr.Update(DirectCast(b, UpdateStatement).UpdateSpecification, DirectCast(b, UpdateStatement).WithCtesAndXmlNamespaces))
+                Case TypeOf b Is DeleteStatement : body.Add(tr.Delete(DirectCast(b, DeleteStatement).DeleteSpecification, DirectCast(b, DeleteStatement).WithCtesAndXmlNamespaces))
+                Case TypeOf b Is PredicateSetStatement
+                Case Else : Throw New SqlError(40000, $"The SQL Server stand-in does not support {b.GetType().Name} in a trigger.")
+            End Select
+        Next
+        If tr.Params.Count > 0 Then Throw New SqlError(40000, "The SQL Server stand-in does not support variables in a trigger.")
+        Dim name = t.Name.BaseIdentifier.Value, fn = Translator.Q(s.DbSchema) & "." & Translator.Q(name)
+        s.Exec($"CREATE FUNCTION {fn}() RETURNS trigger LANGUAGE plpgsql AS $tsql$ BEGIN {String.Join("; ", body.Append("RETURN NULL"))}; END $tsql$")
+        For Each a In t.TriggerActions
+            Dim ev = a.TriggerActionType.ToString().ToUpperInvariant()
+            Dim refs = If(ev = "INSERT", "", "OLD TABLE AS deleted ") & If(ev = "DELETE", "", "NEW TABLE AS inserted ")
+            s.Exec($"CREATE TRIGGER {Translator.Q(If(a Is t.TriggerActions(0), name, name & "_" & ev))} AFTER {ev} ON {tr.ObjectName(t.TriggerObject.Name)} REFERENCING {refs}FOR EACH STATEMENT EXECUTE FUNCTION {fn}()")
+        Next
     End Sub
 
     ''' <summary>CREATE/ALTER VIEW: the view itself, then comments with the names and types of its columns.</summary>

@@ -288,12 +288,16 @@ CREATE OR REPLACE FUNCTION tsql.object_id(name text, typ text, db text) RETURNS 
     parts := string_to_array(pg_catalog.replace(pg_catalog.replace(pg_catalog.replace(btrim(name), '[', ''), ']', ''), '"', ''), '.');
     obj := pg_catalog.lower(parts[array_length(parts, 1)]);
     sch := CASE WHEN array_length(parts, 1) >= 3 AND parts[array_length(parts, 1) - 2] <> '' THEN pg_catalog.lower(parts[array_length(parts, 1) - 2]) ELSE db END;
-    k := CASE pg_catalog.upper(btrim(coalesce(typ, ''))) WHEN 'U' THEN 'rp' WHEN 'V' THEN 'v' ELSE 'rpvS' END;
+    k := CASE pg_catalog.upper(btrim(coalesce(typ, ''))) WHEN 'U' THEN 'rp' WHEN 'V' THEN 'v' WHEN 'TR' THEN '' ELSE 'rpvS' END;
     IF pg_catalog.left(obj, 1) = '#' THEN
       SELECT c.oid INTO r FROM pg_class c WHERE c.relnamespace = pg_my_temp_schema() AND c.relname = obj AND strpos(k, c.relkind::text) > 0;
     ELSE
       SELECT c.oid INTO r FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace
         WHERE n.nspname = sch AND c.relname = obj AND strpos(k, c.relkind::text) > 0;
+    END IF;
+    IF r IS NULL AND pg_catalog.upper(btrim(coalesce(typ, ''))) IN ('', 'TR') THEN
+      SELECT t.oid INTO r FROM pg_trigger t JOIN pg_class c ON c.oid = t.tgrelid JOIN pg_namespace n ON n.oid = c.relnamespace
+        WHERE n.nspname = sch AND t.tgname = obj AND NOT t.tgisinternal;
     END IF;
     RETURN r::bigint::integer;
   END $$;

@@ -270,6 +270,44 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub ScheduleDeletedAtHQAndLineRemovedLeaveTheBranch()
+        UseHQWithTwoBranches()
+        Dim nKopi As Integer = NewHQItem("Kopi Tin HQ"), nTeh As Integer = NewHQItem("Teh Tin HQ")
+        Using frm As New frmPmtSchd
+            frm.Show()
+            AddHQSchedule(frm, "Kopi Tin", nKopi)
+            AddHQSchedule(frm, "Tin Pair", nKopi, nTeh)
+        End Using
+        ' The POS's read of the promotions (001's frmMainRetail InitVal): the lines of the two items.
+        Dim fnPosLines As Func(Of String()) = Function() Query(" Select * from VPmtSchdDtl  where pmtschdhdrActive=1 and pmtschdhdrDateFrom<Getdate() ;").Select("stoitmid IN (" & nKopi & "," & nTeh & ")", "pmtschdhdrName, pmtschddtlid").Select(Function(r) CStr(r("pmtschdhdrName") & " " & r("stoitmid"))).ToArray()
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        Assert.Equal({"Kopi Tin " & nKopi, "Tin Pair " & nKopi, "Tin Pair " & nTeh}, fnPosLines())
+        ' HQ deletes Kopi Tin, and removes Tin Pair's Kopi line: its Save writes the Teh line again as line 1.
+        UseShop(HQDB, 9999)
+        Using frm As New frmPmtSchd
+            frm.Show()
+            Dim fnSelect As Action(Of String) = Sub(szName)
+                                                   frm.dgLV.ClearSelection()
+                                                   frm.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("pmtschdhdrName").Value) = szName).Selected = True
+                                               End Sub
+            fnSelect("Kopi Tin")
+            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
+            fnSelect("Tin Pair")
+            WhenShown(Of dlgPmtSchdInfo)(Sub(dlg)
+                                             dlg.dgLV.CurrentCell = dlg.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("stoitmid").Value) = nKopi).Cells("DispName")
+                                             dlg.btDel.PerformClick()
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub, Sub() frm.btEdit.PerformClick())
+        End Using
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The branch holds neither the schedule nor a doubled line; its POS sells Kopi at its list price.
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TPmtSchdHdr WHERE pmtschdhdrName=N'Kopi Tin'").Rows(0)(0)))
+        Assert.Equal({"Tin Pair " & nTeh}, fnPosLines())
+    End Sub
+
+    <Fact>
     Public Sub BranchStockRequestIsSavedAtHQAndListed()
         UseShop(HQDB, 9999)
         UseShop(BranchDB, BranchId)

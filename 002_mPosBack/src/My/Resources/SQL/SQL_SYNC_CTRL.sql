@@ -1,6 +1,7 @@
 -- SQL_SYNC_CTRL: the tables the HQ sync moves (TSyncCtrl): syncType 0 a branch uploads to HQ, 1 it downloads
 -- from HQ, 2 a shop with no branch id uploads to HQ; each with its key column and the rowversion column that
 -- tells which rows changed. The start moves bchid to the shop's branch id (and TCst to 1 for central members).
+-- TLogDel, the rows deleted from the download tables (SQL_TRIGGERS), goes down with them.
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TStoItmAcc' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TStoItmAcc',1,'stoitmid',0,'stoitmRowVer','stoitmRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TStoItmCat' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TStoItmCat',1,'stoitmCatid',0,'stoitmCatRowVer','stoitmCatRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TMnItem' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TMnItem',1,'mnitmid',0,'mnitmRowVer','mnitmRowVer',0,0)
@@ -34,3 +35,5 @@ IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TPymType' AND syncType=
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TSalesTrg' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TSalesTrg',1,'salestrgid',1,'salestrgRowVer','salestrgRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TSSTAcc' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TSSTAcc',1,'sstaccid',0,'sstaccRowVer','sstaccRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTblGrp' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTblGrp',1,'tblgrpid',0,'tblgrpRowVer','tblgrpRowVer',0,0)
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TLogDel') AND name='logdelRowVer') ALTER TABLE TLogDel ADD logdelRowVer timestamp
+IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TLogDel' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TLogDel',1,'logdelid',1,'logdelRowVer','logdelRowVer',0,0)
