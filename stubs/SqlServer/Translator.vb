@@ -498,7 +498,8 @@ Public Class Translator
             Case "MIN", "MAX" : Aggregates += If(over = "", 1, 0) : Return $"{name.ToLowerInvariant()}({distinct}{args()}){over}"
             Case "STDEV" : Aggregates += 1 : Return $"stddev_samp({args()}){over}"
             Case "ROW_NUMBER", "RANK", "DENSE_RANK", "NTILE" : Return $"{name.ToLowerInvariant()}({args()}){over}"
-            Case "OBJECT_ID" : Return $"tsql.object_id({Expr(a(0))}, {If(a.Count > 1, Expr(a(1)), "NULL")}, {Lit(S.DbSchema)})"
+            ' a sub-select, so that a filter on the catalog views looks the name up once, not on every row
+            Case "OBJECT_ID" : Return $"(SELECT tsql.object_id({Expr(a(0))}, {If(a.Count > 1, Expr(a(1)), "NULL")}, {Lit(S.DbSchema)}))"
             Case "OBJECTPROPERTY" : Return $"tsql.objectproperty({args()})"
             Case "DB_NAME" : Return Lit(S.Db)
             Case "DB_ID" : Return $"(SELECT dbid FROM master.sysdatabases WHERE name = {If(a.Count > 0, Expr(a(0)), Lit(S.Db))})"
