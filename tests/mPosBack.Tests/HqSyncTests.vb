@@ -43,6 +43,8 @@ Public Class HqSyncTests
         clsPkgCtrl.SetModuleStartupType()
         tpMain.GetMethod("CheckSyncCtrl", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         Assert.Equal(nBchid, gnBchid)
+        ' frmMain's InitVal read of the branch groups, which an earlier test's shop may have left set.
+        gbHasMultiGroupEdit = Query(" Select distinct bchinfoGroupEditName from TBchInfo ; ").Rows.Count > 1
         glUsrName = ""
         ShowAndAnswer(New dlgLogin, Sub(dlg)
                                         dlg.txtPassword.Text = "1234"
