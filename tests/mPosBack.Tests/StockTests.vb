@@ -197,6 +197,28 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub PurchaseListPrintsTheGoodsReceived()
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        Dim nId As Integer = NewStockItem("Milo Tin", 10D, 2D)
+        Dim nSprId As Integer = Supplier()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Using frm As New frmStoPurchaseInOutTransaction
+            frm.Show()
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluSpr.EditValue = nSprId
+                                           dlg.txtInvNo.Text = "INV-P"
+                                           PickItem(dlg.btItmAdd, "Milo", nId)
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "5")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+            ' Print Report's data reads the lines with their items' category and group.
+            Assert.Empty(MessagesOf(Sub() frm.btReportPrint.PerformClick()))
+            PrintShownPreview()
+        End Using
+        Assert.Contains("INV-P", PrintedTexts(dtFrom, 1, "Purchase List").Single())
+    End Sub
+
+    <Fact>
     Public Sub StockItemsAndIssueToABranchTakeTheMovingAverageOfTheGoodsReceived()
         MenuJobTests.AsRetailShop(Sub()
                                       Dim nId As Integer = NewStockItem("Horlicks", 5D)
