@@ -344,12 +344,12 @@ CREATE OR REPLACE FUNCTION tsql.information_schema_columns(db text) RETURNS TABL
   WHERE n.nspname = db AND c.relkind IN ('r', 'v', 'p')
   ORDER BY c.relname, a.attnum $$;
 CREATE OR REPLACE FUNCTION tsql.identity_columns(db text) RETURNS TABLE(object_id integer, name citext, column_id integer, seed_value bigint, increment_value bigint, last_value bigint)
-  LANGUAGE sql STABLE STRICT AS $$
+  LANGUAGE sql STABLE AS $$
   SELECT c.oid::bigint::integer, coalesce(split_part(col_description(c.oid, a.attnum), ':', 1), a.attname)::citext, a.attnum::integer,
     s.seqstart, s.seqincrement, pg_sequence_last_value(s.seqrelid)
   FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace
     JOIN pg_attribute a ON a.attrelid = c.oid AND a.attnum > 0 AND a.attidentity <> ''
-    LEFT JOIN pg_depend dp ON dp.refclassid = 'pg_class'::regclass AND dp.refobjid = c.oid AND dp.refobjsubid = a.attnum AND dp.deptype = 'i' AND dp.classid = 'pg_class'::regclass
+    LEFT JOIN pg_depend dp ON dp.refobjid = c.oid AND dp.refobjsubid = a.attnum AND dp.deptype = 'i' AND dp.classid = 'pg_class'::regclass
     LEFT JOIN pg_sequence s ON s.seqrelid = dp.objid
   WHERE n.nspname = db OR c.relnamespace = pg_my_temp_schema() $$;
 CREATE OR REPLACE FUNCTION tsql.sys_objects(db text) RETURNS TABLE(name citext, object_id integer, type citext, type_desc citext)
