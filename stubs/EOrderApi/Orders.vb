@@ -195,9 +195,11 @@ Module Orders
         Dim decTotal As Decimal = decGross + decSvc + decTax + decDelivery
         Dim decPaid As Decimal = r.Num("lh")
         Dim lSchd As Long = CLng(r.Num("ld"))
+        ' Without a schedule time (ld) the order is due when it is made, as the POS reads it; the back office's listings go by this date.
+        Dim dtNow As DateTime = DateTime.UtcNow
         Dim lHdr As Long = CLng(Value(" INSERT INTO TOdrTrnHdr(odrmchhdrid,odrtrnhdrSchdType,odrtrnhdrSchdDate,odrtrnhdrCreateDate,odrtrnhdrTableNo,odrtrnhdrPax,odrtrnhdrName,odrtrnhdrEmail,odrtrnhdrPhoneNo,odrtrnhdrFullAddr,odrtrnhdrMemo,odrtrnhdrGrossAmt,odrtrnhdrSvcAmt,odrtrnhdrTaxAmt,odrtrnhdrDvCharges,odrtrnhdrTotalAmt,odrtrnhdrRoundAmt,odrtrnhdrPymAmt,paymentCompleteDate) " &
                                       " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14,@p15,@p15,@p16,@p17); SELECT SCOPE_IDENTITY() ",
-                                      nMcht, nType, If(lSchd = 0, Nothing, CObj(FromStamp(lSchd, True))), DateTime.UtcNow, szTable, CInt(r.Num("ot")), r.Str("ez"), r.Str("ly"), r.Str("y"), r.Str("en"), r.Str("dy"),
+                                      nMcht, nType, If(lSchd = 0, dtNow, FromStamp(lSchd, True)), dtNow, szTable, CInt(r.Num("ot")), r.Str("ez"), r.Str("ly"), r.Str("y"), r.Str("en"), r.Str("dy"),
                                       decGross, decSvc, decTax, decDelivery, decTotal, decPaid, If(decPaid > 0 AndAlso decPaid >= decTotal, CObj(DateTime.UtcNow), Nothing)))
         Dim szNo As String = lHdr.ToString("00000")
         Exec(" UPDATE TOdrTrnHdr SET odrtrnhdrRcpStr=@p1 WHERE odrtrnhdrid=@p0 ", lHdr, szNo)

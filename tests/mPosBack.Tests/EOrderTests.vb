@@ -357,6 +357,24 @@ Public Class EOrderTests
     End Sub
 
     <Fact>
+    Public Sub OrderWithoutScheduleTimeIsListedAtItsCreationTime()
+        Dim nMnItm As Integer = MenuItem("Kopi O", 1.5D)
+        Publish(nMnItm, "Black Coffee", 1.8D)
+        Dim lItem As Long = clsApiSvc.GetItemInfo(0, nMnItm, 0).Tables("ListOfItem").Rows(0)("kt")
+        ' Sent as a table's phone sends it, with no schedule time (ld).
+        Dim lOrder As Long = PlaceOrder(New JObject From {{"mw", 4}, {"lz", "5"}, {"ez", "Aminah"}, {"ListOfTrnDtl", New JArray(New JObject From {{"kt", lItem}, {"lo", 3}})}})("lf")
+
+        Using frm As New frmEOrder_SummaryListing
+            frm.Show()
+            frm.dpFrom.Value = Today
+            frm.dpTo.Value = Today.AddDays(1)
+            frm.btSch.PerformClick()
+            Dim drOrder As DataRow = CType(frm.gcList.DataSource, DataTable).Rows.Cast(Of DataRow).Single(Function(r) CLng(r("odrtrnhdrid")) = lOrder)
+            Assert.Equal(drOrder("odrtrnhdrCreateDate"), drOrder("odrtrnhdrSchdDate"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ItemSortingIsSavedOnTheServer()
         Publish(MenuItem("Cendol", 3D), "Cendol", 3D)
         Publish(MenuItem("Ais Kacang", 3D), "Ais Kacang", 3D)
