@@ -215,7 +215,10 @@ Public Class StockTests
             Assert.Empty(MessagesOf(Sub() frm.btReportPrint.PerformClick()))
             PrintShownPreview()
         End Using
-        Assert.Contains("INV-P", PrintedTexts(dtFrom, 1, "Purchase List").Single())
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Purchase List").Single()
+        Assert.Contains("INV-P", szText)
+        ' The documents' lines: the item received.
+        Assert.Contains("Milo Tin", szText)
     End Sub
 
     <Fact>
