@@ -87,15 +87,34 @@ Public Class PrintingTests
         Assert.Contains("Power by", szText.Substring(szText.IndexOf("Credit Card")))
     End Sub
 
-    ' Invoices the retail screen's lines to the new database's one customer, CASH; returns the messages shown.
-    Private Shared Function Invoice(ByVal f As frmMainRetail) As List(Of String)
+    ' Invoices the retail screen's lines to the new database's one customer, CASH; with bPrint, prints
+    ' the invoice's preview before closing it. Returns the messages shown.
+    Private Shared Function Invoice(ByVal f As frmMainRetail, Optional ByVal bPrint As Boolean = False) As List(Of String)
         Return RunJob(Sub() f.btInvoice.PerformClick(),
                       Answer(Sub(d As dlgCstListSel)
                                  d.dgLV.Rows(0).Selected = True
                                  d.OK_Button.PerformClick()
                              End Sub),
-                      Answer(Sub(fPreview As Form) If fPreview.Text = "Preview" Then fPreview.Close()))
+                      Answer(Sub(fPreview As Form)
+                                 If fPreview.Text <> "Preview" Then Return
+                                 If bPrint Then fPreview.Controls.OfType(Of ToolStrip).Single().Items(0).PerformClick()
+                                 fPreview.Close()
+                             End Sub))
     End Function
+
+    ' The invoice's A4 copy (the stored Receipt layout) names the invoice's number and its customer.
+    <Fact>
+    Public Sub InvoicePrintsItsNumberAndCustomer()
+        Dim f As frmMainRetail = RetailShop("mPosPrintInvoiceTest", "9555021", "Claw Hammer", 29.9D)
+        clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
+        f.txtBarcode.Text = "9555021"
+        f.btFormReturn.PerformClick()
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Assert.Empty(Invoice(f, True))
+        Dim szText As String = PrintedTexts(dtFrom, 1, "Claw Hammer").DefaultIfEmpty("").First()
+        Assert.Contains(CStr(SqlValue(" SELECT trnhdrRcpStr FROM TTrnHdr ")), szText)
+        Assert.Contains(CStr(SqlValue(" SELECT c.cstDispName FROM TTrnHdr h JOIN TCst c ON c.cstid=h.cstid ")), szText)
+    End Sub
 
     ' Close Cash after a cash sale and an invoice at the POS: the slip takes the unpaid invoice off the
     ' sales, as the screen leaves it out of the cash, so both show no difference for the counted drawer.
