@@ -2376,7 +2376,10 @@ Public Class dlgEditList
 
         ' Edits to the current department are saved before _nKtnId changes, because the saves
         ' filter by it. On failure a message is shown, but the switch goes ahead and the unsaved
-        ' edits are replaced by the reload.
+        ' edits are replaced by the reload. The grid's current cell (in these read-only lists, nothing typed) is left
+        ' first: in the new row, Save's clsLV.LVEndEdit would go on in a next one, which Mono's grid, told that it is
+        ' being edited, keeps from the list loaded, its placeholder too.
+        dgLV.CurrentCell = Nothing
         If Save() = False Then
             MsgBox(mdGetLangString("resLang", "ItemUpdatedNeedRefresh", ""), MsgBoxStyle.Exclamation)
         End If

@@ -201,6 +201,28 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub MenuCategoryIsAddedToTheDepartmentPickedWhileTheNewRowWasCurrent()
+        ' A department of its own, empty; Kitchen's new row clicked, then that department picked.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                      Sub(dlg)
+                          TypeIntoNewRow(dlg.dgLV, "ktnName", "Laksa Stall")
+                          PressKey(dlg.dgLV, Keys.Enter)
+                          dlg.OK_Button.PerformClick()
+                      End Sub)
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "mncatName")
+                                          dlg.cbKitchen.SelectedItem = "Laksa Stall"
+                                          CateringMenuTests.EditNewRow(Of dlgCatInfo)(dlg, Sub(dlgCat)
+                                                                                               dlgCat.txtName.Text = "Soups"
+                                                                                               dlgCat.OK_Button.PerformClick()
+                                                                                           End Sub)
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Laksa Stall"}, Query("SELECT ktnName FROM TMnCat JOIN TKitchen ON TKitchen.ktnid=TMnCat.ktnid AND TKitchen.bchid=TMnCat.bchid WHERE mncatName=N'Soups'").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub OnlyUnitRenamedAndEndedWithEnterIsSaved()
         ' Enter in the last listed row moves into the new row. The new database's one unit: a database of its own.
         UseDatabase("mPosBackListsMnCat")
