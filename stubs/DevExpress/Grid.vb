@@ -25,6 +25,7 @@ Namespace DevExpress.XtraGrid
         Private _DataSource As Object
         Private _MainView As BaseView
         Private _nUpdate As Integer
+        Private _cellCommitted As DataGridViewCell
 
         ''' <summary>
         ''' The bound rows. Mono's grid moves its current cell off a removed last row into its new row, and
@@ -65,7 +66,21 @@ Namespace DevExpress.XtraGrid
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Leave, Sub() EndRowEdits()
             ' Mono's grid begins a second new row only once the rows it made are put right.
-            AddHandler Grid.CellEndEdit, Sub() If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf EndRowEdits))
+            AddHandler Grid.CellEndEdit, AddressOf Grid_CellEndEdit
+        End Sub
+
+        ''' <summary>
+        ''' An edit ended in the row Mono's grid began for typing (Enter, or Tab out of it) commits the row, as
+        ''' DevExpress's new item row does: Mono's grid then makes its new row current and begins another row
+        ''' there, and on the way cancels the row still pending, which held the typed value.
+        ''' </summary>
+        Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
+            Dim drv As DataRowView = TryCast(Grid.Rows(e.RowIndex).DataBoundItem, DataRowView)
+            If e.RowIndex = Grid.NewRowIndex OrElse (drv IsNot Nothing AndAlso drv.IsNew) Then
+                Binding.EndEdit()
+                _cellCommitted = Grid.CurrentCell
+            End If
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf EndRowEdits))
         End Sub
 
         ''' <summary>
@@ -73,10 +88,13 @@ Namespace DevExpress.XtraGrid
         ''' typing starts in its new row: leaving the grid or a cell ends the edit and drops the rows the
         ''' grid added that were left blank, as DevExpress's new item row commits only a row that was
         ''' filled. Mono's grid is then told that no new row is being edited (it would begin no other)
-        ''' and shows the rows again under a new placeholder, where typing goes on.
+        ''' and shows the rows again under a new placeholder, where typing goes on; so too after a typed row
+        ''' was committed, unless the current cell went on to another row kept or another cell of it.
         ''' </summary>
         Private Sub EndRowEdits()
-            Dim nNewRowCol As Integer = If(Grid.CurrentCell IsNot Nothing AndAlso Grid.CurrentCell.RowIndex = Grid.NewRowIndex, Grid.CurrentCell.ColumnIndex, -1)
+            Dim cell As DataGridViewCell = Grid.CurrentCell
+            Dim nNewRowCol As Integer = If(cell IsNot Nothing AndAlso cell.RowIndex = Grid.NewRowIndex, cell.ColumnIndex, -1)
+            Dim drvCurrent As DataRowView = If(cell Is Nothing, Nothing, TryCast(cell.OwningRow.DataBoundItem, DataRowView))
             Dim bAddRows As Boolean = Grid.AllowUserToAddRows
             Grid.EndEdit()
             Grid.AllowUserToAddRows = False
@@ -90,6 +108,8 @@ Namespace DevExpress.XtraGrid
                 If dr.RowState = DataRowState.Added AndAlso
                    dr.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse Object.Equals(dr(c), c.DefaultValue)) Then dr.Table.Rows.Remove(dr)
             Next
+            If nNewRowCol < 0 AndAlso _cellCommitted IsNot Nothing AndAlso (cell Is _cellCommitted OrElse drvCurrent Is Nothing OrElse drvCurrent.Row.RowState = DataRowState.Detached) Then nNewRowCol = _cellCommitted.ColumnIndex
+            _cellCommitted = Nothing
             Dim fiNewRowEditing As Reflection.FieldInfo = GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             If fiNewRowEditing IsNot Nothing AndAlso CBool(fiNewRowEditing.GetValue(Grid)) Then
                 fiNewRowEditing.SetValue(Grid, False)

@@ -197,6 +197,28 @@ Public Class GridFixLastRowTests
     End Sub
 
     <Fact>
+    Public Sub SalesPersonsAddedWithEnterAndTabToSavedOnesAreSaved()
+        MenuJobTests.OnMain(Sub(main)
+                                For Each szNames As String() In {({"Farid", "Gopal", "Hana"}), ({"Indra", "Jamal", "Kiran"})}
+                                    ' Reopened, the new row clicked; each name typed where the current cell went, ended with Enter, Tab, Enter.
+                                    Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                                     Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                                                                                     dg.Focus()
+                                                                                     SetupListTests.ClickCell(dg, dg.NewRowIndex, "refvalValue")
+                                                                                     For i As Integer = 0 To 2
+                                                                                         SetupListTests.TypeInto(dg, dg.CurrentCell.RowIndex, "refvalValue", szNames(i))
+                                                                                         SetupListTests.PressKey(dg, If(i = 1, Keys.Tab, Keys.Enter))
+                                                                                     Next
+                                                                                     dlg.OK_Button.Focus()
+                                                                                     dlg.OK_Button.PerformClick()
+                                                                                 End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
+                                Next
+                            End Sub)
+        Dim szAdded As String() = {"Farid", "Gopal", "Hana", "Indra", "Jamal", "Kiran"}
+        Assert.Equal(szAdded, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szAdded.Contains(n)))
+    End Sub
+
+    <Fact>
     Public Sub LastStockGroupDeletedLeavesTheOtherListedAndCloseCloses()
         MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
             Sub(main)
