@@ -136,6 +136,38 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchUploadTakesTheReceiptsPaymentsToHQsPaymentReport()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Nescafe HQ")
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' A receipt of 7.00 at the branch: 4.00 by credit card (its number asked), split off, the rest in cash.
+        StockTests.SellByInvoice("Nescafe", nItem, "3", acSplit:=Sub(dlgPay)
+                                                                     dlgPay.pnlPymType.Controls.Cast(Of CButtonLib.CButton).First(Function(bt) bt.Text = "Credit Card").PerformClick()
+                                                                     dlgPay.txtPaymentAmt.Text = "4"
+                                                                     WhenShown(Of dlgOrder_PymCardNum)(Sub(dlgCard)
+                                                                                                           dlgCard.txtNum.Text = "4111"
+                                                                                                           dlgCard.btOK.PerformClick()
+                                                                                                       End Sub, Sub() dlgPay.btSplit.PerformClick())
+                                                                     dlgPay.pnlPymType.Controls.Cast(Of CButtonLib.CButton).First(Function(bt) bt.Text = "Cash").PerformClick()
+                                                                 End Sub)
+        Dim nSale As Integer = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0))
+        For i As Integer = 1 To 2
+            UseShop(BranchDB, BranchId)
+            ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+            ' HQ's Sales Payment Report for the branch: both payments of the receipt, once (the card's as other than cash).
+            UseShop(HQDB, 9999)
+            Using frm As New frmSalesPaymentReport
+                frm.Show()
+                frm.sluBch.EditValue = BranchId
+                Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
+                Dim aPym = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Where(Function(r) Convert.ToString(r("trnhdrid")) = CStr(nSale))
+                Assert.Equal({"4111 4.00", "cash 3.00"}, aPym.Select(Function(r) If(IsDBNull(r("cashAmt")), r("trnpymNo") & " " & CDec(r("otherAmt")).ToString("0.00"), "cash " & CDec(r("cashAmt")).ToString("0.00"))).OrderBy(Function(sz) sz))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.

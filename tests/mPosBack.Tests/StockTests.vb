@@ -252,8 +252,8 @@ Public Class StockTests
                                     End Sub, Sub() btAdd.PerformClick())
     End Sub
 
-    ''' <summary>Sales Invoice (customer): the item on a line of each quantity given (one of 2 if none), paid szPaid in cash.</summary>
-    Friend Shared Sub SellByInvoice(ByVal szSearch As String, ByVal nStoItmId As Integer, Optional ByVal szPaid As String = "10", Optional ByVal aQty As String() = Nothing)
+    ''' <summary>Sales Invoice (customer): the item on a line of each quantity given (one of 2 if none), paid szPaid in cash after what acSplit pays.</summary>
+    Friend Shared Sub SellByInvoice(ByVal szSearch As String, ByVal nStoItmId As Integer, Optional ByVal szPaid As String = "10", Optional ByVal aQty As String() = Nothing, Optional ByVal acSplit As Action(Of dlgOrder_CashRecv) = Nothing)
         Dim aLineQty As String() = If(aQty, {"2"})
         ShowAndAnswer(New dlgSalesInvoice With {._nViewType = dlgSalesInvoice.ViewType.Customer, ._trnhdrid = 0}, Sub(dlg)
                                                                                                                       For i As Integer = 0 To aLineQty.Length - 1
@@ -261,6 +261,7 @@ Public Class StockTests
                                                                                                                           EditCell(dlg.dgLV, i, "trndtlQty", aLineQty(i))
                                                                                                                       Next
                                                                                                                       WhenShown(Of dlgOrder_CashRecv)(Sub(dlgPay)
+                                                                                                                                                          If acSplit IsNot Nothing Then acSplit(dlgPay)
                                                                                                                                                           dlgPay.txtPaymentAmt.Text = szPaid
                                                                                                                                                           dlgPay.btOK.PerformClick()
                                                                                                                                                       End Sub, Sub() dlg.OK_Button.PerformClick())
