@@ -87,9 +87,14 @@ Public Class ReportGridTests
                                      dlg.btOK.PerformClick()
                                  End Sub, Sub() frmSpr.btAdd.PerformClick())
         frmSpr.Close()
+        ReceiveFrom(main, CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=@p0", szSupplier).Rows(0)(0)), szSearch, nStoItmId, szUnitAmt)
+    End Sub
+
+    ''' <summary>Stock Control > Purchase In/Out Transaction: 10 of the item received from the supplier at szUnitAmt each.</summary>
+    Friend Shared Sub ReceiveFrom(ByVal main As frmMain, ByVal nSprId As Integer, ByVal szSearch As String, ByVal nStoItmId As Integer, ByVal szUnitAmt As String)
         Dim frmPur = MenuJobTests.Opened(Of frmStoPurchaseInOutTransaction)(main, main.MnMainStockControlPurchaseInOutTransaction)
         WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
-                                       dlg.sluSpr.EditValue = CInt(Query("SELECT cstsprid FROM TCstSpr WHERE cstsprName=@p0", szSupplier).Rows(0)(0))
+                                       dlg.sluSpr.EditValue = nSprId
                                        StockTests.PickItem(dlg.btItmAdd, szSearch, nStoItmId)
                                        EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "10")
                                        EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", szUnitAmt)

@@ -1,6 +1,7 @@
 -- SQL_SYNC_CTRL: the tables the HQ sync moves (TSyncCtrl): syncType 0 a branch uploads to HQ, 1 it downloads
 -- from HQ, 2 a shop with no branch id uploads to HQ; each with its key column and the rowversion column that
--- tells which rows changed. The start moves bchid to the shop's branch id (and TCst to 1 for central members).
+-- tells which rows changed. The start moves bchid to the shop's branch id (and TCst to 1 for central members,
+-- TStoItmMvg to 1 for the simple cost type, comid 103 = 1, whose costs HQ keeps).
 -- TLogDel, the rows deleted from the download tables (SQL_TRIGGERS), goes down with them.
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TStoItmAcc' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TStoItmAcc',1,'stoitmid',0,'stoitmRowVer','stoitmRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TStoItmCat' AND syncType=1) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TStoItmCat',1,'stoitmCatid',0,'stoitmCatRowVer','stoitmCatRowVer',0,0)
@@ -12,6 +13,7 @@ IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TCst') INSERT INTO TSyn
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnHdr' AND syncType=0) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnHdr',0,'trnhdrid',0,'trnhdrRowVer','trnhdrRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnDtl' AND syncType=0) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnDtl',0,'trndtlid',0,'trndtlRowVer','trndtlRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnPym' AND syncType=0) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnPym',0,'trnpymid',1,'trnpymRowVer','trnpymRowVer',0,0)
+IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TStoItmMvg') INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TStoItmMvg',0,'stoitmid',0,'stoitmMvgRowVer','stoitmMvgRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnHdr' AND syncType=2) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnHdr',2,'trnhdrid',0,'trnhdrRowVer','trnhdrRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnDtl' AND syncType=2) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnDtl',2,'trndtlid',0,'trndtlRowVer','trndtlRowVer',0,0)
 IF NOT EXISTS(SELECT * FROM TSyncCtrl WHERE syncTblName='TTrnPym' AND syncType=2) INSERT INTO TSyncCtrl(syncTblName,syncType,syncUniqueCol,syncIsIdentity,syncBchRowVerCol,syncHqRowVerCol,syncUpdateid,bchid) VALUES('TTrnPym',2,'trnpymid',1,'trnpymRowVer','trnpymRowVer',0,0)
