@@ -185,6 +185,8 @@ Public Class dlgSalesTarget
         Dim i As Integer
 
         For i = 0 To _dtList.Rows.Count - 1
+            ' A row deleted with the Delete key is left out.
+            If _dtList.Rows(i).RowState = DataRowState.Deleted Then Continue For
             sfld = ""
             sval = ""
             sset = ""
@@ -226,7 +228,38 @@ Public Class dlgSalesTarget
             If dgLV.SelectedCells.Count = 0 Then Exit Sub
             ' The blank new-row placeholder cannot be removed.
             If dgLV.Rows(dgLV.SelectedCells.Item(0).RowIndex).IsNewRow Then Exit Sub
-            CType(dgLV.Rows(dgLV.SelectedCells.Item(0).RowIndex).DataBoundItem, DataRowView).Delete()
+            ' Deleted through clsLV.LVEndEdit, which shows the rows that stand again: Mono's grid would keep its
+            ' current cell on the removed row ("Index was out of range" at the next click and at OK).
+            clsLV.LVEndEdit(dgLV, dgLV.Rows(dgLV.SelectedCells.Item(0).RowIndex).DataBoundItem)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid, moving on from a typed row into its new row (Enter), cancels the list's current edit and then
+    ''' holds its current cell. The row is committed as its cell's edit ends, and the grid's rows are put right
+    ''' after, as in Advance Setting (clsLV.LVEndEdit).
+    ''' </summary>
+    Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
+        Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
+        If drv IsNot Nothing Then drv.EndEdit()
+        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
+    End Sub
+
+    ''' <summary>
+    ''' The new row clsLV.LVEndEdit begins after Enter in the last row is still pending: a click or a key that moves
+    ''' the current cell would make Mono's grid cancel it on the way. It is committed first, as in Advance Setting.
+    ''' </summary>
+    Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown
+        clsLV.LVEndNewRow(dgLV)
+    End Sub
+
+    ''' <summary>
+    ''' A click on the current cell begins its edit, and Mono's grid, ending it, reads the cell's text back even when
+    ''' untouched, which it can't for an amount shown with a thousands separator ("1,000.00"): the cell would hold
+    ''' its edit, and OK fail ("Index was out of range"). An untouched cell's edit is cancelled, as .NET's grid
+    ''' leaves it.
+    ''' </summary>
+    Private Sub dgLV_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgLV.DataError
+        If Not dgLV.IsCurrentCellDirty Then dgLV.CancelEdit()
     End Sub
 End Class

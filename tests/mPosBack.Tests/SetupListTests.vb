@@ -93,7 +93,6 @@ Public Class SetupListTests
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
                                           TypeIntoNewRow(dlg.dgLV, "ktnName", "Bar")
-                                          dlg.dgLV.EndEdit()
                                           For Each szName As String In {"Bar", "Kitchen"}
                                               ClickCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) Object.Equals(r.Cells("ktnName").Value, szName)).Index, "ktnOpenItem")
                                           Next
@@ -252,6 +251,43 @@ Public Class SetupListTests
         Dim szUnits As String() = Query("SELECT unitName FROM TUnit WHERE bchid=0").AsEnumerable().Select(Function(r) Convert.ToString(r(0))).ToArray()
         Assert.Contains("Unit", szUnits)
         Assert.DoesNotContain("", szUnits)
+    End Sub
+
+    <Fact>
+    Public Sub SalesTargetIsDeleted()
+        ' Two targets saved; opened again, 5000 clicked, Delete, 1000 clicked, OK. A database of its own.
+        UseDatabase("mPosBackListsSalesTrg")
+        ShowAndAnswer(New dlgSalesTarget, Sub(dlg)
+                                              AddGridRow(dlg.dgLV, 1000D, 1D, 2D)
+                                              AddGridRow(dlg.dgLV, 5000D, 2D, 3D)
+                                              dlg.OK_Button.PerformClick()
+                                          End Sub)
+        Assert.Equal(0, ShowAndAnswer(New dlgSalesTarget, Sub(dlg)
+                                                              ClickCell(dlg.dgLV, 1, "salestrgAmount")
+                                                              PressKey(dlg.dgLV, Keys.Delete)
+                                                              SendMessage(dlg.dgLV, &H101, Keys.Delete, 0) ' the key let go
+                                                              ClickCell(dlg.dgLV, 0, "salestrgAmount")
+                                                              dlg.OK_Button.PerformClick()
+                                                          End Sub))
+        ShowAndAnswer(New dlgSalesTarget, Sub(dlg) Assert.Equal({1000D}, Shown(dlg.dgLV, "salestrgAmount").Select(Function(v) CDec(v))))
+    End Sub
+
+    <Fact>
+    Public Sub TwoSalesTargetsAreTypedOneAfterAnother()
+        ' Each typed into the clicked new row, Amount, Tab, Normal Rate, Tab, Promotion Rate, Enter. A database of its own.
+        UseDatabase("mPosBackListsSalesTrgTyped")
+        Assert.Equal(0, ShowAndAnswer(New dlgSalesTarget, Sub(dlg)
+                                                              For Each szValues As String() In {New String() {"1000", "1", "2"}, New String() {"5000", "2", "3"}}
+                                                                  ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "salestrgAmount")
+                                                                  For Each szValue As String In szValues
+                                                                      PressKey(dlg.dgLV, CType(Asc(szValue(0)), Keys)) ' its first digit's key begins the edit
+                                                                      TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, dlg.dgLV.CurrentCell.OwningColumn.Name, szValue)
+                                                                      PressKey(dlg.dgLV, If(szValue Is szValues.Last(), Keys.Enter, Keys.Tab))
+                                                                  Next
+                                                              Next
+                                                              dlg.OK_Button.PerformClick()
+                                                          End Sub))
+        Assert.Equal({1000D, 1D, 2D, 5000D, 2D, 3D}, Query("SELECT salestrgAmount, salestrgNormalRate, salestrgPromotionRate FROM TSalesTrg WHERE bchid=0 ORDER BY salestrgAmount").AsEnumerable().SelectMany(Function(r) r.ItemArray.Select(Function(v) CDec(v))))
     End Sub
 
     ''' <summary>
