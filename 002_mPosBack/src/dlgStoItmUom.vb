@@ -48,7 +48,11 @@ Public Class dlgStoItmUom
         ' InitListItem must run before DispDetail. Merge uses MissingSchemaAction.Ignore, so any
         ' column not already defined on _dtList is dropped from the loaded rows.
         Call InitListItem()
+        ' Mono's grid shows no row that comes into its list while its new-row placeholder is there (see
+        ' clsLV.LVEndEdit): the placeholder is off meanwhile, as in dlgAdvSetting.
+        dgLV.AllowUserToAddRows = False
         Call DispDetail()
+        dgLV.AllowUserToAddRows = True
         ' Called again now that rows are loaded; the call inside InitListItem saw an empty table.
         Call clsLV.LVAutoColumn(dgLV)
     End Sub
@@ -296,8 +300,19 @@ Public Class dlgStoItmUom
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid leaves a blank row of its own at a click into its new row, and cancels the row typed there when
+    ''' it moves on: the row is committed as its cell's edit ends and the grid's rows are put right after, as in
+    ''' dlgAdvSetting (clsLV.LVEndEdit).
+    ''' </summary>
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
+        Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
+        If drv IsNot Nothing Then drv.EndEdit()
+        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
+    End Sub
 
+    Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown
+        clsLV.LVEndNewRow(dgLV)
     End Sub
     ''' <summary>
     ''' Holds the row index plus one, so 0 means no row is marked.

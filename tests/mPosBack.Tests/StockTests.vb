@@ -359,4 +359,25 @@ Public Class StockTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UnitsTypedWithEnterAndTabToAListHoldingOneAreBothKept()
+        ' A stock item's extra units: one typed (Enter) and OK, then, opened again with it as Stock Item hands it
+        ' back, a second typed into the clicked new row (Tab).
+        Dim dt As DataTable = Nothing
+        For Each szRow As String() In {({"BOX", "12"}), ({"CTN", "24"})}
+            Dim dlgUom As New dlgStoItmUom With {._dtRefList = dt}
+            ShowAndAnswer(dlgUom, Sub(dlg)
+                                      dlg.txtBaseUnit.Text = "PCS"
+                                      SetupListTests.ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "stoitmuomUnit")
+                                      SetupListTests.TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "stoitmuomUnit", szRow(0))
+                                      SetupListTests.PressKey(dlg.dgLV, Keys.Tab)
+                                      SetupListTests.TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "stoitmuomRate", szRow(1))
+                                      SetupListTests.PressKey(dlg.dgLV, If(dt Is Nothing, Keys.Enter, Keys.Tab))
+                                      dlg.OK_Button.PerformClick()
+                                  End Sub)
+            dt = dlgUom._dtRefList
+        Next
+        Assert.Equal({"BOX 12", "CTN 24"}, dt.AsEnumerable().Select(Function(r) r("stoitmuomUnit") & " " & CDec(r("stoitmuomRate")).ToString("0")))
+    End Sub
+
 End Class
