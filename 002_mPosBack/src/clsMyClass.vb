@@ -559,6 +559,16 @@ Public Class clsLV
         If drv IsNot Nothing Then drv.EndEdit()
     End Sub
 
+    ''' <summary>
+    ''' Commits the row whose cell's edit ended, and puts the grid's rows right after (LVEndEdit): Mono's grid, moving
+    ''' on from a typed row into its new row (Enter, Tab), would cancel the list's current edit.
+    ''' </summary>
+    Public Shared Sub LVEndRowEdit(ByVal dgLV As DataGridView, ByVal nRow As Integer)
+        Dim drv As DataRowView = TryCast(dgLV.Rows(nRow).DataBoundItem, DataRowView)
+        If drv IsNot Nothing Then drv.EndEdit()
+        dgLV.BeginInvoke(New MethodInvoker(Sub() LVEndEdit(dgLV)))
+    End Sub
+
     ''' <summary>True for a new row (pending, or added to the table) that holds only its columns' defaults.</summary>
     Public Shared Function LVIsBlankNewRow(ByVal drv As DataRowView) As Boolean
         Return (drv.IsNew OrElse drv.Row.RowState = DataRowState.Added) AndAlso drv.Row.Table.Columns.Cast(Of DataColumn).All(Function(c) Object.Equals(drv(c.Ordinal), c.DefaultValue))

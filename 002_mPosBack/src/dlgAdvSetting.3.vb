@@ -576,9 +576,7 @@ Partial Public Class dlgAdvSetting
     ''' dlgEditList (clsLV.LVEndEdit).
     ''' </summary>
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgRcpPnt.CellEndEdit, dgDrw.CellEndEdit, dgPCKtnPnt.CellEndEdit
-        Dim drv As DataRowView = TryCast(sender.Rows(e.RowIndex).DataBoundItem, DataRowView)
-        If drv IsNot Nothing Then drv.EndEdit()
-        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(sender)))
+        clsLV.LVEndRowEdit(sender, e.RowIndex)
     End Sub
 
     ''' <summary>

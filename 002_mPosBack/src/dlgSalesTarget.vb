@@ -240,9 +240,7 @@ Public Class dlgSalesTarget
     ''' after, as in Advance Setting (clsLV.LVEndEdit).
     ''' </summary>
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
-        If drv IsNot Nothing Then drv.EndEdit()
-        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
+        clsLV.LVEndRowEdit(dgLV, e.RowIndex)
     End Sub
 
     ''' <summary>

@@ -306,9 +306,7 @@ Public Class dlgStoItmUom
     ''' dlgAdvSetting (clsLV.LVEndEdit).
     ''' </summary>
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        Dim drv As DataRowView = TryCast(dgLV.Rows(e.RowIndex).DataBoundItem, DataRowView)
-        If drv IsNot Nothing Then drv.EndEdit()
-        BeginInvoke(New MethodInvoker(Sub() clsLV.LVEndEdit(dgLV)))
+        clsLV.LVEndRowEdit(dgLV, e.RowIndex)
     End Sub
 
     Private Sub dgLV_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgLV.MouseDown, dgLV.PreviewKeyDown

@@ -93,6 +93,7 @@ Public Class SetupListTests
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
                                           TypeIntoNewRow(dlg.dgLV, "ktnName", "Bar")
+                                          dlg.dgLV.EndEdit()
                                           For Each szName As String In {"Bar", "Kitchen"}
                                               ClickCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) Object.Equals(r.Cells("ktnName").Value, szName)).Index, "ktnOpenItem")
                                           Next
