@@ -364,4 +364,18 @@ Public Class SetupListTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UnusedCustomerIsDeleted()
+        ' One box: "are you sure". The delete's batch also clears the customer's TCstmg rows; an
+        ' error there came as a second box.
+        Using frm As New frmCustInfo
+            frm.Show()
+            frm.btNew.PerformClick()
+            frm.ctlCustInfo.txtName.Text = "Lim Ah Seng"
+            frm.btSavePrint.PerformClick()
+            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.OK))
+        End Using
+        Assert.Equal(0, Query("SELECT cstid FROM TCst WHERE cstName=N'Lim Ah Seng'").Rows.Count)
+    End Sub
+
 End Class

@@ -5,6 +5,10 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmMvg') 
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCst') AND name='cstRowVer') ALTER TABLE TCst ADD cstRowVer timestamp
 IF OBJECT_ID('TLogDel_sync') IS NOT NULL AND NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TLogDel_sync') AND name='logdelScript') DROP TABLE TLogDel_sync
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDpstHdr') AND name='cstid') ALTER TABLE TDpstHdr ADD cstid int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstmg') AND name='cstid') ALTER TABLE TCstmg ADD cstid int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstmg') AND name='cstImg') ALTER TABLE TCstmg ADD cstImg image
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstmg') AND name='cstmgSyncFlag') ALTER TABLE TCstmg ADD cstmgSyncFlag int
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstmg') AND name='cstSmlImg') ALTER TABLE TCstmg ADD cstSmlImg image
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatBackColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatBackColor
 IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmCat') AND name='stoitmCatForeColor' AND default_object_id=0) ALTER TABLE TStoItmCat ADD DEFAULT 0 FOR stoitmCatForeColor
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKtnDtl') AND name='ktndtlmapItmPriceRate') ALTER TABLE TKtnDtl ADD ktndtlmapItmPriceRate money
