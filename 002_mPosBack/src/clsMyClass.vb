@@ -544,6 +544,9 @@ Public Class clsLV
         If bNewRow Then dv.AddNew()
         If fiNewRowEditing IsNot Nothing Then fiNewRowEditing.SetValue(dgLV, bNewRow)
         CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).Refresh()
+        ' Into the begun row's cell while the placeholder is off: once the grid takes that row for its new row, a move
+        ' from its first cell, where the refresh of an empty list puts it, would cancel it ("Index was out of range").
+        If bNewRow Then dgLV.CurrentCell = dgLV.Rows(dgLV.RowCount - 1).Cells(nNewRowCol)
         dgLV.AllowUserToAddRows = bAddRows
         Dim nCurrentRow As Integer = If(nNewRowCol >= 0, dgLV.NewRowIndex, If(drvCurrent Is Nothing, -1, Array.IndexOf(dv.Cast(Of DataRowView).Select(Function(drv) drv.Row).ToArray(), drvCurrent.Row)))
         If nCurrentRow >= 0 Then dgLV.CurrentCell = dgLV.Rows(nCurrentRow).Cells(nCurrentCol)

@@ -277,6 +277,23 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub StockCategoryTypedIntoAnEmptyDepartmentsNewRowClosesUnsaved()
+        ' Kitchen with no stock category (a database of its own): the new row clicked, a name, Tab, a description, Tab,
+        ' Close. The list is read-only (categories come through Edit): nothing typed lands, the row is dropped.
+        UseDatabase("mPosBackListsMnCat")
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat},
+                                      Sub(dlg)
+                                          ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "stoitmCatName")
+                                          For Each c As Char In "CHIPS" & vbTab & "SALTED" & vbTab
+                                              PressKey(dlg.dgLV, If(c = vbTab, Keys.Tab, CType(Asc(c), Keys)))
+                                          Next
+                                          dlg.OK_Button.PerformClick()
+                                          Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                      End Sub))
+        Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TStoItmCat").Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub SalesTargetIsDeleted()
         ' Two targets saved; opened again, 5000 clicked, Delete, 1000 clicked, OK. A database of its own.
         UseDatabase("mPosBackListsSalesTrg")
