@@ -64,7 +64,7 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.ColumnWidthChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Scroll, Sub() Footer.Invalidate()
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
-            AddHandler Grid.Leave, Sub() EndRowEdits()
+            AddHandler Grid.Leave, Sub() EndRowEdits(False)
             ' Mono's grid begins a second new row only once the rows it made are put right.
             AddHandler Grid.CellEndEdit, AddressOf Grid_CellEndEdit
         End Sub
@@ -80,7 +80,7 @@ Namespace DevExpress.XtraGrid
                 Binding.EndEdit()
                 _cellCommitted = Grid.CurrentCell
             End If
-            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf EndRowEdits))
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() EndRowEdits(True)))
         End Sub
 
         ''' <summary>
@@ -89,9 +89,11 @@ Namespace DevExpress.XtraGrid
         ''' grid added that were left blank, as DevExpress's new item row commits only a row that was
         ''' filled. Mono's grid is then told that no new row is being edited (it would begin no other)
         ''' and shows the rows again under a new placeholder, where typing goes on; so too after a typed row
-        ''' was committed, unless the current cell went on to another row kept or another cell of it.
+        ''' was committed, unless the current cell went on to another row kept or another cell of it. A grid
+        ''' left (bGoOn False) is left on no row there: a row Mono's grid began in its new row would stay
+        ''' in the table, where DevExpress's new item row adds none for a click alone.
         ''' </summary>
-        Private Sub EndRowEdits()
+        Private Sub EndRowEdits(ByVal bGoOn As Boolean)
             Dim cell As DataGridViewCell = Grid.CurrentCell
             Dim nNewRowCol As Integer = If(cell IsNot Nothing AndAlso cell.RowIndex = Grid.NewRowIndex, cell.ColumnIndex, -1)
             Dim drvCurrent As DataRowView = If(cell Is Nothing, Nothing, TryCast(cell.OwningRow.DataBoundItem, DataRowView))
@@ -116,7 +118,7 @@ Namespace DevExpress.XtraGrid
                 Binding.ResetBindings(False)
             End If
             Grid.AllowUserToAddRows = bAddRows
-            If nNewRowCol >= 0 AndAlso Grid.NewRowIndex >= 0 Then Grid.CurrentCell = Grid(nNewRowCol, Grid.NewRowIndex)
+            If nNewRowCol >= 0 AndAlso Grid.NewRowIndex >= 0 Then Grid.CurrentCell = If(bGoOn, Grid(nNewRowCol, Grid.NewRowIndex), Nothing)
         End Sub
 
         Public ReadOnly Property ViewCollection As New ViewRepositoryCollection

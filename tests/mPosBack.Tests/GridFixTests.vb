@@ -219,6 +219,30 @@ Public Class GridFixLastRowTests
     End Sub
 
     <Fact>
+    Public Sub SalesPersonsKeptAfterTheEmptyNewRowIsClickedThenDeleteAndOK()
+        Dim szNames As String() = {"Lina", "Mona", "Nora"}
+        MenuJobTests.OnMain(Sub(main)
+                                WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                 For Each szName As String In szNames
+                                                                     CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, szName)
+                                                                 Next
+                                                                 dlg.OK_Button.PerformClick()
+                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
+                                ' Reopened, a click on the empty new row alone, Delete, OK.
+                                Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                                 Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                                                                                 dg.Focus()
+                                                                                 SetupListTests.ClickCell(dg, dg.NewRowIndex, "refvalValue")
+                                                                                 dlg.btDel.Focus()
+                                                                                 dlg.btDel.PerformClick()
+                                                                                 dlg.OK_Button.Focus()
+                                                                                 dlg.OK_Button.PerformClick()
+                                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
+                            End Sub)
+        Assert.Equal(szNames, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szNames.Contains(n)))
+    End Sub
+
+    <Fact>
     Public Sub LastStockGroupDeletedLeavesTheOtherListedAndCloseCloses()
         MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
             Sub(main)
