@@ -65,7 +65,7 @@ Public Class AccountTests
     End Sub
 
     ' The data of a report preview (DevExpress stand-in): the report behind the preview's Print button.
-    Private Shared Function PreviewData(ByVal frmPreview As Form) As DataSet
+    Friend Shared Function PreviewData(ByVal frmPreview As Form) As DataSet
         Dim item As ToolStripItem = frmPreview.Controls.OfType(Of ToolStrip).Single().Items(0)
         Dim oKey As Object = GetType(ToolStripItem).GetField("ClickEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
         Dim events As ComponentModel.EventHandlerList = CType(GetType(ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(item), ComponentModel.EventHandlerList)

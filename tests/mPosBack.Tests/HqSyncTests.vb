@@ -190,6 +190,42 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchUploadTakesTheNamesOfItsSalesToHQsSalesReport()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Milo HQ")
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        StockTests.SellByInvoice("Milo", nItem)
+        Dim nSale As Integer = CInt(Query("SELECT MAX(trnhdrid) FROM TTrnDtl WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0))
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+        ' HQ's Sales Report With Detail for the branch: the sale's cashier, and its receipt previewed (HQ's receipt
+        ' printer set in Advance Setting, which asks for the document prefixes) with the item's name.
+        UseShop(HQDB, 9999)
+        Assert.Equal(0, ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                                              dlg.txtDocPrefixRcp.Text = "R"
+                                                              dlg.txtDocPrefixDeposit.Text = "D"
+                                                              dlg.txtDocPrefixReturnSales.Text = "RS"
+                                                              AddGridRow(dlg.dgRcpPnt, Environment.MachineName, "PDF", "")
+                                                              dlg.OK_Button.PerformClick()
+                                                          End Sub))
+        Using frm As New frmSalesReport With {._nViewType = frmSalesReport.enumViewType.Sales}
+            frm.Show()
+            frm.sluBch.EditValue = BranchId
+            Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
+            Dim dt As DataTable = CType(frm.gcList.DataSource, DataTable)
+            Dim row As DataRow = dt.AsEnumerable().Single(Function(r) CInt(r("trnhdrid")) = nSale)
+            Assert.Equal("admin", Convert.ToString(row("Creator")))
+            frm.gvList.FocusedRowHandle = dt.Rows.IndexOf(row)
+            Dim ds As DataSet = Nothing
+            Assert.Empty(MessagesOf(Sub() frm.btPrintRcp.PerformClick(), Sub(f)
+                                                                             ds = AccountTests.PreviewData(f)
+                                                                             f.Close()
+                                                                         End Sub))
+            Assert.Equal({"Milo HQ"}, ds.Tables("VTrnFull").AsEnumerable().Select(Function(r) Convert.ToString(r("trndtlDesp1"))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
