@@ -168,6 +168,20 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQSalesTransactionReportOpensAndSearchesWithBranchesListed()
+        UseHQWithTwoBranches()
+        ' HQ's branch picker groups the listed shops by kind and company name: its branches, and HQ.
+        Using frm As New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.Sales}
+            Assert.Empty(MessagesOf(Sub()
+                                        frm.Show()
+                                        frm.sluBch.EditValue = BranchId
+                                        frm.btSch.PerformClick()
+                                    End Sub))
+            Assert.Contains("All Branch", CType(frm.sluBch.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("bchinfoCode"))))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BranchUploadTakesItsMovingAverageToHQsStockBalance()
         UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Ovaltine HQ", "OVL-1")

@@ -23,6 +23,8 @@ IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TGRBuffDtl') 
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoIssDtl') AND name='StoTransid') ALTER TABLE TStoIssDtl ADD StoTransid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDOTrnDtl') AND name='StoTransid') ALTER TABLE TDOTrnDtl ADD StoTransid int
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TBchInfo') AND name='bchinfoRowVer') ALTER TABLE TBchInfo ADD bchinfoRowVer timestamp
+IF EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TBchInfo') AND name='bchinfoComName' AND default_object_id=0) ALTER TABLE TBchInfo ADD DEFAULT N'' FOR bchinfoComName
+UPDATE TBchInfo SET bchinfoComName=N'' WHERE bchinfoComName IS NULL
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TUnit') AND name='unitRowVer') ALTER TABLE TUnit ADD unitRowVer timestamp
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TKitchen') AND name='ktnRowVer') ALTER TABLE TKitchen ADD ktnRowVer timestamp
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCstSpr') AND name='cstsprRowVer') ALTER TABLE TCstSpr ADD cstsprRowVer timestamp
