@@ -91,15 +91,16 @@ Public Class clsHQDB
     ''' Adds the branch, and HQ itself, to HQ's branch list (TBchInfo of the HQ's branch id) when they are
     ''' not listed yet: HQ knows its branches from their calls, and keeps its master data for each branch
     ''' of the list. The group is the program's own default, ALL; the other columns as the program's own
-    ''' branch record has them (dlgDBManage.InsertBchInfoRecord).
+    ''' branch record has them (dlgDBManage.InsertBchInfoRecord). HQ also keeps the branch's own row under
+    ''' the branch's id, as the branch holds it after Download, which HQ's reports join the branch's sales to.
     ''' </summary>
     Public Sub RegisterBranch(ByVal nBchid As Integer)
         Dim nHQBchid As Integer = GetHQBchid()
-        For Each nId As Integer In {nHQBchid, nBchid}
+        For Each aId As Integer() In {({nHQBchid, nHQBchid}), ({nHQBchid, nBchid}), ({nBchid, nBchid})}
             Exec(" IF NOT EXISTS(SELECT * FROM TBchInfo WHERE bchid=@p0 AND bchinfoid=@p1) " &
                  " INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchinfoGroupEditName,bchinfoIsBranch,bchinfoPriceGroup,bchinfoDebtorCode,bchinfoDepositCode,bchinfoAccNo,bchinfoProjNo,bchinfoFullAddr,bchinfoRegNo,bchinfoGSTNo,bchinfoRndAdjCode,bchid) " &
                  " VALUES(@p1,@p2,@p2,1,N'ALL',@p3,0,N'',N'',N'',N'',N'',N'',N'',N'',@p0) ",
-                 nHQBchid, nId, If(nId = nHQBchid, "HQ", CStr(nId)), nId <> nHQBchid)
+                 aId(0), aId(1), If(aId(1) = nHQBchid, "HQ", CStr(aId(1))), aId(1) <> nHQBchid)
         Next
     End Sub
 

@@ -163,6 +163,8 @@ Public Class HqSyncTests
                 Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
                 Dim aPym = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Where(Function(r) Convert.ToString(r("trnhdrid")) = CStr(nSale))
                 Assert.Equal({"4111 4.00", "cash 3.00"}, aPym.Select(Function(r) If(IsDBNull(r("cashAmt")), r("trnpymNo") & " " & CDec(r("otherAmt")).ToString("0.00"), "cash " & CDec(r("cashAmt")).ToString("0.00"))).OrderBy(Function(sz) sz))
+                ' Each named by its payment type and the branch's code, as the branch's own report names them.
+                Assert.Equal({"1 Cash", "1 Credit Card"}, aPym.Select(Function(r) r("bchinfoCode") & " " & r("pymtypeName")).OrderBy(Function(sz) sz))
             End Using
         Next
     End Sub
