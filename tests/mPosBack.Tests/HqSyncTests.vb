@@ -190,6 +190,31 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchUploadTakesItsStockToHQsStockBalance()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Horlicks HQ", "HRL-1")
+        Dim nSpr As Integer = NewHQSupplier("Horlicks Sdn Bhd")
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The branch receives 10 and sells 2: 8 left.
+        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(Sub(main) ReportGridTests.ReceiveFrom(main, nSpr, "Horlicks", nItem, "20")))
+        StockTests.SellByInvoice("Horlicks", nItem, "50")
+        For i As Integer = 1 To 2
+            UseShop(BranchDB, BranchId)
+            ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+            ' HQ's Stock Balance Report for the branch: the branch's 8, once.
+            UseShop(HQDB, 9999)
+            Using frm As New frmStockItemsStoBalance
+                frm.Show()
+                frm.sluBch.EditValue = BranchId
+                Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
+                Dim row As DataRow = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Single(Function(r) CStr(r("stoitmCode")) = "HRL-1")
+                Assert.Equal(8D, CDec(row("BL")))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.

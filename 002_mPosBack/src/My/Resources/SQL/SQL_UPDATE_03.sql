@@ -2,6 +2,7 @@
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TTrnDtl') AND name='trndtlRowVer') ALTER TABLE TTrnDtl ADD trndtlRowVer timestamp
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TTrnPym') AND name='trnpymRowVer') ALTER TABLE TTrnPym ADD trnpymRowVer timestamp
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoItmMvg') AND name='stoitmMvgRowVer') ALTER TABLE TStoItmMvg ADD stoitmMvgRowVer timestamp
+IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TStoTrans') AND name='stotransRowVer') ALTER TABLE TStoTrans ADD stotransRowVer timestamp
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TCst') AND name='cstRowVer') ALTER TABLE TCst ADD cstRowVer timestamp
 IF OBJECT_ID('TLogDel_sync') IS NOT NULL AND NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TLogDel_sync') AND name='logdelScript') DROP TABLE TLogDel_sync
 IF NOT EXISTS(SELECT * FROM sys.columns WHERE object_id=OBJECT_ID('TDpstHdr') AND name='cstid') ALTER TABLE TDpstHdr ADD cstid int
