@@ -819,7 +819,7 @@ Partial Public Class clsDBExec
 
             If bDount Then
                 cmdStr.AppendLine(" IF (SELECT COUNT(*) FROM @tblChkBal)>0 BEGIN ")
-                cmdStr.AppendLine("  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a ")
+                cmdStr.AppendLine("  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.bchid=@bchid AND b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a ")
                 cmdStr.AppendLine("  UPDATE a SET BalQty=BalQty-(ISNULL((SELECT SUM(CASE WHEN (b.odrdtlQty-b.odrdtlQtyPaid)<0 THEN 0 ELSE (b.odrdtlQty-b.odrdtlQtyPaid)*c.mapMnItmStoItmQty END) FROM TOdrDtl as b right join TMapMnItmStoItm as c ON b.mnitmid=c.mnitmid WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrHdr WHERE odrhdrFinish=0 AND odrhdrid<>" & szOdrHdrid & ") AND c.stoitmid=a.stoitmid),0)) FROM @tblChkBal as a ")
                 cmdStr.AppendLine("  UPDATE a SET isErr=(CASE WHEN (SELECT SUM(OdrQty) FROM @tblChkBal as b WHERE b.stoitmid=a.stoitmid)>a.BalQty THEN 1 ELSE 0 END) FROM @tblChkBal as a ")
                 cmdStr.AppendLine("  IF (SELECT COUNT(*) FROM @tblChkBal WHERE isErr=1)>0 BEGIN ROLLBACK TRANSACTION ")

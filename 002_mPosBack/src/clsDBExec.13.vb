@@ -371,10 +371,10 @@ Partial Public Class clsDBExec
                 ' quantity are skipped.
                 sbSQL.AppendLine(" SET @stoitmType=(SELECT stoitmType FROM TStoItmAcc WHERE stoitmid=" & rw("stoitmid") & ")")
                 sbSQL.AppendLine(" IF @stoitmType=0 BEGIN ")
-                sbSQL.AppendLine(" SET @Count=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=" & rw("stoitmid") & "),0) ")
+                sbSQL.AppendLine(" SET @Count=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans WHERE bchid=@bchid AND stoitmid=" & rw("stoitmid") & "),0) ")
                 sbSQL.AppendLine(" IF @Count<" & lnOdrdtlQty & " BEGIN SET @chkMsg=@chkMsg + 'Item : ' + N'" & mdDBUtil.mdSQLMkStr(rw("odrdtlDesp1")) & "' + CHAR(13) + CHAR(10) END ")
                 sbSQL.AppendLine(" END ELSE IF @stoitmType=3 BEGIN ")
-                sbSQL.AppendLine(" SELECT @chkMsg=@chkMsg + 'Item : ' + stoitmName + CHAR(13) + CHAR(10) FROM VStoItmBom WHERE stoitmid=" & rw("stoitmid") & " AND (SELECT ISNULL(SUM(StoTransQty),0) FROM TStoTrans WHERE TStoTrans.stoitmid=VStoItmBom.stoitmbomMapItmid)<(stoitmbomQty*" & lnOdrdtlQty & ")")
+                sbSQL.AppendLine(" SELECT @chkMsg=@chkMsg + 'Item : ' + stoitmName + CHAR(13) + CHAR(10) FROM VStoItmBom WHERE stoitmid=" & rw("stoitmid") & " AND (SELECT ISNULL(SUM(StoTransQty),0) FROM TStoTrans WHERE TStoTrans.bchid=@bchid AND TStoTrans.stoitmid=VStoItmBom.stoitmbomMapItmid)<(stoitmbomQty*" & lnOdrdtlQty & ")")
                 sbSQL.AppendLine(" END ")
             Next
             sbSQL.AppendLine(" IF @chkMsg<>'' BEGIN ROLLBACK TRANSACTION SELECT @chkMsg + N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "NoPermissionToIssueItemZeroQuantity", "")) & "' RETURN END ")
@@ -410,7 +410,7 @@ Partial Public Class clsDBExec
                 Next
                 sbSQL.AppendLine(" SET @chkMsg=''")
                 For llRow As Integer = 0 To dicMinuAmount.Count - 1
-                    sbSQL.AppendLine(" SET @Count=(SELECT COUNT(*) FROM VMapMnItmStoItm WHERE mnitmid=" & dicMinuAmount.Keys(llRow) & " AND (" & dicMinuAmount.Values(llRow) & "*mapMnItmStoItmQty)>ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans WHERE TStoTrans.stoitmid=VMapMnItmStoItm.stoitmid),0)) ")
+                    sbSQL.AppendLine(" SET @Count=(SELECT COUNT(*) FROM VMapMnItmStoItm WHERE mnitmid=" & dicMinuAmount.Keys(llRow) & " AND (" & dicMinuAmount.Values(llRow) & "*mapMnItmStoItmQty)>ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans WHERE TStoTrans.bchid=@bchid AND TStoTrans.stoitmid=VMapMnItmStoItm.stoitmid),0)) ")
                     sbSQL.AppendLine(" IF @Count>0 BEGIN SET @chkMsg=@chkMsg + N'" & mdDBUtil.mdSQLMkStr(dicItmName.Values(llRow)) & "' + CHAR(13) + CHAR(10) END ")
                 Next
                 sbSQL.AppendLine(" IF @chkMsg<>'' BEGIN ROLLBACK TRANSACTION SELECT N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "BelowItemAreNotEnoughQuantity", "")) & "' + CHAR(13) + CHAR(10) + @chkMsg RETURN END ")
@@ -793,7 +793,7 @@ Partial Public Class clsDBExec
                 ' Marks a movement that takes the purchase item's balance below zero. Example:
                 ' stock 1 and selling 3 gives -2, so the flag is 1. Stock item types other than
                 ' bom and Purchase write no movement.
-                sbSQL.AppendLine("    IF (((SELECT ISNULL(SUM(StoTransQty),0) from TStoTrans where stoitmid=@stoitmid)-(@stoQty))<0) BEGIN SET @IsNegaBal=1 END ELSE BEGIN SET @IsNegaBal=0 END ")
+                sbSQL.AppendLine("    IF (((SELECT ISNULL(SUM(StoTransQty),0) from TStoTrans where bchid=@bchid and stoitmid=@stoitmid)-(@stoQty))<0) BEGIN SET @IsNegaBal=1 END ELSE BEGIN SET @IsNegaBal=0 END ")
                 sbSQL.AppendLine("    SET @stoitmMvAvg=ISNULL((select stoitmMvAvg from TStoItmMvg where stoitmid=@stoitmid),0) ")
                 sbSQL.AppendLine("    INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid,StoTransIsNegBal) ")
                 sbSQL.AppendLine("    VALUES (@StoTransid, -(@stoQty), @stoitmMvAvg ,@stoitmid,0,0, @trnhdrid, @trndtlid,@stoTranType,@docid2,GetDate(),@ktnid,@docUserNameid,@bchid,@IsNegaBal) ")

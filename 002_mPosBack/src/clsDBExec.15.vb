@@ -144,7 +144,7 @@ Partial Public Class clsDBExec
 
         If bAllowItemWithPreqty Then
             szInstHdrPay &= " IF (SELECT COUNT(*) FROM @tblChkBal)>0 BEGIN " & vbCrLf
-            szInstHdrPay &= "  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a " & vbCrLf
+            szInstHdrPay &= "  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.bchid=@bchid AND b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a " & vbCrLf
             ' Takes away what open orders still need (unpaid qty times map qty). The edited line
             ' itself is left out so its old quantity is not counted against its new one. Example:
             ' stock 20, other open orders need 8, so the balance is 12.

@@ -630,7 +630,7 @@ Partial Public Class clsDBExec
             szSQL &= "  END ELSE IF (@stoitmType=" & enumStoItmType.Good & ") BEGIN " & vbCrLf
             ' The movement is flagged when stock would go below zero: 2 on hand and 3 sold
             ' gives -1, so the flag is 1.
-            szSQL &= "    IF (((SELECT ISNULL(SUM(StoTransQty),0) from TStoTrans where stoitmid=@stoitmid)-(@Qty))<0) BEGIN SET @IsNegaBal=1 END ELSE BEGIN SET @IsNegaBal=0 END " & vbCrLf
+            szSQL &= "    IF (((SELECT ISNULL(SUM(StoTransQty),0) from TStoTrans where bchid=@bchid and stoitmid=@stoitmid)-(@Qty))<0) BEGIN SET @IsNegaBal=1 END ELSE BEGIN SET @IsNegaBal=0 END " & vbCrLf
             szSQL &= "    SET @stoitmMvAvg=ISNULL((select stoitmMvAvg from TStoItmMvg where stoitmid=@stoitmid),0) " & vbCrLf
             szSQL &= "    INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid,StoTransIsNegBal) " & vbCrLf
             szSQL &= "    VALUES (@StoTransid, -(@Qty), @stoitmMvAvg ,@stoitmid,0,0, @trnhdrid, @trndtlid," & enumSType.SType_Sale & ",0,GetDate(),@ktnid,@docUserNameid,@bchid,@IsNegaBal) " & vbCrLf

@@ -368,7 +368,7 @@ from VStoItmAcc sia where stoitmActive=1 and {1}
             If szWhere <> "" Then
                 szWhere &= " AND "
             End If
-            szWhere &= "  ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid),0)>0  "
+            szWhere &= "  ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=" & gnBchid & " and stoitmid=sia.stoitmid),0)>0  "
         End If
 
         If txtSearch.Text.Trim = "" Then

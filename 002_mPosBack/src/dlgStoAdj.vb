@@ -207,8 +207,8 @@ Public Class dlgStoAdj
     ''' back as a plain number in Save.
     ''' </summary>
     Private Sub DispDetail()
-        Dim sSQL As String = "select *, ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid),0) as QtyStock," & _
-                             "ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid)*sia.stoitmMvAvg,0) as ValueStock, " & _
+        Dim sSQL As String = "select *, ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=sia.bchid and stoitmid=sia.stoitmid),0) as QtyStock," & _
+                             "ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=sia.bchid and stoitmid=sia.stoitmid)*sia.stoitmMvAvg,0) as ValueStock, " & _
                              "CAST(stoitmRowVer  AS bigint) as stoitmRowVer64 from VStoItmAcc sia where stoitmActive=1 and bchid=" & gnBchid & _
                              " Order by stoitmName"
         lcdtList.Clear()

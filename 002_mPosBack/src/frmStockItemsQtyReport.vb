@@ -251,7 +251,7 @@ Public Class frmStockItemsQtyReport
 IF OBJECT_ID('tempdb..#tmpStockQty', 'U') IS NOT NULL DROP TABLE #tmpStockQty;
 
 
-select {0}, ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid),0) as QtyStock into #tmpStockQty 
+select {0}, ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=sia.bchid and stoitmid=sia.stoitmid),0) as QtyStock into #tmpStockQty 
 from VStoItmAcc sia where stoitmActive=1  {1} 
 
 
@@ -265,7 +265,7 @@ DROP TABLE #tmpStockQty;
 
 
 
-select {0}, ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid),0) as QtyStock
+select {0}, ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=sia.bchid and stoitmid=sia.stoitmid),0) as QtyStock
 from VStoItmAcc sia where stoitmActive=1  {1} 
 
 
@@ -382,7 +382,7 @@ from VStoItmAcc sia where stoitmActive=1  {1}
             ' The QtyStock alias cannot be referenced in the WHERE of the same SELECT, so the
             ' balance subquery is repeated here to drop items whose summed StoTransQty is zero, or
             ' that have no transactions at all.
-            strWhere = strWhere & "  ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=sia.stoitmid),0)<>0  "
+            strWhere = strWhere & "  ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=sia.bchid and stoitmid=sia.stoitmid),0)<>0  "
         End If
 
         '---------------------------------------------------------------

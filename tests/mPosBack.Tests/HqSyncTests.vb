@@ -215,6 +215,26 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQStockItemWithQuantityShowsTheBranchPickedItsOwnQuantity()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Kickapoo HQ", "KCK-1")
+        ' HQ's Stock Adjustment: HQ counts 3 of the item.
+        Assert.Equal(0, ShowAndAnswer(New dlgStoAdj, Sub(dlg)
+                                                         Dim row As DataGridViewRow = dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nItem)
+                                                         EditCell(dlg.dgLV, row.Index, "QtyNew", "3")
+                                                         dlg.btOK.PerformClick()
+                                                     End Sub))
+        ' Stock Item With Quantity for branch 1, which has none of it.
+        Using frm As New frmStockItemsQtyReport With {._bWithQty = True}
+            frm.Show()
+            frm.sluBch.EditValue = BranchId
+            Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
+            Dim row As DataRow = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Single(Function(r) CStr(r("stoitmCode")) = "KCK-1")
+            Assert.Equal(0D, CDec(row("QtyStock")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.
