@@ -538,8 +538,8 @@ select count(*) from TTrnKnkOff Where cstid={0}
         mdUtil.mdWait(True)
 
 
-        ' Index and ID are read before any dialog or query, and the grid row is removed by this
-        ' index afterwards.
+        ' Index and ID are read before any dialog or query, and the list row shown at this index
+        ' is removed afterwards.
         Dim nIdx As Int32 = dgLV.CurrentRow.Index
         Dim nCustid As Int32 = dgLV.CurrentRow.Cells("ID").Value
 
@@ -606,7 +606,10 @@ select count(*) from TTrnKnkOff Where cstid={0}
             mdSqlComm.mdSQLFillData(lcszSQL, lcdsData, Nothing)
         End If
 
-        dgLV.Rows.RemoveAt(nIdx)
+        lcdtList.Rows.Remove(CType(dgLV.Rows(nIdx).DataBoundItem, DataRowView).Row)
+        ' Mono's grid moves the selection while the removed row is still counted; the row now
+        ' current is shown once the removal is done.
+        SelChange()
 
 ' Reached both after a delete and after a blocked delete. A return of True only means the user
 ' confirmed.

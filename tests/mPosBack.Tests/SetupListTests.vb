@@ -367,15 +367,24 @@ Public Class SetupListTests
     <Fact>
     Public Sub UnusedCustomerIsDeleted()
         ' One box: "are you sure". The delete's batch also clears the customer's TCstmg rows; an
-        ' error there came as a second box.
+        ' error there came as a second box. The list then holds the customers around it, each
+        ' showing its own details when clicked.
+        Dim szNames As String() = {"Nurul Huda", "Ahmad Zaki", "Lim Mei Ling"}
         Using frm As New frmCustInfo
             frm.Show()
-            frm.btNew.PerformClick()
-            frm.ctlCustInfo.txtName.Text = "Lim Ah Seng"
-            frm.btSavePrint.PerformClick()
+            For Each szName As String In szNames
+                frm.btNew.PerformClick()
+                frm.ctlCustInfo.txtName.Text = szName
+                frm.btSavePrint.PerformClick()
+            Next
+            Dim dg As DataGridView = frm.ctlCustList.dgLV
+            ClickCell(dg, Array.IndexOf(Shown(dg, "Display"), szNames(1)), "Display")
             Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.OK))
+            Assert.Equal({szNames(0), szNames(2)}, Shown(dg, "Display"))
+            ClickCell(dg, 1, "Display")
+            Assert.Equal(szNames(2), frm.ctlCustInfo.txtName.Text)
         End Using
-        Assert.Equal(0, Query("SELECT cstid FROM TCst WHERE cstName=N'Lim Ah Seng'").Rows.Count)
+        Assert.Equal(0, Query("SELECT cstid FROM TCst WHERE cstName=N'Ahmad Zaki'").Rows.Count)
     End Sub
 
 End Class
