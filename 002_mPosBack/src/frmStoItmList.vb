@@ -859,7 +859,7 @@ Public Class frmStoItmList
                 ' removed from the grid.
                 Exit For
             Else
-                dgLV.Rows.RemoveAt(dgLV.SelectedRows(i).Index)
+                _dtStoItm.Rows.Remove(CType(dgLV.SelectedRows(i).DataBoundItem, DataRowView).Row)
             End If
         Next
         If node Is Nothing Then

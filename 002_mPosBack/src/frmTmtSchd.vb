@@ -386,9 +386,9 @@ Public Class frmTmtSchd
         sSQL = " delete from TTmAttSchd where tmattschdid=" & dgLVSchd.SelectedRows(0).Cells("tmattschdid").Value
 
         mdSQLFillData(sSQL, dtData, Nothing)
-        ' The database row is removed first. Removing the bound grid row then drops it from
-        ' _dtSchd, so no reload is needed.
-        dgLVSchd.Rows.RemoveAt(dgLVSchd.SelectedRows(0).Index)
+        ' The database row is removed first, then its row in _dtSchd, which the grid follows, so
+        ' no reload is needed.
+        _dtSchd.Rows.Remove(CType(dgLVSchd.SelectedRows(0).DataBoundItem, DataRowView).Row)
 
     End Sub
 End Class

@@ -341,6 +341,21 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub DeletedStockItemLeavesTheListToTheOther()
+        ' Listed newest first; the first deleted, the list holds the other.
+        NewStockItem("Kuih Lapis", 0D)
+        NewStockItem("Kuih Seri Muka", 0D)
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Kuih"
+            frm.btSearch.PerformClick()
+            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
+            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
+            Assert.Equal({"Kuih Lapis"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
         Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
         AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)

@@ -109,4 +109,21 @@ Public Class ToolsTests
         Assert.Equal(8, ExecSQL(" SELECT COUNT(*) FROM TTmAttSchd "))
     End Sub
 
+    <Fact>
+    Public Sub DeletedScheduleDayLeavesTheListToTheNext()
+        ExecSQL(" DELETE FROM TTmAttSchd ")
+        Using frm As New frmTmtSchd
+            frm.Show()
+            For Each nDay As Integer In {1, 2}
+                WhenShown(Of dlgTmAttDefSchd)(Sub(dlg)
+                                                  dlg.dpDate.Value = Today.AddDays(nDay)
+                                                  dlg.btOK.PerformClick()
+                                              End Sub, Sub() frm.btAdd.PerformClick())
+            Next
+            SetupListTests.ClickCell(frm.dgLVSchd, 0, "tmattschdDate")
+            frm.btDelete.PerformClick()
+            Assert.Equal({Today.AddDays(2)}, frm.dgLVSchd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDate(r.Cells("tmattschdDate").Value)))
+        End Using
+    End Sub
+
 End Class
