@@ -177,7 +177,7 @@ Partial Public Class dlgAxisDeposit
     Private Sub btItmDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btItmDelete.Click
         ' Deletes only when exactly one row is selected.
         If dgLV.SelectedRows.Count <> 1 Then Exit Sub
-        dgLV.Rows.Remove(dgLV.SelectedRows(0))
+        CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Delete()
         CalTotal()
     End Sub
 

@@ -209,6 +209,27 @@ Public Class EyewearDepositTests
     End Function
 
     <Fact>
+    Public Sub ItemDeletedFromANewDepositLeavesItsListAndTotal()
+        ' Two items keyed in, the first deleted; the deposit is then cancelled.
+        Dim szCodes As String() = Nothing, szTotal As String = ""
+        OnOther({Shown(Sub(d As dlgRetailOther) d.btNewDeposit.PerformClick()),
+                 Shown(Sub(d As dlgAxisDeposit)
+                           For Each szCode As String In {"FR01", "LS01"}
+                               KeyIn(d.txtItmCode, szCode & vbCr)
+                               KeyIn(d.txtQty, vbCr)
+                           Next
+                           d.dgLV.ClearSelection()
+                           d.dgLV.Rows(0).Selected = True
+                           d.btItmDelete.PerformClick()
+                           szCodes = d.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmCode").Value)).ToArray()
+                           szTotal = d.txtTotalAmt.Text
+                           d.Cancel_Button.PerformClick()
+                       End Sub)})
+        Assert.Equal({"LS01"}, szCodes)
+        Assert.Equal("80.00", szTotal)
+    End Sub
+
+    <Fact>
     Public Sub NewDepositIsPaidSavedListedAndPrinted()
         Dim szText As String = ""
         Dim drHdr As DataRow = PaidDeposit("100", "RX-NEW", szText)
