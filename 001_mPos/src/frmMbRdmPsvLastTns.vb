@@ -134,8 +134,8 @@ Public Class frmMbRdmPsvLastTns
             ' though it is not displayed.
             ws.MMMbPtPsvResetTrn("0.0.0.0", clsCommon.GetMchtCode.ToString, CInt(dgLV.SelectedRows(0).Cells("mchtrdmpsvid").Value).ToString)
             ' The row is removed only after the service call returns; if that call throws, the row
-            ' stays listed. Removing it through the bound grid also takes it out of lcdtList.
-            dgLV.Rows.RemoveAt(dgLV.SelectedRows(0).Index)
+            ' stays listed. It leaves lcdtList, which the grid follows.
+            lcdtList.Rows.Remove(CType(dgLV.SelectedRows(0).DataBoundItem, DataRowView).Row)
         End If
 
     End Sub

@@ -113,8 +113,10 @@ Public Class PointRedeemTests
     Public Sub LastRedemptionIsListedAndResetGivesThePointsBack()
         Dim f As frmOrder_Main_1 = OrderScreen()
         Dim szPhone As String = NewNumber("606")
+        ' Another member's redemption, listed after this one.
+        Assert.Empty(RedeemByCode(f, Reserve(NewNumber("607"))))
         Assert.Empty(RedeemByCode(f, Reserve(szPhone)))
-        Dim nRows As Integer = -1
+        Dim nRows As Integer = -1, szPhones As String() = Nothing
         Dim lstMsg = RunJob(Sub() MoreButton(f, Function(p) p.btLastTnsRdmPsv).PerformClick(), Answer(Sub(d As frmMbRdmPsvLastTns)
                                                                   Dim row As DataGridViewRow = d.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("mbinfPhoneNumber").Value) = szPhone)
                                                                   Assert.Equal(ItemName, row.Cells("mchtrdmpsvItemName").Value)
@@ -124,10 +126,12 @@ Public Class PointRedeemTests
                                                                   nRows = d.dgLV.Rows.Count
                                                                   d.btReset.PerformClick() ' asks first; the driver answers OK
                                                                   nRows -= d.dgLV.Rows.Count
+                                                                  szPhones = d.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("mbinfPhoneNumber").Value)).ToArray()
                                                                   d.btExit.PerformClick()
                                                               End Sub))
         Assert.Equal({"Are you sure to Reset this item?"}, lstMsg)
         Assert.Equal(1, nRows)
+        Assert.DoesNotContain(szPhone, szPhones)
         Assert.Equal(12, PointsOf(szPhone))
     End Sub
 
