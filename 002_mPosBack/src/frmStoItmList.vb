@@ -848,10 +848,12 @@ Public Class frmStoItmList
             Exit Sub
         End If
 
-        ' Walks the selection backwards because RemoveAt shrinks SelectedRows. A forward loop
-        ' would skip rows or run past the end.
-        For i As Integer = dgLV.SelectedRows.Count - 1 To 0 Step -1
-            nRow = dgLV.SelectedRows(i).Index
+        ' Walks the selection backwards, taken once: each removal shrinks SelectedRows, and Mono's grid
+        ' then selects the next row.
+        Dim rows(dgLV.SelectedRows.Count - 1) As DataGridViewRow
+        dgLV.SelectedRows.CopyTo(rows, 0)
+        For i As Integer = rows.Length - 1 To 0 Step -1
+            nRow = rows(i).Index
 
             b = DeleteRow(dgLV.Rows(nRow).Cells("stoitmid").Value)
             If b = False Then
@@ -859,7 +861,7 @@ Public Class frmStoItmList
                 ' removed from the grid.
                 Exit For
             Else
-                _dtStoItm.Rows.Remove(CType(dgLV.SelectedRows(i).DataBoundItem, DataRowView).Row)
+                _dtStoItm.Rows.Remove(CType(rows(i).DataBoundItem, DataRowView).Row)
             End If
         Next
         If node Is Nothing Then

@@ -356,6 +356,24 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub TwoSelectedStockItemsAreTheOnesDeleted()
+        ' Of Dodol Durian, Dodol Kelapa and Dodol Pandan the first and the last are selected and deleted.
+        For Each szName As String In {"Dodol Durian", "Dodol Kelapa", "Dodol Pandan"}
+            NewStockItem(szName, 0D)
+        Next
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Dodol"
+            frm.btSearch.PerformClick()
+            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
+            frm.dgLV.Rows(2).Selected = True
+            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
+            Assert.Equal({"Dodol Kelapa"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
+        End Using
+        Assert.Equal({"Dodol Kelapa"}, Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmName LIKE N'Dodol%'").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
         Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
         AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)
