@@ -102,7 +102,8 @@ Public Class frmStoItmList
         dgLV.StandardTab = False
         dgLV.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
         dgLV.ShowCellToolTips = False
-        dgLV.AllowUserToDeleteRows = True
+        ' Off: dgLV_KeyDown handles the Delete key and removes the rows it deleted.
+        dgLV.AllowUserToDeleteRows = False
         dgLV.AllowUserToAddRows = False
         dgLV.ReadOnly = True
     End Sub
@@ -710,8 +711,9 @@ Public Class frmStoItmList
     End Sub
 
     ''' <summary>
-    ''' Handles the Delete key. e.Handled is set on No or on a blocked item so the grid's own Delete
-    ''' handling does not run.
+    ''' Handles the Delete key, with the grid's own row deletion off: Mono's grid ignores e.Handled, so it
+    ''' removed the rows also after No or a blocked item, and after its first removal it took the row its
+    ''' selection moved to. The rows leave the list here when all selected items are deleted.
     ''' </summary>
     Private Sub dgLV_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgLV.KeyDown
         Dim nRow As Integer
@@ -732,6 +734,11 @@ Public Class frmStoItmList
                     Exit For
                 End If
             Next
+            If bOk Then
+                For Each dr As DataRow In dgLV.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, DataRowView).Row).ToArray
+                    _dtStoItm.Rows.Remove(dr)
+                Next
+            End If
         End If
     End Sub
 

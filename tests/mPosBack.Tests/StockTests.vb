@@ -374,6 +374,23 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub TwoSelectedStockItemsLeaveTheListByTheDeleteKey()
+        ' Of Wajik Durian, Wajik Kelapa and Wajik Pandan the first and the last are selected; the Delete key.
+        For Each szName As String In {"Wajik Durian", "Wajik Kelapa", "Wajik Pandan"}
+            NewStockItem(szName, 0D)
+        Next
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Wajik"
+            frm.btSearch.PerformClick()
+            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
+            frm.dgLV.Rows(2).Selected = True
+            Assert.Equal(1, AnswerMessages(Sub() SetupListTests.PressKey(frm.dgLV, Keys.Delete), DialogResult.Yes))
+            Assert.Equal({"Wajik Kelapa"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
         Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
         AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)
