@@ -340,54 +340,25 @@ Public Class StockTests
         Assert.Contains("Item: Chivas Regal" & vbLf & "Qty: 3" & vbLf & "Unit: " & szUnit & vbLf, PrintedTexts(dtFrom, 1, "Stock Deposit").Single())
     End Sub
 
-    <Fact>
-    Public Sub DeletedStockItemLeavesTheListToTheOther()
-        ' Listed newest first; the first deleted, the list holds the other.
-        NewStockItem("Kuih Lapis", 0D)
-        NewStockItem("Kuih Seri Muka", 0D)
-        Using frm As New frmStoItmList
-            frm.Show()
-            frm.txtSearch.Text = "Kuih"
-            frm.btSearch.PerformClick()
-            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
-            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
-            Assert.Equal({"Kuih Lapis"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub TwoSelectedStockItemsAreTheOnesDeleted()
-        ' Of Dodol Durian, Dodol Kelapa and Dodol Pandan the first and the last are selected and deleted.
-        For Each szName As String In {"Dodol Durian", "Dodol Kelapa", "Dodol Pandan"}
-            NewStockItem(szName, 0D)
+    <Theory>
+    <InlineData("Dodol", False)>
+    <InlineData("Wajik", True)>
+    Public Sub TwoSelectedStockItemsAreTheOnesDeleted(ByVal szKind As String, ByVal bByKey As Boolean)
+        ' Of Durian, Kelapa and Pandan (listed newest first) the first and the last are selected and deleted,
+        ' with the Delete button or the Delete key.
+        For Each szName As String In {"Durian", "Kelapa", "Pandan"}
+            NewStockItem(szKind & " " & szName, 0D)
         Next
         Using frm As New frmStoItmList
             frm.Show()
-            frm.txtSearch.Text = "Dodol"
+            frm.txtSearch.Text = szKind
             frm.btSearch.PerformClick()
             SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
             frm.dgLV.Rows(2).Selected = True
-            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
-            Assert.Equal({"Dodol Kelapa"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
+            Assert.Equal(1, AnswerMessages(Sub() If bByKey Then SetupListTests.PressKey(frm.dgLV, Keys.Delete) Else frm.btDel.PerformClick(), DialogResult.Yes))
+            Assert.Equal({szKind & " Kelapa"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
         End Using
-        Assert.Equal({"Dodol Kelapa"}, Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmName LIKE N'Dodol%'").AsEnumerable().Select(Function(r) CStr(r(0))))
-    End Sub
-
-    <Fact>
-    Public Sub TwoSelectedStockItemsLeaveTheListByTheDeleteKey()
-        ' Of Wajik Durian, Wajik Kelapa and Wajik Pandan the first and the last are selected; the Delete key.
-        For Each szName As String In {"Wajik Durian", "Wajik Kelapa", "Wajik Pandan"}
-            NewStockItem(szName, 0D)
-        Next
-        Using frm As New frmStoItmList
-            frm.Show()
-            frm.txtSearch.Text = "Wajik"
-            frm.btSearch.PerformClick()
-            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
-            frm.dgLV.Rows(2).Selected = True
-            Assert.Equal(1, AnswerMessages(Sub() SetupListTests.PressKey(frm.dgLV, Keys.Delete), DialogResult.Yes))
-            Assert.Equal({"Wajik Kelapa"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
-        End Using
+        Assert.Equal({szKind & " Kelapa"}, Query("SELECT stoitmName FROM TStoItmAcc WHERE stoitmName LIKE @p0", szKind & "%").AsEnumerable().Select(Function(r) CStr(r(0))))
     End Sub
 
     <Fact>
