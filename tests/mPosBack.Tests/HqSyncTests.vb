@@ -184,28 +184,6 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
-    Public Sub BranchUploadTakesItsMovingAverageToHQsStockBalance()
-        UseHQWithTwoBranches()
-        Dim nItem As Integer = NewHQItem("Ovaltine HQ", "OVL-1")
-        Dim nSpr As Integer = NewHQSupplier("Ovaltine Sdn Bhd")
-        UseShop(BranchDB, BranchId)
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
-        ' The branch receives 10 at 20.00 from HQ's supplier, its item's moving average now.
-        MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(Sub(main) ReportGridTests.ReceiveFrom(main, nSpr, "Ovaltine", nItem, "20")))
-        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
-        ' HQ's Stock Balance for the branch costs the item at the branch's moving average.
-        UseShop(HQDB, 9999)
-        Using frm As New frmStockItemsStoBalance
-            frm.Show()
-            frm.sluBch.EditValue = BranchId
-            frm.cbView.SelectedIndex = 2 ' Show All
-            Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
-            Dim row As DataRow = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Single(Function(r) CStr(r("stoitmCode")) = "OVL-1")
-            Assert.Equal(20D, CDec(row("stoitmMvAvg")))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub BranchUploadTakesTheNamesOfItsSalesToHQsSalesReport()
         UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Milo HQ")
@@ -242,26 +220,28 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
-    Public Sub BranchUploadTakesItsStockToHQsStockBalance()
+    Public Sub BranchUploadTakesItsStockAndMovingAverageToHQsStockBalance()
         UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Horlicks HQ", "HRL-1")
         Dim nSpr As Integer = NewHQSupplier("Horlicks Sdn Bhd")
         UseShop(BranchDB, BranchId)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
-        ' The branch receives 10 and sells 2: 8 left.
+        ' The branch receives 10 at 20.00 from HQ's supplier, its item's moving average now, and sells 2: 8 left.
         MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(Sub(main) ReportGridTests.ReceiveFrom(main, nSpr, "Horlicks", nItem, "20")))
         StockTests.SellByInvoice("Horlicks", nItem, "50")
         For i As Integer = 1 To 2
             UseShop(BranchDB, BranchId)
             ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
-            ' HQ's Stock Balance Report for the branch: the branch's 8, once.
+            ' HQ's Stock Balance Report for the branch: the branch's 8, once, costed at the branch's moving average.
             UseShop(HQDB, 9999)
             Using frm As New frmStockItemsStoBalance
                 frm.Show()
                 frm.sluBch.EditValue = BranchId
+                frm.cbView.SelectedIndex = 2 ' Show All
                 Assert.Equal(0, AnswerMessages(Sub() frm.btSch.PerformClick(), DialogResult.OK))
                 Dim row As DataRow = Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Single(Function(r) CStr(r("stoitmCode")) = "HRL-1")
                 Assert.Equal(8D, CDec(row("BL")))
+                Assert.Equal(20D, CDec(row("stoitmMvAvg")))
             End Using
         Next
     End Sub
