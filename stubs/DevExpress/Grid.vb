@@ -65,6 +65,8 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.Scroll, Sub() Footer.Invalidate()
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Leave, Sub() EndRowEdits(False)
+            ' So does a click on a listed row: Mono's grid begins blank rows when the click leaves its new row.
+            AddHandler Grid.CellClick, Sub(sender, e) If e.RowIndex >= 0 AndAlso e.RowIndex <> Grid.NewRowIndex Then EndRowEdits(False)
             ' Mono's grid begins a second new row only once the rows it made are put right.
             AddHandler Grid.CellEndEdit, AddressOf Grid_CellEndEdit
         End Sub

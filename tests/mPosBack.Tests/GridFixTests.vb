@@ -243,6 +243,33 @@ Public Class GridFixLastRowTests
     End Sub
 
     <Fact>
+    Public Sub SalesPersonsKeptAfterTheNewRowThenANamedOneIsClickedThenARowUnderThemDeleted()
+        Dim szNames As String() = {"Wati", "Yasmin", "Zara"}
+        MenuJobTests.OnMain(Sub(main)
+                                WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                 For Each szName As String In szNames
+                                                                     CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, szName)
+                                                                 Next
+                                                                 dlg.OK_Button.PerformClick()
+                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
+                                ' Reopened (the names listed last), a click on the empty new row, then on Yasmin, then on the row under Zara; Delete, OK.
+                                Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
+                                                                                 Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
+                                                                                 Dim nNewRow As Integer = dg.NewRowIndex
+                                                                                 dg.Focus()
+                                                                                 For Each nRow As Integer In {nNewRow, nNewRow - 2, nNewRow}
+                                                                                     SetupListTests.ClickCell(dg, nRow, "refvalValue")
+                                                                                 Next
+                                                                                 dlg.btDel.Focus()
+                                                                                 dlg.btDel.PerformClick()
+                                                                                 dlg.OK_Button.Focus()
+                                                                                 dlg.OK_Button.PerformClick()
+                                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
+                            End Sub)
+        Assert.Equal(szNames, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szNames.Contains(n)))
+    End Sub
+
+    <Fact>
     Public Sub LastStockGroupDeletedLeavesTheOtherListedAndCloseCloses()
         MenuJobTests.AsRetailShop(Sub() MenuJobTests.OnMain(
             Sub(main)
