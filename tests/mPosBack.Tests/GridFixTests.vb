@@ -193,7 +193,7 @@ Public Class GridFixLastRowTests
                                                                                  dlg.OK_Button.PerformClick()
                                                                              End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
                             End Sub)
-        Assert.Equal({"Aminah", "Ben"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))))
+        Assert.Equal({"Aminah", "Ben"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) {"Aminah", "Ben", "Chong"}.Contains(n)))
     End Sub
 
     <Fact>
@@ -218,9 +218,11 @@ Public Class GridFixLastRowTests
         Assert.Equal(szAdded, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szAdded.Contains(n)))
     End Sub
 
-    <Fact>
-    Public Sub SalesPersonsKeptAfterTheEmptyNewRowIsClickedThenDeleteAndOK()
-        Dim szNames As String() = {"Lina", "Mona", "Nora"}
+    <Theory>
+    <InlineData("Lina,Mona,Nora", "0")>
+    <InlineData("Wati,Yasmin,Zara", "0,-2,0")>
+    Public Sub SalesPersonsKeptAfterClicksOnTheEmptyNewRowThenDeleteAndOK(ByVal szNameList As String, ByVal szClicks As String)
+        Dim szNames As String() = szNameList.Split(","c)
         MenuJobTests.OnMain(Sub(main)
                                 WhenShown(Of dlgSalesPerson)(Sub(dlg)
                                                                  For Each szName As String In szNames
@@ -228,37 +230,14 @@ Public Class GridFixLastRowTests
                                                                  Next
                                                                  dlg.OK_Button.PerformClick()
                                                              End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
-                                ' Reopened, a click on the empty new row alone, Delete, OK.
-                                Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
-                                                                                 Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
-                                                                                 dg.Focus()
-                                                                                 SetupListTests.ClickCell(dg, dg.NewRowIndex, "refvalValue")
-                                                                                 dlg.btDel.Focus()
-                                                                                 dlg.btDel.PerformClick()
-                                                                                 dlg.OK_Button.Focus()
-                                                                                 dlg.OK_Button.PerformClick()
-                                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
-                            End Sub)
-        Assert.Equal(szNames, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szNames.Contains(n)))
-    End Sub
-
-    <Fact>
-    Public Sub SalesPersonsKeptAfterTheNewRowThenANamedOneIsClickedThenARowUnderThemDeleted()
-        Dim szNames As String() = {"Wati", "Yasmin", "Zara"}
-        MenuJobTests.OnMain(Sub(main)
-                                WhenShown(Of dlgSalesPerson)(Sub(dlg)
-                                                                 For Each szName As String In szNames
-                                                                     CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, szName)
-                                                                 Next
-                                                                 dlg.OK_Button.PerformClick()
-                                                             End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
-                                ' Reopened (the names listed last), a click on the empty new row, then on Yasmin, then on the row under Zara; Delete, OK.
+                                ' Reopened (the names listed last): clicks counted from the empty new row (the new row alone; or
+                                ' it, then the second name, then the row under the last), Delete, OK.
                                 Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
                                                                                  Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
                                                                                  Dim nNewRow As Integer = dg.NewRowIndex
                                                                                  dg.Focus()
-                                                                                 For Each nRow As Integer In {nNewRow, nNewRow - 2, nNewRow}
-                                                                                     SetupListTests.ClickCell(dg, nRow, "refvalValue")
+                                                                                 For Each szClick As String In szClicks.Split(","c)
+                                                                                     SetupListTests.ClickCell(dg, nNewRow + CInt(szClick), "refvalValue")
                                                                                  Next
                                                                                  dlg.btDel.Focus()
                                                                                  dlg.btDel.PerformClick()
