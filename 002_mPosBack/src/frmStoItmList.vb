@@ -833,6 +833,14 @@ Public Class frmStoItmList
             MsgBox(mdGetLangString("Global", "ItemAlreadyUseInBOMItemCannotDelete"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
             Return False
         Else
+            ' The item's opening stock (its only stock moves, as the checks above found) goes with it.
+            If gnBchid = 9999 Then
+                For i = 0 To r.Length - 1
+                    mdSQLFillParam(" delete from TStoTrans Where stoitmid=@p0 AND StoTransType=16 AND bchid=@p1 ", stoitmid, r(i)("bchid"))
+                Next
+            Else
+                mdSQLFillParam(" delete from TStoTrans Where stoitmid=@p0 AND StoTransType=16 ", stoitmid)
+            End If
             Return True
         End If
 

@@ -362,6 +362,26 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub DeletedStockItemsTakeTheirOpeningStockWithThem()
+        ' The newest two items are deleted; the next new item takes the first one's stoitmid (max+1).
+        Dim nUbi As Integer = NewStockItem("Bingka Ubi", 8D)
+        Dim nLabu As Integer = NewStockItem("Bingka Labu", 6D)
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Bingka"
+            frm.btSearch.PerformClick()
+            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
+            frm.dgLV.Rows(1).Selected = True
+            Assert.Equal(1, AnswerMessages(Sub() frm.btDel.PerformClick(), DialogResult.Yes))
+            Assert.Equal(nUbi, NewStockItem("Bingka Jagung", 5D))
+            frm.btSearch.PerformClick()
+            Assert.Equal(5D, CDec(frm.dgLV.Rows.Cast(Of DataGridViewRow).Single().Cells("BalQty").Value))
+        End Using
+        Assert.Equal(5D, QtyInStore(nUbi))
+        Assert.Equal(0D, QtyInStore(nLabu))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseHistoryListsTheItemsGoodsReceived()
         Dim nId As Integer = NewStockItem("Kicap Manis", 0D)
         AddGoodsReceived(501, 1, Today, nId, 12D, 30D, "TX", 0D)
