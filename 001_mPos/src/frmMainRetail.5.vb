@@ -265,11 +265,11 @@ Partial Public Class frmMainRetail
         If szPLU <> "" Then
             If dtHd.Columns.Contains("stoitmCostPrice") Then
                 stoitmid = dtHd.Rows(0).Item("stoitmid")
-                catid = dtHd.Rows(0).Item("stoitmCatid")
+                catid = mdVal(dtHd.Rows(0).Item("stoitmCatid"))
             End If
         Else
 
-            catid = dtHd.Rows(0).Item("stoitmCatid")
+            catid = mdVal(dtHd.Rows(0).Item("stoitmCatid"))
         End If
 
         dtTrn = _dtOdrDtl

@@ -297,4 +297,27 @@ Public Class FaultPosEyewearTests
         lstShown.ForEach(Sub(fShown) fShown.Dispose())
     End Sub
 
+    ' An item that the back office's eyewear item dialog saves with no Brand picked (a new shop's
+    ' Brand list is empty: stoitmCatid NULL), scanned at the eyewear screen: the sale takes its line.
+    <Fact>
+    Public Sub ItemSavedWithoutABrandIsScanned()
+        StartPos("mPosFaultPosEyewearNoBrand", enumStartUpType.POS_Eyewear)
+        OnBackOfficeMain(Sub(main)
+                             Using frm As New Global.mPosBack.frmStoItmList
+                                 frm.Show()
+                                 Assert.Empty(RunJob(Sub() frm.btAdd.PerformClick(), Answer(Sub(d As Global.mPosBack.dlgAxisStoItmInfo)
+                                                                                                d.txtName.Text = "Lens Cloth"
+                                                                                                d.txtBarcode1.Text = "9555010"
+                                                                                                d.txtSellPrice.Text = "8"
+                                                                                                d.OK_Button.PerformClick()
+                                                                                            End Sub)))
+                             End Using
+                         End Sub)
+        LogIn("1234")
+        Dim f As frmMainRetail = _fOrder_Retail
+        f.txtBarcode.Text = "9555010"
+        RunJob(Sub() f.btFormReturn.PerformClick()) ' OK on the warning of a zero stock balance
+        Assert.Equal(8D, CDec(f._dtOdrDtl.Rows.Cast(Of DataRow).Single()("odrdtlLineAmt")))
+    End Sub
+
 End Class
