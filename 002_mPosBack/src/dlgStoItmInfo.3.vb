@@ -30,6 +30,9 @@ Partial Public Class dlgStoItmInfo
             ' Reset to 0 so the form goes on as a new item, the same state Load uses to preselect
             ' HQ.
             _nId = 0
+            ' The names and PLU of the item just saved are cleared too (Save fills an empty receipt
+            ' name with the name), as Menu Items' Save And New does.
+            txtName.Text = "" : txtRcpName.Text = "" : txtKtnName.Text = "" : txtPLU.Text = ""
             txtQtyInStore.Text = "0"
             txtMvAvg.Text = ""
             InitFormLayout()
@@ -353,8 +356,6 @@ Partial Public Class dlgStoItmInfo
             If cbStoItmType.Text = "Stock Item" Then
                 Me.txtQtyInStore.Visible = True
                 Me.lbQtyInStore.Visible = True
-                Me.lbMvAvg.Visible = True
-                Me.txtMvAvg.Visible = True
             ElseIf cbStoItmType.Text = "Service" OrElse cbStoItmType.Text = "Expenses" Then
                 Me.txtQtyInStore.Visible = False
                 Me.lbQtyInStore.Visible = False

@@ -84,7 +84,7 @@ Partial Public Class dlgStoItmInfo
             szTSql += " select @itmgrpid=@itmgrpid + 1 " & vbCrLf
 
             szTSql += " begin transaction " & vbCrLf
-            mdDBInstString(szSQLFld, szSQLVal, "itmgrpid", "@itmgrpid")
+            mdDBInstString(szSQLFld, szSQLVal, "itmgrpid", "@itmgrpid", , True)
             mdDBInstString(szSQLFld, szSQLVal, "itmgrpName", cbGroup.Text.Trim, , False)
             mdDBInstString(szSQLFld, szSQLVal, "itmgrpDesp", cbGroup.Text.Trim, , False)
             ' All rows inserted below share the same @itmgrpid and differ only in bchid.
@@ -161,7 +161,7 @@ Partial Public Class dlgStoItmInfo
             szTSql += " select @itmtypeid=@itmtypeid + 1 " & vbCrLf
 
             szTSql += " begin transaction " & vbCrLf
-            mdDBInstString(szSQLFld, szSQLVal, "itmtypeid", "@itmtypeid")
+            mdDBInstString(szSQLFld, szSQLVal, "itmtypeid", "@itmtypeid", , True)
             mdDBInstString(szSQLFld, szSQLVal, "itmtypeName", cbType.Text.Trim, , False)
 
             If gnBchid = 9999 Then

@@ -8,8 +8,8 @@ Public Class StockTests
         UseDatabase("mPosBackStockTest")
     End Sub
 
-    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level, code), as Stock Items saves one.</summary>
-    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0, Optional ByVal szCode As String = "") As Integer
+    ''' <summary>A stock item of department 1, category Drinks, with its opening quantity (and reorder level, code, and what fill types), as Stock Items saves one.</summary>
+    Friend Shared Function NewStockItem(ByVal szName As String, ByVal decQty As Decimal, Optional ByVal decCost As Decimal = 2D, Optional ByVal nReOrder As Integer = 0, Optional ByVal szCode As String = "", Optional ByVal fill As Action(Of dlgStoItmInfo) = Nothing) As Integer
         Dim nId As Integer = 0
         Query("IF NOT EXISTS(SELECT * FROM TStoItmCat WHERE stoitmCatName=N'Drinks') INSERT INTO TStoItmCat(stoitmCatid,ktnid,stoitmCatName,stoitmCatIndex,stoitmCatActive,bchid) VALUES(99,1,N'Drinks',99,1,0)")
         Using frm As New frmStoItmList
@@ -22,6 +22,7 @@ Public Class StockTests
                                             dlg.txtSellPrice.Text = "3.50"
                                             If nReOrder > 0 Then dlg.txtReOrder.Text = nReOrder.ToString
                                             If szCode <> "" Then dlg.txtCode.Text = szCode
+                                            If fill IsNot Nothing Then fill(dlg)
                                             dlg.OK_Button.PerformClick()
                                             nId = dlg._nId
                                         End Sub, Sub() frm.btAdd.PerformClick())
@@ -45,6 +46,39 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub TypeAndGroupTypedInTheItemWindowAreMadeAndKept()
+        Dim nId As Integer = NewStockItem("Apam Balik", 0D, fill:=Sub(dlg)
+                                                                      dlg.cbType.Focus()
+                                                                      dlg.cbType.Text = "Kuih"
+                                                                      dlg.cbGroup.Focus()
+                                                                      dlg.cbGroup.Text = "Tradisional"
+                                                                      dlg.txtSellPrice.Focus()
+                                                                  End Sub)
+        Dim szShown As String = Nothing
+        ShowAndAnswer(New dlgStoItmInfo With {._nId = nId, ._nKtnId = 1}, Sub(dlg) szShown = dlg.cbType.Properties.Items.Contains("Kuih") & "|" & dlg.cbGroup.Properties.Items.Contains("Tradisional"))
+        Assert.Equal("True|True", szShown)
+        Dim dr As DataRow = Query("SELECT t.itmtypeName, g.itmgrpName FROM TStoItmAcc s JOIN TItmType t ON t.itmtypeid=s.itmtypeid AND t.bchid=s.bchid JOIN TItmGrp g ON g.itmgrpid=s.itmgrpid AND g.bchid=s.bchid WHERE s.stoitmid=@p0", nId).Rows(0)
+        Assert.Equal("Kuih|Tradisional", dr(0) & "|" & dr(1))
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndNewLeavesTheNextItemItsOwnReceiptName()
+        NewStockItem("Papaya Juice", 0D, fill:=Sub(dlg)
+                                                   dlg.btSaveAndNew.PerformClick()
+                                                   dlg.txtName.Text = "Mango Juice"
+                                               End Sub)
+        Assert.Equal({"Mango Juice", "Papaya Juice"}, Query("SELECT stoitmRcpName FROM TStoItmAcc WHERE stoitmName LIKE N'% Juice' ORDER BY stoitmName").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
+    Public Sub NewItemWindowTakesNoMovingAverageAndStartsItAtTheCost()
+        Dim bShown As Boolean = True
+        Dim nId As Integer = NewStockItem("Sirap Bandung", 0D, 14D, fill:=Sub(dlg) bShown = dlg.txtMvAvg.Visible)
+        Assert.False(bShown)
+        Assert.Equal(14D, CDec(Query("SELECT stoitmMvAvg FROM TStoItmMvg WHERE stoitmid=@p0", nId).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub StockTypeAndGroupAreAdded()
         ShowAndAnswer(New dlgStockType, Sub(dlg)
                                             WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
@@ -58,8 +92,8 @@ Public Class StockTests
                                                                            dlgInfo.OK_Button.PerformClick()
                                                                        End Sub, Sub() dlg.btAdd.PerformClick())
                                          End Sub)
-        Assert.Equal("Canned", Query("SELECT itmtypeName FROM TItmType WHERE bchid=0").Rows(0)(0))
-        Assert.Equal("Imported", Query("SELECT itmgrpName FROM TItmGrp WHERE bchid=0").Rows(0)(0))
+        Assert.Single(Query("SELECT itmtypeid FROM TItmType WHERE bchid=0 AND itmtypeName=N'Canned'").Rows)
+        Assert.Single(Query("SELECT itmgrpid FROM TItmGrp WHERE bchid=0 AND itmgrpName=N'Imported'").Rows)
     End Sub
 
     <Fact>
