@@ -26,6 +26,8 @@ Namespace DevExpress.XtraGrid
         Private _MainView As BaseView
         Private _nUpdate As Integer
         Private _cellCommitted As DataGridViewCell
+        Private _bNewRowClicked As Boolean
+        Private _bNewRowEdit As Boolean
 
         ''' <summary>
         ''' The bound rows. Mono's grid moves its current cell off a removed last row into its new row, and
@@ -65,20 +67,35 @@ Namespace DevExpress.XtraGrid
             AddHandler Grid.Scroll, Sub() Footer.Invalidate()
             AddHandler Binding.ListChanged, Sub() Footer.Invalidate()
             AddHandler Grid.Leave, Sub() EndRowEdits(False)
-            ' So does a click on a listed row: Mono's grid begins blank rows when the click leaves its new row.
-            AddHandler Grid.CellClick, Sub(sender, e) If e.RowIndex >= 0 AndAlso e.RowIndex <> Grid.NewRowIndex Then EndRowEdits(False)
+            ' So does a click on a listed row: Mono's grid begins blank rows when the click leaves its new row. Which row
+            ' was clicked is seen as the button goes down: by CellClick the grid has begun rows where its new row was.
+            AddHandler Grid.MouseDown, Sub(sender, e) _bNewRowClicked = IsNewItemRow(Grid.HitTest(e.X, e.Y).RowIndex)
+            AddHandler Grid.CellClick, Sub(sender, e) If e.RowIndex >= 0 AndAlso Not _bNewRowClicked Then EndRowEdits(False)
             ' Mono's grid begins a second new row only once the rows it made are put right.
             AddHandler Grid.CellEndEdit, AddressOf Grid_CellEndEdit
+            AddHandler Grid.CellBeginEdit, Sub(sender, e) _bNewRowEdit = IsNewItemRow(e.RowIndex)
         End Sub
 
         ''' <summary>
-        ''' An edit ended in the row Mono's grid began for typing (Enter, or Tab out of it) commits the row, as
+        ''' Whether the row stands for DevExpress's new item row: Mono's new row, or a row the grid began there,
+        ''' pending or committed blank (the one drawn selected under the last name).
+        ''' </summary>
+        Private Function IsNewItemRow(ByVal nRow As Integer) As Boolean
+            If nRow < 0 OrElse nRow >= Grid.RowCount Then Return False
+            If nRow = Grid.NewRowIndex Then Return True
+            Dim drv As DataRowView = TryCast(Grid.Rows(nRow).DataBoundItem, DataRowView)
+            Return drv IsNot Nothing AndAlso (drv.IsNew OrElse IsBlank(drv.Row))
+        End Function
+
+        ''' <summary>
+        ''' An edit ended in the row Mono's grid began for typing (Enter, or Tab out of it; the edit begun in a
+        ''' blank one of them, as after a click on it, too) commits the row, as
         ''' DevExpress's new item row does: Mono's grid then makes its new row current and begins another row
         ''' there, and on the way cancels the row still pending, which held the typed value.
         ''' </summary>
         Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
             Dim drv As DataRowView = TryCast(Grid.Rows(e.RowIndex).DataBoundItem, DataRowView)
-            If e.RowIndex = Grid.NewRowIndex OrElse (drv IsNot Nothing AndAlso drv.IsNew) Then
+            If _bNewRowEdit OrElse e.RowIndex = Grid.NewRowIndex OrElse (drv IsNot Nothing AndAlso drv.IsNew) Then
                 Binding.EndEdit()
                 _cellCommitted = Grid.CurrentCell
             End If
@@ -109,8 +126,7 @@ Namespace DevExpress.XtraGrid
             Next
             For Each drv As DataRowView In Binding.List.OfType(Of DataRowView)().ToArray()
                 Dim dr As DataRow = drv.Row
-                If dr.RowState = DataRowState.Added AndAlso
-                   dr.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse Object.Equals(dr(c), c.DefaultValue)) Then dr.Table.Rows.Remove(dr)
+                If IsBlank(dr) Then dr.Table.Rows.Remove(dr)
             Next
             If nNewRowCol < 0 AndAlso _cellCommitted IsNot Nothing AndAlso (cell Is _cellCommitted OrElse drvCurrent Is Nothing OrElse drvCurrent.Row.RowState = DataRowState.Detached) Then nNewRowCol = _cellCommitted.ColumnIndex
             _cellCommitted = Nothing
@@ -122,6 +138,10 @@ Namespace DevExpress.XtraGrid
             Grid.AllowUserToAddRows = bAddRows
             If nNewRowCol >= 0 AndAlso Grid.NewRowIndex >= 0 Then Grid.CurrentCell = If(bGoOn, Grid(nNewRowCol, Grid.NewRowIndex), Nothing)
         End Sub
+
+        Private Shared Function IsBlank(ByVal dr As DataRow) As Boolean
+            Return dr.RowState = DataRowState.Added AndAlso dr.Table.Columns.Cast(Of DataColumn).All(Function(c) c.AutoIncrement OrElse Object.Equals(dr(c), c.DefaultValue))
+        End Function
 
         Public ReadOnly Property ViewCollection As New ViewRepositoryCollection
         Public ReadOnly Property LevelTree As New GridLevelTree

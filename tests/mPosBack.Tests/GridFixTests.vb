@@ -196,16 +196,22 @@ Public Class GridFixLastRowTests
         Assert.Equal({"Aminah", "Ben"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) {"Aminah", "Ben", "Chong"}.Contains(n)))
     End Sub
 
-    <Fact>
-    Public Sub SalesPersonsAddedWithEnterAndTabToSavedOnesAreSaved()
+    <Theory>
+    <InlineData("mPosBackGridFixSalesPersonKeys", "")>
+    <InlineData("mPosBackGridFixSalesPersonClicks", "1,2")>
+    Public Sub SalesPersonsAddedWithEnterAndTabToAnEmptyListThenToSavedOnesAreSaved(ByVal szDBName As String, ByVal szClicks As String)
+        ' A new shop, its list empty at opening.
+        UseDatabase(szDBName)
         MenuJobTests.OnMain(Sub(main)
                                 For Each szNames As String() In {({"Farid", "Gopal", "Hana"}), ({"Indra", "Jamal", "Kiran"})}
-                                    ' Reopened, the new row clicked; each name typed where the current cell went, ended with Enter, Tab, Enter.
+                                    ' Reopened, the new row clicked; each name typed where the current cell went, ended with Enter, Tab, Enter;
+                                    ' or after a click on the row under the name before (after Enter) or the second under it (after Tab).
                                     Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
                                                                                      Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
                                                                                      dg.Focus()
                                                                                      SetupListTests.ClickCell(dg, dg.NewRowIndex, "refvalValue")
                                                                                      For i As Integer = 0 To 2
+                                                                                         If i > 0 AndAlso szClicks <> "" Then SetupListTests.ClickCell(dg, dg.Rows.Cast(Of DataGridViewRow).First(Function(r) Object.Equals(r.Cells("refvalValue").Value, szNames(i - 1))).Index + CInt(szClicks.Split(","c)(i - 1)), "refvalValue")
                                                                                          SetupListTests.TypeInto(dg, dg.CurrentCell.RowIndex, "refvalValue", szNames(i))
                                                                                          SetupListTests.PressKey(dg, If(i = 1, Keys.Tab, Keys.Enter))
                                                                                      Next
@@ -214,8 +220,7 @@ Public Class GridFixLastRowTests
                                                                                  End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick()))
                                 Next
                             End Sub)
-        Dim szAdded As String() = {"Farid", "Gopal", "Hana", "Indra", "Jamal", "Kiran"}
-        Assert.Equal(szAdded, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))).Where(Function(n) szAdded.Contains(n)))
+        Assert.Equal({"Farid", "Gopal", "Hana", "Indra", "Jamal", "Kiran"}, Query("SELECT refvalValue FROM TRefVal WHERE refvalName=N'SalesPerson' ORDER BY refvalValue").AsEnumerable().Select(Function(r) CStr(r(0))))
     End Sub
 
     <Theory>
