@@ -51,7 +51,7 @@ Public Class frmSalesSummaryReportByGST
                             If szBchid <> "" Then szBchid += ","
                             ' Builds the id list for this group. For example, a group holding
                             ' branches 3 and 5 gives "3,5", stored under key -2.
-                            szBchid += dtRows(nBchid)!bchinfoid
+                            szBchid += CStr(dtRows(nBchid)!bchinfoid)
                         Next
                         _htSchBch.Add(nInd, szBchid)
                         ' ------------

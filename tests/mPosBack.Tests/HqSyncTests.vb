@@ -184,6 +184,34 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQSalesSummaryByTaxCodeOpensAndSearchesABranchsSales()
+        UseHQWithTwoBranches()
+        Dim nItem As Integer = NewHQItem("Ribena HQ")
+        ' HQ's Sales Summary Report By Tax Code, which offers the branch groups, searched for the branch: today's line amounts by tax code.
+        Dim branchSales = Function()
+                              Using frm As New frmSalesSummaryReportByGST With {._nType = frmSalesSummaryReportByGST.enumViewType.Sales}
+                                  Assert.Empty(MessagesOf(Sub()
+                                                              frm.Show()
+                                                              frm.sluBch.EditValue = BranchId
+                                                              frm.btSch.PerformClick()
+                                                          End Sub))
+                                  Assert.Contains("All Branch", CType(frm.sluBch.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("bchinfoCode"))))
+                                  Return Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Where(Function(r) CDate(r("trnhdrDateTrans")).Date = Today).ToDictionary(Function(r) Convert.ToString(r("trndtlGSTCode")), Function(r) CDec(r("trndtlLineAmt")))
+                              End Using
+                          End Function
+        Dim before As Dictionary(Of String, Decimal) = branchSales()
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        StockTests.SellByInvoice("Ribena", nItem)
+        Dim szCode As String = Convert.ToString(Query("SELECT MAX(trndtlGSTCode) FROM TTrnDtl WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0))
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btUpload)))
+        UseShop(HQDB, 9999)
+        ' The sale's 2 at 3.50 added under its tax code.
+        Dim after As Dictionary(Of String, Decimal) = branchSales()
+        Assert.Equal(If(before.ContainsKey(szCode), before(szCode), 0D) + 7D, after(szCode))
+    End Sub
+
+    <Fact>
     Public Sub BranchUploadTakesTheNamesOfItsSalesToHQsSalesReport()
         UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Milo HQ")
