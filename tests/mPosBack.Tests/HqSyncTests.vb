@@ -172,15 +172,20 @@ Public Class HqSyncTests
     <Fact>
     Public Sub HQSalesTransactionReportOpensAndSearchesWithBranchesListed()
         UseHQWithTwoBranches()
-        ' HQ's branch picker groups the listed shops by kind and company name: its branches, and HQ.
         Using frm As New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.Sales}
-            Assert.Empty(MessagesOf(Sub()
-                                        frm.Show()
-                                        frm.sluBch.EditValue = BranchId
-                                        frm.btSch.PerformClick()
-                                    End Sub))
-            Assert.Contains("All Branch", CType(frm.sluBch.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("bchinfoCode"))))
+            OpenAndSearchBranch(frm, frm.sluBch, frm.btSch)
         End Using
+    End Sub
+
+    ' An HQ report opened and searched for the branch, with no message. HQ's branch picker groups the listed shops by kind
+    ' and company name: its branches, and HQ.
+    Private Sub OpenAndSearchBranch(frm As Form, sluBch As DevExpress.XtraEditors.SearchLookUpEdit, btSch As Button)
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    sluBch.EditValue = BranchId
+                                    btSch.PerformClick()
+                                End Sub))
+        Assert.Contains("All Branch", CType(sluBch.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("bchinfoCode"))))
     End Sub
 
     <Fact>
@@ -190,12 +195,7 @@ Public Class HqSyncTests
         ' HQ's Sales Summary Report By Tax Code, which offers the branch groups, searched for the branch: today's line amounts by tax code.
         Dim branchSales = Function()
                               Using frm As New frmSalesSummaryReportByGST With {._nType = frmSalesSummaryReportByGST.enumViewType.Sales}
-                                  Assert.Empty(MessagesOf(Sub()
-                                                              frm.Show()
-                                                              frm.sluBch.EditValue = BranchId
-                                                              frm.btSch.PerformClick()
-                                                          End Sub))
-                                  Assert.Contains("All Branch", CType(frm.sluBch.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("bchinfoCode"))))
+                                  OpenAndSearchBranch(frm, frm.sluBch, frm.btSch)
                                   Return Enumerable.Range(0, frm.gvList.DataRowCount).Select(Function(r) frm.gvList.GetDataRow(r)).Where(Function(r) CDate(r("trnhdrDateTrans")).Date = Today).ToDictionary(Function(r) Convert.ToString(r("trndtlGSTCode")), Function(r) CDec(r("trndtlLineAmt")))
                               End Using
                           End Function
