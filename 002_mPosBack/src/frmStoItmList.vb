@@ -775,8 +775,8 @@ Public Class frmStoItmList
     ''' <summary>
     ''' Deletes one item in a single batch. The three checks run first and end the batch with
     ''' "return", so a blocked item leaves every table untouched. The first cell is 1, 2 or 3 for a
-    ''' block, which picks the message, and 0 once deleted. Any block returns False so the callers
-    ''' stop their loops.
+    ''' block, which picks the message, and 0 once deleted; its opening stock is then deleted too. Any
+    ''' block returns False so the callers stop their loops.
     ''' </summary>
     Private Function DeleteRow(ByVal stoitmid As Integer) As Boolean
         Dim s As String
