@@ -88,14 +88,13 @@ Namespace DevExpress.XtraGrid
         End Function
 
         ''' <summary>
-        ''' An edit ended in the row Mono's grid began for typing (Enter, or Tab out of it; the edit begun in a
-        ''' blank one of them, as after a click on it, too) commits the row, as
-        ''' DevExpress's new item row does: Mono's grid then makes its new row current and begins another row
-        ''' there, and on the way cancels the row still pending, which held the typed value.
+        ''' An edit begun in the new item row (IsNewItemRow: as the cell was seen when the edit began) commits the
+        ''' row as it ends (Enter, or Tab out of it), as DevExpress's new item row does: Mono's grid then makes its
+        ''' new row current and begins another row there, and on the way cancels the row still pending, which held
+        ''' the typed value.
         ''' </summary>
         Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs)
-            Dim drv As DataRowView = TryCast(Grid.Rows(e.RowIndex).DataBoundItem, DataRowView)
-            If _bNewRowEdit OrElse e.RowIndex = Grid.NewRowIndex OrElse (drv IsNot Nothing AndAlso drv.IsNew) Then
+            If _bNewRowEdit Then
                 Binding.EndEdit()
                 _cellCommitted = Grid.CurrentCell
             End If
