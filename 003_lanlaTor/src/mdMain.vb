@@ -2,7 +2,8 @@
 ''' lanlaTor, the program that mPos and mPosBack start beside themselves as "lanlaTor.exe -dbname:&lt;db&gt;".
 ''' While the shop has an e-order merchant code it keeps the link with the e-order server: every few
 ''' seconds it tells the server that it listens, writes the state of the link and the time into TCommon
-''' comidSignalrSvc (which the POS shows), and prints each new order that the server has not yet notified.
+''' comidSignalrSvc (which the POS shows), prints each new order that the server has not yet notified, and
+''' keeps TCommon 26 (an order waits, which the F&amp;B table plan reads) current through clsApiSvc.HasNewOrder.
 ''' It has no window: what the shared code would show in a message box goes to LoglanlaTor.txt.
 ''' </summary>
 Module mdMain
@@ -29,6 +30,7 @@ Module mdMain
             For Each dr As DataRow In clsApiSvc.GetUnNotifyList().Rows
                 clsPrintShare.PrintEOrder_OrderList(dr("lf"))
             Next
+            clsApiSvc.HasNewOrder()
         Catch ex As Exception
             Log(ex.ToString)
         End Try

@@ -148,4 +148,14 @@ Public Class EOrderPosTests
         Assert.Equal(1, PrintedTexts(dtFrom, 3).Where(Function(t) t.Contains("Table : 15")).Count())
     End Sub
 
+    ' lanlaTor's round keeps current the new-order flag (TCommon 26) that the open table plan reads every 5 s.
+    <Fact>
+    Public Sub LanlaTorFlagsANewOrderForTheOpenTablePlan()
+        Sql(" UPDATE TCommon SET comInt32=0 WHERE comid=26 ")
+        OrderAtTable("16")
+        lanlaTor.mdConst.gszDBName = mdConst.gszDBName
+        lanlaTor.mdMain.KeepLink()
+        Assert.Equal(1, CInt(SqlValue(" SELECT comInt32 FROM TCommon WHERE comid=26 ")))
+    End Sub
+
 End Class
