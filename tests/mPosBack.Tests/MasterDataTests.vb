@@ -247,9 +247,26 @@ Public Class MasterDataTests
                                           dlg.txtName.Text = "Patio"
                                           dlg.OK_Button.PerformClick()
                                       End Sub, Sub() frm.btAdd.PerformClick())
-            Assert.Equal(1, frm.gvList.DataRowCount)
+            Assert.Contains("Patio", CType(frm.gcList.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("tblgrpName"))))
         End Using
-        Assert.Equal("Patio", Query("SELECT tblgrpName FROM TTblGrp WHERE bchid=0").Rows(0)(0))
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TTblGrp WHERE bchid=0 AND tblgrpName=N'Patio'").Rows(0)(0)))
+    End Sub
+
+    ' A name already taken is refused with the program's duplicate-name message; the list heads the names Name.
+    <Fact>
+    Public Sub TableGroupRefusesATakenNameWithItsMessage()
+        Using frm As New frmTableGroup
+            frm.Show()
+            Dim lstMsg As New List(Of String)
+            For i As Integer = 1 To 2
+                lstMsg.AddRange(MessagesOf(Sub() frm.btAdd.PerformClick(), Sub(f)
+                                                                               CType(f, dlgEditInfo).txtName.Text = "Indoor"
+                                                                               CType(f, dlgEditInfo).OK_Button.PerformClick()
+                                                                           End Sub))
+            Next
+            Assert.Equal({"Table group already exists"}, lstMsg)
+            Assert.Equal({"Indoor"}, ShownTexts(frm.gcList, "Name").Where(Function(sz) sz = "Indoor"))
+        End Using
     End Sub
 
     <Fact>
