@@ -913,8 +913,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             RaiseEvent ColumnFilterChanged(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>A value the column cannot take is refused, as in DevExpress: the cell keeps its old value and the edit ends.</summary>
         Private Sub Grid_DataError(sender As Object, e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
+            If (e.Context And DataGridViewDataErrorContexts.Commit) <> 0 Then _Grid.CancelEdit()
         End Sub
 
         Private Sub Grid_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)

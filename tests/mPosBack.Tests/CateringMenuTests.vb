@@ -179,6 +179,26 @@ Public Class CateringMenuTests
     End Sub
 
     <Fact>
+    Public Sub ItemPriceTypedAsLettersIsRefusedAndTheListReloads()
+        Dim nIds() As Integer = TwoItems(400)
+        Using frm As New frmMnItmPriceAdj With {._nViewType = frmMnItmPriceAdj.enumViewType.ItemPrice}
+            frm.Show()
+            Dim dg As DataGridView = frm.gcList.Controls.OfType(Of DataGridView).Single()
+            dg.Focus()
+            ' 9.50 Enter on Satay's row, abc Enter on Rojak's, then Update.
+            For i As Integer = 0 To 1
+                Dim nId As Integer = nIds(i)
+                SetupListTests.TypeInto(dg, dg.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("mnitmid").Value) = nId).Index, "mapItmNewPrice", {"9.50", "abc"}(i))
+                SetupListTests.PressKey(dg, Keys.Enter)
+            Next
+            frm.OK_Button.Focus()
+            Assert.Equal(1, AnswerMessageBoxes(Sub() frm.OK_Button.PerformClick()))
+            Assert.Equal(CType(frm.gcList.DataSource, DataTable).Rows.Count, dg.RowCount)
+        End Using
+        Assert.Equal({9.5D, 5D}, Query("SELECT mapItmPricePrice FROM TMapItmPrice WHERE mnitmid IN (@p0,@p1) ORDER BY mnitmid", nIds(0), nIds(1)).AsEnumerable().Select(Function(r) CDec(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub OrderListSortingIsSavedOnClose()
         Dim nIds() As Integer = TwoItems(300)
         Dim frm As New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortOrder}
