@@ -109,11 +109,12 @@ Namespace DevExpress.XtraGrid
         ''' and shows the rows again under a new placeholder, where typing goes on; so too after a typed row
         ''' was committed, unless the current cell went on to another row kept or another cell of it. A grid
         ''' left (bGoOn False) is left on no row there: a row Mono's grid began in its new row would stay
-        ''' in the table, where DevExpress's new item row adds none for a click alone.
+        ''' in the table, where DevExpress's new item row adds none for a click alone, and the name above would
+        ''' become current, where DevExpress's new item row, a row begun there included, gives Delete no row.
         ''' </summary>
         Private Sub EndRowEdits(ByVal bGoOn As Boolean)
             Dim cell As DataGridViewCell = Grid.CurrentCell
-            Dim nNewRowCol As Integer = If(cell IsNot Nothing AndAlso cell.RowIndex = Grid.NewRowIndex, cell.ColumnIndex, -1)
+            Dim nNewRowCol As Integer = If(cell IsNot Nothing AndAlso IsNewItemRow(cell.RowIndex), cell.ColumnIndex, -1)
             Dim drvCurrent As DataRowView = If(cell Is Nothing, Nothing, TryCast(cell.OwningRow.DataBoundItem, DataRowView))
             Dim bAddRows As Boolean = Grid.AllowUserToAddRows
             Grid.EndEdit()

@@ -226,6 +226,7 @@ Public Class GridFixLastRowTests
     <Theory>
     <InlineData("Lina,Mona,Nora", "0")>
     <InlineData("Wati,Yasmin,Zara", "0,-2,0")>
+    <InlineData("Zed,Ziva,Zoe", "-1,0")>
     Public Sub SalesPersonsKeptAfterClicksOnTheEmptyNewRowThenDeleteAndOK(ByVal szNameList As String, ByVal szClicks As String)
         Dim szNames As String() = szNameList.Split(","c)
         MenuJobTests.OnMain(Sub(main)
@@ -236,7 +237,7 @@ Public Class GridFixLastRowTests
                                                                  dlg.OK_Button.PerformClick()
                                                              End Sub, Sub() main.SalesPersonToolStripMenuItem.PerformClick())
                                 ' Reopened (the names listed last): clicks counted from the empty new row (the new row alone; or
-                                ' it, then the second name, then the row under the last), Delete, OK.
+                                ' it, then the second name, then the row under the last; or the last name, then the new row), Delete, OK.
                                 Assert.Equal(0, WhenShown(Of dlgSalesPerson)(Sub(dlg)
                                                                                  Dim dg As DataGridView = dlg.gcList.Controls.OfType(Of DataGridView).Single()
                                                                                  Dim nNewRow As Integer = dg.NewRowIndex
