@@ -264,7 +264,9 @@ Namespace DevExpress.XtraEditors
 
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)
-            If DropDownStyle = ComboBoxStyle.DropDown AndAlso SelectedIndex < 0 Then OnShownValueChanged()
+            If DropDownStyle <> ComboBoxStyle.DropDown OrElse SelectedIndex >= 0 Then Return
+            OnShownValueChanged()
+            If SelectedIndex >= 0 Then SelectionStart = Text.Length ' the typed text equals an item: the caret stays at its end
         End Sub
     End Class
 

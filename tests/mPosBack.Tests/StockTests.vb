@@ -62,6 +62,23 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub TypeTypedOnFromAnExistingTypesNameKeepsItsStart()
+        NewStockItem("Kuih Lapis", 0D, fill:=Sub(dlg)
+                                                 dlg.cbType.Focus()
+                                                 dlg.cbType.Text = "Kuih"
+                                                 dlg.txtSellPrice.Focus()
+                                             End Sub)
+        Dim nId As Integer = NewStockItem("Kuih Kukus Pandan", 0D, fill:=Sub(dlg)
+                                                                            dlg.cbType.Focus()
+                                                                            For Each c As Char In "Kuih Kukus"
+                                                                                SendMessage(dlg.cbType, &H102, AscW(c), 0)
+                                                                            Next
+                                                                            dlg.txtSellPrice.Focus()
+                                                                        End Sub)
+        Assert.Equal("Kuih Kukus", Query("SELECT t.itmtypeName FROM TStoItmAcc s JOIN TItmType t ON t.itmtypeid=s.itmtypeid AND t.bchid=s.bchid WHERE s.stoitmid=@p0", nId).Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub SaveAndNewLeavesTheNextItemItsOwnReceiptName()
         NewStockItem("Papaya Juice", 0D, fill:=Sub(dlg)
                                                    dlg.btSaveAndNew.PerformClick()
