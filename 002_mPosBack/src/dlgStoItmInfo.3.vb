@@ -342,6 +342,7 @@ Partial Public Class dlgStoItmInfo
     ''' </summary>
     Private Sub InitFormLayout()
         If _nId = 0 Then
+            Me.txtQtyInStore.ReadOnly = False
             Me.txtMvAvg.Visible = False
             Me.lbMvAvg.Visible = False
             Me.txtStoItmType.Visible = False

@@ -295,6 +295,26 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQListsEachStockItemOnceWithAGSTCodeKeptForItsBranches()
+        UseHQWithTwoBranches()
+        ' Account > GST Code Listing > Add at HQ: the code is kept for HQ and each branch.
+        If Query("SELECT * FROM TGSTAcc WHERE gstaccCode=N'SR'").Rows.Count = 0 Then
+            ShowAndAnswer(New dlgGSTAccInfo, Sub(dlg)
+                                                 dlg.txtCode.Text = "SR"
+                                                 dlg.txtPercentage.Text = "6"
+                                                 dlg.btOK.PerformClick()
+                                             End Sub)
+        End If
+        NewHQItem("Soya HQ")
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Soya HQ"
+            frm.btSearch.PerformClick()
+            Assert.Equal({"Soya HQ"}, frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("stoitmName").Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadBringsTheUnitsAndDepartmentsHQKeepsForTheBranch()
         UseShop(HQDB, 9999)
         ' Branch 2, whose own department no other test needs: its first Download puts HQ's in its place.

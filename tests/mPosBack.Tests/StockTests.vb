@@ -71,6 +71,17 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub SaveAndNewFromAnOpenedItemLeavesQtyInStoreToBeTyped()
+        Dim nId As Integer = NewStockItem("Air Kelapa", 4D)
+        Dim bReadOnly As Boolean = True
+        ShowAndAnswer(New dlgStoItmInfo With {._nId = nId, ._nKtnId = 1}, Sub(dlg)
+                                                                            dlg.btSaveAndNew.PerformClick()
+                                                                            bReadOnly = dlg.txtQtyInStore.ReadOnly
+                                                                        End Sub)
+        Assert.False(bReadOnly)
+    End Sub
+
+    <Fact>
     Public Sub NewItemWindowTakesNoMovingAverageAndStartsItAtTheCost()
         Dim bShown As Boolean = True
         Dim nId As Integer = NewStockItem("Sirap Bandung", 0D, 14D, fill:=Sub(dlg) bShown = dlg.txtMvAvg.Visible)
