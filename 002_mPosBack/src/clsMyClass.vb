@@ -520,14 +520,16 @@ Public Class clsLV
     ''' or in one with no row behind it, where Enter leaves it when Mono's grid put the typed row between its own):
     ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited. In a row
     ''' that stays, it goes on in the cell where it was: the refresh alone puts it in the row's first cell, so
-    ''' that what is typed after a Tab replaced that cell's value.
+    ''' that what is typed after a Tab replaced that cell's value. A blank row above a typed one (Mono's grid makes one
+    ''' at a click on its new row, above the row it makes current) is dropped, and the typed row comes into its place.
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
         Dim nCurrentCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
-        Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
-        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse drvCurrent Is Nothing OrElse LVIsBlankNewRow(drvCurrent)), nCurrentCol, -1)
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
+        Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
+        If drvCurrent IsNot Nothing AndAlso LVIsBlankNewRow(drvCurrent) Then drvCurrent = If(dv.Cast(Of DataRowView).SkipWhile(Function(drv) drv.Row IsNot drvCurrent.Row).FirstOrDefault(Function(drv) Not LVIsBlankNewRow(drv)), drvCurrent)
+        Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse drvCurrent Is Nothing OrElse LVIsBlankNewRow(drvCurrent)), nCurrentCol, -1)
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False
         If drvDelete IsNot Nothing Then drvDelete.Delete()

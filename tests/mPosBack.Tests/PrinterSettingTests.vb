@@ -81,4 +81,25 @@ Public Class PrinterSettingTests
         Assert.Equal({"vm"}, Query("SELECT piPCName FROM TPntInfo WHERE piType=1").AsEnumerable().Select(Function(r) CStr(r(0))))
     End Sub
 
+    <Fact>
+    Public Sub PrinterTypedIntoTheFirstRowAfterItsComputerNameIsSavedWithIt()
+        ' A new shop: vm typed into the clicked new row (Mono's grid makes it current under a blank row of its own),
+        ' then the first row's printer cell clicked, PDF typed, Enter and OK: one printer, not vm and PDF apart.
+        UseDatabase("mPosBackPrintFirstRow")
+        ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                             dlg.txtDocPrefixRcp.Text = "R"
+                                             dlg.txtDocPrefixDeposit.Text = "D"
+                                             dlg.txtDocPrefixReturnSales.Text = "C"
+                                             dlg.TabMain.SelectedTab = CType(dlg.dgRcpPnt.Parent, TabPage)
+                                             SetupListTests.ClickCell(dlg.dgRcpPnt, dlg.dgRcpPnt.NewRowIndex, "piPCName")
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, dlg.dgRcpPnt.CurrentCell.RowIndex, "piPCName", "vm")
+                                             SetupListTests.ClickCell(dlg.dgRcpPnt, 0, "piDevName")
+                                             Application.DoEvents()
+                                             SetupListTests.TypeInto(dlg.dgRcpPnt, dlg.dgRcpPnt.CurrentCell.RowIndex, "piDevName", "PDF")
+                                             SetupListTests.PressKey(dlg.dgRcpPnt, Keys.Enter)
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub)
+        Assert.Equal({"vm PDF"}, Query("SELECT piPCName, piDevName FROM TPntInfo WHERE piType=1").AsEnumerable().Select(Function(r) r(0) & " " & r(1)))
+    End Sub
+
 End Class
