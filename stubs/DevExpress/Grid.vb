@@ -70,6 +70,9 @@ Namespace DevExpress.XtraGrid
             ' So does a click on a listed row: Mono's grid begins blank rows when the click leaves its new row. Which row
             ' was clicked is seen as the button goes down: by CellClick the grid has begun rows where its new row was.
             AddHandler Grid.MouseDown, Sub(sender, e) _bNewRowClicked = IsNewItemRow(Grid.HitTest(e.X, e.Y).RowIndex)
+            ' A click gives the grid the keys, as in Windows: Mono's click makes it the active control but focuses it only while
+            ' its window has the focus, which no window has again after a message box that no active window owned (Xvfb).
+            AddHandler Grid.MouseDown, Sub() Grid.Focus()
             AddHandler Grid.CellClick, Sub(sender, e) If e.RowIndex >= 0 AndAlso Not _bNewRowClicked Then EndRowEdits(False)
             ' Mono's grid begins a second new row only once the rows it made are put right.
             AddHandler Grid.CellEndEdit, AddressOf Grid_CellEndEdit
