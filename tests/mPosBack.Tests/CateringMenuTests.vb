@@ -195,9 +195,7 @@ Public Class CateringMenuTests
             Assert.Equal(1, AnswerMessageBoxes(Sub() frm.OK_Button.PerformClick()))
             Assert.Equal(CType(frm.gcList.DataSource, DataTable).Rows.Count, dg.RowCount)
             ' The message box closed, a click on a New Price gives the grid the keys.
-            Dim rc As Rectangle = dg.GetCellDisplayRectangle(dg.Columns("mapItmNewPrice").Index, 1, False)
-            SendMessage(dg, &H201, 1, ((rc.Y + 5) << 16) Or (rc.X + 5))
-            SendMessage(dg, &H202, 0, ((rc.Y + 5) << 16) Or (rc.X + 5))
+            SetupListTests.ClickCell(dg, 1, "mapItmNewPrice")
             Assert.True(dg.Focused)
         End Using
         Assert.Equal({9.5D, 5D}, Query("SELECT mapItmPricePrice FROM TMapItmPrice WHERE mnitmid IN (@p0,@p1) ORDER BY mnitmid", nIds(0), nIds(1)).AsEnumerable().Select(Function(r) CDec(r(0))))
