@@ -521,14 +521,16 @@ Public Class clsLV
     ''' a row begun in the list as the grid's last, which the grid is told is its new row being edited. In a row
     ''' that stays, it goes on in the cell where it was: the refresh alone puts it in the row's first cell, so
     ''' that what is typed after a Tab replaced that cell's value. A blank row above a typed one (Mono's grid makes one
-    ''' at a click on its new row, above the row it makes current) is dropped, and the typed row comes into its place.
+    ''' at a click on its new row, above the row it makes current) is dropped, and the typed row comes into its place
+    ''' where its cell in the clicked column is empty; where that cell holds a value, typing goes on in a new row.
     ''' </summary>
     Public Shared Sub LVEndEdit(ByVal dgLV As DataGridView, Optional ByVal drvDelete As DataRowView = Nothing)
         Dim bAddRows As Boolean = dgLV.AllowUserToAddRows
         Dim nCurrentCol As Integer = If(dgLV.CurrentCell Is Nothing, -1, dgLV.CurrentCell.ColumnIndex)
         Dim dv As DataView = CType(dgLV.BindingContext(dgLV.DataSource), CurrencyManager).List
         Dim drvCurrent As DataRowView = If(dgLV.CurrentRow Is Nothing, Nothing, TryCast(dgLV.CurrentRow.DataBoundItem, DataRowView))
-        If drvCurrent IsNot Nothing AndAlso LVIsBlankNewRow(drvCurrent) Then drvCurrent = If(dv.Cast(Of DataRowView).SkipWhile(Function(drv) drv.Row IsNot drvCurrent.Row).FirstOrDefault(Function(drv) Not LVIsBlankNewRow(drv)), drvCurrent)
+        Dim drvTyped As DataRowView = If(drvCurrent Is Nothing OrElse Not LVIsBlankNewRow(drvCurrent), Nothing, dv.Cast(Of DataRowView).SkipWhile(Function(drv) drv.Row IsNot drvCurrent.Row).FirstOrDefault(Function(drv) Not LVIsBlankNewRow(drv)))
+        If drvTyped IsNot Nothing AndAlso Object.Equals(drvTyped(dgLV.Columns(nCurrentCol).DataPropertyName), dv.Table.Columns(dgLV.Columns(nCurrentCol).DataPropertyName).DefaultValue) Then drvCurrent = drvTyped
         Dim nNewRowCol As Integer = If(dgLV.CurrentCell IsNot Nothing AndAlso (dgLV.CurrentCell.RowIndex = dgLV.NewRowIndex OrElse drvCurrent Is Nothing OrElse LVIsBlankNewRow(drvCurrent)), nCurrentCol, -1)
         dgLV.EndEdit()
         dgLV.AllowUserToAddRows = False

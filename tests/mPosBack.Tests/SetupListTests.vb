@@ -150,6 +150,22 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub DepartmentTypedIntoTheNewRowStaysWhenTheBlankRowAboveIsTypedInto()
+        ' Bakery typed into the clicked new row, the blank row Mono's grid makes above it clicked in the same column,
+        ' Cakes, Enter, OK: both kept.
+        Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
+                                      Sub(dlg)
+                                          TypeIntoNewRow(dlg.dgLV, "ktnName", "Bakery")
+                                          ClickCell(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex - 1, "ktnName")
+                                          Application.DoEvents()
+                                          TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", "Cakes")
+                                          PressKey(dlg.dgLV, Keys.Enter)
+                                          dlg.OK_Button.PerformClick()
+                                      End Sub))
+        Assert.Equal({"Bakery", "Cakes"}, Query("SELECT ktnName FROM TKitchen WHERE bchid=0 AND ktnName IN (N'Bakery', N'Cakes') ORDER BY ktnName").AsEnumerable().Select(Function(r) CStr(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub DepartmentNameThenTabThenPrinterAreSavedTogether()
         Assert.Equal(0, ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen},
                                       Sub(dlg)
