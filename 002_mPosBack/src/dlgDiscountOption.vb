@@ -107,6 +107,15 @@ Public Class dlgDiscountOption
 
     End Sub
 
+    ''' <summary>
+    ''' Letters in a number cell can't be committed, and Mono's grid, which reports the cell untouched then, would hold
+    ''' that edit open while Save refreshes the list ("Index was out of range" at every OK): an untouched cell's edit is
+    ''' cancelled and the cell keeps its old value, as in Sales Target.
+    ''' </summary>
+    Private Sub dgLVHdr_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgLVHdr.DataError
+        If Not dgLVHdr.IsCurrentCellDirty Then dgLVHdr.CancelEdit()
+    End Sub
+
 #End Region
 
 #Region "Save"

@@ -191,6 +191,29 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub DiscountOptionRefusesLettersAndSavesTheOtherValues()
+        ' User siti added; in Discount Option her percent 10, Enter, xyz into her ringgit, Enter, OK: no message, 10 saved.
+        ShowAndAnswer(New dlgUserInfo, Sub(dlg)
+                                           dlg.txtName.Text = "siti"
+                                           dlg.txtPw.Text = "8642"
+                                           dlg.txtVerPw.Text = "8642"
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub)
+        Assert.Equal(0, ShowAndAnswer(New dlgDiscountOption, Sub(dlg)
+                                                                 Dim nRow As Integer = dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "siti").Index
+                                                                 SetupListTests.TypeInto(dlg.dgLVHdr, nRow, "dscntoptionMaxPercent", "10")
+                                                                 SetupListTests.PressKey(dlg.dgLVHdr, Keys.Enter)
+                                                                 SetupListTests.TypeInto(dlg.dgLVHdr, nRow, "dscntoptionMaxMoney", "xyz")
+                                                                 SetupListTests.PressKey(dlg.dgLVHdr, Keys.Enter)
+                                                                 dlg.OK_Button.PerformClick()
+                                                                 Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                                             End Sub))
+        Dim dr As DataRow = Query("SELECT dscntoptionMaxPercent, dscntoptionMaxMoney FROM TDscntOption JOIN TUser ON TUser.usrid=TDscntOption.usrid WHERE usrName=N'siti'").Rows(0)
+        Assert.Equal(10D, CDec(dr(0)))
+        Assert.True(IsDBNull(dr(1)))
+    End Sub
+
+    <Fact>
     Public Sub SalesPersonAndTargetAreSaved()
         ShowAndAnswer(New dlgSalesPerson, Sub(dlg)
                                               CType(dlg.gcList.DataSource, DataTable).Rows.Add(Nothing, "Aminah")
