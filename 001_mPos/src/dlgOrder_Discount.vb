@@ -78,6 +78,16 @@ Public Class dlgOrder_Discount
     Private Sub btOK_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
         ' A percentage above 100 would turn the line or bill negative.
         If Not _bModeAmount AndAlso mdUtil.mdVal(txtAmt.Text) > 100 AndAlso Not txtAmt.Text.StartsWith("+") Then Exit Sub
+        ' A discount above the user's maximum in Discount Option (percent or ringgit, as the mode);
+        ' a user without one, a raised price and extra charges have no limit.
+        If _DiscountType <> enumDiscountType.ExtraCharges AndAlso Not txtAmt.Text.StartsWith("+") Then
+            Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT dscntoptionMaxPercent, dscntoptionMaxMoney FROM TDscntOption WHERE usrid=@p0 AND bchid=@p1 ", CInt(glUsrid), gnBchid).Tables(0)
+            Dim oMax As Object = If(dt.Rows.Count = 0, DBNull.Value, dt.Rows(0)(If(_bModeAmount, 1, 0)))
+            If Not IsDBNull(oMax) AndAlso mdUtil.mdVal(txtAmt.Text) > CDbl(oMax) Then
+                dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "DiscountCannotOver", "") & " " & CDec(oMax).ToString("#,##0.00"), MsgBoxStyle.OkOnly)
+                Exit Sub
+            End If
+        End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -35,6 +35,7 @@ Public Class DiscountTests
                                  If bAmount Then d.btAmount.PerformClick() Else d.btPercent.PerformClick()
                                  d.txtAmt.Text = szAmt
                                  d.btOK.PerformClick()
+                                 If d.DialogResult = DialogResult.None Then d.btCancel.PerformClick() ' refused
                              End Sub))
     End Function
 
@@ -65,6 +66,46 @@ Public Class DiscountTests
         Assert.Equal(CInt(enumTrnDtlLineType.LineDiscount), CInt(f._dtOdrDtl.Rows(1)("odrdtlLineType")))
         Assert.Equal(-1.5D, CDec(f._dtOdrDtl.Rows(1)("odrdtlPrice")))
         Assert.Equal(8.5D, f._decRoundAmount)
+    End Sub
+
+    ' siti, made in the back office with the price-override right and Discount Option's 5 % and
+    ' RM 0.50, gives 8 % and RM 0.80 off the line (above the least price): both refused with her
+    ' limit, the price kept.
+    <Fact>
+    Public Sub DiscountAboveTheUsersLimitIsRefused()
+        Dim f As frmMainRetail = SaleOfOne()
+        RunJob(Sub() f.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
+        f.btExit.PerformClick()
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.Empty(RunJob(Sub() Call New Global.mPosBack.dlgUserInfo().ShowDialog(),
+                            Answer(Sub(d As Global.mPosBack.dlgUserInfo)
+                                       d.txtName.Text = "siti" : d.txtPw.Text = "5678" : d.txtVerPw.Text = "5678"
+                                       d.OK_Button.PerformClick()
+                                   End Sub)))
+        Assert.Empty(RunJob(Sub() Call New Global.mPosBack.dlgUserRptLevel().ShowDialog(),
+                            Answer(Sub(d As Global.mPosBack.dlgUserRptLevel)
+                                       d.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "siti").Selected = True
+                                       d._dtListDtl.Select("Field='usrLevel' AND Level=" & CLng(enumUsrLevel.LevelCanDoDiscountOverride))(0)("Active") = True
+                                       d.OK_Button.PerformClick()
+                                   End Sub)))
+        Assert.Empty(RunJob(Sub() Call New Global.mPosBack.dlgDiscountOption().ShowDialog(),
+                            Answer(Sub(d As Global.mPosBack.dlgDiscountOption)
+                                       Dim r As DataGridViewRow = d.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells("usrName").Value) = "siti")
+                                       r.Cells("dscntoptionMaxPercent").Value = 5D : r.Cells("dscntoptionMaxMoney").Value = 0.5D
+                                       d.OK_Button.PerformClick()
+                                   End Sub)))
+        LogIn("5678")
+        Try
+            f = SaleOfOne()
+            Dim szMsg As String = mdTools.mdGetLangString("Global", "DiscountCannotOver", "")
+            Assert.Equal({szMsg & " 5.00"}, Discount(f, Function(d) d.btOneItem, False, "8"))
+            Assert.Equal({szMsg & " 0.50"}, Discount(f, Function(d) d.btOneItem, True, "0.8"))
+            Assert.Equal(10D, f._decRoundAmount)
+        Finally
+            RunJob(Sub() _fOrder_Retail.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
+            _fOrder_Retail.btExit.PerformClick()
+            LogIn("1234")
+        End Try
     End Sub
 
     <Fact>
