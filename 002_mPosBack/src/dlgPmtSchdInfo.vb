@@ -47,13 +47,23 @@ Public Class dlgPmtSchdInfo
         dgLV.RowHeadersVisible = False
         dgLV.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         dgLV.MultiSelect = False
+        ' The shown columns are moved ahead of the ids, in this order, before the grid makes its columns
+        ' from the table: Mono's grid scrolls by the widths of all columns before a column, hidden ones too.
+        Dim arrShow() As String = {"DispType", "DispName", "pmtschdItmSinglePriceUseDiscount", "pmtschdItmSinglePrice", "pmtschdItmPriceBookUseDiscount", _
+            "pmtschdItmPriceBookQty1", "pmtschdItmPriceBookPrice1", "pmtschdItmPriceBookQty2", "pmtschdItmPriceBookPrice2", _
+            "pmtschdItmPriceBookQty3", "pmtschdItmPriceBookPrice3", "pmtschdItmPriceBookQty4", "pmtschdItmPriceBookPrice4"}
+        For i As Integer = 0 To arrShow.Length - 1
+            _dtDtl.Columns(arrShow(i)).SetOrdinal(i)
+        Next
         dgLV.DataSource = _dtDtl
         For Each col As DataGridViewColumn In dgLV.Columns
-            col.Visible = (col.Name = "DispType" OrElse col.Name = "DispName" OrElse col.Name.StartsWith("pmtschdItmSinglePrice") OrElse col.Name.StartsWith("pmtschdItmPriceBook"))
+            col.Visible = arrShow.Contains(col.Name)
+            If col.Visible Then col.HeaderText = mdTools.mdGetLangString(Me.Name, col.Name)
         Next
 
         If gnBchid <> 9999 AndAlso gnBchid <> 0 Then OK_Button.Enabled = False
         If _pmtschdhdrid <> 0 Then DispDetail()
+        Call clsLV.LVAutoColumn(dgLV)
     End Sub
 
     Private Function DowBoxes() As CheckBox()

@@ -483,4 +483,29 @@ Public Class StockTests
         Assert.Equal({"BOX 12", "CTN 24"}, dt.AsEnumerable().Select(Function(r) r("stoitmuomUnit") & " " & CDec(r("stoitmuomRate")).ToString("0")))
     End Sub
 
+    ' Administration > Promotion > Promotion List: a schedule with a stock item's line of Discount(%) 10,
+    ' reopened, lists the line first by its type and the item's name, under captions.
+    <Fact>
+    Public Sub PromotionLineIsListedByItsTypeAndItemName()
+        Dim nItem As Integer = NewStockItem("Blue Pen", 5D)
+        Dim aShown() As String = Nothing
+        Using frm As New frmPmtSchd
+            frm.Show()
+            WhenShown(Of dlgPmtSchdInfo)(Sub(dlg)
+                                             dlg.txtName.Text = "Year End Sale"
+                                             WhenShown(Of dlgPmtSchdDtl)(Sub(dlgDtl)
+                                                                             dlgDtl.sluStoitm.EditValue = nItem
+                                                                             dlgDtl.txtSinglePrice.Text = "10"
+                                                                             dlgDtl.OK_Button.PerformClick()
+                                                                         End Sub, Sub() dlg.btAdd.PerformClick())
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub, Sub() frm.btAdd.PerformClick())
+            frm.dgLV.ClearSelection()
+            frm.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("pmtschdhdrName").Value) = "Year End Sale").Selected = True
+            WhenShown(Of dlgPmtSchdInfo)(Sub(dlg) aShown = dlg.dgLV.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Take(2).SelectMany(Function(c) {c.HeaderText, CStr(dlg.dgLV.Rows(0).Cells(c.Index).FormattedValue)}).ToArray(),
+                                         Sub() frm.btEdit.PerformClick())
+        End Using
+        Assert.Equal({"Item type", "Stock Item", "Item name", "Blue Pen"}, aShown)
+    End Sub
+
 End Class
