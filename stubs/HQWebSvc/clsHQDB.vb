@@ -13,6 +13,13 @@ Public Class clsHQDB
 
     Private _sqlConn As SqlConnection
 
+    ''' <summary>
+    ''' HQ's schema number: the programs' checks want TCommon 10's comInt32 at 1000 in HQ's database (branch
+    ''' id 9999) and at 1437 in a branch's, the number their update stamps in any database it runs on.
+    ''' </summary>
+    Private Const _nHQSchema As Integer = 1000
+    Private Const _nHQBchid As Integer = 9999
+
     ''' <summary>A setting: the environment variable first, then Web.config's appSettings.</summary>
     Public Shared Function GetSetting(ByVal szEnv As String, ByVal szKey As String) As String
         Dim szValue As String = Environment.GetEnvironmentVariable(szEnv)
@@ -35,6 +42,8 @@ Public Class clsHQDB
         Dim szPort As String = GetSetting("SQLSERVER_PORT", "SQLServerPort")
         _sqlConn = New SqlConnection(String.Format("Server=127.0.0.1,{0};Database={1};User ID=sa;Password=;Pooling=false", szPort, If(szDBName = "", GetHQDBName(), szDBName)))
         _sqlConn.Open()
+        ' Serving the HQ database keeps it, once its Company Info holds HQ's branch id, at HQ's schema number.
+        If szDBName = "" Then Exec(" IF OBJECT_ID('TCompany') IS NOT NULL UPDATE TCommon SET comInt32=@p0 WHERE comid=10 AND comInt32<>@p0 AND (SELECT TOP 1 bchid FROM TCompany)=@p1 ", _nHQSchema, _nHQBchid)
     End Sub
 
     Private Function NewCommand(ByVal szSQL As String, ByVal prms() As Object) As SqlCommand

@@ -275,6 +275,19 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub HQSalesInvoiceIsSavedOnceTheStandInServesTheHQDatabase()
+        UseShop(HQDB, 9999)
+        ' A branch's call has the stand-in serve the HQ database.
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim nItem As Integer = NewHQItem("Susu HQ")
+        ' HQ's own Sales Invoice: two lines, paid in cash.
+        StockTests.SellByInvoice("Susu", nItem, "20", {"2", "1"})
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TTrnHdr h WHERE h.bchid=9999 AND EXISTS(SELECT * FROM TTrnDtl d WHERE d.trnhdrid=h.trnhdrid AND d.stoitmid=@p0)", nItem).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub HQStockItemWithQuantityShowsTheBranchPickedItsOwnQuantity()
         UseHQWithTwoBranches()
         Dim nItem As Integer = NewHQItem("Kickapoo HQ", "KCK-1")
