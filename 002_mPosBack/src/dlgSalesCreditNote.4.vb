@@ -95,10 +95,16 @@ Partial Public Class dlgSalesCreditNote
 
     End Sub
 
+    ''' <summary>The quantity dgLV_CellValidating put in place of the typed one (0 when none).</summary>
+    Private _decQtyPut As Decimal
+
     ''' <summary>
     ''' Row first, then totals, since CalTotal reads the row's line and GST amounts.
     ''' </summary>
     Private Sub dgLV_CellEndEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
+        ' Mono's grid commits the quantity as typed, read before CellValidating put another in its text.
+        If _decQtyPut > 0 Then dgLV.Rows(e.RowIndex).Cells("trndtlQty").Value = _decQtyPut
+        _decQtyPut = 0
         DoRowCal(e.ColumnIndex, e.RowIndex)
         CalTotal()
     End Sub
@@ -149,12 +155,14 @@ Partial Public Class dlgSalesCreditNote
             If (decActualQty > 0) AndAlso (decActualQty < decQty) Then
                 MsgBox(mdTools.mdGetLangString("Global", "QtyCannotOver", "") & CStr(decActualQty), MsgBoxStyle.Information)
                 dgLV.EditingControl.Text = decActualQty
+                _decQtyPut = decActualQty
                 ' The edit is not blocked; the clamped value is accepted as entered.
                 e.Cancel = False
                 Exit Sub
             ElseIf decQty = 0 Then
                 ' A zero quantity is replaced with 1.
                 dgLV.EditingControl.Text = "1"
+                _decQtyPut = 1
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trndtlPrice" Then
             decPrice = mdUtil.mdVal(dgLV.EditingControl.Text)

@@ -9,26 +9,35 @@ Public Class CreditNoteTests
         UseDatabase("mPosBackCreditNoteTest")
     End Sub
 
-    <Fact>
-    Public Sub CreditNoteReturnsAnInvoicedItemAndKnocksItOffTheInvoice()
-        AddStoItem(1, "TEA", "Tea", 3D, 1D)
-        ExecSQL(" INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(2,N'Alice',N'Alice',1,0,0) ")
-        ' An unpaid invoice of 4 teas at 3.
-        AddSale(1, 4, Now.AddHours(-1), 2, 1, 4D, 3D, 1D, "SR", 0D, 0D, 19)
-        ExecSQL(" DELETE FROM TTrnPym WHERE trnhdrid=1; INSERT INTO TDocName(docnameid,docName,bchid) VALUES(2,N'Tea',0); UPDATE TTrnDtl SET trndtlDesp1id=2, ktnid=1 WHERE trnhdrid=1; UPDATE TStoItmAcc SET stoitmRcpName=N'Tea' ")
+    ''' <summary>
+    ''' Customer nId+1 (szCst) gets an unpaid invoice nId of decQty teas (item nId) at 3, as the POS
+    ''' saves one; then New Credit Note for the customer takes its line from Purchase History, types
+    ''' szQty into the line's Qty, and saves after pay (the knock-off or the refund) is chosen.
+    ''' </summary>
+    Private Shared Sub CreditTea(ByVal nId As Integer, ByVal szCst As String, ByVal decQty As Decimal, ByVal szQty As String, ByVal pay As Action(Of dlgSalesCreditNote))
+        AddStoItem(nId, "TEA" & nId, "Tea", 3D, 1D)
+        ExecSQL(" INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(@p0,@p1,@p1,1,0,0) ", nId + 1, szCst)
+        AddSale(nId, 4, Now.AddHours(-1), nId + 1, nId, decQty, 3D, 1D, "SR", 0D, 0D, 19)
+        ExecSQL(" DELETE FROM TTrnPym WHERE trnhdrid=@p0; INSERT INTO TDocName(docnameid,docName,bchid) VALUES(@p0+1,N'Tea',0); UPDATE TTrnDtl SET trndtlDesp1id=@p0+1, ktnid=1 WHERE trnhdrid=@p0; UPDATE TStoItmAcc SET stoitmRcpName=N'Tea' WHERE stoitmid=@p0 ", nId)
         Using frm As New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.CN}
             frm.Show()
             WhenShown(Of dlgSalesCreditNote)(Sub(dlg)
-                                                 dlg.sluCst.EditValue = 2
+                                                 dlg.sluCst.EditValue = nId + 1
                                                  WhenShown(Of dlgStoItmHistoryInfo)(Sub(dlgHis)
                                                                                         dlgHis.dgLV.Rows(0).Cells("Tick").Value = True
                                                                                         dlgHis.btOk.PerformClick()
                                                                                     End Sub, Sub() dlg.btPurHistory.PerformClick())
-                                                 EditCell(dlg.dgLV, 0, "trndtlQty", "1")
-                                                 EditCell(dlg.dgKnkOff, 0, "Select", True)
+                                                 EditCell(dlg.dgLV, 0, "trndtlQty", szQty)
+                                                 pay(dlg)
                                                  dlg.OK_Button.PerformClick()
                                              End Sub, Sub() frm.btNewCn.PerformClick())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub CreditNoteReturnsAnInvoicedItemAndKnocksItOffTheInvoice()
+        ' 1 of an invoice of 4 teas returned.
+        CreditTea(1, "Alice", 4D, "1", Sub(dlg) EditCell(dlg.dgKnkOff, 0, "Select", True))
         Dim dr As DataRow = Query("SELECT d.trndtlQty, d.trndtlCNRefid, h.trnhdrRoundAmt FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid WHERE h.trnhdrType=8 AND h.cstid=2").Rows(0)
         Assert.Equal(-1D, CDec(dr(0)))
         Assert.Equal(1, CInt(dr(1)))
@@ -36,6 +45,19 @@ Public Class CreditNoteTests
         ' The 3 is knocked off the invoice, and the tea goes back into store.
         Assert.Equal(3D, CDec(Query("SELECT SUM(trnpymAmt) FROM TTrnPym WHERE trnhdrid=1 AND pymtypeid=(SELECT pymtypeid FROM TPymType WHERE pymtypeName=N'Knock Off')").Rows(0)(0)))
         Assert.Equal(1D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=1").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub QtyTypedAboveTheInvoicedOneIsCreditedAsInvoiced()
+        ' 9 typed against an invoice of 5: "Qty cannot over5" answered, and 5 refunded in cash.
+        CreditTea(101, "Badrul", 5D, "9", Sub(dlg)
+                                              dlg.cbKnkOffType.SelectedIndex = 1
+                                              dlg.sluPymMth.EditValue = ExecSQL(" SELECT pymtypeid FROM TPymType WHERE pymtypeName=N'Cash' ")
+                                          End Sub)
+        Dim dr As DataRow = Query("SELECT d.trndtlQty, h.trnhdrRoundAmt FROM TTrnHdr h JOIN TTrnDtl d ON d.trnhdrid=h.trnhdrid WHERE h.trnhdrType=8 AND h.cstid=102").Rows(0)
+        Assert.Equal(-5D, CDec(dr(0)))
+        Assert.Equal(-15D, CDec(dr(1)))
+        Assert.Equal(5D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=101 AND StoTransType=14").Rows(0)(0)))
     End Sub
 
 End Class
