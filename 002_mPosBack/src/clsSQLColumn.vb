@@ -15,7 +15,7 @@ Public Class clsSQLColumn
         {"frmSalesReport", {"trnhdrid=", "bchid=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receipt No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "Creator=Cashier", "trnhdrGrossAmt=Gross Amount", "trnhdrMinusAmtBeforeTax=Discount",
                             "trnhdrServiceFee=Service Charge", "trnhdrTaxFee=GST", "trnhdrTotalAmt=Total Amount", "trnhdrRounding=Rounding", "trnhdrRoundAmt=Rounded Amount", "trnhdrPymRecvAmt=Paid", "trnhdrPymChgAmt=Change", "trnhdrVoidDate=Void Date"}},
         {"frmSalesItemReport", {"trndtlLineType=", "trndtlPropAddAmt=", "trndtlPropMinusAmt=", "trndtlPropMinusPercent=", "trnhdrCstSchType=", "trnhdrCreateDate=Date", "trnhdrRcpStr=Receipt No", "stoitmCode=Code", "trndtlDesp1=Description",
-                                "CatName=Category", "CreatedUserName=Cashier", "trndtlQty=Qty", "trndtlPrice=Price", "trndtlLineAmt=Amount", "trndtlSvcAmt=Service Charge", "trndtlGSTAmt=GST", "trndtlRcpLineAmt=Net Amount",
+                                "CatName=Category", "CreatedUserName=Cashier", "trndtlOrderByUser=Sales Person", "trndtlQty=Qty", "trndtlPrice=Price", "trndtlLineAmt=Amount", "trndtlSvcAmt=Service Charge", "trndtlGSTAmt=GST", "trndtlRcpLineAmt=Net Amount",
                                 "trndtlCost=Cost", "trndtlProfit=Profit", "trndtlCommission=Commission"}},
         {"frmInvBalReportByTrans", {"trnhdrCreateDate=Date", "trnhdrRcpStr=Invoice No", "trnhdrRefNo=Ref No", "cstDispName=Customer", "trnhdrRoundAmt=Amount"}},
         {"frmReportClosingReport", {"chrtrnCreateTime=Date", "chrtrnType=Type", "chrtrnBatch=Batch", "chrtrnUserName=Cashier", "MachineName=Machine", "chrtrnAmount=Amount", "chrtrnMemo=Memo"}},

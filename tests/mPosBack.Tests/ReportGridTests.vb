@@ -24,6 +24,23 @@ Public Class ReportGridTests
     End Sub
 
     <Fact>
+    Public Sub CommissionReportNamesTheSalesPerson()
+        ' A Sales Invoice's lines carry its user (admin) as their sales person.
+        Dim nId As Integer = StockTests.NewStockItem("Kopi Tongkat", 10D, szCode:="KT72")
+        StockTests.SellByInvoice("Kopi Tongkat", nId)
+        Dim frm As New frmSalesItemReport With {._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptCommission}
+        Dim aShown As String() = Nothing
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.cbSch.EditValue = "KT72"
+                                    frm.btSch.PerformClick()
+                                    aShown = ShownTexts(frm.gcList, "Sales Person")
+                                    frm.Close()
+                                End Sub))
+        Assert.Equal({"admin"}, aShown)
+    End Sub
+
+    <Fact>
     Public Sub StockAdjustmentMenusOpenTheListsOfTheirDocuments()
         MenuJobTests.AsRetailShop(Sub()
                                       Dim nId As Integer = StockTests.NewStockItem("Milo Kotak", 12D)
