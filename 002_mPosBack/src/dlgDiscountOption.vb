@@ -110,9 +110,11 @@ Public Class dlgDiscountOption
     ''' <summary>
     ''' Letters in a number cell can't be committed, and Mono's grid, which reports the cell untouched then, would hold
     ''' that edit open while Save refreshes the list ("Index was out of range" at every OK): an untouched cell's edit is
-    ''' cancelled and the cell keeps its old value, as in Sales Target.
+    ''' cancelled and the cell keeps its old value, as in Sales Target. An emptied cell, which Mono's grid can't parse
+    ''' either (.NET's gives null), is null, as Save writes it.
     ''' </summary>
     Private Sub dgLVHdr_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgLVHdr.DataError
+        If Object.Equals(dgLVHdr.CurrentCell.EditedFormattedValue, "") Then dgLVHdr.CurrentCell.Value = DBNull.Value
         If Not dgLVHdr.IsCurrentCellDirty Then dgLVHdr.CancelEdit()
     End Sub
 

@@ -192,7 +192,8 @@ Public Class MasterDataTests
 
     <Fact>
     Public Sub DiscountOptionRefusesLettersAndSavesTheOtherValues()
-        ' User siti added; in Discount Option her percent 10, Enter, xyz into her ringgit, Enter, OK: no message, 10 saved.
+        ' User siti added; in Discount Option her percent 10, Enter, her ringgit 5, Enter, xyz, Enter (5 kept), emptied,
+        ' Enter, OK: no message, 10 saved and the emptied ringgit as null.
         ShowAndAnswer(New dlgUserInfo, Sub(dlg)
                                            dlg.txtName.Text = "siti"
                                            dlg.txtPw.Text = "8642"
@@ -203,8 +204,11 @@ Public Class MasterDataTests
                                                                  Dim nRow As Integer = dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "siti").Index
                                                                  SetupListTests.TypeInto(dlg.dgLVHdr, nRow, "dscntoptionMaxPercent", "10")
                                                                  SetupListTests.PressKey(dlg.dgLVHdr, Keys.Enter)
-                                                                 SetupListTests.TypeInto(dlg.dgLVHdr, nRow, "dscntoptionMaxMoney", "xyz")
-                                                                 SetupListTests.PressKey(dlg.dgLVHdr, Keys.Enter)
+                                                                 For Each szText As String In {"5", "xyz", ""}
+                                                                     SetupListTests.TypeInto(dlg.dgLVHdr, nRow, "dscntoptionMaxMoney", szText)
+                                                                     SetupListTests.PressKey(dlg.dgLVHdr, Keys.Enter)
+                                                                     If szText = "xyz" Then Assert.Equal(5D, dlg.dgLVHdr.Rows(nRow).Cells("dscntoptionMaxMoney").Value)
+                                                                 Next
                                                                  dlg.OK_Button.PerformClick()
                                                                  Assert.Equal(DialogResult.OK, dlg.DialogResult)
                                                              End Sub))
