@@ -281,6 +281,12 @@ Public Class HqSyncTests
         UseShop(BranchDB, BranchId)
         ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
         UseShop(HQDB, 9999)
+        ' HQ's next start takes that number as up to date: no update asked for, which would move the branches' rows to HQ's.
+        Assert.Equal(0, AnswerMessageBoxes(Sub()
+                                               Using oUpdateSQL As New clsUpdateSQL
+                                                   Assert.True(oUpdateSQL.Run())
+                                               End Using
+                                           End Sub))
         Dim nItem As Integer = NewHQItem("Susu HQ")
         ' HQ's own Sales Invoice: two lines, paid in cash.
         StockTests.SellByInvoice("Susu", nItem, "20", {"2", "1"})

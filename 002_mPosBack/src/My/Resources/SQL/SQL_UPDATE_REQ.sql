@@ -1,2 +1,2 @@
--- SQL_UPDATE_REQ: 0 when the database is at schema version {0}, 1 when older or new, 2 when newer
-IF OBJECT_ID('TCommon') IS NULL SELECT 1 ELSE SELECT CASE WHEN ISNULL((SELECT TOP 1 comInt32 FROM TCommon WHERE comid=10),0)={0} THEN 0 WHEN ISNULL((SELECT TOP 1 comInt32 FROM TCommon WHERE comid=10),0)<{0} THEN 1 ELSE 2 END
+-- SQL_UPDATE_REQ: 0 when the database is at schema version {0}, or is HQ's (branch 9999) at HQ's schema number 1000, 1 when older or new, 2 when newer
+IF OBJECT_ID('TCommon') IS NULL SELECT 1 ELSE SELECT CASE WHEN ISNULL((SELECT TOP 1 comInt32 FROM TCommon WHERE comid=10),0)={0} OR (ISNULL((SELECT TOP 1 comInt32 FROM TCommon WHERE comid=10),0)=1000 AND (SELECT TOP 1 bchid FROM TCompany)=9999) THEN 0 WHEN ISNULL((SELECT TOP 1 comInt32 FROM TCommon WHERE comid=10),0)<{0} THEN 1 ELSE 2 END
