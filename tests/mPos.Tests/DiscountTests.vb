@@ -69,8 +69,8 @@ Public Class DiscountTests
     End Sub
 
     ' siti, made in the back office with the price-override right and Discount Option's 5 % and
-    ' RM 0.50, gives 8 % and RM 0.80 off the line (above the least price): both refused with her
-    ' limit, the price kept.
+    ' RM 0.50, gives 8 % and RM 0.80 off the line (above the least price) and a bill discount typed
+    ' "+50" (the "+" raises a line only): all refused with her limit, the price kept.
     <Fact>
     Public Sub DiscountAboveTheUsersLimitIsRefused()
         Dim f As frmMainRetail = SaleOfOne()
@@ -100,6 +100,7 @@ Public Class DiscountTests
             Dim szMsg As String = mdTools.mdGetLangString("Global", "DiscountCannotOver", "")
             Assert.Equal({szMsg & " 5.00"}, Discount(f, Function(d) d.btOneItem, False, "8"))
             Assert.Equal({szMsg & " 0.50"}, Discount(f, Function(d) d.btOneItem, True, "0.8"))
+            Assert.Equal({szMsg & " 5.00"}, Discount(f, Function(d) d.btExtraDiscount, False, "+50"))
             Assert.Equal(10D, f._decRoundAmount)
         Finally
             RunJob(Sub() _fOrder_Retail.btOther.PerformClick(), Answer(Sub(d As dlgRetailOther) d.btClear.PerformClick()))
