@@ -141,6 +141,8 @@ Public Class dlgPmtSchdInfo
         dlg._bIsMbrPmt = ckIsMbrPmt.Checked
         dlg._bIsBuyFreePmt = (CInt(mdUtil.mdVal(cbPmtRef.SelectedValue)) <> 0)
         dlg.ShowDialog(Me)
+        ' An added or edited line may be longer than the columns were sized for at Load.
+        Call clsLV.LVAutoColumn(dgLV)
     End Sub
 
     ''' <summary>
