@@ -252,6 +252,38 @@ Public Class PrintingTests
         Assert.Contains("2x TEH TARIK", szTicket)
     End Sub
 
+    ' Advance Setting > Department: Dept. Print Delete Item. A sent line of table 1 deleted on the F&B
+    ' screen prints the department's Cancel ticket, with the time of the ticket that sent it.
+    <Fact>
+    Public Sub DeletedSentLinePrintsItsCancelTicket()
+        Dim f As frmOrder_Main_1 = FnbShop()
+        AddStockItem("9555022", "Teh Tarik", 2.5D)
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Using dlg As New Global.mPosBack.dlgAdvSetting
+            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgAdvSetting)
+                                                                   d.ckPrintDeleteItem.Checked = True
+                                                                   d.txtDocPrefixRcp.Text = "R" ' the prefixes it requires
+                                                                   d.txtDocPrefixReturnSales.Text = "RS"
+                                                                   d.txtDocPrefixDeposit.Text = "DP"
+                                                                   d.OK_Button.PerformClick()
+                                                               End Sub)))
+        End Using
+        Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), FaultPosFnbTests.OpenTable("1")))
+        For Each szCode As String In {"9555012", "9555022"}
+            f.txtBarcode.Text = szCode
+            f.btFormReturn.PerformClick()
+        Next
+        Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), FaultPosFnbTests.OpenTable("1")))
+        f.dgOrder.CurrentCell = f.dgOrder.Rows(0).Cells("odrdtlDisp")
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Dim lstMsg = RunJob(Sub() f.btDelRow.PerformClick())
+        Assert.Equal({mdTools.mdGetLangString("Global", "AreYouSureToDeleteThisItem", "")}, lstMsg)
+        Dim szTicket As String = PrintedTexts(dtFrom, 1, "Cancel").DefaultIfEmpty("").First()
+        Assert.Contains("1x Mee Goreng", szTicket)
+        Assert.Contains(CDate(SqlValue(" SELECT pnthdrCreateTime FROM TPntHdr WHERE pnthdrType=@p0 ", CInt(enumPntHdrType.NewItem))).ToString("dd/MM/yyyy " & gszTimeFormat), szTicket)
+    End Sub
+
     ' POS Report > Log: the print log of a date range, on the receipt printer.
     <Fact>
     Public Sub LogReportPrints()
