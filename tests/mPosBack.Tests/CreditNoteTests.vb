@@ -13,8 +13,10 @@ Public Class CreditNoteTests
     ''' Customer nId+1 (szCst) gets an unpaid invoice nId of decQty teas (item nId) at 3, as the POS
     ''' saves one; then New Credit Note for the customer takes its line from Purchase History, types
     ''' szQty into the line's Qty, and saves after pay (the knock-off or the refund) is chosen.
+    ''' Given view, the saved note is then opened again from the list (View) and handed to it;
+    ''' returns how many message boxes that opening raised.
     ''' </summary>
-    Private Shared Sub CreditTea(ByVal nId As Integer, ByVal szCst As String, ByVal decQty As Decimal, ByVal szQty As String, ByVal pay As Action(Of dlgSalesCreditNote))
+    Private Shared Function CreditTea(ByVal nId As Integer, ByVal szCst As String, ByVal decQty As Decimal, ByVal szQty As String, ByVal pay As Action(Of dlgSalesCreditNote), Optional ByVal view As Action(Of dlgSalesCreditNote) = Nothing) As Integer
         AddStoItem(nId, "TEA" & nId, "Tea", 3D, 1D)
         ExecSQL(" INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(@p0,@p1,@p1,1,0,0) ", nId + 1, szCst)
         AddSale(nId, 4, Now.AddHours(-1), nId + 1, nId, decQty, 3D, 1D, "SR", 0D, 0D, 19)
@@ -31,8 +33,10 @@ Public Class CreditNoteTests
                                                  pay(dlg)
                                                  dlg.OK_Button.PerformClick()
                                              End Sub, Sub() frm.btNewCn.PerformClick())
+            If view IsNot Nothing Then Return ViewListed(frm.gcList, frm.gvList, frm.btView, "trnhdrid", Query("SELECT trnhdrid FROM TTrnHdr WHERE trnhdrType=8 AND cstid=@p0", nId + 1).Rows(0)(0), view)
         End Using
-    End Sub
+        Return 0
+    End Function
 
     <Fact>
     Public Sub CreditNoteReturnsAnInvoicedItemAndKnocksItOffTheInvoice()
@@ -45,6 +49,19 @@ Public Class CreditNoteTests
         ' The 3 is knocked off the invoice, and the tea goes back into store.
         Assert.Equal(3D, CDec(Query("SELECT SUM(trnpymAmt) FROM TTrnPym WHERE trnhdrid=1 AND pymtypeid=(SELECT pymtypeid FROM TPymType WHERE pymtypeName=N'Knock Off')").Rows(0)(0)))
         Assert.Equal(1D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=1").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub SavedKnockOffCreditNoteOpensAgainWithItsInvoice()
+        ' Invoice > Credit Note List: the saved note selected and opened with View/Delete.
+        Dim aShown As String() = Nothing, bVoid As Boolean = True
+        Assert.Equal(0, CreditTea(201, "Chong", 2D, "1", Sub(dlg) EditCell(dlg.dgKnkOff, 0, "Select", True),
+                                  Sub(dlg)
+                                      aShown = dlg.dgKnkOff.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("trnhdrRcpStr").Value) & " " & CDec(r.Cells("trnhdrPayAmt").Value).ToString("0.00")).ToArray()
+                                      bVoid = dlg.lbVoid.Visible
+                                  End Sub))
+        Assert.Equal({"R00201 3.00"}, aShown)
+        Assert.False(bVoid)
     End Sub
 
     <Fact>
