@@ -76,11 +76,13 @@ Public Class dlgOrder_Discount
     End Sub
 
     Private Sub btOK_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
-        ' A percentage above 100 would turn the line or bill negative ("+" raises a line only).
-        If Not _bModeAmount AndAlso mdUtil.mdVal(txtAmt.Text) > 100 AndAlso Not (_DiscountType = enumDiscountType.OneItem AndAlso txtAmt.Text.StartsWith("+")) Then Exit Sub
+        ' "+" raises a line's price (btPlus), a bill's never.
+        Dim bRaise As Boolean = _DiscountType = enumDiscountType.OneItem AndAlso txtAmt.Text.StartsWith("+")
+        ' A percentage above 100 would turn the line or bill negative.
+        If Not _bModeAmount AndAlso mdUtil.mdVal(txtAmt.Text) > 100 AndAlso Not bRaise Then Exit Sub
         ' A discount above the user's maximum in Discount Option (percent or ringgit, as the mode);
         ' a user without one, a line's raised price, extra charges and the new price the key code or eyewear setups type have no limit.
-        If _DiscountType <> enumDiscountType.ExtraCharges AndAlso Not (_DiscountType = enumDiscountType.OneItem AndAlso txtAmt.Text.StartsWith("+")) AndAlso clsKeyCode.GetKeyCode() <> "pKhG54" AndAlso gStartUpType <> enumStartUpType.POS_Eyewear Then
+        If _DiscountType <> enumDiscountType.ExtraCharges AndAlso Not bRaise AndAlso clsKeyCode.GetKeyCode() <> "pKhG54" AndAlso gStartUpType <> enumStartUpType.POS_Eyewear Then
             Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT dscntoptionMaxPercent, dscntoptionMaxMoney FROM TDscntOption WHERE usrid=@p0 AND bchid=@p1 ", CInt(glUsrid), gnBchid).Tables(0)
             Dim oMax As Object = If(dt.Rows.Count = 0, DBNull.Value, dt.Rows(0)(If(_bModeAmount, 1, 0)))
             If Not IsDBNull(oMax) AndAlso mdUtil.mdVal(txtAmt.Text) > CDbl(oMax) Then

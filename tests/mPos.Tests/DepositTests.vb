@@ -68,17 +68,7 @@ Public Class EyewearDepositTests
         ' The receipt layouts the update pass imports from beside the program.
         clsXmlSto.ImportXmlSto(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "XmlSto.xml"))
         ' The back office's Advance Setting: tab Document Prefix, each prefix its own; and this PC's receipt printer.
-        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
-        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
-        Using dlg As New Global.mPosBack.dlgAdvSetting
-            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgAdvSetting)
-                                                                   d.txtDocPrefixRcp.Text = "R"
-                                                                   d.txtDocPrefixReturnSales.Text = "RS"
-                                                                   d.txtDocPrefixDeposit.Text = "DP"
-                                                                   d.txtDocPrefixRefundDpst.Text = "RD"
-                                                                   d.OK_Button.PerformClick()
-                                                               End Sub)))
-        End Using
+        PrintingTests.SaveAdvSetting(Sub(d) d.txtDocPrefixRefundDpst.Text = "RD")
         PrintingTests.SetReceiptPrinter()
         LogIn("1234")
         _bShop = True

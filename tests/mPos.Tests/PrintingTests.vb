@@ -14,6 +14,21 @@ Public Class PrintingTests
         mdSqlComm.mdSQLFillParam(" INSERT INTO TPntInfo(piType,piPCName,piDevName,piCCPort) VALUES(@p0,@p1,@p2,N'') ", CInt(enumPntDrw.RcpPnt), Environment.MachineName, Printer)
     End Sub
 
+    ' The back office's Advance Setting saved with OK after setup, the document prefixes it requires filled in.
+    Friend Shared Sub SaveAdvSetting(ByVal setup As Action(Of Global.mPosBack.dlgAdvSetting))
+        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
+        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Using dlg As New Global.mPosBack.dlgAdvSetting
+            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgAdvSetting)
+                                                                   d.txtDocPrefixRcp.Text = "R"
+                                                                   d.txtDocPrefixReturnSales.Text = "RS"
+                                                                   d.txtDocPrefixDeposit.Text = "DP"
+                                                                   setup(d)
+                                                                   d.OK_Button.PerformClick()
+                                                               End Sub)))
+        End Using
+    End Sub
+
     ' A retail shop (start-up type POS_RetailBarcode) on a database of its own with a stock item and
     ' this PC's receipt printer, the cashier logged in: its retail screen.
     Private Shared Function RetailShop(ByVal szDBName As String, ByVal szCode As String, ByVal szName As String, ByVal decPrice As Decimal) As frmMainRetail
@@ -258,17 +273,7 @@ Public Class PrintingTests
     Public Sub DeletedSentLinePrintsItsCancelTicket()
         Dim f As frmOrder_Main_1 = FnbShop()
         AddStockItem("9555022", "Teh Tarik", 2.5D)
-        Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
-        Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
-        Using dlg As New Global.mPosBack.dlgAdvSetting
-            Assert.Empty(RunJob(Sub() dlg.ShowDialog(), Answer(Sub(d As Global.mPosBack.dlgAdvSetting)
-                                                                   d.ckPrintDeleteItem.Checked = True
-                                                                   d.txtDocPrefixRcp.Text = "R" ' the prefixes it requires
-                                                                   d.txtDocPrefixReturnSales.Text = "RS"
-                                                                   d.txtDocPrefixDeposit.Text = "DP"
-                                                                   d.OK_Button.PerformClick()
-                                                               End Sub)))
-        End Using
+        SaveAdvSetting(Sub(d) d.ckPrintDeleteItem.Checked = True)
         Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), FaultPosFnbTests.OpenTable("1")))
         For Each szCode As String In {"9555012", "9555022"}
             f.txtBarcode.Text = szCode
