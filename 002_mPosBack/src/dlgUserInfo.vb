@@ -66,7 +66,7 @@ Public Class dlgUserInfo
     ''' </summary>
     Private Function Save() As Boolean
         If txtName.Text.Trim = "" Then
-            MsgBox(mdTools.mdGetLangString("Global", "UserNameCannotEmpty", "User Name Cannot Empty"), MsgBoxStyle.Exclamation)
+            MsgBox(mdTools.mdGetLangString(Me.Name, "UserNameCannotEmpty", "User Name Cannot Empty"), MsgBoxStyle.Exclamation)
             Return False
         End If
         If txtPw.Text.Trim = "" OrElse (_nId = 0 AndAlso txtPw.Text = _szDummyPw) Then
