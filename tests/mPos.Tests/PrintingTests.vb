@@ -287,6 +287,16 @@ Public Class PrintingTests
         Dim szTicket As String = PrintedTexts(dtFrom, 1, "Cancel").DefaultIfEmpty("").First()
         Assert.Contains("1x Mee Goreng", szTicket)
         Assert.Contains(CDate(SqlValue(" SELECT pnthdrCreateTime FROM TPntHdr WHERE pnthdrType=@p0 ", CInt(enumPntHdrType.NewItem))).ToString("dd/MM/yyyy " & gszTimeFormat), szTicket)
+        ' Report > Order List, Printer tab: the department's tickets, newest first, the cancel one typed as printed.
+        Dim aType As New List(Of String)
+        Assert.Empty(RunJob(Sub() f.DoRptOrderList(), Answer(Sub(d As dlgRptOrderList)
+                                                                d.btViewPrinter.PerformClick()
+                                                                For Each r As DataGridViewRow In d.dgLVPntDtl.Rows
+                                                                    aType.Add(CStr(r.Cells("Type").FormattedValue))
+                                                                Next
+                                                                d.Close()
+                                                            End Sub)))
+        Assert.Equal({"Cancel", ""}, aType)
     End Sub
 
     ' POS Report > Log: the print log of a date range, on the receipt printer.
