@@ -251,6 +251,8 @@ Public Class StockTests
                                            EditCell(dlg.dgLV, 0, "gdRcvdtlUnitAmt", "4")
                                            dlg.OK_Button.PerformClick()
                                        End Sub, Sub() frm.btAddRecv.PerformClick())
+            ' The list's Creator names the user who saved it.
+            Assert.Equal("admin", CType(frm.gcList.DataSource, DataTable).Select("gdRcvhdrInvNo='INV-1'")(0)("gdRcvhdrCreatedUser").ToString)
         End Using
         Assert.Equal(20D, QtyInStore(nId))
         ' 10 at 2 and 10 at 4 average to 3.
