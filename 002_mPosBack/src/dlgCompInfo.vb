@@ -285,8 +285,9 @@ Public Class dlgCompInfo
         tos = mdSQLTransEndRet(szCmd)
         ' A new branch id takes the shop's setup rows with it, stamped as Manage DB's clear stamps them: its
         ' users then log in at a head office (9999, which logs in only its own), its payment types are offered and
-        ' the POS finds the settings it reads by branch (TSyncCommon).
-        If _nPrevBchid <> mdVal(txtBranchId.Text) Then mdSqlComm.mdSQLFillParam(" UPDATE TUnit SET bchid=@p0 UPDATE TUser SET bchid=@p0 UPDATE TXmlSto SET bchid=@p0 UPDATE TTblPos SET bchid=@p0 UPDATE TRefVal SET bchid=@p0 UPDATE TPymType SET bchid=@p0 UPDATE TPntInfo SET bchid=@p0 UPDATE TLang SET bchid=@p0 UPDATE TKitchen SET bchid=@p0 UPDATE TCommon SET bchid=@p0 UPDATE TSyncCommon SET bchid=@p0 ", CInt(mdVal(txtBranchId.Text)))
+        ' the POS finds the settings it reads by branch (TSyncCommon). Its CASH customer (id 1) comes too, so
+        ' Customer Info numbers the branch's first customer 2.
+        If _nPrevBchid <> mdVal(txtBranchId.Text) Then mdSqlComm.mdSQLFillParam(" UPDATE TUnit SET bchid=@p0 UPDATE TUser SET bchid=@p0 UPDATE TXmlSto SET bchid=@p0 UPDATE TTblPos SET bchid=@p0 UPDATE TRefVal SET bchid=@p0 UPDATE TPymType SET bchid=@p0 UPDATE TPntInfo SET bchid=@p0 UPDATE TLang SET bchid=@p0 UPDATE TKitchen SET bchid=@p0 UPDATE TCommon SET bchid=@p0 UPDATE TSyncCommon SET bchid=@p0 UPDATE TCst SET bchid=@p0 WHERE cstid=1 AND bchid=@p1 ", CInt(mdVal(txtBranchId.Text)), _nPrevBchid)
 
         ' Images are written on their own connection after the commit, outside the transaction. A
         ' Nothing stream writes NULL and clears the column.

@@ -759,6 +759,14 @@ Public Class HqSyncTests
         Assert.Equal(0, CInt(Query("SELECT COUNT(*) FROM TSyncCtrl WHERE syncTblName='TCst' AND syncType=1").Rows(0)(0)))
     End Sub
 
+    <Fact>
+    Public Sub BranchIdTakesTheCashCustomerSoTheFirstCustomerIsNumbered2()
+        ' Company Info's branch id took the new database's CASH customer (id 1) with it: Customer Info's first is 2.
+        UseShop(BranchDB, BranchId)
+        Assert.Equal(2, MenuJobTests.AddCustomer("Kedai Runcit Sri Muar"))
+        Assert.Equal("CASH", CStr(ExecSQL(" SELECT cstName FROM TCst WHERE cstid=1 AND bchid=@p0 ", BranchId)))
+    End Sub
+
     ''' <summary>
     ''' Starts the back office as a command line does (mPosBack ARGS), on the shop's database as the
     ''' start reads it (the DBName setting), and waits for it to end.
