@@ -36,13 +36,16 @@ Public Class clsCSV
                     If dgLV.Columns(i).Visible = True Then
                         Dim cell As DataGridViewCell = dgLV.Rows(j).Cells(i)
                         If cell.ValueType.Equals(GetType(Bitmap)) Then
-                            Continue For
+                            If stLine <> "" Then
+                                stLine = stLine & ","
+                            End If
+                            stLine = stLine & """"""
                         Else
                             If stLine <> "" Then
                                 stLine = stLine & ","
                             End If
                             stCellText = dgLV.Rows(j).Cells(i).FormattedValue
-                            stLine = stLine & """" & stCellText & """"
+                            stLine = stLine & """" & Replace(stCellText, """", """""") & """"
                         End If
 
                     End If
@@ -90,7 +93,7 @@ Public Class clsCSV
                     Else
                         stCellText = CStr(dt.Rows(j)(i))
                     End If
-                    stLine = stLine & """" & stCellText & """"
+                    stLine = stLine & """" & Replace(stCellText, """", """""") & """"
                 Next i
                 sw.WriteLine(stLine)
             Next j
