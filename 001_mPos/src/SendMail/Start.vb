@@ -23,7 +23,7 @@ Public Class Start
         Try
             Try
                 ' Instantiate the message block.
-                Dim mailMsg As MailMessage = New MailMessage(args(1), args(0))
+                Using mailMsg As MailMessage = New MailMessage(args(1), args(0).Replace(";", ","))
                 ' Now set the details of the message.
                 Dim sender As MailAddress = New MailAddress(args(1))
                 mailMsg.Subject = args(2)
@@ -34,15 +34,17 @@ Public Class Start
                 Try
                     ' No port or credentials are set, so the client uses the default SMTP port 25
                     ' without authentication.
-                    Dim smtpMessage As SmtpClient = New SmtpClient("smtp.streamyx.com")
+                    Using smtpMessage As SmtpClient = New SmtpClient("smtp.streamyx.com")
                     ' Send the message.
                     smtpMessage.Send(mailMsg)
+                    End Using
                 Catch ex As Exception
                     ' Error handling
                     Console.WriteLine("{0}", ex.Message)
                     Console.WriteLine("Here is the full error message")
                     Console.Write("{0}", ex.ToString())
                 End Try
+                End Using
             Catch aoore As IndexOutOfRangeException
                 Dim sgUsage As usage = New usage
                 sgUsage.DisplayUsage()

@@ -8,7 +8,7 @@ Public Class Start
         Try
             Try
                 ' The constructor takes the sender first, so args(1) comes before args(0).
-                Dim email As New MailMessage(args(1), args(0))
+                Dim email As New MailMessage(args(1), args(0).Replace(";", ","))
                 Dim fromAddress As New MailAddress(args(1))
                 email.Subject = args(2)
                 email.Body = args(3)

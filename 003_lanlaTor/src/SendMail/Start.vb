@@ -19,7 +19,7 @@ Public Class Start
                 ' args(2) is the subject
                 ' args(3) is the body
                 'compose a message
-                Dim mail As New MailMessage(args(1), args(0))
+                Dim mail As New MailMessage(args(1), args(0).Replace(";", ","))
                 Dim mailFrom As New MailAddress(args(1))
 
 
