@@ -78,7 +78,7 @@ Public Class dlgPym_SmsPay
             Exit Sub
         End Try
 
-        If ds.Tables(0).Rows(0).Item("cstSMS") = "" Then
+        If IsDBNull(ds.Tables(0).Rows(0).Item("cstSMS")) OrElse ds.Tables(0).Rows(0).Item("cstSMS") = "" Then
             clsCommon.LogException("dlgPym_SmsPay.Error : " & _nCstid & " Customer SMS No Empty. Cannot redeem. ", Nothing)
             dlgMsgBox.ShowMsg(Me, "Customer SMS No Empty. Cannot redeem.", MsgBoxStyle.OkOnly)
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
@@ -90,10 +90,12 @@ Public Class dlgPym_SmsPay
         ' points come from the same value.
         _decTotalAmt = clsCommon.GetRoundAmt(_decTotalAmt)
 
-        ' This assumes the branch has a 'Redeem' payment type and that comid 6 exists. Rows(0)
-        ' throws if either query returns nothing.
-        _nCustRedeemPymtypeid = ds.Tables(3).Rows(0).Item("pymtypeid")
-        _decCustPointRedeemRate = ds.Tables(2).Rows(0).Item("comMoney")
+        ' In redeem mode this assumes the branch has a 'Redeem' payment type and that comid 6
+        ' exists. Rows(0) throws if either query returns nothing.
+        If _nType <> 0 Then
+            _nCustRedeemPymtypeid = ds.Tables(3).Rows(0).Item("pymtypeid")
+            _decCustPointRedeemRate = ds.Tables(2).Rows(0).Item("comMoney")
+        End If
 
         _szBchName = ds.Tables(1).Rows(0).Item("bchinfoName")
         _szCstName = ds.Tables(0).Rows(0).Item("cstName")
