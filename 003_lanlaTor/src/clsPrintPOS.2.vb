@@ -333,7 +333,7 @@ select Count(*) as Qty, ISNull(SUM(trnhdrRoundAmt-trnhdrTotalAmt),0) as 'Amount'
 
 -- Tbl 35
 set @Pax=(select SUM(trnhdrPax)  from VTrnHdr  where    trnhdrVoidDate is  null and   {4}   )
-if(@Pax>1) begin
+if(@Pax>0) begin
 	select @Pax as PAX,SUM(trnhdrRoundAmt)/@Pax as 'AvgSpent' from VTrnHdr  where    trnhdrVoidDate is  null and   {4} 
 end else begin
 	select 0 as PAX,0	as 'AvgSpent'

@@ -234,7 +234,7 @@ select isnull(count(*),0) as 'TotalCount' ,isnull(SUM(trnhdrGrossAmt),0) as 'Tot
 
 -- Tbl 6
 set @Pax=(select SUM(trnhdrPax)  from VTrnHdr  where  {4} )
-if(@Pax>1) begin
+if(@Pax>0) begin
 	select @Pax as PAX,SUM(trnhdrRoundAmt)/@Pax as 'AvgSpent' from VTrnHdr  where {4} 
 end else begin
 	select 0 as PAX,0	as 'AvgSpent'
