@@ -331,7 +331,6 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " declare @docMachineNameid int " & vbCrLf
         szSQL &= " declare @MachineName nvarchar(250) " & vbCrLf
         szSQL &= " Set @MachineName=N'" & mdDBUtil.mdSQLMkStr(clsCommon.GetCashierMachineName(szUserName)) & "'; " & vbCrLf
-        szSQL &= " begin transaction " & vbCrLf
 
         If nType = mdConst.enumChrType.TypeOpen Then
             ' The batch number comes from the maximum over all machines, so each open starts a
@@ -343,10 +342,11 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
             ' message before the transaction starts.
             szSQL &= " set @BatchNo=ISNULL((select max(chrtrnBatch) from TChrTrn),0)+1; " & vbCrLf
             szSQL &= " set @PendingBatchNo=(SELECT TOP 1 chrtrnBatch from VChrTrn where MachineName=@MachineName AND chrtrnType=1 order by chrtrndbid desc); " & vbCrLf
-            szSQL &= " IF @PendingBatchNo is null BEGIN SELECT N'" & mdTools.mdGetLangString("Global", "CannotFindFirstCashierBatchNo") & "' RETURN END " & vbCrLf
+            szSQL &= " IF @PendingBatchNo is null BEGIN SELECT N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "CannotFindFirstCashierBatchNo")) & "' RETURN END " & vbCrLf
         Else
             szSQL &= " set @BatchNo=(" & _nBatchNo & "); " & vbCrLf
         End If
+        szSQL &= " begin transaction " & vbCrLf
         clsDBExec.SQLGetDocName(szSQL, "@docUserNameid", If(szUserName = "", mdConst.glUsrName, szUserName))
         clsDBExec.SQLGetDocName(szSQL, "@docMachineNameid", clsCommon.GetCashierMachineName(szUserName))
 
@@ -721,6 +721,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " Select comInt32  from TCommon where comid=" & 178 & "; "
 
         dsData = New DataSet
+        Dim bEODDone As Boolean = False
 
         Try
             mdUtil.mdWait(True)
@@ -752,6 +753,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
             ' 127), and table 2 the comid 178 value.
             nBatchNo = dsData.Tables(0).Rows(0)(0)
             nPntRptType = dsData.Tables(1).Rows(0)(0)
+            bEODDone = True
 
             If dsData.Tables(2).Rows.Count > 0 _
                 AndAlso dsData.Tables(2).Rows(0)(0) > 0 Then
@@ -764,7 +766,15 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
             DoEODTasks(dsData)
 
         Catch ex As Exception
-
+            ' Once the EOD is recorded, a failed print, export or backup after it is logged and the
+            ' EOD still reports success.
+            If bEODDone Then
+                clsCommon.LogException("SaveCloseEOD", ex)
+            Else
+                szErrMsg = "Error : " & ex.Message
+                ShowMsg(_fParent, szErrMsg)
+                Exit Function
+            End If
         Finally
             mdUtil.mdWait(False)
         End Try

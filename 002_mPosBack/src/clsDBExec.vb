@@ -18,7 +18,7 @@ Partial Public Class clsDBExec
             ' A null expression cannot be looked up or inserted, so the whole transaction is
             ' rolled back and the error text is returned instead.
             sqlTrans += " If " & szVal & " is null begin Rollback transaction select N'" + _
-                    mdTools.mdGetLangString("Global", "ErrorInternalError", "") & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN " & vbCrLf
+                    mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "ErrorInternalError", "")) & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN " & vbCrLf
             ' Casting both sides to varbinary makes the match exact byte for byte, so names that
             ' differ only in case or accents get their own rows. The plain docName comparison
             ' still checks the full text beyond the first 250 bytes.
@@ -54,7 +54,7 @@ Partial Public Class clsDBExec
         Dim szSetList As New System.Text.StringBuilder
 
         If bKey Then
-            sqlTrans.AppendLine(" IF (" & szVal & " is null) BEGIN ROLLBACK TRANSACTION SELECT '" & mdTools.mdGetLangString("Global", "ErrorInternalError", "") & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN ")
+            sqlTrans.AppendLine(" IF (" & szVal & " is null) BEGIN ROLLBACK TRANSACTION SELECT '" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "ErrorInternalError", "")) & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN ")
             sqlTrans.AppendLine(" SET " & szKey & "=(ISNULL((SELECT TOP 1 docnameid FROM TDocName WHERE CAST(docName AS varbinary(250))=CAST(" & szVal & " AS varbinary(250)) AND docName=" & szVal & " AND bchid=(ISNULL((SELECT bchid FROM TCompany),0))),0)) ")
             sqlTrans.AppendLine(" END ")
         Else

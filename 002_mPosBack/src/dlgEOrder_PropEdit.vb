@@ -80,7 +80,7 @@ Public Class dlgEOrder_PropEdit
         szSql = szSql & " select @Count=(Select COUNT(*) From TMnPrice where mnPriceName=N'" & mdSQLMkStr(txtName.Text.Trim) & "' AND ktnid=" & _nKtnid & ") " & vbCrLf
         ' A duplicate name within this kitchen rolls back and returns message text instead of an
         ' id.
-        szSql = szSql & " IF @Count>0 BEGIN ROLLBACK TRANSACTION SELECT N'" & mdGetLangString(Me.Name, "CannotDuplicateName", "") & "' RETURN END " & vbCrLf
+        szSql = szSql & " IF @Count>0 BEGIN ROLLBACK TRANSACTION SELECT N'" & mdSQLMkStr(mdGetLangString(Me.Name, "CannotDuplicateName", "")) & "' RETURN END " & vbCrLf
 
         ' The id is the highest id in the whole table plus one. The index is counted per kitchen.
         ' An empty table gives 1.

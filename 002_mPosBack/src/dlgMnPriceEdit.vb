@@ -78,7 +78,7 @@ Public Class dlgMnPriceEdit
         szSQL &= " select @Count=(Select COUNT(*) From TMnPrice where mnPriceName=N'" & mdDBUtil.mdSQLMkStr(txtName.Text.Trim) & "' AND ktnid=" & _nKtnid & ") " & vbCrLf
         ' A duplicate name in the same kitchen rolls back and returns the message text instead of
         ' an id, so the dialog stays open and shows it.
-        szSQL &= " IF @Count>0 BEGIN ROLLBACK TRANSACTION SELECT N'" & mdTools.mdGetLangString(Me.Name, "CannotDuplicateName", "") & "' RETURN END " & vbCrLf
+        szSQL &= " IF @Count>0 BEGIN ROLLBACK TRANSACTION SELECT N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString(Me.Name, "CannotDuplicateName", "")) & "' RETURN END " & vbCrLf
         '
         szSQL &= " select @id=(ISNULL((Select max(mnPriceid) From TMnPrice),0)) " & vbCrLf
         szSQL &= " select @id=@id + 1 " & vbCrLf

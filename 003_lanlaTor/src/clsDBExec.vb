@@ -18,7 +18,7 @@ Partial Public Class clsDBExec
         ' With bKey, szVal is a SQL expression or variable rather than text. A null value rolls
         ' back and returns the error message.
         If bKey Then
-            sqlTrans += " If " & szVal & " is null begin Rollback transaction select N'" & mdTools.mdGetLangString("Global", "ErrorInternalError") & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN " & vbCrLf
+            sqlTrans += " If " & szVal & " is null begin Rollback transaction select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "ErrorInternalError")) & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN " & vbCrLf
             ' The varbinary cast compares names byte for byte, so names that differ only in case
             ' or accents count as different records.
             sqlTrans += " SET " & szKey & "=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(" & szVal & " AS varbinary(250)) AND docName=" & szVal & " AND bchid=(ISNULL((Select bchid From TCompany),0))),0)) " & vbCrLf
@@ -55,7 +55,7 @@ Partial Public Class clsDBExec
         Dim bufVal As New StringBuilder
         Dim bufSep As New StringBuilder
         If bKey Then
-            sqlTrans.AppendLine(" IF (" & szVal & " is null) BEGIN ROLLBACK TRANSACTION SELECT '" & mdTools.mdGetLangString("Global", "ErrorInternalError") & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN ")
+            sqlTrans.AppendLine(" IF (" & szVal & " is null) BEGIN ROLLBACK TRANSACTION SELECT '" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "ErrorInternalError")) & mdDBUtil.mdSQLMkStr(szKey) & ")'  RETURN END ELSE BEGIN ")
             sqlTrans.AppendLine(" SET " & szKey & "=(ISNULL((SELECT TOP 1 docnameid FROM TDocName WHERE CAST(docName AS varbinary(250))=CAST(" & szVal & " AS varbinary(250)) AND docName=" & szVal & " AND bchid=(ISNULL((SELECT bchid FROM TCompany),0))),0)) ")
             sqlTrans.AppendLine(" END ")
         Else
