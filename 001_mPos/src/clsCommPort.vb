@@ -230,8 +230,8 @@ Public Class clsCommPort
                 Dim nCurrentWeight As Integer
                 Dim nPrevWeight As Integer
 
-                If Asc(szWeightFromScale(1)) = Asc("?") Then nCurrentWeight = 0
-                If Asc(_szPrevData(1)) = Asc("?") Then nPrevWeight = 0
+                If Asc(szWeightFromScale(1)) = Asc("?") Then nCurrentWeight = 0 Else nCurrentWeight = CInt(mPos.mdUtil.mdVal(szWeightFromScale.Substring(1, 5)))
+                If Asc(_szPrevData(1)) = Asc("?") Then nPrevWeight = 0 Else nPrevWeight = CInt(mPos.mdUtil.mdVal(_szPrevData.Substring(1, 5)))
 
                 If nCurrentWeight < nPrevWeight Then
                     If _bWeightUp AndAlso _bNeedLog Then
@@ -256,7 +256,7 @@ Public Class clsCommPort
             End If
 
             CallBack_ScaleWeight.Invoke(szWeight, _szPrevData)
-            _szPrevData = szWeight
+            _szPrevData = szWeightFromScale
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
