@@ -386,7 +386,7 @@ Public Class clsCustPoint_C2B
             Exit Sub
         End If
         Dim sbSqlInsert As String = ""
-        sbSqlInsert = sbSqlInsert & " UPDATE TTrnHdr SET trnhdrRemarks='EARNING POINT : " & nAvailablePoint.ToString & "' WHERE trnhdrid=" & nTrnhdrid & vbCrLf
+        sbSqlInsert = sbSqlInsert & " UPDATE TTrnHdr SET trnhdrRemarks='EARNING POINT : " & nAvailablePoint.ToString & "' WHERE trnhdrid=" & nTrnhdrid & " and bchid=" & gnBchid & vbCrLf
         mdDBExecString(sbSqlInsert)
     End Sub
     Public Shared Function InsertIBPay(ByVal nCstid As Integer, ByRef decAmt As Decimal, ByVal nTrnhdrid As Integer, ByVal nType As enumIBPayType, ByRef szErrMsg As String, Optional ByVal bDelWhenError As Boolean = True, Optional ByVal szRemarks As String = "", Optional ByVal nBchid As Integer? = Nothing) As Boolean
@@ -410,8 +410,9 @@ Public Class clsCustPoint_C2B
         sbSqlInsert.AppendLine(" DECLARE @Count int ")
         sbSqlInsert.AppendLine(" BEGIN TRANSACTION ")
         If nType = enumIBPayType.Redeem Then
+            sbSqlInsert.AppendLine(" EXEC sp_getapplock @Resource = 'mutexIBPay',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
             sbSqlInsert.AppendLine(" SET @TotalAmt=(" & decAmt & ") ")
-            sbSqlInsert.AppendLine(" SET @balance=(SELECT SUM(ibtrnDebit)-SUM(ibtrnCredit) FROM TIbTrn WHERE cstid=" & nCstid & ") ")
+            sbSqlInsert.AppendLine(" SET @balance=ISNULL((SELECT SUM(ibtrnDebit)-SUM(ibtrnCredit) FROM TIbTrn WHERE cstid=" & nCstid & "),0) ")
             sbSqlInsert.AppendLine(" IF (@TotalAmt>@balance) BEGIN ROLLBACK TRANSACTION SELECT 'Balance not enough.' RETURN END ")
             mdDBInstString(sbField, sbValue, "ibtrnDebit", 0, sbSqlSet, False)
             mdDBInstString(sbField, sbValue, "ibtrnCredit", decAmt, sbSqlSet, False)
@@ -451,8 +452,8 @@ Public Class clsCustPoint_C2B
         mdDBInstString(sbField, sbValue, "ibtrnCreateUser", glUsrName, sbSqlSet, False)
         mdSQLTransInsert(sbSqlInsert, "TIbTrn", sbField, sbValue)
 
-        ' Unlike TCstPoint, the id here comes from the insert's identity value, and no application
-        ' lock is taken.
+        ' Unlike TCstPoint, the id here comes from the insert's identity value, and an application
+        ' lock is taken only for a redeem.
         sbSqlInsert.AppendLine(" SET @id=CAST(@@IDENTITY as int) ")
         sbSqlInsert.AppendLine(" COMMIT TRANSACTION ")
         sbSqlInsert.AppendLine(" SELECT @id ")
@@ -563,6 +564,7 @@ Public Class clsCustPoint_C2B
         Catch ex As Exception
         Finally
             If bHasLock Then mu.ReleaseMutex()
+            mu.Dispose()
         End Try
     End Sub
 End Class

@@ -448,7 +448,7 @@ Public Class clsCustPoint_C2B
 
         Dim szSqlCmd As String = ""
         ' This replaces the whole remarks text of the sale rather than appending to it.
-        szSqlCmd = szSqlCmd & " UPDATE TTrnHdr SET trnhdrRemarks='EARNING POINT : " & nAvailablePoint.ToString() & "' WHERE trnhdrid=" & nTrnhdrid & vbCrLf
+        szSqlCmd = szSqlCmd & " UPDATE TTrnHdr SET trnhdrRemarks='EARNING POINT : " & nAvailablePoint.ToString() & "' WHERE trnhdrid=" & nTrnhdrid & " and bchid=" & gnBchid & vbCrLf
         mdDBExecString(szSqlCmd)
 
     End Sub

@@ -42,4 +42,24 @@ Public Class CustomerTests
         Assert.Equal(nCstid, CInt(SqlValue(" SELECT cstid FROM TTrnHdr WHERE trnhdrType=@p0 ", CInt(enumTrnHdrLineType.HdrLineSales))))
     End Sub
 
+    <Fact>
+    Public Sub BonusRedeemIsRefusedForANewCustomer()
+        ' The F&B screen's redeem of IB pay bonus (clsCustPoint_C2B.InsertIBPay) for a customer just
+        ' added, who has no bonus yet: it is refused and nothing is booked.
+        StartPos("mPosCustomerBonusTest", enumStartUpType.POS_RetailBarcode)
+        LogIn("1234")
+        Dim lstMsg = RunJob(Sub() Call New dlgCstInfo().ShowDialog(),
+                            Answer(Sub(d As dlgCstInfo)
+                                       d.CtrlCustInfo1.txtName.Text = "Ahmad Ali"
+                                       d.CtrlCustInfo1.txtTel.Text = "0129876543"
+                                       d.OK_Button.PerformClick()
+                                   End Sub))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Dim nCstid As Integer = CInt(SqlValue(" SELECT cstid FROM TCst WHERE cstName=@p0 ", "Ahmad Ali"))
+        Dim szErr As String = ""
+        Assert.False(clsCustPoint_C2B.InsertIBPay(nCstid, 5D, 0, enumIBPayType.Redeem, szErr, False))
+        Assert.Equal("Balance not enough.", szErr)
+        Assert.Equal(0, CInt(SqlValue(" SELECT COUNT(*) FROM TIbTrn WHERE cstid=@p0 ", nCstid)))
+    End Sub
+
 End Class
