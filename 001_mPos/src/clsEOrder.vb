@@ -95,7 +95,7 @@ Public Class clsEOrder
             End If
             ' If this web reference is already in the order's reference list, the scan has been
             ' merged before, and returning here stops its items being added twice.
-            If drTrn("odrhdrEodrRefid").ToString.Contains(drHdr.Item("lf")) Then Return False
+            If Array.IndexOf(drTrn("odrhdrEodrRefid").ToString.Split(","c), drHdr.Item("lf").ToString()) >= 0 Then Return False
 
             ' References build up as a comma-separated list, e.g. "" then "A1" then "A1,B2", so
             ' one table can hold several scans.
