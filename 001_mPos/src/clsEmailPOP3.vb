@@ -43,6 +43,7 @@ Public Class clsEmailRpt
         Dim dt As DataTable
         Dim sz As String
         sz = "select * from TCommon where comid=" & CStr(56) & _
+                " or  comid=" & CStr(57) & _
                 " or  comid=" & CStr(59) & _
                 " or  comid=" & CStr(60) & _
                 " or  comid=" & CStr(58)
@@ -111,6 +112,7 @@ Public Class clsEmailRpt
 
         ' 600000 ms is 10 minutes.
         _tmPOP3.Interval = 600000
+        If _bExit Then Return
         _tmPOP3.Start()
 
     End Sub
@@ -202,7 +204,7 @@ Public Class clsEmailPOP3
             End If
             tmpLine = inStream.ReadLine
             ' A line holding only "." ends a POP3 multi-line reply.
-            Do While tmpLine <> "."
+            Do While tmpLine IsNot Nothing AndAlso tmpLine <> "."
                 GetMailMessage = GetMailMessage + tmpLine + vbCrLf
                 tmpLine = inStream.ReadLine
             Loop
@@ -304,7 +306,7 @@ Public Class clsEmailPOP3
                     ' InStr is 1-based and returns 0 when absent. For "subject: mpos report date
                     ' ...", " date" is at 21 and nIdx is 26, the first character after "date ".
                     Dim nIdx As Integer = InStr(strSubject, " date") + 5
-                    Dim szDate As String = strSubject.Substring(nIdx, strSubject.Length - nIdx)
+                    Dim szDate As String = If(nIdx <= strSubject.Length, strSubject.Substring(nIdx), "")
                     ' If "to" appears but " to " does not, szDates has one element and szDates(1)
                     ' throws. That lands in the Catch and sets _bError.
                     If szDate.Contains("to") Then
@@ -312,10 +314,10 @@ Public Class clsEmailPOP3
                         Try
                             Dim FromDateString As String = szDates(0)
                             Dim ToDateString As String = szDates(1)
-                            ' With a Nothing provider the current culture applies, and "/" means
-                            ' its date separator.
-                            _dtStart = DateTime.ParseExact(FromDateString, "M/d/yy", Nothing)
-                            _dtEnd = DateTime.ParseExact(ToDateString, "M/d/yy", Nothing)
+                            ' With the invariant culture "/" stays a slash whatever the machine
+                            ' culture is.
+                            _dtStart = DateTime.ParseExact(FromDateString, "M/d/yy", System.Globalization.CultureInfo.InvariantCulture)
+                            _dtEnd = DateTime.ParseExact(ToDateString, "M/d/yy", System.Globalization.CultureInfo.InvariantCulture)
                         Catch ex As Exception
                             _bError = True
                             clsCommon.LogException("Report date should be M/dd/yy", ex)
