@@ -41,5 +41,8 @@ Public Class clsExportExcel
     End Sub
 
     Private Sub dgwrExportToExcel_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles dgwrExportToExcel.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            dlgMsgBox.ShowMsg(m_Owner, e.Error.Message, MsgBoxStyle.OkOnly)
+        End If
     End Sub
 End Class
