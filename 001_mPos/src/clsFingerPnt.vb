@@ -106,6 +106,7 @@ Public Class clsFingerPnt
                 If ([error] <> 0) Then
                     Return False
                 End If
+                [error] = 59
             ElseIf ([error] = 0) Then
                 Exit For
             Else
@@ -250,7 +251,7 @@ Public Class clsFingerPnt
 
             If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 [error] = m_FPM.CreateTemplate(fp_image, m_RegMin2)
-                Return True
+                Return ([error] = 0)
             ElseIf ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_TIME_OUT) Then
                 Return False
             Else
@@ -272,7 +273,7 @@ Public Class clsFingerPnt
 
             If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 [error] = m_FPM.CreateTemplate(fp_image, m_RegMin3)
-                Return True
+                Return ([error] = 0)
             ElseIf ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_TIME_OUT) Then
                 Return False
             Else
