@@ -22,6 +22,9 @@ Public Class clsGcClass
 
 
     Sub Dispose() Implements IDisposable.Dispose
+        If _gc IsNot Nothing AndAlso _gc.MainView IsNot Nothing Then
+            RemoveHandler CType(_gc.MainView, DevExpress.XtraGrid.Views.Grid.GridView).ColumnPositionChanged, AddressOf GV_ColumnPositionChanged
+        End If
         ' If Save throws, the exception leaves Dispose and _gc is not cleared.
         Save()
         _gc = Nothing
@@ -52,9 +55,9 @@ Public Class clsGcClass
 
         ' Caption keys and user-field names both go into the INFORMATION_SCHEMA filter. Quotes are
         ' doubled, so O'Name becomes N'O''Name'.
-        For I As Integer = 0 To htblFieldCaption.Count - 1
+        For Each oKey As Object In htblFieldCaption.Keys
             If szColFilter <> "" Then szColFilter = szColFilter & " OR "
-            szColFilter = szColFilter + (" COLUMN_NAME=N'" & Replace(CStr(htblFieldCaption.Keys(I)), "'", "''") & "'")
+            szColFilter = szColFilter + (" COLUMN_NAME=N'" & Replace(CStr(oKey), "'", "''") & "'")
         Next
         For I As Integer = 0 To lstSQLOnlyFieldUserField.Count - 1
             If szColFilter <> "" Then szColFilter = szColFilter & " OR "
@@ -145,7 +148,7 @@ Public Class clsGcClass
             '2. Load the Global Column Order limited to those column found from SQL-1
             '           a.  Load all SQL Default Column             "ascol*", NullName, null
             'If User record exist, loa the column as per User setting
-            Dim szUsr As String = oDs.Tables(1).Rows(0).Item("usrLoginName")
+            Dim oUsr As Object = oDs.Tables(1).Rows(0).Item("usrLoginName")
             ' Saved layout path: every schema column is added hidden first, and only the saved
             ' rows marked visible are shown again.
             For Each r As DataRow In oDs.Tables(0).Rows
@@ -172,7 +175,7 @@ Public Class clsGcClass
             For Each r As DataRow In oDs.Tables(1).Rows
                 ' Only the first user's block of rows is applied. The sort keeps each user's rows
                 ' together, so the first change of name ends that block.
-                If r.Item("usrLoginName") <> szUsr Then Exit For
+                If Not r.Item("usrLoginName").Equals(oUsr) Then Exit For
                 If r.Item("sqlcolVisible") Then
                     For Each c1 As DevExpress.XtraGrid.Columns.GridColumn In CType(_gc.MainView, DevExpress.XtraGrid.Views.Grid.GridView).Columns
                         If c1.FieldName = r.Item("sqlcolTblColName") Then
@@ -263,6 +266,7 @@ Public Class clsGcClass
                     End Try
                 Else
                     mdWait(False)
+                    Exit Sub
                 End If
             End Using
 
