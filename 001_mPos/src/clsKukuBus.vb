@@ -147,6 +147,7 @@ Public Class clsTopic
         szSQL += " BEGIN TRANSACTION " & vbCrLf
         szSQL += " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym),0))+1 " & vbCrLf
         szSQL += " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymCreateuser,bchid) VALUES(@id," & cstid & "," & RoundAmt & ",0,0,GETDATE(),4,N'" & mdSQLMkStr(glUsrName) & "'," & gnBchid & ");" & vbCrLf
+        szSQL += " IF @@error <> 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END; " & vbCrLf
         ' This sum still excludes the row just inserted, because that row has no document string
         ' yet.
         szSQL += " SET @BalanceAmt=(select SUM(cstpymDeposit)-SUM(cstpymPay) from TCstPym where cstid= " & cstid & " AND cstpymDocStr IS NOT NULL); " & vbCrLf
@@ -164,7 +165,7 @@ Public Class clsTopic
         End If
 
 
-        If TypeOf dt(0)(0) Is Integer Then
+        If dt.Rows.Count > 0 AndAlso TypeOf dt(0)(0) Is Integer Then
             cstpymid = dt(0)(0)
             ' The caller receives the balance after this payment. Example: a stored balance of 70
             ' and RoundAmt of 30 give 40.
@@ -365,7 +366,7 @@ Public Class clsTopic
                 End If
             End If
 
-            If dt(0)(0) = "NoRecord" Then
+            If TypeOf dt(0)(0) Is String AndAlso dt(0)(0) = "NoRecord" Then
                 Return True
             End If
         End If
