@@ -46,7 +46,7 @@ Public Class clsMain
                             dr.ReadOnly = False
                             dr.DefaultCellStyle.BackColor = Color.White
                         Else
-                            dr.ReadOnly = False
+                            dr.ReadOnly = True
                             dr.DefaultCellStyle.BackColor = Color.Honeydew
                         End If
                         ' The discount text is cleared on every pass so stale text does not
