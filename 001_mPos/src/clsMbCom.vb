@@ -81,7 +81,7 @@ Public Class clsMbCom
         clsIniPf.SetInt(GetSettingFileName(), "Position", "Y", nY)
     End Sub
     Public Shared Function GetWinPosSize(ByVal nSize As Integer) As Integer
-        Return clsIniPf.GetInt(GetSettingFileName(), "Position", "Width", 30)
+        Return clsIniPf.GetInt(GetSettingFileName(), "Position", "Width", nSize)
     End Function
     Public Shared Sub SetWinPosSize(ByVal nWidth As Integer)
         clsIniPf.SetInt(GetSettingFileName(), "Position", "Width", nWidth)
