@@ -174,7 +174,12 @@ Public Class clsMbPrint
         Dim mdtl As New clsMbTrnDtl
         mdtl.LoadData()
         Dim bDraw As Boolean
-        For i = 0 To mdtl.GetRowCount() - 1
+        For i = nY To mdtl.GetRowCount() - 1
+            If i > nY AndAlso nPosY + fSmall.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then
+                nY = i
+                e.HasMorePages = True
+                Exit For
+            End If
             Dim decAmt As Decimal = mdtl.GetRowAmt(i)
             Dim dateRcp As Date = mdtl.GetRowDate(i)
             Dim szMsg As String = mdtl.GetRowMsg(i)
@@ -196,6 +201,17 @@ Public Class clsMbPrint
             End If
             nPosY = CInt(nPosY + sz.Height + 2)
         Next
+        If Not e.HasMorePages AndAlso nY < mdtl.GetRowCount() AndAlso nPosY + 2 * fSmall.GetHeight(e.Graphics) + fBigBold.GetHeight(e.Graphics) + 2 > e.MarginBounds.Bottom Then
+            nY = mdtl.GetRowCount()
+            e.HasMorePages = True
+        End If
+        If e.HasMorePages Then
+            fSmall.Dispose()
+            fBigBold.Dispose()
+            fBig.Dispose()
+            fTitle.Dispose()
+            Exit Sub
+        End If
         DrawLine(fSmall, _bDraw, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics)
         szRef = "TOTAL:"
         sz = e.Graphics.MeasureString(szRef, fBigBold)
@@ -209,6 +225,7 @@ Public Class clsMbPrint
 
         DrawLine(fSmall, _bDraw, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics)
         _nPrevTop = 0
+        nY = 0
         _nDocPageHeight = nPosY + 30
         fSmall.Dispose()
         fBigBold.Dispose()
@@ -223,7 +240,7 @@ Public Class clsMbPrint
         Do
             szBar = szBar + "-"
             sz = grp.MeasureString(szBar, fFont)
-            If nRight <= sz.Width Then Exit Do
+            If nRight - nLeft <= sz.Width Then Exit Do
         Loop
         If bDraw Then
             grp.DrawString(szBar, fFont, Brushes.Black, nLeft, nTop)
@@ -295,7 +312,7 @@ Public Class clsMbPrint
                         szDrawOut = szRef.Substring(nPrev, i - 1 - nPrev)
                         f = grp.MeasureString(szDrawOut, fFont)
                         If bDraw Then
-                            grp.DrawString(szDrawOut, fFont, Brushes.Black, (nRight - nLeft - f.Width) / 2, nTop)
+                            grp.DrawString(szDrawOut, fFont, Brushes.Black, nLeft + (nRight - nLeft - f.Width) / 2, nTop)
                         End If
 
                         nTop = nTop + f.Height
@@ -305,12 +322,12 @@ Public Class clsMbPrint
                 szDrawOut = szRef.Substring(nPrev, szRef.Length - nPrev)
                 f = grp.MeasureString(szDrawOut, fFont)
                 If bDraw Then
-                    grp.DrawString(szDrawOut, fFont, Brushes.Black, (nRight - nLeft - f.Width) / 2, nTop)
+                    grp.DrawString(szDrawOut, fFont, Brushes.Black, nLeft + (nRight - nLeft - f.Width) / 2, nTop)
                 End If
 
             Else
                 If bDraw Then
-                    grp.DrawString(szRef, fFont, Brushes.Black, (nRight - nLeft - f.Width) / 2, nTop)
+                    grp.DrawString(szRef, fFont, Brushes.Black, nLeft + (nRight - nLeft - f.Width) / 2, nTop)
                 End If
 
             End If
