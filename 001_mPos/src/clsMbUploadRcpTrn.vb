@@ -66,13 +66,14 @@ Public Class clsMbUploadRcpTrn
                 Return
             Finally
                 If bAcquired Then mtx.ReleaseMutex()
+                mtx.Close()
             End Try
 
             szValue = ""
             szKey = ""
 
             ' A queue of 1000 lines or more is not scanned for keys.
-            If szLines.Length >= 1000 Then
+            If szLines Is Nothing OrElse szLines.Length >= 1000 Then
             Else
                 Dim szTmp As String
                 Dim i As Integer
@@ -114,7 +115,11 @@ Public Class clsMbUploadRcpTrn
 
         mtx = New System.Threading.Mutex(False, "mutexuploadrcptrn")
         Try
-            bAcquired = mtx.WaitOne(2000)
+            Try
+                bAcquired = mtx.WaitOne(2000)
+            Catch ex As AbandonedMutexException
+                bAcquired = True
+            End Try
             If bAcquired Then
                 File.AppendAllText(GetMbUploadTrnFileName(), szTmp)
             Else
@@ -124,6 +129,7 @@ Public Class clsMbUploadRcpTrn
         Catch ex As Exception
         Finally
             If bAcquired Then mtx.ReleaseMutex()
+            mtx.Close()
         End Try
 
         Run()
@@ -193,6 +199,7 @@ Public Class clsMbUploadRcpTrn
 
     Private Sub dgwr_RunWorkerCompleted(ByVal sender As Object, _
                            ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        If e.Error IsNot Nothing Then clsCommon.LogException(e.Error.Message, Nothing)
         _cMbUploadRcpTrn = Nothing
     End Sub
 
@@ -225,7 +232,13 @@ Public Class clsMbUploadRcpTrn
                 szLines = File.ReadAllLines(szPath)
                 ' The file is deleted while the mutex is still held, so a concurrent SaveMbRcpTrn
                 ' appends to a new file rather than to one being removed.
-                File.Delete(szPath)
+                ' Over 1000 lines, the first 1000 make this batch and the rest stay queued.
+                If szLines.Length > 1000 Then
+                    File.WriteAllLines(szPath, szLines.Skip(1000).ToArray())
+                    ReDim Preserve szLines(999)
+                Else
+                    File.Delete(szPath)
+                End If
             Else
             End If
         Catch ex As AbandonedMutexException
@@ -237,7 +250,7 @@ Public Class clsMbUploadRcpTrn
 
         szKey = ""
         szData = ""
-        If szLines.Length > 1000 Then Return False
+        If szLines Is Nothing Then Return False
 
         Dim szTmp As String
         Dim i As Integer

@@ -212,6 +212,7 @@ Public Class clsMbUploadRcpTrn
     End Sub
 
     Private Sub dgwr_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        If e.Error IsNot Nothing Then clsCommon.LogException(e.Error.Message, Nothing)
         _cMbUploadRcpTrn = Nothing
     End Sub
 
