@@ -139,6 +139,7 @@ Public Class clsPntMon
             End If
         End If
 
+        Dim lstPntQ As New List(Of PrintQueue)
         prtLocalSvr = New LocalPrintServer
         Try
             ' Mode 1 follows a reprint. Only printers not yet marked in error are checked, and
@@ -161,6 +162,7 @@ Public Class clsPntMon
                     Dim pntQ As PrintQueue
                     szKtnPnt = _lstPhyPntName(i)
                     pntQ = prtLocalSvr.GetPrintQueue(szKtnPnt)
+                    lstPntQ.Add(pntQ)
                     Dim prtColl As PrintJobInfoCollection = pntQ.GetPrintJobInfoCollection()
 
 
@@ -195,6 +197,7 @@ Public Class clsPntMon
                     szKtnPnt = _lstPhyKtnPntName(i)
 
                     Dim pntQ As PrintQueue = prtLocalSvr.GetPrintQueue(szKtnPnt)
+                    lstPntQ.Add(pntQ)
                     Dim prtColl As PrintJobInfoCollection = pntQ.GetPrintJobInfoCollection()
                     For Each prtInfo As PrintSystemJobInfo In prtColl
                         nTime = prtInfo.TimeJobSubmitted.AddHours(_constTimeZoneHours)
@@ -216,6 +219,7 @@ Public Class clsPntMon
                     szKtnPnt = _lstPhyKtnPntName(i)
 
                     Dim pntQ As PrintQueue = prtLocalSvr.GetPrintQueue(szKtnPnt)
+                    lstPntQ.Add(pntQ)
                     Dim prtColl As PrintJobInfoCollection = pntQ.GetPrintJobInfoCollection()
 
                     Dim bError As Boolean = False
@@ -267,6 +271,7 @@ Public Class clsPntMon
                         Dim pntQ As PrintQueue
                         szKtnPnt = _lstPhyPntName(i)
                         pntQ = prtLocalSvr.GetPrintQueue(szKtnPnt)
+                        lstPntQ.Add(pntQ)
                         Dim prtColl As PrintJobInfoCollection = pntQ.GetPrintJobInfoCollection()
 
 
@@ -294,6 +299,11 @@ Public Class clsPntMon
 
         Catch ex As Exception
             clsCommon.LogException("clsPntMon IsPrinterOK.Error ", ex)
+        Finally
+            For Each q As PrintQueue In lstPntQ
+                q.Dispose()
+            Next
+            prtLocalSvr.Dispose()
         End Try
 
         Return ""
@@ -333,6 +343,8 @@ Public Class clsPntMon
                 prtInfo.Cancel()
             Next
             lstCancelJob.Clear()
+            pntQ.Dispose()
+            prtLocalSvr.Dispose()
         Next
 
         Dim bFound As Boolean

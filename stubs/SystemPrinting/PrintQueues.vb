@@ -11,6 +11,14 @@ Public Enum EnumeratedPrintQueueTypes
 End Enum
 
 Public Class PrintServer
+    Implements IDisposable
+
+    ''' <summary>
+    ''' The queues are read from CUPS on each call, so there is nothing to release.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+
     ''' <summary>
     ''' Connections are the queues that print on another machine (CUPS remote printers).
     ''' </summary>
@@ -35,6 +43,10 @@ End Class
 
 Public Class PrintQueueCollection
     Inherits ReadOnlyCollection(Of PrintQueue)
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
     Friend Sub New(ByVal lst As IList(Of PrintQueue))
         MyBase.New(lst)
@@ -42,7 +54,12 @@ Public Class PrintQueueCollection
 End Class
 
 Public Class PrintQueue
+    Implements IDisposable
+
     Private ReadOnly _szName As String
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
     Friend Sub New(ByVal szName As String)
         _szName = szName
