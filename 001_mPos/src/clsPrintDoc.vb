@@ -35,6 +35,9 @@ Public Class clsPrintDoc
                 clsCommon.LogException("clsCashDrw - tmTask_Elapsed", ex)
             End Try
 
+            m_DrwProcess.Dispose()
+            m_DrwProcess = Nothing
+
             ' Nothing else uses the timer after the single run, so it is released here.
             tmPntRcp.Dispose()
             tmPntRcp = Nothing

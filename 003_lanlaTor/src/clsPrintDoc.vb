@@ -188,6 +188,8 @@ Public Class clsPrintDoc
             Catch ex As Exception
                 clsCommon.LogException("clsCashDrw - tmTask_Elapsed", ex)
             End Try
+            m_DrwProcess.Dispose()
+            m_DrwProcess = Nothing
             tmPntRcp.Dispose()
             tmPntRcp = Nothing
         End Sub
