@@ -124,10 +124,12 @@ Public Class clsSQLSync
                 System.IO.File.Delete(szFilePath & szTempFolder & szTempFile)
                 Exit Do
 
-            ElseIf tmpstr.Substring(0, 5) = "error" Then
+            ElseIf tmpstr.StartsWith("error") Then
                 System.IO.File.Delete(szFilePath & szTempFolder & szTempFile)
                 _szError = tmpstr
                 Exit Function
+            Else
+                System.Threading.Thread.Sleep(1 * 1000)
             End If
         Loop
 
@@ -296,6 +298,7 @@ cleanup:
         If resultStr = "Complete" Then
 
             Dim listDORefDocNo As String = ""
+            szSQL = ""
             If aDOReceived.Length > 0 Then
                 For x As Integer = 0 To aDOReceived.Length - 1
                     If listDORefDocNo <> "" Then
@@ -600,6 +603,7 @@ cleanup:
                                 bSuccess = False
                             End If
                         End Using
+                        Dim bUpdateOK As Boolean = bSuccess
 
 
                         _nProgress = 95
@@ -622,6 +626,12 @@ cleanup:
                                 bSuccess = False
                             End If
                         End Using
+
+                        If Not bUpdateOK Then
+                            _szError = "Update Master Data Failed"
+                            LogException("Check Master Table-Update Data : " & _szError)
+                            GoTo cleanup
+                        End If
 
                     End If
 
@@ -937,6 +947,7 @@ cleanup:
             If haveHandle Then
                 mutex.ReleaseMutex()
             End If
+            mutex.Close()
         End Try
 
     End Sub
