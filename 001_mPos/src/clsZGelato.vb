@@ -335,7 +335,9 @@ Public Class clsZGelato
                                 aFavour(ll) = 0
                             End If
                         Next
-                        nFavCount = nFavCount * dtOdrDtl.Rows(ii)("odrdtlQty")
+                        If cItem._nGram = 0 Then
+                            nFavCount = nFavCount * dtOdrDtl.Rows(ii)("odrdtlQty")
+                        End If
 
                         szMapMnItmStoItmQty = ""
                         szStoitmMvAvg = ""
