@@ -112,13 +112,17 @@ Public Class ctrlBtnAry
 
         Dim szFilePath As String = szImagePath & "\" & szType & "\" & bt.Text & ".png"
         If System.IO.File.Exists(szFilePath) Then
+            Dim imgOldPng As Image = bt.BackgroundImage
             bt.BackgroundImage = Image.FromFile(szFilePath)
+            If imgOldPng IsNot Nothing Then imgOldPng.Dispose()
             bFound = True
         Else
             szFilePath = szImagePath & "\" & szType & "\" & bt.Text & ".jpg"
             If System.IO.File.Exists(szFilePath) Then
                 bFound = True
+                Dim imgOldJpg As Image = bt.BackgroundImage
                 bt.BackgroundImage = Image.FromFile(szFilePath)
+                If imgOldJpg IsNot Nothing Then imgOldJpg.Dispose()
             End If
         End If
 
