@@ -36,7 +36,7 @@ Public Class ctrlCmbItem
     End Sub
 
     Private Sub btProp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btProp.Click
-        Dim dlg As New dlgOrder_Prop
+        Using dlg As New dlgOrder_Prop
         With _cCmbItm
 
             dlg._bEdit = True
@@ -67,6 +67,7 @@ Public Class ctrlCmbItem
                 RaiseEvent OnChanged(Me, New EventArgs(), _cCmbItm._nIndex)
             End If
         End With
+        End Using
     End Sub
     Public Sub CardRefresh()
         With _cCmbItm
