@@ -679,6 +679,8 @@ Partial Public Class dlgAxisDeposit
             ' The rethrown message carries the line number of the first stack frame. It is 0 when
             ' no debug symbols are available.
             Throw New Exception("VoidDeposit - mdSQLFillData - Line: " & StackFrame.GetFrame(0).GetFileLineNumber().ToString & " - " & ex.Message, ex)
+        Finally
+            frmCashRecv.Dispose()
         End Try
 
         ' Only the success SELECT returns two columns, with the new header id in the second. Any
