@@ -13,6 +13,7 @@ Public Class dlgChrOpen
         If btCancel.Visible = False Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
             Me.Close()
+            Exit Sub
         End If
         If Save() = False Then Exit Sub
 
@@ -81,6 +82,7 @@ Public Class dlgChrOpen
             ' Shown with two decimals, so 125.5 becomes "125.50".
             txtAmt.Text = decCashCount.ToString("0.00")
         End If
+        frm.Dispose()
     End Sub
 
     Private Function Save() As Boolean
