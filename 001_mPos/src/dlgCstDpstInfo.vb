@@ -200,7 +200,7 @@ Public Class dlgCstDpstInfo
 			' - 80.00 gives 300.00.
 			decBalLastAmt = CDec(ds.Tables(0)(0)(0) - ds.Tables(1)(0)(0) - ds.Tables(2)(0)(0))
 			decBalCarryForware = CDec(ds.Tables(3)(0)(0) - ds.Tables(4)(0)(0) - ds.Tables(5)(0)(0))
-			decBalToAmt = CDec(ds.Tables(1)(0)(0) - ds.Tables(2)(0)(0) - ds.Tables(3)(0)(0))
+			decBalToAmt = CDec(ds.Tables(6)(0)(0) - ds.Tables(7)(0)(0) - ds.Tables(8)(0)(0))
 		Else If Not (dateFrom = Nothing And dateTo <> Nothing) Then
 
 			' Without dates, only the all-time balance is produced, and the carry-forward and
