@@ -50,19 +50,21 @@ Public Class dlgCustPoint_ChkBal
     End Function
 
     Private Sub btSelCust_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btSelCust.ClickButtonArea
-        Dim dlg As New dlgCstListSel
-        If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            _nCstid = dlg._id
-            Call DoSch()
-        End If
+        Using dlg As New dlgCstListSel
+            If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                _nCstid = dlg._id
+                Call DoSch()
+            End If
+        End Using
     End Sub
 
     Private Sub btScanCard_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btScanCard.ClickButtonArea
-        Dim dlg As New dlgOrderCst
-        If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            _nCstid = dlg._id
-            Call DoSch()
-        End If
+        Using dlg As New dlgOrderCst
+            If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                _nCstid = dlg._id
+                Call DoSch()
+            End If
+        End Using
     End Sub
 
 End Class
