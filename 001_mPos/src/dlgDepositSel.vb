@@ -72,6 +72,7 @@ Public Class dlgDepositSel
             ' Clearing first keeps an earlier fill from adding duplicate rows.
             _dtList.Clear()
             mdSqlComm.mdSQLFillData(sqlCmd, _dtList, Nothing)
+            dgLV.DataSource = _dtList
 
         Catch ex As Exception
             LogException("DispDetail - clsCommon.SQLStoreTransList(dtFrom, dtTo, cbView.SelectedIndex, cbKtn.SelectedValue)", ex)
