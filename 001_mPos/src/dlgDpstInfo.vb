@@ -323,6 +323,19 @@ Public Class dlgDpstInfo
             _Sql = _Sql & " Select 1,@trnhdrid " & vbCrLf
 
             Call mdSqlComm.mdSQLFillData(_Sql, _Da, Nothing)
+            Dim _Ok As Boolean = False
+            If _Da.Tables.Count > 0 Then
+                Dim _Tb As DataTable = _Da.Tables(_Da.Tables.Count - 1)
+                If _Tb.Rows.Count > 0 AndAlso _Tb.Columns.Count = 2 Then
+                    _Ok = True
+                ElseIf _Tb.Rows.Count > 0 Then
+                    dlgMsgBox.ShowMsg(Me, _Tb.Rows(0).Item(0).ToString, MsgBoxStyle.OkOnly)
+                End If
+            End If
+            If _Ok Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                Me.Close()
+            End If
            
 
 
