@@ -422,6 +422,7 @@ Public Class dlgEOrder_TransList
         ' Stops before reloading, so a slow reload cannot be re-entered by further ticks.
         tmRefresh.Stop()
         DispDetail_TransHdr()
+        tmRefresh.Start()
     End Sub
 
     Public Sub PlaySystemSound()
