@@ -352,8 +352,8 @@ Public Class dlgInvEdit
 
         Save = False
 
-        ' Stops before any SQL is built when the list has no rows.
-        If lcdtList.Rows.Count = 0 Then
+        ' Stops before any SQL is built when the list has no rows left that are not deleted.
+        If lcdtList.Select().Length = 0 Then
             dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoItem", ""), MsgBoxStyle.OkOnly)
             Exit Function
         End If
@@ -499,9 +499,9 @@ Public Class dlgInvEdit
                     ' the branch's item master. Other lines use their own description and zero for
                     ' all of these.
                     cmds &= " IF (@stoitmid >0) BEGIN " & vbCrLf
-                    ' Cost is the quantity times the item's moving average for this branch. It is
-                    ' 0 when no moving-average row exists.
-                    cmds &= " SET @Cost=ISNULL((SELECT SUM( " & dQty & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & gnBchid & "),0) " & vbCrLf
+                    ' Cost is the quantity in base units times the item's moving average for this
+                    ' branch. It is 0 when no moving-average row exists.
+                    cmds &= " SET @Cost=ISNULL((SELECT SUM( " & (dQty * dUomRate) & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & gnBchid & "),0) " & vbCrLf
                     cmds &= " SET @trndtlRcpName=(select stoitmRcpName from TStoItmAcc where stoitmid=@stoitmid and bchid=" & gnBchid & ") " & vbCrLf
                     cmds &= " SET @trndtlCommission=(select stoitmCommission from TStoItmAcc where stoitmid=@stoitmid and bchid=" & gnBchid & ") " & vbCrLf
                     cmds &= " SET @trndtlTypeCommissionPercent=(select stoitmTypeCommissionPercent from TStoItmAcc where stoitmid=@stoitmid and bchid=" & gnBchid & ") " & vbCrLf
@@ -838,7 +838,7 @@ errMark:
     Private Sub dgLV_CellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDoubleClick
         ' Unit changes are offered only when the UOM module flag was set at load.
         If _bUseUOM = True Then
-            If dgLV.Columns(e.ColumnIndex).Name = "trndtldtlUom" Then
+            If dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
                 Dim rowNum As Integer
                 rowNum = CInt(dgLV.Rows(e.RowIndex).Cells("stoitmid").Value)
                 DoUomEdit(rowNum, e.RowIndex)
@@ -938,9 +938,9 @@ errMark:
         Dim selRowList() As DataRow
 
         selRowList = dtUom.Select("unitName='" & strRet & "'")
-        dgLV.Rows(rowIndex).Cells("odrdtlUnitName").Value = selRowList(0)("unitName")
-        dgLV.Rows(rowIndex).Cells("odrdtlUomRate").Value = selRowList(0)("stoitmuomRate")
-        dgLV.Rows(rowIndex).Cells("odrdtlPrice").Value = selRowList(0)("stoitmPrice")
+        dgLV.Rows(rowIndex).Cells("trndtlUOM").Value = selRowList(0)("unitName")
+        dgLV.Rows(rowIndex).Cells("trndtlUOMRate").Value = selRowList(0)("stoitmuomRate")
+        dgLV.Rows(rowIndex).Cells("trndtlPrice").Value = selRowList(0)("stoitmPrice")
 
 
         DoRowCal(0, rowIndex)

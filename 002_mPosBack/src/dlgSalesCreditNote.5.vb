@@ -267,9 +267,9 @@ Partial Public Class dlgSalesCreditNote
                     ' Lines with stoitmid 0 get no cost, commission or points, and their receipt
                     ' name is desp1. The stock movement below also skips them.
                     szSql += " IF (@stoitmid >0) BEGIN " + vbCrLf
-                    ' Cost is the negative quantity × moving average, e.g. -2 × 3.50 = -7.00. With
+                    ' Cost is the negative quantity × UOM rate × moving average, e.g. -2 × 1 × 3.50 = -7.00. With
                     ' no moving-average row the cost is 0.
-                    szSql += " SET @Cost=ISNULL((SELECT SUM( " & trndtlQty & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " + vbCrLf
+                    szSql += " SET @Cost=ISNULL((SELECT SUM( " & (trndtlQty * UomRate) & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " + vbCrLf
                     szSql += " SET @trndtlRcpName=(select stoitmRcpName from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " + vbCrLf
                     szSql += " SET @trndtlCommission=(select stoitmCommission from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " + vbCrLf
                     szSql += " SET @trndtlTypeCommissionPercent=(select stoitmTypeCommissionPercent from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " + vbCrLf

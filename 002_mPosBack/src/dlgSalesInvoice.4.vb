@@ -155,7 +155,7 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " END " & vbCrLf
                     clsDBExec.SQLGetDocName(szSQL, "@docKtnNameid", "@KtnName", True)
                     szSQL += " IF (@stoitmid >0) BEGIN " & vbCrLf
-                    szSQL += " SET @Cost=ISNULL((SELECT SUM( " & decQty & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " & vbCrLf
+                    szSQL += " SET @Cost=ISNULL((SELECT SUM( " & (decQty * decUomRate) & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " & vbCrLf
                     szSQL += " SET @trndtlRcpName=(select stoitmRcpName from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " SET @trndtlCommission=(select stoitmCommission from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " SET @trndtlTypeCommissionPercent=(select stoitmTypeCommissionPercent from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
