@@ -752,6 +752,7 @@ Ends:
             ' rows.
             decKnockOffAmt = mdUtil.mdVal(lcdtList.Compute("SUM(trnhdrPayAmt)", ""))
             txtPayAmt.Text = decKnockOffAmt.ToString("#,##0.00;-#,##0.00")
+            _bGridChanged = False
         End If
 
         decTotalBalAmt = mdUtil.mdVal(lcdtList.Compute("SUM(trnhdrBalanceAmt)", ""))

@@ -5,8 +5,12 @@ Imports mPos
 ' customer's open invoices and spreads the payment over them, oldest first.
 Public Class KnockOffTests
 
-    <Fact>
-    Public Sub PaymentIsSpreadOverTheOpenInvoicesOldestFirst()
+    ' With bRowAmountFirst an amount is typed into an unticked row before the header's payment, which
+    ' is then spread over the invoices again, oldest first.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub PaymentIsSpreadOverTheOpenInvoicesOldestFirst(ByVal bRowAmountFirst As Boolean)
         UseNewDatabase("KnockOffTests")
         Sql("INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(2,N'Bob',N'Bob',1,0,0)")
         Dim szHdr As String = "INSERT INTO TTrnHdr(trnhdrid,trnhdrType,cstid,trnhdrRoundAmt,trnhdrRcpStr,trnhdrCreateDate,bchid) VALUES(@p0,4,2,@p1,@p2,@p3,0)"
@@ -19,6 +23,12 @@ Public Class KnockOffTests
             RunJob(Sub() Assert.Equal(DialogResult.OK, dlg.ShowDialog()),
                    Answer(Sub(d As dlgKnockoffInv)
                               d.btCustomer.PerformClick()
+                              If bRowAmountFirst Then
+                                  d.dgLV.CurrentCell = d.dgLV.Rows(1).Cells("trnhdrPayAmt")
+                                  d.dgLV.BeginEdit(True)
+                                  d.dgLV.EditingControl.Text = "20"
+                                  d.dgLV.EndEdit()
+                              End If
                               d.txtPayAmt.Text = "100"
                               d.OK_Button.PerformClick()
                               If d.Visible Then d.Cancel_Button.PerformClick()
