@@ -50,6 +50,7 @@ Public Class dlgMbRdmPsvSel
                     If Tbx.Text.Length > 0 Then
                         Tbx.Text = Tbx.Text.Substring(0, Tbx.Text.Length - 1)
                     End If
+                    Call Clr()
                 Else
                     ' Removes any selected text before the digit is appended.
                     Tbx.SelectedText = ""
