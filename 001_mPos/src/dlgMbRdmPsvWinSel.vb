@@ -44,9 +44,11 @@ Public Class dlgMbRdmPsvWinSel
         ds = ws.MMMchtGetRdmPsvListByCode("0.0.0.0", clsCommon.GetMchtCode, txtRdmCode.Text.Trim)
         ' Only the first row of the first table is read.
         dt = ds.Tables(0)
-        ' A one-column reply holds a single value, shown in the item box; member fields stay
-        ' unfilled, so OK keeps searching.
+        ' A one-column reply holds a single value, shown in the item box; member fields are
+        ' cleared, so OK keeps searching.
         If dt.Columns.Count = 1 Then
+            Clr()
+            _mchtrdmpsvid = 0
             txtItem.Text = dt.Rows(0).Item(0)
         Else
             txtDesp.Text = dt.Rows(0).Item("mchtrdmpsvDesp")
