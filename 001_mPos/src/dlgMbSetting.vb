@@ -111,7 +111,7 @@ Public Class dlgMbSetting
     Public _szMsgInstruct As String
 
     Private Sub txtRcpMsg_Click(sender As System.Object, e As System.EventArgs) Handles txtRcpMsg.Click
-        Dim dlg As New dlgMbRcpMsg
+        Using dlg As New dlgMbRcpMsg
         dlg._szMsgTop = _szMsgTop
         dlg._szMsgBtm = _szMsgBtm
         dlg._szMsgInstruct = _szMsgInstruct
@@ -122,5 +122,6 @@ Public Class dlgMbSetting
             _szMsgBtm = dlg._szMsgBtm
             _szMsgInstruct = dlg._szMsgInstruct
         End If
+        End Using
     End Sub
 End Class
