@@ -96,7 +96,7 @@ Public Class dlgOrderCst
                 End If
                 szCstid = szCstid & dt.Rows(ii)("cstid").ToString
             Next
-            Dim dlg As New dlgCstListSel
+            Using dlg As New dlgCstListSel
             dlg._nCstType = _nCstType
             dlg._szLoadCstid = szCstid
             If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -107,6 +107,7 @@ Public Class dlgOrderCst
             Else
                 Return False
             End If
+            End Using
         End If
 
         ' The matched field is read from the first row. If neither phone nor card matches,
