@@ -34,13 +34,14 @@ Public Class dlgOrder_EditInfo
     End Sub
 
     Private Sub btCst_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btCst.ClickButtonArea
-        Dim d As New dlgCstListSel
+        Using d As New dlgCstListSel
 
         d._nCstType = enumTCstType.Company
         If d.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             _nNewCstId = d._id
             txtNewCst.Text = d._szCstName
         End If
+        End Using
     End Sub
 
 #End Region
