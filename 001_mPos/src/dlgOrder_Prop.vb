@@ -217,7 +217,7 @@ Public Class dlgOrder_Prop
 
         ' A weight line with no weight yet keeps "Other" enabled even without the edit-price
         ' right, so the weight can still be entered. DispDetail writes -1000 for that case.
-        If _nPriceType = 1 AndAlso _decPrice = -1000 Then
+        If _nPriceType = 1 AndAlso mdUtil.mdVal(txtPrice.Text) = -1000 Then
 
         Else
             If (glUsrLevel And enumUsrLevel.LevelCanEditItemPrice) <> enumUsrLevel.LevelCanEditItemPrice Then
@@ -423,7 +423,7 @@ Public Class dlgOrder_Prop
             bF = False
             For nCount = 0 To lstPropButton.Count - 1
                 bt = lstPropButton(nCount)
-                If Not bt.Text.Trim = szPropArr(i).Trim Then Continue For
+                If Not bt.Text.Replace("&&", "&").Trim = szPropArr(i).Trim Then Continue For
                 If CType(bt.Tag, clsPropWindowArg)._nType = 0 Then
                     CType(bt.Tag, clsPropWindowArg)._nButtonPress = 1
                 Else
@@ -525,7 +525,7 @@ Public Class dlgOrder_Prop
             CType(sender, Button).ForeColor = Color.FromArgb(CType(sender.Tag, clsPropWindowArg)._nForeColor)
         End If
 
-        szProp = sender.Text
+        szProp = CType(sender, Button).Text.Replace("&&", "&")
 
         bF = False
 
@@ -585,7 +585,7 @@ Public Class dlgOrder_Prop
         tmPropKeyPress.Stop()
         _bBtnPropDel = True
         If CType(_btnPropPress.Tag, clsPropWindowArg)._nType = 1 Then
-            clsCommon.PropRemoveCode(_szPropCode, _btnPropPress.Text)
+            clsCommon.PropRemoveCode(_szPropCode, _btnPropPress.Text.Replace("&&", "&"))
             txtProp.Text = clsCommon.PropCodeToView(_szPropCode, mdConst.enumPropListType.Comma)
         ElseIf CType(_btnPropPress.Tag, clsPropWindowArg)._nType = 2 Then
             clsCommon.PropRemoveLastCode(_szPropCode)
@@ -765,12 +765,12 @@ Public Class dlgOrder_Prop
 
 
         Dim i As Integer
-        Dim dlg As New dlgOrder_PropAdd
+        Using dlg As New dlgOrder_PropAdd
         dlg._FormType = dlgOrder_PropAdd.enumFormType.TypeProp
 
         For i = 0 To lstPropButton.Count - 1
             ' Passes the names of the current buttons in lower case.
-            dlg._szExistProp.Add(lstPropButton(i).Text.ToLower)
+            dlg._szExistProp.Add(lstPropButton(i).Text.Replace("&&", "&").ToLower)
         Next
 
         If dlg.ShowDialog(Me) = DialogResult.OK Then
@@ -783,6 +783,7 @@ Public Class dlgOrder_Prop
             txtProp.Text = clsCommon.PropCodeToView(_szPropCode, mdConst.enumPropListType.Comma)
             CalPrice()
         End If
+        End Using
 
     End Sub
 
