@@ -85,7 +85,7 @@ Public Class dlgOrder_PropAdd
                     gStartUpType = enumStartUpType.POS_RetailTouchScreen OrElse _
                     gStartUpType = enumStartUpType.POS_RetailTouchScreenNoInventory Then
 
-                    If gbUseGST Then
+                    If gbUseGST AndAlso _FormType <> enumFormType.TypeProp Then
                         Dim szGSTCode() As String = cbGSTCode.SelectedItem.ToString().Split("@")
                         Dim dr() As DataRow = _dtGSTCode.Select("gstaccCode='" & szGSTCode(0).Trim() & "'")
                         If dr.Length > 0 Then
@@ -266,6 +266,9 @@ Public Class dlgOrder_PropAdd
         txtProp.SelectAll()
         ' Every 2000 ms the timer puts focus back on txtProp so text from the external input
         ' program lands there.
+        If tmChInput IsNot Nothing Then
+            tmChInput.Dispose()
+        End If
         tmChInput = New Timer
         tmChInput.Interval = 2000
         tmChInput.Start()
@@ -276,5 +279,11 @@ Public Class dlgOrder_PropAdd
         tmChInput.Stop()
         txtProp.Focus()
         tmChInput.Start()
+    End Sub
+
+    Private Sub dlgOrder_PropAdd_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If tmChInput IsNot Nothing Then
+            tmChInput.Stop()
+        End If
     End Sub
 End Class
