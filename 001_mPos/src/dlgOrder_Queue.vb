@@ -88,8 +88,8 @@ Public Class dlgOrder_Queue
     End Sub
 
     Private Sub dlgBarcode_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        ' Keys typed while the text box has focus are left to it; other keys are routed into it.
-        If ActiveControl.Equals(txtNumber) Then
+        ' Keys typed while the text box has focus or is read-only are left to it; other keys are routed into it.
+        If ActiveControl.Equals(txtNumber) OrElse txtNumber.ReadOnly Then
 
         Else
             If e.KeyChar = ChrW(8) Then
