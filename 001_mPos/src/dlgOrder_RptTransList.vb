@@ -331,6 +331,7 @@ Public Class dlgOrder_RptTransList
         ' Items of the previously selected bill are cleared so they cannot show against a
         ' different receipt.
         _dtDtl.Clear()
+        _dtPym.Clear()
 
         lcdtList.Merge(dt)
 
@@ -344,6 +345,12 @@ Public Class dlgOrder_RptTransList
 
             txtHdrCash.Text = CType(ds.Tables(0)(0)(0), Decimal).ToString("#,##0.00;-#,##0.00")
             txtHdrTotal.Text = CType(ds.Tables(1)(0)(0), Decimal).ToString("#,##0.00;-#,##0.00")
+
+            For b As Integer = 0 To lcdtList.Rows.Count - 1
+                If lcdtList.Rows(b).Item("trnhdrVoidDate") IsNot System.DBNull.Value Then
+                    lcdtList.Rows(b).Item("Void") = "O"
+                End If
+            Next
         Else
             Dim dHdrTotal As Decimal = 0
             Dim dHdrCash As Decimal = 0
@@ -620,7 +627,7 @@ Public Class dlgOrder_RptTransList
 
             If gnBchid <> 9999 AndAlso gnBchid <> 0 Then
                 If mdUseDepositPoint() = True Or ((gModuleType And enumModuleType.DebitCard) <> 0) Then
-                    If clsCustPoint.TestConnection() = False Then
+                    If clsTopic.TestConnection() = False Then
                         If dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoInternetConnectionCannotVoid", ""), vbOKOnly) <> vbOKOnly Then
                             Exit Sub
                         End If
@@ -790,6 +797,8 @@ Public Class dlgOrder_RptTransList
                     End If
                 End If
 
+                Dim oVoidedType As Object = dgLVHdr.SelectedRows(0).Cells("trnhdrType").Value
+                Dim oVoidedRcpStr As Object = dgLVHdr.SelectedRows(0).Cells("trnhdrRcpStr").Value
                 dgLVHdr.SelectedRows(0).Cells("Void").Value = "O"
                 DispDetail_TransHdr()
                 If clsKeyCode.GetKeyCode() = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear Then 'eyewear
@@ -813,13 +822,13 @@ Public Class dlgOrder_RptTransList
                 End If
 
                 'export to SQL Account 
-                If dgLVHdr.SelectedRows(0).Cells("trnhdrType").Value = enumTrnHdrLineType.HdrLineInvoice Then
+                If oVoidedType = enumTrnHdrLineType.HdrLineInvoice Then
                     ' With ExportToSQLAcc set to "1", the invoice is not removed from the
                     ' accounting software here. The user is told to delete it by hand, and the
                     ' message is logged.
                     If mdRegistry.mdRegGetLocalMachineString("ExportToSQLAcc", "0") = "1" Then
                         Dim sMsg As String : sMsg = ""
-                        sMsg = mdGetLangString("Global", "PlsManuallyDeleteDocNo", "") & dgLVHdr.SelectedRows(0).Cells("trnhdrRcpStr").Value & mdGetLangString("Global", "OnSQLAccountingSoftwareARInvoice", "")
+                        sMsg = mdGetLangString("Global", "PlsManuallyDeleteDocNo", "") & oVoidedRcpStr & mdGetLangString("Global", "OnSQLAccountingSoftwareARInvoice", "")
                         Call dlgMsgBox.ShowMsg(Me, sMsg, MsgBoxStyle.Information)
                         Call clsCommon.LogSalesInvoiceMsg(sMsg, enumSQLLogSalesInvoiceMsg.Vvoid)
                     End If
