@@ -195,7 +195,7 @@ Partial Public Class dlgPopupMain
                     End If
                 End If
 
-                If (gModuleType And enumModuleType.CustomerPoint) Then
+                If (gModuleType And enumModuleType.CustomerPoint) <> 0 AndAlso Not lstbt.Contains(btCheckBalance) Then
                     lstbt.Add(btCheckBalance)
                 End If
 
@@ -379,6 +379,7 @@ Partial Public Class dlgPopupMain
         Dim fChsList As New dlgChsList
         fChsList.Text = "Opening Cash"
         fChsList.ShowDialog(f)
+        fChsList.Dispose()
 
 
     End Sub
@@ -406,6 +407,7 @@ Partial Public Class dlgPopupMain
         Dim fChsSts As New dlgChsStatus
         fChsSts.Text = "Cashier Status"
         fChsSts.ShowDialog(f)
+        fChsSts.Dispose()
     End Sub
 
 #End Region
