@@ -27,6 +27,7 @@ Partial Public Class dlgRpt
         End If
 
         If frm.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+            frm.Dispose()
             Exit Sub
         End If
 
@@ -63,6 +64,7 @@ Partial Public Class dlgRpt
             cPrint.Rpt_SalesItemTrans_Chr(8, szUser, frm._nBatch, frm._nBatchFrom, frm._szMachineName, frm._bEOD, enumReceiptPaperType.UseDefault, "")
 
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub brRptLog_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles brRptLog.ClickButtonArea
