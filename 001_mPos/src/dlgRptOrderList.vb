@@ -644,12 +644,13 @@ Public Class dlgRptOrderList
         ' OK shows a message and stops. This check comes before the selection checks, so the
         ' prompt can appear even when nothing is selected.
         If (glUsrLevel And enumUsrLevel.LevelCanPrintKitchenReceipt) = 0 Then
-            Dim dlg As New dlgCaptainPw
-            dlg._nViewType = dlgCaptainPw.enumViewType.PermissionRePrintKitchen
-            If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
-                dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoPermissionToRePrintKitchenReceipt", ""), vbOKOnly)
-                Exit Sub
-            End If
+            Using dlg As New dlgCaptainPw
+                dlg._nViewType = dlgCaptainPw.enumViewType.PermissionRePrintKitchen
+                If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                    dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoPermissionToRePrintKitchenReceipt", ""), vbOKOnly)
+                    Exit Sub
+                End If
+            End Using
         End If
 
         ' Visibility decides the view: item first, then table, otherwise printer.
