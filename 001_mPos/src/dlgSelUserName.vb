@@ -139,6 +139,7 @@ Public Class dlgSelUserName
 
     Private Sub btOK_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
         ' Full-row, single selection makes SelectedRows(0) the one chosen entry.
+        If dgLV.SelectedRows.Count = 0 Then Exit Sub
         _idRet = dgLV.SelectedRows(0).Cells("id").Value
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
