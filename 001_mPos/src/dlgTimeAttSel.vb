@@ -17,7 +17,7 @@ Public Class dlgTimeAttSel
         Close()
     End Sub
 
-    Private Sub dlgTimeAttSel_GiveFeedback(sender As Object, e As System.Windows.Forms.GiveFeedbackEventArgs) Handles Me.GiveFeedback
+    Private Sub dlgTimeAttSel_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         mdTools.mdChgCulture(Me, GetType(dlgTimeAttSel))
     End Sub
 End Class
