@@ -204,6 +204,7 @@ Public Class dlgVoidReason
     Private Sub btOK_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
         ' Reads the single selected row, since MultiSelect is off. A row must be selected before
         ' OK is pressed.
+        If dgLV.SelectedRows.Count = 0 Then Return
         _idRet = dgLV.SelectedRows(0).Cells("id").Value
         _strRet = dgLV.SelectedRows(0).Cells("Msg").Value
 
@@ -213,6 +214,7 @@ Public Class dlgVoidReason
             Dim frmSel As dlgDepositSel = New dlgDepositSel()
             frmSel._nCstid = _nCstid
             frmSel.ShowDialog(Me)
+            frmSel.Dispose()
         End If
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
