@@ -127,7 +127,7 @@ Partial Public Class frmKtnMain
         dgLV.Columns("odrdtlPrice").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("odrdtlPrice").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
-        dgLV.Columns("odrdtlQty").HeaderText = mdGetLangString(Me.Name, "odrdtlPrice", "Qty")
+        dgLV.Columns("odrdtlQty").HeaderText = mdGetLangString(Me.Name, "odrdtlQty", "Qty")
         ' Up to four decimals and no trailing zeros, e.g. 2 shows as "2" and 1.25 as "1.25".
         dgLV.Columns("odrdtlQty").DefaultCellStyle.Format = "##0.####"
         dgLV.Columns("odrdtlQty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
