@@ -36,7 +36,7 @@ DECLARE @odrhdrid int
 DECLARE @OldodrdtlKtnEnd bit
 DECLARE @OldodrdtlKtnPrepared int
 
-DECLARE @odrdtlPriceNew int
+DECLARE @odrdtlPriceNew money
 DECLARE @odrdtlLineAmt money
 DECLARE @odrdtlLineAmtNew money
 
@@ -289,6 +289,7 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
 
         Dim decPriceDesp3 As Decimal
         Dim decLineAmt As Decimal
+        Try
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Rate = mdVal(dlg.txtRate.Text)
 
@@ -314,6 +315,9 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
         Else
             Exit Sub
         End If
+        Finally
+            dlg.Dispose()
+        End Try
     End Sub
 
     Private Sub DoPrint(ByVal dgLV As DataGridView, ByVal nRowIndex As Integer, ByVal nIndex As Integer)
@@ -417,7 +421,7 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
         ' reloaded for the chosen order, and Cancel leaves it unchanged.
         ds = SQLRefreshMenu(_nKtnid, _nOdrHdr(nIndex), False)
 
-        Dim dlgPCKtnSelTbl As New dlgPCKtnSelTbl
+        Using dlgPCKtnSelTbl As New dlgPCKtnSelTbl
         dlgPCKtnSelTbl._ds = ds
         dlgPCKtnSelTbl._fKtnMain = Me
         If dlgPCKtnSelTbl.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -426,6 +430,7 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
         Else
             Exit Sub
         End If
+        End Using
 
 
     End Sub
@@ -540,6 +545,7 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
                 ds = SQLRefreshMenu(_nKtnid, CInt(dt.Rows(nIndex).Item("odrhdrid")), False)
                 Call LVRefresh(nIndex, CInt(dt.Rows(nIndex).Item("odrhdrid")), ds)
             Else
+                _nOdrHdr(nIndex) = 0
                 lcdtList(nIndex).Clear()
                 _lbTbl(nIndex).Text = ""
             End If
