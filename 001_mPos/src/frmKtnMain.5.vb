@@ -37,6 +37,7 @@ Partial Public Class frmKtnMain
                     ' When the category name is empty, rows are matched on the odrdtlDesp1
                     ' description instead.
                     If cMatch = "" Then
+                        If _dgLV(nlv).Rows(rw).Cells("odrdtlDesp1").Value Is DBNull.Value Then Continue For
                         cMatch = _dgLV(nlv).Rows(rw).Cells("odrdtlDesp1").Value
                         For znlv As Integer = 0 To _dgLV.Length - 1
                             For zrw As Integer = 0 To _dgLV(znlv).Rows.Count - 1
