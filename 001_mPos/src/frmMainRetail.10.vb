@@ -310,7 +310,7 @@ Partial Public Class frmMainRetail
 
                 ' A null or zero minimum price means no limit. A price below a positive minimum
                 ' needs permission, and the phone number and verifier are saved on the line.
-                If IsDBNull(dtMinAmt(0).Item(0)) Then
+                If dtMinAmt.Rows.Count = 0 OrElse IsDBNull(dtMinAmt(0).Item(0)) Then
                 ElseIf dtMinAmt(0).Item(0) > 0 Then
                     If mdVal(dlg.txtAmt.Text) < dtMinAmt(0).Item(0) Then
                         vRdmPhoneNumber = ""
