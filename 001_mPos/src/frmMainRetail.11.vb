@@ -345,6 +345,12 @@ Partial Public Class frmMainRetail
         Else
             lstId.Add(dgOrder.Rows(intSelectIndex).Cells("odrdtlid").Value)
         End If
+        For Each nId As Integer In lstId
+            For Each drDel As DataRow In _dtOdrDtl.Select("odrdtlid=" & nId)
+                drDel.Delete()
+            Next
+        Next
+        _dtOdrDtl.AcceptChanges()
 
         If dgOrder.Rows.Count > 0 Then
             If intSelectIndex >= dgOrder.Rows.Count Then

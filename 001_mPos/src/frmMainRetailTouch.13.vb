@@ -263,6 +263,12 @@ Partial Public Class frmMainRetailTouch
         Else
             lstDel.Add(CInt(dgOrder.Rows(nRowIndex).Cells("odrdtlid").Value))
         End If
+        For Each nId As Integer In lstDel
+            For Each drDel As DataRow In _dtOdrDtl.Select("odrdtlid=" & nId)
+                drDel.Delete()
+            Next
+        Next
+        _dtOdrDtl.AcceptChanges()
 
         If dgOrder.Rows.Count > 0 Then
             If nRowIndex >= dgOrder.Rows.Count Then
