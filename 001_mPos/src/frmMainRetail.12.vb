@@ -470,9 +470,9 @@ Partial Public Class frmMainRetail
                     btOpenItem.PerformClick()
                 End If
             ElseIf e.KeyCode = Keys.F10 Then
-                If btCstDlg.Visible = True Then
+                If btCstList.Visible = True Then
                     e.Handled = True
-                    btCstDlg.PerformClick()
+                    btCstList.PerformClick()
                 End If
             ElseIf e.KeyCode = Keys.F11 Then
                 If btOther.Visible = True Then
