@@ -282,7 +282,7 @@ Partial Public Class frmMainRetail
             If gbCombineOrderItem Then 'combined order item
                 For n = 0 To dtTrn.Rows.Count - 1
                     If dtTrn.Rows(n).Item("stoitmid") = dtHd.Rows(0).Item("stoitmid") AndAlso _
-                        dtTrn.Rows(n).Item("odrdtlUnitName") = dtHd.Rows(0).Item("unitName") Then
+                        dtTrn.Rows(n).Item("odrdtlUnitName") = unit Then
 
                         'to increase quantity and update the price
                         If bIsFlagCode Then
@@ -498,8 +498,10 @@ Partial Public Class frmMainRetail
 
                 If dtBatch.Rows.Count > 0 Then
 
-                    imgStoItem.Images.Add(CStr(dtBatch.Rows(0).Item("stoitmid")), _
-                            clsCommon.ConvertByteArrayToImage(dtBatch.Rows(0).Item("mnstoimgFS")))
+                    If Not imgStoItem.Images.ContainsKey(CStr(dtBatch.Rows(0).Item("stoitmid"))) Then
+                        imgStoItem.Images.Add(CStr(dtBatch.Rows(0).Item("stoitmid")), _
+                                clsCommon.ConvertByteArrayToImage(dtBatch.Rows(0).Item("mnstoimgFS")))
+                    End If
 
                     pbxImage.Image = Me.imgStoItem.Images(dtBatch.Rows(0).Item("stoitmid").ToString)
                 Else
@@ -521,7 +523,7 @@ Partial Public Class frmMainRetail
 
         End If
 
-        If dtTrn.TableName = "OdrDtl" Then
+        If dtTrn.TableName = "OdrDtl" AndAlso selrow IsNot Nothing Then
             If gbCombineOrderItem Then
                 For r = 0 To dgOrder.Rows.Count - 1
                     ' A merged line can sit anywhere in the grid, so its index is found by
