@@ -25,7 +25,7 @@ Partial Public Class frmMainRetail
             ' Right-aligned text is padded on the left to 20 so it ends at the display edge. Other
             ' alignments are cut to 20.
             If TextAlign = ContentAlignment.TopRight Then
-                vfdMsg = szMsg.PadLeft(nMaxLen, " "c)
+                vfdMsg = If(szMsg.Length > nMaxLen, szMsg.Substring(0, nMaxLen), szMsg).PadLeft(nMaxLen, " "c)
             Else
                 If szMsg.Length > nMaxLen Then
                     szMsg = szMsg.Substring(0, nMaxLen)
@@ -381,7 +381,7 @@ Partial Public Class frmMainRetail
                                         drDtl(0)("odrdtlPmtCheck") = 1
                                         drDtl(0)("odrdtlCmbGp") = nCMGPID
                                         drDtl(0)("odrdtlReadOnly") = False
-                                        drDtl(0)("odrdtlOrgPrice") = drDtl(drDtl.Length - 1)("odrdtlPrice")
+                                        drDtl(0)("odrdtlOrgPrice") = drDtl(0)("odrdtlPrice")
                                         drDtl(0)("odrdtlPropMinusPercent") = -nFreeVal
                                     Else
                                         ' The cheapest line of the set gets the negative free
@@ -397,7 +397,7 @@ Partial Public Class frmMainRetail
                                         drDtl(0)("odrdtlPmtCheck") = 1
                                         drDtl(0)("odrdtlCmbGp") = nCMGPID
                                         drDtl(0)("odrdtlReadOnly") = False
-                                        drDtl(0)("odrdtlOrgPrice") = drDtl(drDtl.Length - 1)("odrdtlPrice")
+                                        drDtl(0)("odrdtlOrgPrice") = drDtl(0)("odrdtlPrice")
                                         drDtl(0)("odrdtlPropMinusAmt") = -nFreeVal
                                     Else
                                         drDtl(drDtl.Length - 1)("odrdtlPmtCheck") = 1

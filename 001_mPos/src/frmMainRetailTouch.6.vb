@@ -24,7 +24,7 @@ Partial Public Class frmMainRetailTouch
             ' cut to 20. Only the pole display gets the cut text, because the labels were already
             ' set with the full message.
             If TextAlign = Drawing.ContentAlignment.TopRight Then
-                szOutput = szMsg.PadLeft(intMaxChars, " "c)
+                szOutput = If(szMsg.Length > intMaxChars, szMsg.Substring(0, intMaxChars), szMsg).PadLeft(intMaxChars, " "c)
             Else
                 If szMsg.Length > intMaxChars Then
                     szMsg = szMsg.Substring(0, intMaxChars)

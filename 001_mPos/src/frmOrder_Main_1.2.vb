@@ -51,7 +51,7 @@ Partial Public Class frmOrder_Main_1
             ' Right-aligned text is padded on the left to the 20-character width, e.g. "12.50"
             ' becomes 15 spaces then "12.50". Other alignments are cut to the first 20 characters.
             If TextAlign = ContentAlignment.TopRight Then
-                szOut = szMsg.PadLeft(nlen, " "c)
+                szOut = If(szMsg.Length > nlen, szMsg.Substring(0, nlen), szMsg).PadLeft(nlen, " "c)
             Else
 
                 If szMsg.Length > nlen Then szMsg = szMsg.Substring(0, nlen)
