@@ -250,7 +250,7 @@ Partial Public Class frmMainRetail
                     ' If DoPermission fails, the price stays at decActualPrice. If it succeeds,
                     ' the number and id it returns are stored on the line with the new price.
                     If DoPermission(sRdmPhoneNumber, nRdmMbinfid) Then
-                        If decNewPrice < decMinPrice Then
+                        If decNewPrice < mdVal(DS.Tables(0)(0)("stoitmCostPrice")) Then
                             If DlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "WarningPriceTooLowerDoYouWishToContinue", ""), MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                                 dr("odrdtlRdmPhoneNumber") = sRdmPhoneNumber
                                 dr("odrdtlRdmMbinfid") = nRdmMbinfid
