@@ -298,9 +298,11 @@ Partial Public Class frmMainRetail
 
 
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            ' For the key code or eyewear setups the entered amount replaces the line price
-            ' directly, not as an adjustment.
-            If clsKeyCode.GetKeyCode = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear Then
+            ' For the key code or eyewear setups the entered amount replaces an item line's price
+            ' directly, not as an adjustment. Discount and extra-charge lines go to their branches.
+            If (clsKeyCode.GetKeyCode = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear) _
+                AndAlso drt.Item("odrdtlLineType") <> enumTrnDtlLineType.LineDiscount _
+                AndAlso drt.Item("odrdtlLineType") <> enumTrnDtlLineType.LineExtraCharges Then
                 '------- Function: AdminOverride
                 Dim dtMinAmt As New DataTable
                 Dim vRdmPhoneNumber As String

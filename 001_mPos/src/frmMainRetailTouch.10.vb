@@ -258,7 +258,9 @@ Partial Public Class frmMainRetailTouch
         If rtn = Windows.Forms.DialogResult.OK Then
             ' This branch sets the price directly instead of adding an adjustment. The condition
             ' matches the prefill branch above, which does not set _DiscountType.
-            If clsKeyCode.GetKeyCode() = "pKhG54" Or gStartUpType = enumStartUpType.POS_Eyewear Then
+            If (clsKeyCode.GetKeyCode() = "pKhG54" Or gStartUpType = enumStartUpType.POS_Eyewear) _
+                AndAlso oRow("odrdtlLineType") <> enumTrnDtlLineType.LineDiscount _
+                AndAlso oRow("odrdtlLineType") <> enumTrnDtlLineType.LineExtraCharges Then
                 Dim dtData As New DataTable
                 Dim szSQL As String
 
