@@ -536,9 +536,9 @@ Partial Public Class frmMainRetail
             End If
         ElseIf bIsInvoice AndAlso mdConst.gStartUpType = enumStartUpType.POS_Eyewear AndAlso _dtOdrHdr(0)("cstDispName") = "CASH" Then
             ' Eyewear invoices also reopen the dialog while the customer is still the CASH default
-            ' from DoClear. Only cstid 0 is refused afterwards.
+            ' from DoClear. Without another customer chosen, the invoice is refused.
             DoCust()
-            If _dtOdrHdr(0)("cstid") = 0 Then
+            If _dtOdrHdr(0)("cstid") = 0 OrElse _dtOdrHdr(0)("cstid") = _nCashCstid Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "PleaseInputCustomer", ""), MsgBoxStyle.OkOnly)
                 Return
             End If

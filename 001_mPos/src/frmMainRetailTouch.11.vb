@@ -239,7 +239,7 @@ Partial Public Class frmMainRetailTouch
             End If
         ElseIf bIsInvoice AndAlso gStartUpType = enumStartUpType.POS_Eyewear AndAlso _dtOdrHdr(0)("cstDispName") = "CASH" Then
             DoCust()
-            If _dtOdrHdr(0)("cstid") = 0 Then
+            If _dtOdrHdr(0)("cstid") = 0 OrElse _dtOdrHdr(0)("cstid") = _nCashCstid Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "PleaseInputCustomer", ""), MsgBoxStyle.OkOnly)
                 Exit Sub
             End If
