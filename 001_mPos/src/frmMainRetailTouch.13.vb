@@ -45,7 +45,7 @@ Partial Public Class frmMainRetailTouch
             sz = dlg._strRet
             ' Only the first match is used. This relies on the chosen name being one of the arrLst
             ' entries, so that afItems has at least one row.
-            afItems = dtTmp.Select("unitName='" & sz & "'")
+            afItems = dtTmp.Select("unitName='" & sz.Replace("'", "''") & "'")
 
             With dgOrder.Rows(nRow)
                 .Cells("odrdtlUnitName").Value = afItems(0).Item("unitName")
@@ -404,14 +404,17 @@ Partial Public Class frmMainRetailTouch
     End Sub
 
     Private Sub btQtyX1_Click(sender As Object, e As EventArgs) Handles btQtyX1.Click
+        If dgOrder.SelectedRows.Count = 0 Then Exit Sub
         DoEditQty(1, True, 0, dgOrder.SelectedRows(0).Index)
     End Sub
 
     Private Sub btQtyX2_Click(sender As Object, e As EventArgs) Handles btQtyX2.Click
+        If dgOrder.SelectedRows.Count = 0 Then Exit Sub
         DoEditQty(2, True, 0, dgOrder.SelectedRows(0).Index)
     End Sub
 
     Private Sub btQtyX3_Click(sender As Object, e As EventArgs) Handles btQtyX3.Click
+        If dgOrder.SelectedRows.Count = 0 Then Exit Sub
         DoEditQty(3, True, 0, dgOrder.SelectedRows(0).Index)
     End Sub
 

@@ -310,6 +310,19 @@ Public Class TouchSaleTests
         Assert.Equal(20.5D, f._decRoundAmount)
     End Sub
 
+    ' The x2 quantity button (shown while Advance Setting's Combine Order Item is ticked) on a new,
+    ' empty bill: no line is selected, so the bill stays empty.
+    <Fact>
+    Public Sub QtyButtonOnAnEmptyBillChangesNothing()
+        StartPos("mPosTouchQtyTest", enumStartUpType.POS_RetailTouchScreen)
+        PrintingTests.SaveAdvSetting(Sub(d) d.ckCombineOrderItem.Checked = True)
+        LogIn("1234")
+        Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        Dim lstMsg = RunJob(Sub() f.btQtyX2.PerformClick())
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(0, f._dtOdrDtl.Rows.Count)
+    End Sub
+
 End Class
 
 ' J2 at a branch: a shop made a branch of its company in the back office's Company Information (README,
