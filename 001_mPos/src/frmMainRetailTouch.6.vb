@@ -319,7 +319,7 @@ Partial Public Class frmMainRetailTouch
                                     rows(0)("odrdtlPmtCheck") = 1
                                     rows(0)("odrdtlCmbGp") = purchaseGp
                                     rows(0)("odrdtlReadOnly") = False
-                                    rows(0)("odrdtlOrgPrice") = rows(rows.Length - 1)("odrdtlPrice")
+                                    rows(0)("odrdtlOrgPrice") = rows(0)("odrdtlPrice")
                                     ' Percentage and amount discounts are stored as negative
                                     ' values.
                                     rows(0)("odrdtlPropMinusPercent") = -freeVal
@@ -335,7 +335,7 @@ Partial Public Class frmMainRetailTouch
                                     rows(0)("odrdtlPmtCheck") = 1
                                     rows(0)("odrdtlCmbGp") = purchaseGp
                                     rows(0)("odrdtlReadOnly") = False
-                                    rows(0)("odrdtlOrgPrice") = rows(rows.Length - 1)("odrdtlPrice")
+                                    rows(0)("odrdtlOrgPrice") = rows(0)("odrdtlPrice")
                                     rows(0)("odrdtlPropMinusAmt") = -freeVal
                                 Else
                                     rows(rows.Length - 1)("odrdtlPmtCheck") = 1
