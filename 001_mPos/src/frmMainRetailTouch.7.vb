@@ -19,7 +19,7 @@ Partial Public Class frmMainRetailTouch
         f._FormType = dlgOrder_PropAdd.enumFormType.TypeOpenItem
 
         ' Cancelling leaves the order untouched, since no row has been created yet.
-        If f.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+        If f.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then f.Dispose() : Exit Sub
 
         dr = _dtOdrDtl.NewRow
         dr("odrdtlDesp1") = f._szProp
@@ -103,6 +103,7 @@ Partial Public Class frmMainRetailTouch
         ' Price shows with thousands separators and two decimals, e.g. 1234.5 gives "1x 1,234.50"
         ' and -1234.5 gives "1x -1,234.50".
         SetCustDisp(2, "1x " & Convert.ToDouble(f._decPrice).ToString("#,##0.00;-#,##0.00"), ContentAlignment.TopRight)
+        f.Dispose()
     End Sub
 
 End Class
