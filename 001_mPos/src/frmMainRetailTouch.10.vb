@@ -268,7 +268,7 @@ Partial Public Class frmMainRetailTouch
                 mdSQLFillData(szSQL, dtData, Nothing)
                 ' A NULL or zero stoitmMinPrice means any price is accepted without further
                 ' checks.
-                If IsDBNull(dtData(0)(0)) Then
+                If dtData.Rows.Count = 0 OrElse IsDBNull(dtData(0)(0)) Then
 
                 ElseIf dtData(0)(0) > 0 AndAlso mdVal(_frm.txtAmt.Text) < dtData(0)(0) Then
                     ' A price below the minimum needs DoPermission to succeed. Its phone number

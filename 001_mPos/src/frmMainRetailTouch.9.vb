@@ -286,7 +286,9 @@ Partial Public Class frmMainRetailTouch
             mdSQLFillData(sSql, dtTmp)
             ' A null minimum price jumps straight to CheckMinPriceOK, so no price is written and
             ' the line keeps its current price.
-            If IsDBNull(dtTmp(0).Item(0)) Then
+            If dtTmp.Rows.Count = 0 Then
+                dr("odrdtlPrice") = decNewPrice
+            ElseIf IsDBNull(dtTmp(0).Item(0)) Then
                 GoTo CheckMinPriceOK
             Else
                 Dim nPermission As Integer
