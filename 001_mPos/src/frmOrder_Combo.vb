@@ -176,9 +176,9 @@ Public Class frmOrder_Combo
             nTop += nDefheight
 
         Next
-        ' Clicking the first group fills the item panel and sets _nCurrentIndex before the user
+        ' Opening the first group fills the item panel and sets _nCurrentIndex before the user
         ' does anything.
-        _lstCmbGrp(0)._btBtn.PerformClick()
+        ArrangeBtn(_lstCmbGrp(0)._btBtn)
     End Sub
     Private Sub CmbGrpClick(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -193,6 +193,10 @@ Public Class frmOrder_Combo
                 nCurrIndex = i
                 Exit For
             End If
+        Next
+        For Each ctrlOld As ctrlCmbItem In pnlCmbItem.Controls.OfType(Of ctrlCmbItem)().ToList()
+            RemoveHandler ctrlOld.OnChanged, AddressOf DoRefresh
+            ctrlOld.Dispose()
         Next
         pnlCmbItem.Controls.Clear()
         _nCurrentIndex = nCurrIndex
@@ -235,6 +239,24 @@ Public Class frmOrder_Combo
         ' Only the shown group's error flag is recomputed here. Other groups keep the state from
         ' their last refresh.
         _lstCmbGrp(_nCurrentIndex)._bErr = False
+        ' Over the maximum, only the item that raised the event is cut back. For example, with max
+        ' 3 and the other items totalling 2, it is set to 1; with no room left it is set to 0.
+        If _lstCmbGrp(_nCurrentIndex)._nMaxSel < decSubQty Then
+            szErr += String.Format("Cannot over {0} Qty. ", _lstCmbGrp(_nCurrentIndex)._nMaxSel)
+            Dim decTempQty As Decimal = 0
+            For i As Integer = 0 To _lstCmbGrp(_nCurrentIndex)._cBtItm.Count - 1
+                If _lstCmbGrp(_nCurrentIndex)._cBtItm(i)._nIndex <> nIndex Then
+                    decTempQty += _lstCmbGrp(_nCurrentIndex)._cBtItm(i)._decQty
+                End If
+            Next
+            If _lstCmbGrp(_nCurrentIndex)._nMaxSel - decTempQty > 0 Then
+                _lstCmbGrp(_nCurrentIndex)._cBtItm(nIndex)._decQty = _lstCmbGrp(_nCurrentIndex)._nMaxSel - decTempQty
+
+            Else
+                _lstCmbGrp(_nCurrentIndex)._cBtItm(nIndex)._decQty = 0
+            End If
+
+        End If
         If decSubQty > 0 AndAlso _lstCmbGrp(_nCurrentIndex)._nFreeQty > 0 Then
             ' Rearrange Free Item
             Dim nFreeQty As Integer = _lstCmbGrp(_nCurrentIndex)._nFreeQty
@@ -272,24 +294,6 @@ Public Class frmOrder_Combo
         If _lstCmbGrp(_nCurrentIndex)._nMinSel > decSubQty Then
             szErr += String.Format("Atleast choose {0} Qty. ", _lstCmbGrp(_nCurrentIndex)._nMinSel)
             _lstCmbGrp(_nCurrentIndex)._bErr = True
-        End If
-        ' Over the maximum, only the item that raised the event is cut back. For example, with max
-        ' 3 and the other items totalling 2, it is set to 1; with no room left it is set to 0.
-        If _lstCmbGrp(_nCurrentIndex)._nMaxSel < decSubQty Then
-            szErr += String.Format("Cannot over {0} Qty. ", _lstCmbGrp(_nCurrentIndex)._nMaxSel)
-            Dim decTempQty As Decimal = 0
-            For i As Integer = 0 To _lstCmbGrp(_nCurrentIndex)._cBtItm.Count - 1
-                If _lstCmbGrp(_nCurrentIndex)._cBtItm(i)._nIndex <> nIndex Then
-                    decTempQty += _lstCmbGrp(_nCurrentIndex)._cBtItm(i)._decQty
-                End If
-            Next
-            If _lstCmbGrp(_nCurrentIndex)._nMaxSel - decTempQty > 0 Then
-                _lstCmbGrp(_nCurrentIndex)._cBtItm(nIndex)._decQty = _lstCmbGrp(_nCurrentIndex)._nMaxSel - decTempQty
-
-            Else
-                _lstCmbGrp(_nCurrentIndex)._cBtItm(nIndex)._decQty = 0
-            End If
-
         End If
 
 
