@@ -117,7 +117,7 @@ Partial Public Class frmOrder_Main_1
     End Function
 
     Sub DoMoveTbl()
-        Dim fDlg As New frmOrder_TableCreate
+        Using fDlg As New frmOrder_TableCreate
 
         fDlg._bCreate = False
         clsShare.MaximizedWindow(fDlg)
@@ -207,6 +207,7 @@ Partial Public Class frmOrder_Main_1
             End If
 
         End If
+        End Using
     End Sub
 
     Public Sub DoJoinTbl()
