@@ -211,8 +211,8 @@ Partial Public Class frmOrder_Main_1
 
             Dim szFilterStoItms As String = ""
 
-            ' The item row is looked up only when the line has a stoitmid above 0. Every later
-            ' read of dtStoItm.Rows(0) relies on that row existing.
+            ' The item row is looked up only when the line has a stoitmid above 0. Later reads of
+            ' dtStoItm.Rows(0) happen only when that row exists.
             If dr("stoitmid") > 0 Then
                 szFilterStoItms = "stoitmid=" & CLng(dr("stoitmid"))
             End If
@@ -229,6 +229,7 @@ Partial Public Class frmOrder_Main_1
             End If
 
             Dim bValid As Boolean = True
+            Dim bHasStoItm As Boolean = dtStoItm IsNot Nothing AndAlso dtStoItm.Rows.Count > 0
 
             ' Price mode replaces the line price directly and clears the percent and added-amount
             ' adjustments. Refund lines skip the minimum-price check and store the price negated.
@@ -239,7 +240,7 @@ Partial Public Class frmOrder_Main_1
                 dr("odrdtlPropAddAmt") = 0
 
                 If dr("odrdtlLineType") = enumTrnDtlLineType.LineItemRefund Then 'refund оруулсан бол
-                ElseIf Not IsDBNull(dtStoItm.Rows(0)("stoitmMinPrice")) AndAlso CDec(dtStoItm.Rows(0)("stoitmMinPrice")) > 0 AndAlso nNewPrice < CDec(dtStoItm.Rows(0)("stoitmMinPrice")) Then
+                ElseIf bHasStoItm AndAlso Not IsDBNull(dtStoItm.Rows(0)("stoitmMinPrice")) AndAlso CDec(dtStoItm.Rows(0)("stoitmMinPrice")) > 0 AndAlso nNewPrice < CDec(dtStoItm.Rows(0)("stoitmMinPrice")) Then
                     dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "ErrorPriceTooLow", ""), MsgBoxStyle.OkOnly)
                     bValid = False
                 End If
@@ -271,11 +272,11 @@ Partial Public Class frmOrder_Main_1
                 dr("odrdtlPropAddAmt") = 0
                 dr("odrdtlPropMinusAmt") = 0
 
-                ' Percent mode always starts from the catalogue stoitmPrice, not the current line
+                ' When the item row exists, percent mode starts from the catalogue stoitmPrice, not the current line
                 ' price. Example: 10000 with "10" gives -10 and 10000 - 1000 = 9000, which is
                 ' checked against stoitmMinPrice. The line keeps price 10000, and -10 goes into
                 ' odrdtlPropMinusPercent.
-                nNewPrice = CDec(dtStoItm.Rows(0)("stoitmPrice"))
+                If bHasStoItm Then nNewPrice = CDec(dtStoItm.Rows(0)("stoitmPrice"))
 
                 If nDiscountAmt > 0 Then
 
@@ -287,14 +288,15 @@ Partial Public Class frmOrder_Main_1
 
                 End If
 
-                If Not IsDBNull(dtStoItm.Rows(0)("stoitmMinPrice")) AndAlso CDec(dtStoItm.Rows(0)("stoitmMinPrice")) > 0 AndAlso nNewPrice < CDec(dtStoItm.Rows(0)("stoitmMinPrice")) Then
+                If bHasStoItm AndAlso Not IsDBNull(dtStoItm.Rows(0)("stoitmMinPrice")) AndAlso CDec(dtStoItm.Rows(0)("stoitmMinPrice")) > 0 AndAlso nNewPrice < CDec(dtStoItm.Rows(0)("stoitmMinPrice")) Then
                     dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "ErrorPriceTooLow", ""), MsgBoxStyle.OkOnly)
                     bValid = False
                 End If
 
                 If bValid = True Then
 
-                    If dr("odrdtlLineType") = enumTrnDtlLineType.LineItemRefund Then 'refund оруулсан бол
+                    If Not bHasStoItm Then
+                    ElseIf dr("odrdtlLineType") = enumTrnDtlLineType.LineItemRefund Then 'refund оруулсан бол
                         dr("odrdtlPrice") = -dtStoItm.Rows(0)("stoitmPrice")
                     Else
                         dr("odrdtlPrice") = dtStoItm.Rows(0)("stoitmPrice")
