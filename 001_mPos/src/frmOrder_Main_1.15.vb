@@ -148,7 +148,7 @@ Partial Public Class frmOrder_Main_1
             End If
 
             ' Finished orders do nothing.
-            If _dtOdrHdr.Rows(0)("odrhdrFinish") = True Then Exit Sub
+            If _dtOdrHdr.Rows.Count = 0 OrElse _dtOdrHdr.Rows(0)("odrhdrFinish") = True Then Exit Sub
 
             DoBill(mdConst.enumBillType.Non)
 
