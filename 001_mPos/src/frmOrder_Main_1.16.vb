@@ -168,12 +168,14 @@ Partial Public Class frmOrder_Main_1
             dr("odrdtlRdmMbinfid") = dlgSel._mbinfid
             dr("odrdtlRdmPsvid") = dlgSel._mchtrdmpsvid
             ' This call happens after MnItmSel has already added the line. Only the exact reply
-            ' "Error: Item deleted." is checked, and on that reply the quantity edit below is
-            ' skipped.
+            ' "Error: Item deleted." is checked, and on that reply the line is removed again and the
+            ' quantity edit below is skipped.
             Dim szRes As String = svc.MMMbPtPsvSetTrn("0.0.0.0", clsCommon.GetMchtCode(), dlgSel._mchtrdmpsvid.ToString, glUsrName) 'set this item void when it is successfully add
 
             If szRes = "Error: Item deleted." Then
                 dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "ItemAlreadyDeleted", ""), MsgBoxStyle.OkOnly)
+                dr.Delete()
+                LVRefresh()
                 Exit Sub
             End If
 
@@ -271,7 +273,7 @@ loopDiscChk:
             ' Rounding away from zero to two places turns 12.345 into 12.35.
             nAmount = Math.Round(nAmount, 2, MidpointRounding.AwayFromZero)
             szTxt = (decAmount / 100).ToString("#,##0.##%;-#,##0.##%")
-        ElseIf bIsAmount = False AndAlso nDiscountType = enumDiscountType.Discount Then
+        ElseIf bIsAmount = False AndAlso (nDiscountType = enumDiscountType.Discount OrElse nDiscountType = enumDiscountType.IBPayDisc) Then
 
             nAmount = (_decGrossAmount * (decAmount / 100))
             ' The value is negated before rounding, so -12.345 becomes -12.35, the mirror of the
@@ -404,6 +406,7 @@ loopDiscChk:
         Dim dlg As New dlgOrderCst
 
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+            dlg.Dispose()
             Exit Sub
         End If
 
@@ -428,6 +431,8 @@ loopDiscChk:
 
 
         End If
+
+        dlg.Dispose()
 
         ' Pending header changes are accepted before the save below.
         _dtOdrHdr.AcceptChanges()
