@@ -190,7 +190,7 @@ Partial Public Class frmOrder_Main_1
 
         ' 10% of the unpaid total, rounded to cents with halves away from zero, stored as a
         ' negative price. A total of 123.40 gives -12.34.
-        decPriceAmt = -Math.Round(decTotalAmt * 0.1, 2, MidpointRounding.AwayFromZero)
+        decPriceAmt = -Math.Round(decTotalAmt * 0.1D, 2, MidpointRounding.AwayFromZero)
 
         ' An index of 0 means no discount line was found. A line that is already present only gets
         ' its new price.
