@@ -148,6 +148,7 @@ Public Class clsEOrder
                 ' highest group of 2, "ss" values 7, 7, 9 get groups 3, 3, 4.
                 If CInt(drDtl("ss")) = 0 Then
                     nCmbGpID = 0
+                    LastCmbGpID = 0
                 Else
                     If LastCmbGpID <> CInt(drDtl("ss")) Then
                         LastCmbGpID = CInt(drDtl("ss"))

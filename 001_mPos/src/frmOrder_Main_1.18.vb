@@ -69,11 +69,15 @@ Partial Public Class frmOrder_Main_1
             Dim szEodrRefId As String
             szUsrName = mdConst.glUsrName
             szOrderDetailId = dlg.dgLVHdr.SelectedRows(0).Cells("lf").Value
+            If _dtOdrHdr.Rows.Count = 0 Then
+                mdWait(False)
+                GoTo lbEnableBtn
+            End If
 
             ' DBNull is turned into "" first so the string compare and append below work on a
             ' string.
             If _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid") Is DBNull.Value Then _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid") = ""
-            If _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid") <> "" AndAlso _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid").ToString.Contains(szOrderDetailId) Then
+            If _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid") <> "" AndAlso ("," & _dtOdrHdr.Rows(0).Item("odrhdrEodrRefid").ToString & ",").Contains("," & szOrderDetailId & ",") Then
                 mdWait(False)
                 dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "OrderAlreadyAdded", ""), MsgBoxStyle.OkOnly)
                 GoTo lbEnableBtn
@@ -216,6 +220,7 @@ Partial Public Class frmOrder_Main_1
                 With dlg._dtDtl.Rows(i)
                     If CInt(.Item("ss")) = 0 Then
                         nNxtCmbGpID = 0
+                        nCmbGpId = 0
                     ElseIf nCmbGpId <> CInt(.Item("ss")) Then
                         nCmbGpId = CInt(.Item("ss"))
                         nNxtCmbGpID = GetNextMnCmbGpID()
