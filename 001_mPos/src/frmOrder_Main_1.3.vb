@@ -157,7 +157,7 @@ Partial Public Class frmOrder_Main_1
             _lbCstDispLine2.Left = 340
             _lbCstDispLine2.Width = 340
             _lbCstDispLine2.BackColor = Color.Black
-            _lbCstDispLine1.Anchor = AnchorStyles.Left
+            _lbCstDispLine2.Anchor = AnchorStyles.Left
 
             pnlOdrList.Controls.Add(_lbCstDispLine1)
             pnlOdrList.Controls.Add(_lbCstDispLine2)
