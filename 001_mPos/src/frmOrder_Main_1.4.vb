@@ -71,6 +71,7 @@ Partial Public Class frmOrder_Main_1
                     If txtPLU.Text.Length > 0 Then
                         txtPLU.Text = txtPLU.Text.Substring(0, txtPLU.Text.Length - 1)
                     End If
+                ElseIf e.KeyChar = Chr(Keys.Enter) Then
                 Else 'other char
                     txtPLU.Focus()
                     txtPLU.SelectedText = ""
@@ -477,7 +478,7 @@ Partial Public Class frmOrder_Main_1
         _nUIShowCustDlg = ds.Tables(0).Rows(0)(0)
 
         ' The discount button is used as soon as TDscntRef holds at least one row.
-        If mdUtil.mdVal(ds.Tables(1)(0)(0)) <> 0 Then
+        If mdUtil.mdVal(ds.Tables(1).Rows(0)(0)) <> 0 Then
             _bUseDiscountButton = True
         Else
             _bUseDiscountButton = False
