@@ -136,9 +136,9 @@ Partial Public Class frmOrder_Main_1
                 ds102 = New DataSet
 
                 sz = " Select * from VMnItem " & _
-                     " where ktnOpen=1 and mnitmid=" & idParent & "; "
+                     " where ktnOpen=1 and mnitmid=" & f._lstCmbGrp(n)._cBtItm(i)._nID & "; "
                 sz += " Select * from VMapItmCat " & _
-                      " where mnitmid=" & idParent & "; "
+                      " where mnitmid=" & f._lstCmbGrp(n)._cBtItm(i)._nID & "; "
                 mdSqlComm.mdSQLFillData(sz, ds102, Nothing)
 
                 ' If the item is no longer open in the kitchen, no line from this combo is added.
