@@ -126,6 +126,7 @@ Partial Public Class frmOrder_Main_1
                 dr("odrdtlSvcTaxAmt") = 0
                 dtOdrDtl.Rows.Add(dr)
             End If
+            frm.Dispose()
         End If
     End Sub
 
