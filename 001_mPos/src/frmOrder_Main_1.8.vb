@@ -325,11 +325,11 @@ Partial Public Class frmOrder_Main_1
                         decBeforeTax = 0
                         decTax = 0
                         If gbTaxInclusive Then
-                            decBeforeTax = CDec((decAfterTax * 100) / (100 + mdVal(drNew("odrdtlSvcChgPercent"))))
-                            decTax = ((drNew("odrdtlLineAmt") + decAfterTax) * mdVal(drNew("odrdtlSvcChgPercent"))) / (100 + mdVal(drNew("odrdtlSvcChgPercent")))
+                            decBeforeTax = CDec((decAfterTax * 100) / (100 + mdVal(drNew("odrdtlSSTPercent"))))
+                            decTax = ((drNew("odrdtlLineAmt") + decAfterTax) * mdVal(drNew("odrdtlSSTPercent"))) / (100 + mdVal(drNew("odrdtlSSTPercent")))
                         Else
                             decBeforeTax = decAfterTax
-                            decTax = ((drNew("odrdtlLineAmt") + decAfterTax) * mdVal(drNew("odrdtlSvcChgPercent"))) / 100
+                            decTax = ((drNew("odrdtlLineAmt") + decAfterTax) * mdVal(drNew("odrdtlSSTPercent"))) / 100
                         End If
                         drNew("odrdtlSvcChgAmt") = decBeforeTax
                         drNew("odrdtlSSTAmt") = decTax
