@@ -41,7 +41,9 @@ Partial Public Class frmOrder_Main_1
                 If CBool(glUsrLevel And enumUsrLevel.LevelCanEditItemAfterSend) = False Then
                     Dim frm As New dlgCaptainPw
                     frm._nViewType = dlgCaptainPw.enumViewType.PermissionEditItemAfterSend
-                    Select Case frm.ShowDialog(Me)
+                    Dim dlgRes As Windows.Forms.DialogResult = frm.ShowDialog(Me)
+                    frm.Dispose()
+                    Select Case dlgRes
                         Case Windows.Forms.DialogResult.OK
                             'ALLOW
                         Case Else
@@ -97,7 +99,7 @@ Partial Public Class frmOrder_Main_1
                             dr1("mnitmid") = dr("mnitmid")
                             dr1("odrdtlPrice") = mdUtil.mdVal(dlgCustomPrice._decNum)
                             Save("RowModify", Nothing, Nothing, dt1, True)
-                            If dr1("pnthdrid") <> 0 Then
+                            If If(IsDBNull(dr1("pnthdrid")), 0, dr1("pnthdrid")) <> 0 Then
                             End If
                             ' Only the display text is written back to the bound row here; the
                             ' other new values exist only in the saved copy.
@@ -106,6 +108,7 @@ Partial Public Class frmOrder_Main_1
                         LVRefresh()
                     Case Else
                 End Select
+                dlgCustomPrice.Dispose()
             ElseIf dgOrder.SelectedRows(0).Cells("odrdtlLineType").Value = enumTrnDtlLineType.LineOpenItem OrElse dgOrder.SelectedRows(0).Cells("mnitmid").Value > 0 Then
                 Dim dlgPrice As New dlgOrder_Prop
                 With dlgPrice
@@ -168,6 +171,7 @@ Partial Public Class frmOrder_Main_1
                             LVRefresh()
                         Case Else
                     End Select
+                    .Dispose()
                 End With
             ElseIf dgOrder.SelectedRows(0).Cells("stoitmid").Value >= 0 Then ' normal selling item
                 Dim dlgPrice As New dlgOrder_Price
@@ -201,7 +205,7 @@ Partial Public Class frmOrder_Main_1
                                 dr("odrdtlQty") = ._decQty
                                 dr("odrdtlPrice") = mdUtil.mdVal(.txtPrice.Text)
 
-                                Dim decPrice As Decimal = dr("odrdtlPrice") + dr("odrdtlPropAddAmt") + dr("odrdtlPropAddAmt")
+                                Dim decPrice As Decimal = dr("odrdtlPrice") + dr("odrdtlPropAddAmt")
                                 ' A positive percent raises the price and a negative one lowers it
                                 ' by its size. For example, 20.00 with 5 gives 21.00, and with -5
                                 ' gives 19.00.
@@ -221,6 +225,7 @@ Partial Public Class frmOrder_Main_1
                             LVRefresh()
                         Case Else
                     End Select
+                    .Dispose()
                 End With
             End If
         Catch ex As Exception
