@@ -206,9 +206,9 @@ Partial Public Class frmOrder_Main_1
     End Sub
 
     ''' <summary>
-    ''' Reads a weighing-scale label. It returns True as soon as the barcode starts with FlagDigit,
-    ''' even when no field is configured. A field whose Start is 0 is not read, and its ByRef value
-    ''' is left unchanged.
+    ''' Reads a weighing-scale label. It returns True as soon as the barcode starts with FlagDigit
+    ''' and is long enough for every field, even when no field is configured. A field whose Start
+    ''' is 0 is not read, and its ByRef value is left unchanged.
     ''' </summary>
     Private Function IsFlagCode(szBarcode As String, ByRef decPrice As Decimal,
                                 ByRef decQty As Decimal, ByRef szItemCode As String) As Boolean
@@ -223,6 +223,8 @@ Partial Public Class frmOrder_Main_1
             End If
 
             If szBarcode.StartsWith(drScale.FlagDigit) Then
+                ' A code shorter than the furthest field is not a scale label and is read as a plain code.
+                If szBarcode.Length < Math.Max(drScale.PriceStart + drScale.PriceLen, Math.Max(drScale.QtyStart + drScale.QtyLen, drScale.ItemCodeStart + drScale.ItemCodeLen)) Then Return False
                 Dim szTmp As String
                 Dim szTmp1 As String
                 Dim szTmp2 As String
@@ -420,6 +422,7 @@ Partial Public Class frmOrder_Main_1
             ' Any failure from CancelTable is reported with the ItemAlreadyPaid message.
             If clsDBExec.CancelTable(_dtOdrHdr, _dtOdrDtl, _dtOdrDtlRowVer, glUsrName, szMLogRemark, System.Environment.MachineName, nDeleteType) = False Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("resLang", "ItemAlreadyPaid", ""), MsgBoxStyle.OkOnly)
+                Return
             End If
         Else
             If (glUsrLevel And enumUsrLevel.LevelCanDeleteBeforeSend) = 0 Then

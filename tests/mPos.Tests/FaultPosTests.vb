@@ -143,6 +143,29 @@ Public Class FaultPosFnbTests
                              End Sub))
     End Function
 
+    ' Advance Setting's scale label (flag 2, item code from 1 for 5 digits, price from 6 for 5): a
+    ' scanned code that begins with 2 but is shorter than a label is the item of that barcode.
+    <Fact>
+    Public Sub ShortCodeWithTheScaleFlagIsItsItem()
+        _bStarted = False ' a database of its own; the order screen above starts its own again
+        StartPos("mPosFaultPosScale", enumStartUpType.POS_Barcode)
+        AddStockItem("2001", "Kuih", 1.2D)
+        PrintingTests.SaveAdvSetting(Sub(d)
+                                         d.ckScaleActive.Checked = True
+                                         d.txtScaleFlagDigit.Text = "2"
+                                         d.txtScaleItemCodeStart.Value = 1
+                                         d.txtScaleItemCodeLen.Value = 5
+                                         d.txtScalePriceStart.Value = 6
+                                         d.txtScalePriceLen.Value = 5
+                                         d.txtScalePriceDecimal.Value = 2
+                                     End Sub)
+        Assert.Empty(RunJob(Sub() LogIn("1234"), OpenTable("3")))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        f.txtBarcode.Text = "2001"
+        f.btFormReturn.PerformClick()
+        Assert.Equal("Kuih", f._dtOdrDtl.Rows.Cast(Of DataRow).Single()("odrdtlDesp1"))
+    End Sub
+
     ' The edition (TCommon 206, as a registration sets it) gates Open Cash: Offline Lite lacks it
     ' and says which editions have it; the new database's trial (Offline Pro) opens the cash.
     <Fact>
