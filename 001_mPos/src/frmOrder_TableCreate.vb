@@ -229,6 +229,7 @@ Public Class frmOrder_TableCreate
             ' Int32 it is negative, which FromArgb accepts.
             Dim cBack As New SolidBrush(Color.FromArgb(Convert.ToInt32(mdRegistry.mdRegGetLocalMachineString("TableBkgnColor", "FF000000"), 16)))
             e.Graphics.FillRectangle(cBack, e.ClipRectangle)
+            cBack.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -290,6 +291,8 @@ Public Class frmOrder_TableCreate
         ' lower-left corners, so only the first three are kept.
         ReDim Preserve ptTo(2)
         g.DrawImage(B1, ptTo)
+        g.Dispose()
+        B1.Dispose()
         Return B2
     End Function
 
@@ -566,6 +569,7 @@ ErrX:
         End If
 
         Dim ptCur As Point = Cursor.Position
+        ptCur.Offset(-Me.Left, 0)
         ' Both the old and the new rectangle are invalidated so the vacated area is repainted.
         Dim rcOld As Rectangle = _TblData(nDragPos)._rectPos
         _TblData(nDragPos)._rectPos.Offset(ptCur - _ptCursor)
@@ -747,13 +751,16 @@ ErrX:
         ofd.Filter = "Image files (*.jpg, *.jpeg, *.png, *.jfif) | *.jpg; *.jpeg; *.png; *.jfif"
         ofd.Multiselect = False
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Dim imgOld As Image = _Picture
             _Picture = Image.FromFile(ofd.FileName)
+            If imgOld IsNot Nothing Then imgOld.Dispose()
             Me.Invalidate()
         End If
     End Sub
 
     Private Sub btClear_Click(sender As System.Object, e As System.EventArgs) Handles btClear.Click
         pnlTemplete.Visible = False
+        If _Picture IsNot Nothing Then _Picture.Dispose()
         _Picture = Nothing
         Me.Invalidate()
     End Sub
