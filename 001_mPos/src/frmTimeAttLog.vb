@@ -71,7 +71,7 @@ Public Class frmTimeAttLog
                     _bAllowFingerPnt = True
                 End If
                 m_ImageWidth = _FingerPnt.m_ImageWidth
-                m_ImageHeight = _FingerPnt.m_ImageWidth
+                m_ImageHeight = _FingerPnt.m_ImageHeight
             End If
         End If
         '----------------
@@ -134,7 +134,9 @@ Public Class frmTimeAttLog
     ''' </summary>
     Private Sub DrawImage(ByVal imgData As Byte(), ByVal picBox As System.Windows.Forms.PictureBox)
         Dim bmp As Bitmap = New Bitmap(m_ImageWidth, m_ImageHeight)
+        Dim oldImg As Image = picBox.Image
         picBox.Image = bmp
+        If oldImg IsNot Nothing Then oldImg.Dispose()
         ' convert to bmp
         Dim intensity As Integer
         Dim x As Integer
@@ -367,6 +369,12 @@ Public Class frmTimeAttLog
         Catch ex As Exception
             Call clsCommon.LogException("DoTimeAtt Fill Data", ex)
         End Try
+        ' A failed query leaves the table empty; mdSQLFillData has already shown its error.
+        If dt.Rows.Count = 0 Then
+            lbMsg.ForeColor = Color.Red
+            lbMsg.Text = "Error: " & usrName
+            Exit Sub
+        End If
 
         '-----------------
         If TypeOf (dt.Rows(0)(0)) Is Integer Then
@@ -480,7 +488,10 @@ Public Class frmTimeAttLog
                 txtPsw.Text = ""
                 txtPsw.Focus()
             ElseIf _enumType = clsTimeAtt.enumType.Permission Then
-                If Not DoPermission(usrName, usrid) Then Exit Sub
+                If Not DoPermission(usrName, usrid) Then
+                    Call mdWait(False)
+                    Exit Sub
+                End If
 
                 _szUserID = usrid
                 _szUserName = usrName
