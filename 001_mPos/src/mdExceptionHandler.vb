@@ -10,13 +10,13 @@ Module mdExceptionHandler
     Public Sub mdLogException(ByVal ex As Exception, Optional ByVal bMsgBox As Boolean = False, Optional ByVal bExit As Boolean = False,
                               Optional ByVal szLogMsg As String = "")
         ' Without an exception only szLogMsg is logged and shown; otherwise the exception message
-        ' comes first, e.g. "Timeout, . File:x.vb. Line:30".
+        ' comes first, e.g. "Timeout, . File:x.vb. Line:30", and is shown only when bMsgBox is set.
         If ex Is Nothing Then
             clsCommon.LogException(szLogMsg, ex)
             MsgBox(szLogMsg, MsgBoxStyle.Critical)
         Else
             clsCommon.LogException(ex.Message & ", " & szLogMsg, ex)
-            MsgBox(ex.Message & ", " & szLogMsg, MsgBoxStyle.Critical)
+            If bMsgBox Then MsgBox(ex.Message & ", " & szLogMsg, MsgBoxStyle.Critical)
         End If
     End Sub
 End Module
