@@ -115,7 +115,10 @@ Public Class frmMbInfoList
     End Sub
 
     Private Sub btMsgToAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btMsgToAll.Click
-        Dim pDialog As dlgMbPushMsg = New dlgMbPushMsg
+        If BackgroundWorker1.IsBusy Then
+            Exit Sub
+        End If
+        Using pDialog As dlgMbPushMsg = New dlgMbPushMsg
         If pDialog.ShowDialog(Me) = DialogResult.OK Then
             Dim szMsg As String = pDialog.txtMsg.Text.Trim
             If szMsg = "" Then
@@ -125,6 +128,7 @@ Public Class frmMbInfoList
             _dlgWait.Show(Me)
             BackgroundWorker1.RunWorkerAsync(szMsg)
         End If
+        End Using
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -133,6 +137,9 @@ Public Class frmMbInfoList
         _dlgWait.Close()
         _dlgWait.Dispose()
         _dlgWait = Nothing
+        If e.Error IsNot Nothing Then
+            dlgMsgBox.ShowMsg(Me, e.Error.Message, MsgBoxStyle.OkOnly)
+        End If
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
@@ -156,10 +163,12 @@ Public Class frmMbInfoList
 
         Dim pDialog As dlgMbPushMsg = New dlgMbPushMsg
         If pDialog.ShowDialog(Me) = DialogResult.Cancel Then
+            pDialog.Dispose()
             Exit Sub
         End If
 
         Dim szMsg As String = pDialog.txtMsg.Text.Trim
+        pDialog.Dispose()
         If szMsg = "" Then
             Exit Sub
         End If
