@@ -318,7 +318,7 @@ select Count(*) as Qty, ISNull(SUM(trnhdrRoundAmt-trnhdrTotalAmt),0) as 'Amount'
 
 -- Tbl 35
 set @Pax=(select SUM(trnhdrPax)  from VTrnHdr  where    trnhdrVoidDate is  null and   {4}   )
-if(@Pax>1) begin
+if(@Pax>0) begin
 	select @Pax as PAX,SUM(trnhdrRoundAmt)/@Pax as 'AvgSpent' from VTrnHdr  where    trnhdrVoidDate is  null and   {4} 
 end else begin
 	select 0 as PAX,0	as 'AvgSpent'
@@ -701,10 +701,10 @@ FROM TTrnDtl dtl LEFT JOIN TTrnHdr hdr ON dtl.trnhdrid=hdr.trnhdrid AND dtl.bchi
 WHERE hdr.trnhdrType=2 and hdr.trnhdrDpstRefid is null 
 
 
-Update TTrnDtl SET trndtlPrice=trndtlPrice-0.01 WHERE RIGHT(trndtlPrice,1)=1 OR RIGHT(trndtlPrice,1)=6
-Update TTrnDtl SET trndtlPrice=trndtlPrice-0.02 WHERE RIGHT(trndtlPrice,1)=2 OR RIGHT(trndtlPrice,1)=7
-Update TTrnDtl SET trndtlPrice=trndtlPrice+0.02 WHERE RIGHT(trndtlPrice,1)=3 OR RIGHT(trndtlPrice,1)=8
-Update TTrnDtl SET trndtlPrice=trndtlPrice+0.01 WHERE RIGHT(trndtlPrice,1)=4 OR RIGHT(trndtlPrice,1)=9
+Update dtl SET dtl.trndtlPrice=dtl.trndtlPrice-0.01 FROM TTrnDtl dtl LEFT JOIN TTrnHdr hdr ON dtl.trnhdrid=hdr.trnhdrid AND dtl.bchid=hdr.bchid WHERE hdr.trnhdrType=2 and hdr.trnhdrDpstRefid is null and (RIGHT(dtl.trndtlPrice,1)=1 OR RIGHT(dtl.trndtlPrice,1)=6)
+Update dtl SET dtl.trndtlPrice=dtl.trndtlPrice-0.02 FROM TTrnDtl dtl LEFT JOIN TTrnHdr hdr ON dtl.trnhdrid=hdr.trnhdrid AND dtl.bchid=hdr.bchid WHERE hdr.trnhdrType=2 and hdr.trnhdrDpstRefid is null and (RIGHT(dtl.trndtlPrice,1)=2 OR RIGHT(dtl.trndtlPrice,1)=7)
+Update dtl SET dtl.trndtlPrice=dtl.trndtlPrice+0.02 FROM TTrnDtl dtl LEFT JOIN TTrnHdr hdr ON dtl.trnhdrid=hdr.trnhdrid AND dtl.bchid=hdr.bchid WHERE hdr.trnhdrType=2 and hdr.trnhdrDpstRefid is null and (RIGHT(dtl.trndtlPrice,1)=3 OR RIGHT(dtl.trndtlPrice,1)=8)
+Update dtl SET dtl.trndtlPrice=dtl.trndtlPrice+0.01 FROM TTrnDtl dtl LEFT JOIN TTrnHdr hdr ON dtl.trnhdrid=hdr.trnhdrid AND dtl.bchid=hdr.bchid WHERE hdr.trnhdrType=2 and hdr.trnhdrDpstRefid is null and (RIGHT(dtl.trndtlPrice,1)=4 OR RIGHT(dtl.trndtlPrice,1)=9)
 
 
 Update dtl SET  dtl.trndtlGSTAmt=(dtl.trndtlQty*dtl.trndtlPrice)*6/106, 
