@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Collections.Generic
 
 Public Class clsCSV
     Public Shared Sub LVExportToCSV(ByVal owner As System.Windows.Forms.Form, _
@@ -32,12 +33,13 @@ Public Class clsCSV
                 s = ""
                 For j = 0 To dgLV.Columns.Count - 1
                     If dgLV.Columns(j).Visible = True Then
-                        If dgLV.Rows(i).Cells(j).ValueType.Equals(GetType(Bitmap)) Then
-                            Continue For
-                        End If
                         If s <> "" Then s = s & ","
-                        v = dgLV.Rows(i).Cells(j).FormattedValue
-                        s = s & Chr(34) & v & Chr(34)
+                        If dgLV.Rows(i).Cells(j).ValueType.Equals(GetType(Bitmap)) Then
+                            v = ""
+                        Else
+                            v = dgLV.Rows(i).Cells(j).FormattedValue
+                        End If
+                        s = s & Chr(34) & Replace(v, Chr(34), Chr(34) & Chr(34)) & Chr(34)
                     End If
                 Next
 
@@ -85,7 +87,7 @@ Public Class clsCSV
                     Else
                         v = dt.Rows(i)(j)
                     End If
-                    s = s & Chr(34) & v & Chr(34)
+                    s = s & Chr(34) & Replace(v, Chr(34), Chr(34) & Chr(34)) & Chr(34)
                 Next
 
                 sw.WriteLine(s)
@@ -97,11 +99,10 @@ Public Class clsCSV
 
     Public Shared Function ReadCSV(path As String) As DataTable
         Try
-            Dim str As StreamReader = New StreamReader(path)
-            Dim rstr As String = str.ReadToEnd()
-
-            str.Close()
-            str.Dispose()
+            Dim rstr As String
+            Using str As StreamReader = New StreamReader(path)
+                rstr = str.ReadToEnd()
+            End Using
 
             Dim rows() As String = rstr.Split(New Char() {vbLf})
 
@@ -109,7 +110,7 @@ Public Class clsCSV
 
             ' first row is the head
 
-            Dim heads() As String = rows(0).Split(New Char() {","})
+            Dim heads() As String = SplitCSVLine(rows(0).Replace(Convert.ToString(ControlChars.Cr), ""))
 
             For Each item In heads
                 dt.Columns.Add(New DataColumn(item))
@@ -118,14 +119,15 @@ Public Class clsCSV
             Dim drRw As DataRow
             Dim readLine As String = ""
 
-            For Each row In rows
-                If row = rows(0) Then Continue For
+            For r As Integer = 1 To rows.Length - 1
+                Dim row As String = rows(r)
 
                 drRw = dt.NewRow
 
                 ' remove carriage return character
                 readLine = row.Replace(Convert.ToString(ControlChars.Cr), "")
-                drRw.ItemArray = readLine.Split(New Char() {","})
+                If readLine = "" Then Continue For
+                drRw.ItemArray = SplitCSVLine(readLine)
                 dt.Rows.Add(drRw)
             Next
 
@@ -134,6 +136,38 @@ Public Class clsCSV
             Throw ex
         End Try
 
+    End Function
+
+    Private Shared Function SplitCSVLine(ByVal line As String) As String()
+        Dim fields As New List(Of String)
+        Dim sb As New System.Text.StringBuilder
+        Dim inQuotes As Boolean = False
+        Dim k As Integer = 0
+        While k < line.Length
+            Dim c As Char = line(k)
+            If inQuotes Then
+                If c = Chr(34) Then
+                    If k + 1 < line.Length AndAlso line(k + 1) = Chr(34) Then
+                        sb.Append(c)
+                        k += 1
+                    Else
+                        inQuotes = False
+                    End If
+                Else
+                    sb.Append(c)
+                End If
+            ElseIf c = Chr(34) Then
+                inQuotes = True
+            ElseIf c = ","c Then
+                fields.Add(sb.ToString())
+                sb.Length = 0
+            Else
+                sb.Append(c)
+            End If
+            k += 1
+        End While
+        fields.Add(sb.ToString())
+        Return fields.ToArray()
     End Function
 
 End Class
