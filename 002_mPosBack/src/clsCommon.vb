@@ -19,7 +19,7 @@ Public Class clsCommon
         Try
             If MsgType = mdConst.enumPostchatMsgType.Text Then
                 pUrl = "https://chat.posvendor.example/api/APISendChatMessage?ChatAccToken={0}&SenderToken={1}&ReceiverToken={2}&Message={3}"
-                pMessage = clsCommon.GetRequest(String.Format(pUrl, ChatAccToken, SenderToken, "", Message))
+                pMessage = clsCommon.GetRequest(String.Format(pUrl, ChatAccToken, SenderToken, "", Uri.EscapeDataString(If(Message, ""))))
                 If pMessage.StartsWith("{") AndAlso pMessage.EndsWith("}") Then
                 Else
                     clsCommon.LogException("clsCommon.SendToPostchat.Error1 : " & pMessage, Nothing)
@@ -716,6 +716,7 @@ nextInst:
             If bMutexAcquired Then
                 mW.ReleaseMutex()
             End If
+            mW.Close()
         End Try
     End Sub
 
@@ -1478,7 +1479,7 @@ end;
         Dim msecFrom As Integer
         Dim msecTo As Integer
 
-        If bAddOneDay Then
+        If bAddOneDay AndAlso dtRefTo <> Nothing Then
             dtRefTo = dtRefTo.AddDays(1)
         End If
         If bTime Then
@@ -2011,9 +2012,9 @@ end;
     Public Shared Function ConvertByteArrayToImage(ByVal bytearray As Byte()) As Image
         If bytearray.Length = 0 Then Return Nothing
 
-        Using ms As New IO.MemoryStream(bytearray)
-            Return Bitmap.FromStream(ms)
-        End Using
+        ' The stream stays open for the life of the image, as GDI+ reads from it later.
+        Dim ms As New IO.MemoryStream(bytearray)
+        Return Bitmap.FromStream(ms)
     End Function
 
     ''' <summary>
@@ -2094,7 +2095,7 @@ end;
         webRequest.Headers.Add([String].Format("Authorization: key={0}", szAPIKey))
         webRequest.Headers.Add([String].Format("Sender: id={0}", szSenderID))
 
-        szData = "collapse_key=score_update&time_to_live=108&delay_while_idle=1&data.message" & szMsg & "&data.time=" + DateTime.Now.ToString() & "&registration_id=" & szDevToken & ""
+        szData = "collapse_key=score_update&time_to_live=108&delay_while_idle=1&data.message=" & Uri.EscapeDataString(If(szMsg, "")) & "&data.time=" + DateTime.Now.ToString() & "&registration_id=" & szDevToken & ""
         sentData = szData
         Console.WriteLine(sentData)
         byteData = Encoding.UTF8.GetBytes(sentData)
@@ -2519,7 +2520,12 @@ errRtn:
             Dim buffer(length - 1) As Byte
             ms.Position = 0
             Using zip As New GZipStream(ms, CompressionMode.Decompress)
-                zip.Read(buffer, 0, buffer.Length)
+                Dim nRead As Integer
+                Dim nTotal As Integer = 0
+                Do
+                    nRead = zip.Read(buffer, nTotal, buffer.Length - nTotal)
+                    nTotal += nRead
+                Loop While nRead > 0 AndAlso nTotal < buffer.Length
             End Using
 
             Return System.Text.Encoding.Unicode.GetString(buffer, 0, buffer.Length)
@@ -3017,10 +3023,10 @@ ret:
                 ' do nothing
             ElseIf targetRatio < imageRatio Then
                 width = Math.Floor(imageRatio * height)
-                idxX = Math.Floor((image.Width - width) / 2)
+                idxX = Math.Floor((maxWidth - width) / 2)
             Else
                 height = Math.Floor(1 / imageRatio * width)
-                idxY = Math.Floor((image.Height - height) / 2)
+                idxY = Math.Floor((maxHeight - height) / 2)
             End If
 
             target = New Bitmap(maxWidth, maxHeight, PixelFormat.Format32bppArgb)
