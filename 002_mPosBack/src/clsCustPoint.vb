@@ -30,7 +30,7 @@ Public Class clsCustPoint
                 GoTo Exit_Function
             End If
         Catch ex As Exception
-            clsCommon.LogException("clsCustPoint.TestConnection.Error: " & szMsg, Nothing)
+            clsCommon.LogException("clsCustPoint.TestConnection.Error: " & szMsg, ex)
             GoTo Exit_Function
         End Try
 
@@ -326,7 +326,7 @@ Exit_Function:
         ' The balance line goes first, and a line break is added only when remarks already exist.
         ' Example: remarks "Thank you" with balance 120 become the wording, " : 120", the break,
         ' then "Thank you".
-        szSQL &= " IF @trnhdrRemarks<>'' BEGIN SET @NewRemarks=@NewRemarks + CHAR(10) + CHAR(13) END " & vbNewLine
+        szSQL &= " IF @trnhdrRemarks<>'' BEGIN SET @NewRemarks=@NewRemarks + CHAR(13) + CHAR(10) END " & vbNewLine
         szSQL &= " SET @trnhdrRemarks=@NewRemarks + @trnhdrRemarks " & vbNewLine
         szSQL &= " UPDATE TTrnHdr SET trnhdrRemarks=@trnhdrRemarks WHERE trnhdrid=" & nTrnhdrid & vbNewLine
 
