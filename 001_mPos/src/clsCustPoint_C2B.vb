@@ -27,7 +27,7 @@ Public Class clsCustPoint_C2B
                     Return bRet
                 End If
             Catch ex As Exception
-                LogException("clsCustPoint_C2B.TestConnection.Error: " & szErrMsg, Nothing)
+                LogException("clsCustPoint_C2B.TestConnection.Error: " & szErrMsg, ex)
                 Return bRet
             End Try
             If bOK = True Then Return True
@@ -361,6 +361,7 @@ Public Class clsCustPoint_C2B
                     UpdateBalanceOnTransRemarks(nTrnhdrid, nAvailPoint)
                     bRet = True
                 Else
+                    szErrMSg = dt.Rows(0)(0).ToString()
                     bFail = True
                 End If
             Else

@@ -246,6 +246,7 @@ Public Class clsMbUploadRcpTrn
         Catch ex As Exception
         Finally
             If bAcquired Then mtx.ReleaseMutex()
+            mtx.Close()
         End Try
 
         szKey = ""

@@ -413,6 +413,7 @@ Exit_Function:
             If VAcquured Then
                 VMutex.ReleaseMutex()
             End If
+            VMutex.Dispose()
         End Try
     End Sub
 

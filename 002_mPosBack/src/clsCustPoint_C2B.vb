@@ -34,7 +34,7 @@ Public Class clsCustPoint_C2B
                 Exit Function
             End If
         Catch ex As Exception
-            clsCommon.LogException("clsCustPoint_C2B.TestConnection.Error: " & szErrMsg, Nothing)
+            clsCommon.LogException("clsCustPoint_C2B.TestConnection.Error: " & szErrMsg, ex)
             Exit Function
         End Try
 
@@ -419,6 +419,7 @@ Public Class clsCustPoint_C2B
 
                     bRet = True
                 Else
+                    szErrMSg = dtCstPOintRes(0)(0).ToString()
                     bErrorStatus = True
                 End If
 
@@ -481,7 +482,7 @@ Public Class clsCustPoint_C2B
 
         If nType = enumIBPayType.Redeem Then
             SqlComm.AppendLine(" SET @TotalAmt=(" & decAmt & ") ")
-            SqlComm.AppendLine(" SET @balance=(SELECT SUM(ibtrnDebit)-SUM(ibtrnCredit) FROM TIbTrn WHERE cstid=" & nCstid & ") ")
+            SqlComm.AppendLine(" SET @balance=ISNULL((SELECT SUM(ibtrnDebit)-SUM(ibtrnCredit) FROM TIbTrn WHERE cstid=" & nCstid & "),0) ")
             SqlComm.AppendLine(" IF (@TotalAmt>@balance) BEGIN ROLLBACK TRANSACTION SELECT 'Balance not enough.' RETURN END ")
             mdDBInstString(szSqlInstField, szSqlInstValue, "ibtrnDebit", 0, szSqlSet, False)
             mdDBInstString(szSqlInstField, szSqlInstValue, "ibtrnCredit", decAmt, szSqlSet, False)
@@ -658,6 +659,7 @@ Public Class clsCustPoint_C2B
             If bAcquired Then
                 myMutex.ReleaseMutex()
             End If
+            myMutex.Dispose()
 
         End Try
 
