@@ -169,7 +169,9 @@ Partial Public Class dlgAxisDeposit
             ' The exclusive app lock is owned by the transaction, so COMMIT or ROLLBACK releases
             ' it. It serialises the id counters read below with other batches that lock
             ' 'mutexSQL'. The wait is capped at 10 seconds.
-            szSQLCmd += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            szSQLCmd += " DECLARE @getLockRes int " & vbCrLf
+            szSQLCmd += " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            szSQLCmd += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
             ' The hour of this TCommon datetime marks where the business day starts; see
             ' trnhdrDateTrans below.

@@ -140,7 +140,9 @@ Partial Public Class dlgAxisDeposit
         szSQLCmd += " IF (SELECT COUNT(*) FROM TCommon WHERE comid=" & 10 & " AND comInt32=" & If(gnBchid = 9999, 1000, 1437) & ")=0 BEGIN " & vbCrLf
         szSQLCmd += " SELECT N'Program Version Not Match. Please use latest version.' RETURN END " & vbCrLf
         szSQLCmd += " begin transaction " & vbCrLf
-        szSQLCmd += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQLCmd += " DECLARE @getLockRes int " & vbCrLf
+        szSQLCmd += " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQLCmd += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         szSQLCmd += " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
         szSQLCmd += " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommon.comTrnHdrid & ")+1) " & vbCrLf
         szSQLCmd += " if @trnhdrid is null BEGIN  SET @trnhdrid=(ISNULL((select MAX(trnhdrid) from TTrnHdr),0)+1) END " & vbCrLf

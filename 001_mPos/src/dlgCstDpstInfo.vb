@@ -421,7 +421,9 @@ Public Class dlgCstDpstInfo
 				' COMMIT below. Every id and receipt number is read only after it is taken, so
 				' other batches using the same lock wait, for up to 10000 ms, instead of reading
 				' the same counters.
-				szSQL += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+				szSQL += " DECLARE @getLockRes int " + vbCrLf
+				szSQL += " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+				szSQL += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
 				szSQL += " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " + vbCrLf
 				szSQL += " Set @hdrid=(" & 0 & "); " + vbCrLf
 				' The TCommon row with comid 188 acts as the counter for header ids and is written

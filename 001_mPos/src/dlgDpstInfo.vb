@@ -146,7 +146,9 @@ Public Class dlgDpstInfo
             ' An exclusive application lock held until commit, with a 10 second wait. It
             ' serialises every batch that uses the same resource name, so two of them cannot take
             ' the same ids below.
-            _Sql = _Sql & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            _Sql = _Sql & " DECLARE @getLockRes int " & vbCrLf
+            _Sql = _Sql & " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            _Sql = _Sql & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
             _Sql = _Sql & " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
 

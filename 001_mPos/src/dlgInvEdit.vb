@@ -425,7 +425,9 @@ Public Class dlgInvEdit
             ' The exclusive application lock is owned by the transaction and waits up to 10000 ms.
             ' It makes other batches that lock 'mutexSQL' wait until COMMIT. The id counters read
             ' just below depend on that wait, so keep the lock ahead of them.
-            cmds &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            cmds &= " DECLARE @getLockRes int " & vbCrLf
+            cmds &= " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            cmds &= " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
             cmds &= " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & 189 & ")+1) " & vbCrLf
             ' StoTransid continues from the highest id in this branch, starting at 1 when the

@@ -199,6 +199,9 @@ Partial Public Class clsDBExec
 
             End With
         Next
+        If szPropTableStr = "" Then
+            szPropTableStr = "1=0"
+        End If
         'PART I. CHECK TIME BASED ITEM AND SET APPROPIATE PRICE
         '------ I. SPECIAL PRICE PAYMENT -----
         szSqlSelect = " Select * from VMapItmPrice Where " & szPropTableStr & "; "
@@ -474,7 +477,9 @@ Partial Public Class clsDBExec
             cmdStr.AppendLine(" DECLARE @tblgrpid int ")
 
             cmdStr.AppendLine(" begin transaction ")
-            cmdStr.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            cmdStr.AppendLine(" DECLARE @getLockRes int ")
+            cmdStr.AppendLine(" EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            cmdStr.AppendLine(" IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "")) & "' RETURN END ")
 
             cmdStr.AppendLine(" SET @bchid=(ISNULL((Select bchid From TCompany),0)) ")
             cmdStr.AppendLine(" SET @DelHdrId=0 ")
@@ -593,7 +598,7 @@ Partial Public Class clsDBExec
                 If strOdrDtlId <> "" Then strOdrDtlId &= ","
                 strOdrDtlId &= drOdrDtl.Item("odrdtlid").ToString
             Next
-            mdSQLTransDelete(cmdStr, "TOdrDtl", "odrdtlid IN (" & strOdrDtlId & ")")
+            If strOdrDtlId <> "" Then mdSQLTransDelete(cmdStr, "TOdrDtl", "odrdtlid IN (" & strOdrDtlId & ")")
 
             Dim drows() As DataRow
 
@@ -615,7 +620,7 @@ Partial Public Class clsDBExec
                                     decprice = drows(Dtlcount).Item("odrdtlPrice") + drows(Dtlcount).Item("odrdtlPropAddAmt") + drows(Dtlcount).Item("odrdtlPropMinusAmt")
                                     If drows(Dtlcount).Item("odrdtlPropMinusPercent") > 0 Then
                                         decprice = decprice + (decprice / 100 * drows(Dtlcount).Item("odrdtlPropMinusPercent"))
-                                    ElseIf drOdrDtl.Item("odrdtlPropMinusPercent") < 0 Then
+                                    ElseIf drows(Dtlcount).Item("odrdtlPropMinusPercent") < 0 Then
                                         decprice = decprice - (decprice / 100 * (-drows(Dtlcount).Item("odrdtlPropMinusPercent")))
                                     End If
                                     drows(Dtlcount).Item("odrdtlQty") = decQty
@@ -1177,6 +1182,7 @@ Partial Public Class clsDBExec
                     dtOdrHdr.WriteXml(sw, System.Data.XmlWriteMode.IgnoreSchema)
                     szLogErr &= "dtOdrHdr : " & sw.ToString() + vbCrLf + vbCrLf
                     szLogErr &= "------------------------------------------------" + vbCrLf + vbCrLf
+                    sw = New StringWriter()
                     dtOdrDtl.WriteXml(sw, System.Data.XmlWriteMode.IgnoreSchema)
                     szLogErr &= "dtOdrDtl : " & sw.ToString() + vbCrLf + vbCrLf
                     szLogErr &= "------------------------------------------------" + vbCrLf + vbCrLf

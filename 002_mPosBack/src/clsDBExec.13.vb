@@ -336,7 +336,8 @@ Partial Public Class clsDBExec
             ' below assume only one settlement runs between here and the commit: the MAX()+1 and
             ' counter+1 ids (receipt number, StoTransid, trnhdrid, trndtlid), the deposit claim
             ' and the paid-quantity guard.
-            sbSQL.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sbSQL.AppendLine(" DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sbSQL.AppendLine(" IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
             ' In QR or bank modes, a deposit can be claimed only once. The deposit header must
             ' exist with trnhdrDpstRefid still NULL. It is linked to this receipt further down,
             ' inside the same lock.

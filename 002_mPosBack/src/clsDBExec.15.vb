@@ -106,7 +106,8 @@ Partial Public Class clsDBExec
         ' The lock is held by the transaction until commit or rollback, so all callers using
         ' 'mutexSQL' are serialised. This also guards the max()+1 id allocations below. The wait
         ' is up to 10 seconds.
-        szInstHdrPay &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szInstHdrPay &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szInstHdrPay &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         ' Rowversion values are unique within a database, so a count of 0 means the header changed
         ' since it was loaded. The same check is repeated for each detail row below.
         szInstHdrPay &= " select @Count=(Select count(*) From TOdrHdr Where odrhdrRowVer=" & dtOdrHdr.Rows(0)("odrhdrRowVer64") & ") " & vbCrLf

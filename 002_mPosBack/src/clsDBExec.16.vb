@@ -129,7 +129,8 @@ Partial Public Class clsDBExec
         ' The whole batch runs in one transaction under an exclusive, transaction-owned 'mutexSQL'
         ' app lock with a 10 s timeout. This serialises it with any other batch taking the same
         ' lock while the max+1 ids below are computed.
-        szSQL = szSQL & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
 
         ' With a header id of 0, the version and preparation checks are skipped.

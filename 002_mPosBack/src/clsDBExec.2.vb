@@ -102,7 +102,8 @@ Partial Public Class clsDBExec
         ' or ROLLBACK, so every failure exit after this point must roll back. The MAX-plus-one
         ' reads below depend on it so that two batches taking this lock do not get the same id.
         ' The wait is capped at 10000 ms.
-        szSQL += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL += " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL += " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         ' Only the hour of this setting is used, as the day cutoff for trnhdrDateTrans.
         szSQL += " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf

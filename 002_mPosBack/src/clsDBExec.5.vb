@@ -162,7 +162,8 @@ Partial Public Class clsDBExec
         ' Takes an exclusive lock owned by the transaction for up to 10 seconds. Every batch that
         ' takes the same 'mutexSQL' lock runs one at a time, which keeps the max+1 id and index
         ' reads below from overlapping. The lock is released on commit or rollback.
-        szSqlM = szSqlM & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSqlM = szSqlM & " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSqlM = szSqlM & " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbNewLine
 
 
         ' Returns False with szErr untouched; no SQL has been sent at this point.

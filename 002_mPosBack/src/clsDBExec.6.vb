@@ -62,7 +62,8 @@ Partial Public Class clsDBExec
         ' The exclusive app lock serialises every batch using 'mutexSQL', so the max(id)+1 reads
         ' and the TA counter below cannot interleave between stations. It is released at commit or
         ' rollback and waits up to 10000 ms.
-        s &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        s &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        s &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         s &= " select @hdrid=(" & OdrHdrid & ") " & vbCrLf
         s &= " select @rowcount=0 " & vbCrLf
         If szDestTblNo = "" Then
@@ -168,7 +169,8 @@ Partial Public Class clsDBExec
         s &= " DECLARE @PntHdrIDTbl TABLE (Pnthdrid int) " & vbCrLf
 
         s &= " begin transaction " & vbCrLf
-        s &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        s &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        s &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         ' An odrhdrid of 0 means the order was never saved. Nothing is sent and the function
         ' returns False.

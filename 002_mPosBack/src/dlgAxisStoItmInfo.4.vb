@@ -82,7 +82,8 @@ Partial Class dlgAxisStoItmInfo
         szUpdStk = szUpdStk + " declare @StoTransid int " & vbCrLf
 
         szUpdStk = szUpdStk + " begin transaction " & vbCrLf
-        szUpdStk = szUpdStk + " EXEC sp_getapplock @Resource = 'mutexStockItem',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szUpdStk = szUpdStk + " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexStockItem',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szUpdStk = szUpdStk + " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         If (_nId = 0) Then
             szUpdStk = szUpdStk + " select @stoitmid=(ISNULL((Select max(stoitmid) From TStoItmAcc where bchid=" & _nRefBchid & " AND stoitmid<CAST(0x7FFFFBFF as int)),0)) " & vbCrLf

@@ -57,7 +57,8 @@ Public Class dlgCustPoint_ArenaPointTransfer
         ' The exclusive lock owned by the transaction serializes point writers so two sessions
         ' cannot both read the same max(cstpointid); it is released at COMMIT and waits at most
         ' 10000 ms.
-        szAllSQL = szAllSQL & " EXEC sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szAllSQL = szAllSQL & " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szAllSQL = szAllSQL & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         ' An empty table yields 1; if the max is 41, the source row gets 42 and the customer row
         ' 43.
         szAllSQL = szAllSQL & " SET @dbid=(ISNULL((Select max(cstpointid) From TCstPoint),0))+1 " & vbCrLf

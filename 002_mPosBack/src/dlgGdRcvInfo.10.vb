@@ -41,10 +41,11 @@ Partial Public Class dlgGdRcvInfo
         lcTSql = lcTSql & " IF @Count>0 BEGIN SELECT -1 RETURN END " & vbCrLf
 
         lcTSql = lcTSql & " begin transaction " & vbCrLf
-        lcTSql = lcTSql & " EXEC sp_getapplock @Resource = 'mutexSQLGdRcv'," & _
+        lcTSql = lcTSql & " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv'," & _
                                                   "@LockMode = 'Exclusive'," & _
                                                   "@LockOwner = 'Transaction'," & _
                                                   "@LockTimeout = 10000 " & vbCrLf
+        lcTSql = lcTSql & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         lcTSql = lcTSql & " Set @gdRcvhdrid=(ISNULL((select max(gdRcvhdrid) from TGdRcvHdr where bchid=" & gnBchid & "),0)+1) " & vbCrLf
         lcTSql = lcTSql & " Set @gdRcvhdrRefid=(ISNULL((select MAX(gdRcvhdrRefid) from TGdRcvHdr where " & _

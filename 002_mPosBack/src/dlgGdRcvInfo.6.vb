@@ -113,7 +113,8 @@ Partial Public Class dlgGdRcvInfo
             ' The exclusive lock is owned by the transaction, so it holds until COMMIT. It makes
             ' concurrent saves take turns through the max+1 id allocation below, so two saves
             ' cannot pick the same ids. The wait is capped at 10 seconds.
-            lsSQL = lsSQL + " EXEC sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+            lsSQL = lsSQL + " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+            lsSQL = lsSQL + " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
             ' The next header id is the per-branch max plus one. With max 41 it is 42; with no
             ' rows it is 1.
             lsSQL = lsSQL + " Set @gdRcvhdrid=(ISNULL((select max(gdRcvhdrid) from TGdRcvHdr where bchid=" & gnBchid & "),0)+1) " + vbCrLf

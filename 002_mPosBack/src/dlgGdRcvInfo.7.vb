@@ -59,7 +59,8 @@ Partial Public Class dlgGdRcvInfo
         ' LockOwner 'Transaction' holds this named lock until COMMIT or ROLLBACK. The max+1 ids
         ' read below stay unique only while every writer of these tables takes the same lock. The
         ' timeout is 10000 ms.
-        lsSQL += " EXEC sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        lsSQL += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        lsSQL += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         ' A document already voided gets a rollback and a message row instead of an id. That text
         ' comes back through ExecuteScalar and is shown by the non-Integer branch after the Try.

@@ -243,7 +243,8 @@ Partial Public Class dlgGdRcvInfo
         lsSQL = lsSQL & " begin transaction " & vbNewLine
         ' Takes an exclusive lock held until COMMIT, so two saves cannot read the same MAX()+1
         ' values below and insert duplicate ids. It waits up to 10000 ms for the lock.
-        lsSQL = lsSQL & " EXEC sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        lsSQL = lsSQL & " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        lsSQL = lsSQL & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbNewLine
 
         ' On an empty table ISNULL yields 0, so the first header id is 1.
         lsSQL = lsSQL & " Set @grbuffhdrid=(ISNULL((select max(grbuffhdrid) from TGRBuffHdr),0)+1) " & vbNewLine

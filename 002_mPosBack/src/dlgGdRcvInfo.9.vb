@@ -29,7 +29,8 @@ Partial Public Class dlgGdRcvInfo
 
         sSQLcmd += " begin transaction " + vbCrLf
 
-        sSQLcmd += " EXEC sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+        sSQLcmd += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+        sSQLcmd += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
 
         sSQLcmd += " Set @grbuffhdrid=(ISNULL((select max(grbuffhdrid) from TGRBuffHdr),0)+1) " + vbCrLf
         sSQLcmd += " Set @grbuffhdrRefid=(ISNULL((select MAX(grbuffhdrRefid) from TGRBuffHdr where grbuffhdrLineType=" & CInt(_Type) & "),0)+1) " + vbCrLf

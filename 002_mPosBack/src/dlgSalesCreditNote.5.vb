@@ -181,7 +181,8 @@ Partial Public Class dlgSalesCreditNote
                 ' asks for 'mutexSQL' waits here, up to 10000 ms, until this one commits, so the
                 ' counter reads and MAX()+1 ids below are taken one save at a time. The settings
                 ' reads and the refund number above are taken before the lock.
-                szSql += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+                szSql += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+                szSql += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
                 ' This is the business-day cutoff. trnhdrDateTrans takes the previous day when the
                 ' server hour is below this hour. With cutoff 4, a save at 02:30 is dated the day
                 ' before, and one at 09:00 the same day. It follows the server clock, not

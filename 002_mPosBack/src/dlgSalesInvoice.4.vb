@@ -96,7 +96,8 @@ Partial Public Class dlgSalesInvoice
                 szSQL += " SELECT N'Program Version Not Match. Please use latest version.' RETURN END " & vbCrLf
 
                 szSQL += " begin transaction " & vbCrLf
-                szSQL += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+                szSQL += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+                szSQL += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
                 szSQL += " Set @TotalCost=0 " & vbCrLf
                 szSQL += " Set @TotalSvcAmt=0 " & vbCrLf

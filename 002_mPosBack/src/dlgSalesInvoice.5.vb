@@ -98,7 +98,8 @@ Partial Public Class dlgSalesInvoice
             ' transaction. It makes every batch that takes the same lock wait up to 10000 ms, so
             ' the MAX()+1 and counter-based ids chosen below cannot be picked twice by concurrent
             ' saves. The lock is released at COMMIT.
-            ssql &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            ssql &= " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            ssql &= " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
             ssql &= " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
             ssql &= " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & 188 & ")+1) " & vbCrLf
             ' If the counter is NULL, the next id falls back to MAX+1 over the whole table. An

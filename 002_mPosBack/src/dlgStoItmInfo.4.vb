@@ -153,7 +153,8 @@ Partial Public Class dlgStoItmInfo
         ' or ROLLBACK. Every save that asks for 'mutexStockItem' runs one at a time, which keeps
         ' the max()+1 id reads and the duplicate checks below from racing another save. A waiting
         ' save gives up after 10000 ms.
-        szSQL += " EXEC sp_getapplock @Resource = 'mutexStockItem',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSQL += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexStockItem',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSQL += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbNewLine
 
         If _nID = 0 Then
             ' A new id is the highest stoitmid below 0x7FFFFBFF plus one, taken across all

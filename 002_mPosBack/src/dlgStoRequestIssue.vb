@@ -792,7 +792,8 @@ Public Class dlgStoRequestIssue
         ' Takes an exclusive application lock named 'mutexSQL', owned by the transaction. It waits
         ' up to 10000 ms (10 s) and is released at COMMIT. Every writer that takes the same
         ' resource name runs one at a time.
-        sSQL &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        sSQL &= " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        sSQL &= " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         sSQL &= " Set @TotalCost=0 " & vbCrLf
         sSQL &= " Set @TotalSvcAmt=0 " & vbCrLf

@@ -411,7 +411,8 @@ Partial Public Class clsDBExec
             ' any of them is read.
             dbSetCom.AppendLine(" begin transaction ")
             'SC160530 Prevent Duplicated Receipt No
-            dbSetCom.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            dbSetCom.AppendLine(" DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            dbSetCom.AppendLine(" IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
 
             ' Bits 512 and 65536 of nTrnHdrEType turn on the deposit link. The referenced deposit
             ' must exist and still have no trnhdrDpstRefid, or everything rolls back. The UPDATE

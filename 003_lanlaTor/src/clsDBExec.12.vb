@@ -119,7 +119,8 @@ Partial Public Class clsDBExec
         '-------------------------------------------------------
         'Lock Table
         '-------------------------------------------------------
-        szMainSQL &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szMainSQL &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szMainSQL &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         ' Optimistic concurrency check. The header and line row versions were captured at load
         ' time. If any of them no longer exists, another user changed the order and the whole

@@ -109,7 +109,8 @@ Partial Public Class clsDBExec
         ' Takes an exclusive, transaction-owned application lock on 'mutexSQL' with a 10 second
         ' wait. Every batch that locks the same resource runs one at a time, and this is what
         ' keeps the max+1 ids below from colliding. The lock is released at COMMIT or ROLLBACK.
-        szSqlX += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSqlX += " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSqlX += " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         ' When the header id is 0, none of the row-version or preparing checks are added to the
         ' batch.
         If iOdrHdrID <> 0 Then 'Avoid BugNo 745 (from = 0 then miss with wrong odrhdrRowVer)

@@ -89,7 +89,8 @@ Partial Public Class clsDBExec
         ' The exclusive application lock is owned by the transaction and is held until COMMIT or
         ' ROLLBACK. Every MAX()+1 and TCommon counter read below runs under it, so two batches
         ' taking the same lock cannot hand out the same ids.
-        sqlCommand &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        sqlCommand &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        sqlCommand &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         ' This hour is the business-day cutoff used for trnhdrDateTrans. Example: with a cutoff of
         ' 6, a void at 02:30 is dated the previous day and one at 07:00 is dated the same day.
         sqlCommand &= " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf

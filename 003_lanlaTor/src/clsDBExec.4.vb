@@ -160,7 +160,8 @@ Partial Public Class clsDBExec
         ' The lock owner is the transaction, so the lock is held until COMMIT or ROLLBACK. This
         ' serialises the MAX+1 and counter-based id allocation below across concurrent saves. The
         ' wait is capped at 10000 ms.
-        szSQL = szSQL & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         szSQL = szSQL & " Set @StoTransid=(ISNULL((Select max(StoTransid) From TStoTrans),0))+1; " & vbCrLf
         szSQL = szSQL & " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
 

@@ -125,7 +125,8 @@ Partial Public Class clsDBExec
         ' The exclusive app lock on 'mutexSQL' is owned by the transaction, so COMMIT or ROLLBACK
         ' releases it. Every max+1 id taken below (order header, detail, ticket header, table
         ' group) is unique only while other batches take the same lock.
-        szSQL &= " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL &= " DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL &= " IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
         ' A header id of 0 builds and runs nothing, so the function returns False and leaves szErr
         ' unset.
         If dtOdrHdr.Rows(0).Item("odrhdrid") = 0 Then

@@ -575,7 +575,8 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
             sb.AppendLine(" select @bchid=(ISNULL((Select bchid From TCompany),0)) ")
 
             sb.AppendLine(" begin transaction ")
-            sb.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sb.AppendLine(" DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sb.AppendLine(" IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
 
             If odrHdrID = 0 Then
                 sb.AppendLine(" select @Count=(Select count(*) From TOdrHdr Where odrhdrFinish=0 and odrhdrOrderNo=N'" & mdSQLMkStr(CStr(dtOdrHdr.Rows(0).Item("odrhdrOrderNo"))) & "') ")

@@ -449,7 +449,8 @@ Partial Public Class clsDBExec
             strSQL.AppendLine(" DECLARE @tblChkBal TABLE (mnitmid int, odrdtlDesp1 nvarchar(MAX), stoitmid int, OdrQty float, BalQty float, isErr bit) ")
             strSQL.AppendLine(" DECLARE @tblgrpid int ")
             strSQL.AppendLine(" begin transaction ")
-            strSQL.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            strSQL.AppendLine(" DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            strSQL.AppendLine(" IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
             strSQL.AppendLine(" SET @bchid=(ISNULL((Select bchid From TCompany),0)) ")
             strSQL.AppendLine(" SET @DelHdrId=0 ")
             strSQL.AppendLine(" SET @chkMsg='' ")
@@ -555,7 +556,7 @@ Partial Public Class clsDBExec
                 If szTmp <> "" Then szTmp = szTmp & ","
                 szTmp = szTmp & CInt(drw("odrdtlid")).ToString()
             Next
-            mdSQLTransDelete(strSQL, "TOdrDtl", "odrdtlid IN (" & szTmp & ")")
+            If szTmp <> "" Then mdSQLTransDelete(strSQL, "TOdrDtl", "odrdtlid IN (" & szTmp & ")")
 
             If szCmd = "Send" AndAlso szOdrBil.StartsWith("#") Then
                 For Each drDtl In dtOdrDtl.Rows
@@ -1135,6 +1136,7 @@ Partial Public Class clsDBExec
                     dtOdrHdr.WriteXml(xmlSWr, XmlWriteMode.IgnoreSchema)
                     _strLog = _strLog + "dtOdrHdr : " + xmlSWr.ToString + vbCrLf + vbCrLf
                     _strLog = _strLog + "------------------------------------------------" + vbCrLf + vbCrLf
+                    xmlSWr = New IO.StringWriter
                     dtOdrDtl.WriteXml(xmlSWr, XmlWriteMode.IgnoreSchema)
                     _strLog = _strLog + "dtOdrDtl : " + xmlSWr.ToString + vbCrLf + vbCrLf
                     _strLog = _strLog + "------------------------------------------------" + vbCrLf + vbCrLf
