@@ -366,6 +366,7 @@ Partial Public Class clsDBExec
                     lnOdrdtlQty = rw("odrdtlQty")
                 End If
                 If lnOdrdtlQty = 0 Then Continue For
+                If dtOdrDtl.Columns.Contains("odrdtlUomRate") AndAlso rw("odrdtlUomRate") IsNot DBNull.Value Then lnOdrdtlQty *= CDec(rw("odrdtlUomRate"))
                 ' A plain item (type 0) is listed when its stock total is below the settled
                 ' quantity. A BOM item (type 3) lists each component whose stock is below
                 ' component quantity times settled quantity. Lines with no stock item or zero
@@ -384,7 +385,7 @@ Partial Public Class clsDBExec
             ' on several lines are summed first, so the check covers the combined demand. Lines
             ' with zero or negative quantity are ignored.
             If bChkMnItmStock Then
-                Dim dicMinuAmount As New Dictionary(Of Integer, Integer)
+                Dim dicMinuAmount As New Dictionary(Of Integer, Decimal)
                 Dim dicItmName As New Dictionary(Of Integer, String)
 
                 For x As Integer = 0 To lstRow.Count - 1

@@ -451,6 +451,7 @@ Partial Public Class clsDBExec
                 End If
 
                 If dtDtlQty = 0 Then Continue For
+                If dtOdrDtl.Columns.Contains("odrdtlUomRate") AndAlso dtOdrDtlRow("odrdtlUomRate") IsNot DBNull.Value Then dtDtlQty *= CDec(dtOdrDtlRow("odrdtlUomRate"))
 
                 dbSetCom.AppendLine(" SET @stoitmType=(SELECT stoitmType FROM TStoItmAcc WHERE stoitmid=" & CLng(dtOdrDtlRow("stoitmid")) & ")")
                 dbSetCom.AppendLine(" IF @stoitmType=0 BEGIN ")
@@ -470,9 +471,9 @@ Partial Public Class clsDBExec
                 ' against each mapped stock item times mapMnItmStoItmQty. Only positive quantities
                 ' are counted. The message uses the description of the first line seen for that
                 ' item.
-                Dim mnitmStoItm As Dictionary(Of Integer, Integer)
+                Dim mnitmStoItm As Dictionary(Of Integer, Decimal)
                 Dim dtDtlDesp As Dictionary(Of Integer, String)
-                mnitmStoItm = New Dictionary(Of Integer, Integer)
+                mnitmStoItm = New Dictionary(Of Integer, Decimal)
                 dtDtlDesp = New Dictionary(Of Integer, String)
                 For i = 0 To lstOdrIndex.Count - 1
                     Dim dtOdrDtlRow = dtOdrDtl.Rows(lstOdrIndex(i))
