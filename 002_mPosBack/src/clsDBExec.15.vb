@@ -96,6 +96,7 @@ Partial Public Class clsDBExec
         szInstHdrPay &= " DECLARE @chkMsg nvarchar(MAX) " & vbCrLf
         szInstHdrPay &= " DECLARE @tblChkBal TABLE (odrdtlid int, mnitmid int, odrdtlDesp1 nvarchar(MAX), stoitmid int, OdrQty float, BalQty float, isErr bit) " & vbCrLf
         szInstHdrPay &= " declare @tblgrpid int " & vbCrLf
+        szInstHdrPay &= " DECLARE @tblPntHdrid TABLE (pnthdrid int) " & vbCrLf
         szInstHdrPay &= " declare @pnthdrTableMemoDocid int " & vbCrLf
 
         szInstHdrPay &= " SET @bchid=(ISNULL((Select bchid From TCompany),0)) " & vbCrLf
@@ -146,10 +147,11 @@ Partial Public Class clsDBExec
         If bAllowItemWithPreqty Then
             szInstHdrPay &= " IF (SELECT COUNT(*) FROM @tblChkBal)>0 BEGIN " & vbCrLf
             szInstHdrPay &= "  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.bchid=@bchid AND b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a " & vbCrLf
-            ' Takes away what open orders still need (unpaid qty times map qty). The edited line
-            ' itself is left out so its old quantity is not counted against its new one. Example:
+            ' Takes away what open orders still need (unpaid qty times map qty). The edited lines
+            ' being checked are left out so their old quantities are not counted against the new
+            ' ones. Example:
             ' stock 20, other open orders need 8, so the balance is 12.
-            szInstHdrPay &= "  UPDATE a SET BalQty=BalQty-(ISNULL((SELECT SUM(CASE WHEN (b.odrdtlQty-b.odrdtlQtyPaid)<0 THEN 0 ELSE (b.odrdtlQty-b.odrdtlQtyPaid)*c.mapMnItmStoItmQty END) FROM TOdrDtl as b right join TMapMnItmStoItm as c ON b.mnitmid=c.mnitmid WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrHdr WHERE odrhdrFinish=0) AND c.stoitmid=a.stoitmid AND b.odrdtlid<>a.odrdtlid),0)) FROM @tblChkBal as a " & vbCrLf
+            szInstHdrPay &= "  UPDATE a SET BalQty=BalQty-(ISNULL((SELECT SUM(CASE WHEN (b.odrdtlQty-b.odrdtlQtyPaid)<0 THEN 0 ELSE (b.odrdtlQty-b.odrdtlQtyPaid)*c.mapMnItmStoItmQty END) FROM TOdrDtl as b right join TMapMnItmStoItm as c ON b.mnitmid=c.mnitmid WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrHdr WHERE odrhdrFinish=0) AND c.stoitmid=a.stoitmid AND b.odrdtlid NOT IN (SELECT odrdtlid FROM @tblChkBal)),0)) FROM @tblChkBal as a " & vbCrLf
             ' Compares the sum over every edited line sharing the stock item, not one line alone.
             ' Two lines needing 7 each against a balance of 12 are both marked as errors.
             szInstHdrPay &= "  UPDATE a SET isErr=(CASE WHEN (SELECT SUM(OdrQty) FROM @tblChkBal as b WHERE b.stoitmid=a.stoitmid)>a.BalQty THEN 1 ELSE 0 END) FROM @tblChkBal as a " & vbCrLf
@@ -239,6 +241,7 @@ Partial Public Class clsDBExec
                         mdDBInstString(szInstHdr, szInstHdrVal, "tblgrpid", "@tblgrpid", szInstHdrAssgn, True)
                         mdDBInstString(szInstHdr, szInstHdrVal, "bchid", "@bchid", szInstHdrAssgn, True)
                         mdSQLTransInsert(szInstHdrPay, "TPntHdr", szInstHdr, szInstHdrVal)
+                        szInstHdrPay &= " INSERT INTO @tblPntHdrid (pnthdrid) VALUES (@pnthdrid) " & vbCrLf
 
                         szInstHdr = "" : szInstHdrVal = "" : szInstHdrAssgn = ""
                         mdDBInstString(szInstHdr, szInstHdrVal, "pnthdrid", "@pnthdrid", szInstHdrAssgn, True)
@@ -319,22 +322,26 @@ Partial Public Class clsDBExec
             Next
         Next
 
-        ' With tickets off, the returned ticket id is 0, so nothing is added to lstPntHdrid.
+        ' With tickets off, no ticket id is returned, so nothing is added to lstPntHdrid.
         If Not bEnablePostXML Then
             szInstHdrPay &= " Select @pnthdrid=0 " & vbCrLf
         End If
 
         szInstHdrPay &= " COMMIT TRANSACTION " & vbCrLf
-        ' Only the first edited line is read back.
-        szInstHdrPay &= " Select *, CAST(odrdtlRowVer AS bigint) as odrdtlRowVer64  from VOdrDtl where odrdtlid=" & dtDtlModify.Rows(0)("odrdtlid") & vbCrLf
-        szInstHdrPay &= " Select @pnthdrid " & vbCrLf
+        ' Every edited line is read back.
+        Dim szModIds As String = ""
+        For i As Integer = 0 To dtDtlModify.Rows.Count - 1
+            szModIds &= If(i = 0, "", ",") & dtDtlModify.Rows(i)("odrdtlid")
+        Next
+        szInstHdrPay &= " Select *, CAST(odrdtlRowVer AS bigint) as odrdtlRowVer64  from VOdrDtl where odrdtlid IN (" & szModIds & ")" & vbCrLf
+        szInstHdrPay &= " Select pnthdrid From @tblPntHdrid " & vbCrLf
         szInstHdrPay &= " Select @UnitPrice " & vbCrLf
 
         Dim dsUpdRes As New DataSet
         mdSQLFillData(szInstHdrPay, dsUpdRes, Nothing)
 
         ' Every failure branch in the batch selects one value and returns, while success yields
-        ' three result sets (line, ticket id, old price). So a single table means failure, and its
+        ' three result sets (lines, ticket ids, old price). So a single table means failure, and its
         ' first cell is the message, or -1 from the name-table inserts.
         If dsUpdRes.Tables.Count = 1 Then
             szErr = dsUpdRes.Tables(0).Rows(0)(0)
@@ -348,15 +355,17 @@ Partial Public Class clsDBExec
             dtOdrDtlRowVersion.Clear()
             dtOdrDtlRowVersion.Merge(dsUpdRes.Tables(0), True, MissingSchemaAction.Ignore)
 
-            If Not dsUpdRes.Tables(1).Rows(0)(0) Is DBNull.Value AndAlso dsUpdRes.Tables(1).Rows(0)(0) <> 0 Then
+            For Each drPntHdr As DataRow In dsUpdRes.Tables(1).Rows
+            If Not drPntHdr(0) Is DBNull.Value AndAlso drPntHdr(0) <> 0 Then
                 ' When the old price returned is -1000 and differs from the new price, the ticket
                 ' id is not added for printing.
                 If mdVal(dsUpdRes.Tables(2).Rows(0)(0)) = (-1000) AndAlso _
-                    mdVal(dsUpdRes.Tables(2).Rows(0)(0)) <> mdVal(dtDtlModify.Rows(0)("odrdtlPrice")) Then
+                    mdVal(dsUpdRes.Tables(2).Rows(0)(0)) <> mdVal(dtDtlModify.Rows(dtDtlModify.Rows.Count - 1)("odrdtlPrice")) Then
                 Else
-                    lstPntHdrid.Add(dsUpdRes.Tables(1).Rows(0)(0))
+                    lstPntHdrid.Add(drPntHdr(0))
                 End If
             End If
+            Next
             If Not logTxt = "" Then
                 Dim logid As Integer = DoDBLog(mdConst.enumDBLog.LogOrderModifyItem, szDevName, szUserName, logTxt, -mdAmt)
 
@@ -415,7 +424,7 @@ Select * from TPntInfo where piType=1 AND piPCName=@MachineName
                     ' The order is already committed, so print failures are only logged and the
                     ' function still returns True.
                     Try
-                        Dim drPntInfo As DataRow = dsXML.Tables("TPntInfo")(0)
+                        Dim drPntInfo As DataRow = dsXML.Tables("TPntInfo").Rows(0)
                         If clsPrintShare.PrinterIsExist(drPntInfo("piDevName")) Then
                             Dim rpt As New clsPrintPOS(enumSendPostchatType.NoSendPostchat)
                             rpt.Rpt_DeleteItemAfterSendAudit(mdGetLangString("Global", "ItemModifyAudit", ""), dsXML)

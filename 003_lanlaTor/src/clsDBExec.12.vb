@@ -108,6 +108,7 @@ Partial Public Class clsDBExec
         szMainSQL &= " DECLARE @chkMsg nvarchar(MAX) " & vbCrLf
         szMainSQL &= " DECLARE @tblChkBal TABLE (odrdtlid int, mnitmid int, odrdtlDesp1 nvarchar(MAX), stoitmid int, OdrQty float, BalQty float, isErr bit) " & vbCrLf
         szMainSQL &= " declare @tblgrpid int " & vbCrLf
+        szMainSQL &= " DECLARE @tblPntHdrid TABLE (pnthdrid int) " & vbCrLf
         szMainSQL &= " declare @pnthdrTableMemoDocid int " & vbCrLf
 
         szMainSQL &= " SET @bchid=(ISNULL((Select bchid From TCompany),0)) " & vbCrLf
@@ -163,10 +164,10 @@ Partial Public Class clsDBExec
             ' The starting balance is the sum of all stock transactions for that store item.
             szMainSQL &= "  UPDATE a SET BalQty=ISNULL((SELECT SUM(StoTransQty) FROM TStoTrans as b WHERE b.stoitmid=a.stoitmid),0) FROM @tblChkBal as a " & vbCrLf
             ' Net balance subtracts the unpaid quantity of every other line in unfinished orders,
-            ' times its map quantity. The edited line is excluded so its old quantity is not
-            ' counted next to its new one. Example: stock 10, other open lines unpaid 2 and 3 at
-            ' map 1, gives a balance of 5.
-            szMainSQL &= "  UPDATE a SET BalQty=BalQty-(ISNULL((SELECT SUM(CASE WHEN (b.odrdtlQty-b.odrdtlQtyPaid)<0 THEN 0 ELSE (b.odrdtlQty-b.odrdtlQtyPaid)*c.mapMnItmStoItmQty END) FROM TOdrDtl as b right join TMapMnItmStoItm as c ON b.mnitmid=c.mnitmid WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrHdr WHERE odrhdrFinish=0) AND c.stoitmid=a.stoitmid AND b.odrdtlid<>a.odrdtlid),0)) FROM @tblChkBal as a " & vbCrLf
+            ' times its map quantity. The edited lines being checked are excluded so their old
+            ' quantities are not counted next to the new ones. Example: stock 10, other open lines
+            ' unpaid 2 and 3 at map 1, gives a balance of 5.
+            szMainSQL &= "  UPDATE a SET BalQty=BalQty-(ISNULL((SELECT SUM(CASE WHEN (b.odrdtlQty-b.odrdtlQtyPaid)<0 THEN 0 ELSE (b.odrdtlQty-b.odrdtlQtyPaid)*c.mapMnItmStoItmQty END) FROM TOdrDtl as b right join TMapMnItmStoItm as c ON b.mnitmid=c.mnitmid WHERE odrhdrid IN (SELECT odrhdrid FROM TOdrHdr WHERE odrhdrFinish=0) AND c.stoitmid=a.stoitmid AND b.odrdtlid NOT IN (SELECT odrdtlid FROM @tblChkBal)),0)) FROM @tblChkBal as a " & vbCrLf
             ' OdrQty is summed over all edited lines that use the same store item. Example:
             ' balance 5 and two edited lines of 3 each gives 6 > 5, so both are flagged even
             ' though each fits alone.
@@ -231,7 +232,7 @@ Partial Public Class clsDBExec
                 ' A line already sent to the kitchen gets its own ChangeItem ticket that refers to
                 ' the original one. The ticket has index 1 for the old values (with the original
                 ' pntdtlIndex) and index 2 for the new values. pnthdrid is a global max+1, and
-                ' pnthdrIndex is max+1 per kitchen. Only the last header created is returned.
+                ' pnthdrIndex is max+1 per kitchen. Every header created is returned.
                 If bKtnNewVersion = True And bExist = True Then
                     szTable = ""
                     sbInsertColName = ""
@@ -261,6 +262,7 @@ Partial Public Class clsDBExec
                     mdDBUtil.mdDBInstString(szTable, sbInsertColName, "tblgrpid", "@tblgrpid", sbInsertUnique, True)
                     mdDBUtil.mdDBInstString(szTable, sbInsertColName, "bchid", "@bchid", sbInsertUnique, True)
                     mdSQLTransInsert(szMainSQL, "TPntHdr", szTable, sbInsertColName)
+                    szMainSQL &= " INSERT INTO @tblPntHdrid (pnthdrid) VALUES (@pnthdrid) " & vbCrLf
 
                     szTable = ""
                     sbInsertColName = ""
@@ -360,17 +362,22 @@ Partial Public Class clsDBExec
 
         szMainSQL &= " COMMIT TRANSACTION " & vbCrLf
         '-------------------------------------------------------
-        szMainSQL &= " Select *, CAST(odrdtlRowVer AS bigint) as odrdtlRowVer64  from VOdrDtl where odrdtlid=" & dtDtlModify.Rows(0)("odrdtlid") & vbCrLf
+        ' Every edited line is read back.
+        Dim szModIds As String = ""
+        For i = 0 To dtDtlModify.Rows.Count - 1
+            szModIds &= If(i = 0, "", ",") & dtDtlModify.Rows(i)("odrdtlid")
+        Next
+        szMainSQL &= " Select *, CAST(odrdtlRowVer AS bigint) as odrdtlRowVer64  from VOdrDtl where odrdtlid IN (" & szModIds & ")" & vbCrLf
 
-        szMainSQL &= " Select @pnthdrid " & vbCrLf
+        szMainSQL &= " Select pnthdrid From @tblPntHdrid " & vbCrLf
         szMainSQL &= " Select @UnitPrice " & vbCrLf
 
         dsTmp = New DataSet
 
         mdSQLFillData(szMainSQL, dsTmp, Nothing)
         ' Every error branch in the batch rolls back and selects one message, so a single result
-        ' table means failure. The success path yields three: the refreshed line, @pnthdrid and
-        ' @UnitPrice. Any new statement that returns rows would break this count.
+        ' table means failure. The success path yields three: the refreshed lines, the ticket ids
+        ' and @UnitPrice. Any new statement that returns rows would break this count.
         If dsTmp.Tables.Count = 1 Then
             szErr = dsTmp.Tables(0).Rows(0)(0)
             RowModify = False
@@ -384,15 +391,17 @@ Partial Public Class clsDBExec
 
 
             ' No ticket id is returned when that last old price is -1000 and differs from the
-            ' first edited line's new price. Otherwise a nonzero @pnthdrid is added.
-            If dsTmp.Tables(1).Rows(0)(0) IsNot DBNull.Value AndAlso dsTmp.Tables(1).Rows(0)(0) <> 0 Then
+            ' last edited line's new price. Otherwise each nonzero ticket id is added.
+            For Each drPntHdr As DataRow In dsTmp.Tables(1).Rows
+            If drPntHdr(0) IsNot DBNull.Value AndAlso drPntHdr(0) <> 0 Then
                 If mdVal(dsTmp.Tables(2).Rows(0)(0)) = -1000 AndAlso
-                    mdVal(dsTmp.Tables(2).Rows(0)(0)) <> mdVal(dtDtlModify.Rows(0)("odrdtlPrice")) Then
+                    mdVal(dsTmp.Tables(2).Rows(0)(0)) <> mdVal(dtDtlModify.Rows(dtDtlModify.Rows.Count - 1)("odrdtlPrice")) Then
 
                 Else
-                    lstPntHdrid.Add(dsTmp.Tables(1).Rows(0)(0))
+                    lstPntHdrid.Add(drPntHdr(0))
                 End If
             End If
+            Next
 
             ' Logging and the audit slip happen only if at least one line was logged.
             If szDBLogMsg <> "" Then
