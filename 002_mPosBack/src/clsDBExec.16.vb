@@ -121,6 +121,7 @@ Partial Public Class clsDBExec
         szSQL = szSQL & " declare @EodrRefid nvarchar(MAX) " & vbCrLf
         szSQL = szSQL & " declare @tblgrpid int " & vbCrLf
         szSQL = szSQL & " declare @pnthdrTableMemoDocid int " & vbCrLf
+        szSQL = szSQL & " declare @tblPntHdrid table (pnthdrid int) " & vbCrLf
         ' Defaults to group 1 when the header is not found.
         szSQL = szSQL & " select @tblgrpid=ISNULL((SELECT tblgrpid FROM TOdrHdr WHERE odrhdrid=" & intOdrHdrid & "),1); " & vbCrLf
 
@@ -297,11 +298,10 @@ Partial Public Class clsDBExec
 
 
                     mdSQLTransInsert(szSQL, "TPntDtl", szSQLS, szMakeDocid1)
+                    szSQL = szSQL & " insert into @tblPntHdrid (pnthdrid) values (@pnthdrid) " & vbCrLf
 
                 Else
-                    ' @pnthdrid is overwritten for every chosen item, so only the last item's
-                    ' removal ticket id reaches the final select and lstPntHdrid. If that item
-                    ' needed no ticket, 0 comes back.
+                    ' No removal ticket is needed for this item, so none is recorded.
                     szSQL = szSQL & " select @pnthdrid=0 " & vbCrLf
                 End If
 
@@ -348,10 +348,10 @@ Partial Public Class clsDBExec
         szSQL = szSQL & " END  " & vbCrLf
         szSQL = szSQL & " COMMIT TRANSACTION " & vbCrLf
 
-        ' Success result sets, in order: the reread header (empty if it was deleted), the last
-        ' @pnthdrid, and @EodrRefid.
+        ' Success result sets, in order: the reread header (empty if it was deleted), every
+        ' removal ticket id, and @EodrRefid.
         szSQL = szSQL & " Select *, CAST(odrhdrRowVer AS bigint) as odrhdrRowVer64  from TOdrHdr where odrhdrid=" & dtOdrHdr.Rows(0).Item("odrhdrid") & "" & vbCrLf
-        szSQL = szSQL & " Select @pnthdrid " & vbCrLf
+        szSQL = szSQL & " Select pnthdrid From @tblPntHdrid " & vbCrLf
         szSQL = szSQL & " Select @EodrRefid " & vbCrLf
 
         dsTmp = New DataSet
@@ -402,9 +402,9 @@ Partial Public Class clsDBExec
                 End If
             End If
 
-            ' The reprint needs both the paid setting and a non-zero ticket id from the last item.
+            ' The reprint needs both the paid setting and at least one removal ticket.
             If blnPaid Then
-                If dsTmp.Tables(1).Rows(0).Item(0) > 0 Then
+                If dsTmp.Tables(1).Rows.Count > 0 Then
                     dsTmp3 = New DataSet
                     dtOdrDtlTmp = dtOdrDtl.Copy()
                     dtOdrHdrTmp = dtOdrHdr.Copy()
@@ -479,10 +479,10 @@ Partial Public Class clsDBExec
 
             Next
 
-            ' Only a non-zero ticket id is passed back.
-            If dsTmp.Tables(1).Rows(0).Item(0) > 0 Then
-                lstPntHdrid.Add(dsTmp.Tables(1).Rows(0).Item(0))
-            End If
+            ' Every removal ticket id is passed back.
+            For Each dr In dsTmp.Tables(1).Rows
+                lstPntHdrid.Add(dr.Item(0))
+            Next
 
             Dim nLogid As Integer = DoDBLog(enumDBLog.LogOrderDeleteItem, szDevName, szUserName, szDesp1, -dblItemTotal)
 

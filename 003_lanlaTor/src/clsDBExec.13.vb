@@ -103,6 +103,7 @@ Partial Public Class clsDBExec
         szSqlX += " declare @EodrRefid nvarchar(MAX) " & vbCrLf
         szSqlX += " declare @tblgrpid int " & vbCrLf
         szSqlX += " declare @pnthdrTableMemoDocid int " & vbCrLf
+        szSqlX += " declare @tblPntHdrid table (pnthdrid int) " & vbCrLf
         szSqlX += " select @tblgrpid=ISNULL((SELECT tblgrpid FROM TOdrHdr WHERE odrhdrid=" & iOdrHdrID & "),1); " & vbCrLf
         szSqlX += " select @bchid=(ISNULL((Select bchid From TCompany),0)) " & vbCrLf
         szSqlX += " begin transaction " & vbCrLf
@@ -230,9 +231,9 @@ Partial Public Class clsDBExec
                     mdDBUtil.mdDBInstString(szInsDtlCol, szInsDtlVal, "mnitmid", dtOdrDtl.Rows(ii)("mnitmid"), szInsOdrVal, False)
                     mdDBUtil.mdDBInstString(szInsDtlCol, szInsDtlVal, "bchid", "@bchid", szInsOdrVal, True)
                     Call mdSqlTSql.mdSQLTransInsert(szSqlX, "TPntDtl", szInsDtlCol, szInsDtlVal)
+                    szSqlX += " insert into @tblPntHdrid (pnthdrid) values (@pnthdrid) " & vbCrLf
                 Else
-                    ' The batch selects @pnthdrid once, at the end, so the caller gets the ticket
-                    ' id left by the last line processed. A line without a ticket resets it to 0.
+                    ' No removal ticket is needed for this line, so none is recorded.
                     szSqlX += " select @pnthdrid=0 " & vbCrLf
                 End If
                 If szItmName <> "" Then
@@ -278,10 +279,10 @@ Partial Public Class clsDBExec
         szSqlX += " END  " & vbCrLf
         szSqlX += " COMMIT TRANSACTION " & vbCrLf
         ' On success there are three result tables: the reloaded header (empty if it was deleted),
-        ' @pnthdrid and @EodrRefid.
+        ' every removal ticket id and @EodrRefid.
         szSqlX += " Select *, CAST(odrhdrRowVer AS bigint) as odrhdrRowVer64  from TOdrHdr where odrhdrid=" & dtOdrHdr.Rows(0)("odrhdrid") & vbCrLf
 
-        szSqlX += " Select @pnthdrid " & vbCrLf
+        szSqlX += " Select pnthdrid From @tblPntHdrid " & vbCrLf
         szSqlX += " Select @EodrRefid " & vbCrLf
 
         dsX = New DataSet
@@ -334,9 +335,9 @@ Partial Public Class clsDBExec
                 End If
             End If
 
-            ' The bill prints only when setting 51 is on and the last processed line produced a
+            ' The bill prints only when setting 51 is on and at least one line produced a
             ' cancellation ticket.
-            If bEnableEOrderPrint AndAlso dsX.Tables(1).Rows(0)(0) > 0 Then
+            If bEnableEOrderPrint AndAlso dsX.Tables(1).Rows.Count > 0 Then
                 Dim DsPrintData As New DataSet
 
                 Dim TodrhdrX As DataTable
@@ -417,9 +418,9 @@ Partial Public Class clsDBExec
                     End If
                 Next
             Next
-            If dsX.Tables(1).Rows(0)(0) > 0 Then
-                lstPntHdrid.Add(dsX.Tables(1).Rows(0)(0))
-            End If
+            For Each drPntHdr As DataRow In dsX.Tables(1).Rows
+                lstPntHdrid.Add(drPntHdr(0))
+            Next
 
             iPrintRowID = DoDBLog(mdConst.enumDBLog.LogOrderDeleteItem, szDevName, szUserName, szItmName, -dLineAmt)
 
