@@ -261,7 +261,7 @@ Partial Public Class clsDBExec
                 Call mdDBUtil.mdDBInstString(szSQLFields, szSQLVals, "trndtlSvcAmt", -.Item("trndtlSvcAmt"), szInsComma, False)
                 Call mdDBUtil.mdDBInstString(szSQLFields, szSQLVals, "trndtlSvcPercent", .Item("trndtlSvcPercent"), szInsComma, False)
                 Call mdDBUtil.mdDBInstString(szSQLFields, szSQLVals, "trndtlSvcTaxPercent", .Item("trndtlSvcTaxPercent"), szInsComma, False)
-                Call mdDBUtil.mdDBInstString(szSQLFields, szSQLVals, "trndtlSvcTaxAmt", .Item("trndtlSvcTaxAmt"), szInsComma, False)
+                Call mdDBUtil.mdDBInstString(szSQLFields, szSQLVals, "trndtlSvcTaxAmt", -.Item("trndtlSvcTaxAmt"), szInsComma, False)
 
                 ' A missing unit of measure is resolved in SQL from an empty name, and a missing
                 ' rate defaults to 1.

@@ -235,7 +235,7 @@ Partial Public Class clsDBExec
             mdDBUtil.mdDBInstString(strInstVal, strInstFld, "trndtlSvcAmt", -dtrTrnDtl("trndtlSvcAmt"), strparam, False)
             mdDBUtil.mdDBInstString(strInstVal, strInstFld, "trndtlSvcPercent", dtrTrnDtl("trndtlSvcPercent"), strparam, False)
             mdDBUtil.mdDBInstString(strInstVal, strInstFld, "trndtlSvcTaxPercent", dtrTrnDtl("trndtlSvcTaxPercent"), strparam, False)
-            mdDBUtil.mdDBInstString(strInstVal, strInstFld, "trndtlSvcTaxAmt", dtrTrnDtl("trndtlSvcTaxAmt"), strparam, False)
+            mdDBUtil.mdDBInstString(strInstVal, strInstFld, "trndtlSvcTaxAmt", -dtrTrnDtl("trndtlSvcTaxAmt"), strparam, False)
             ' A null unit of measure is resolved through SQLGetDocName with an empty name into
             ' @trndtlUOMDocid, which is reused by later lines.
             If dtrTrnDtl("trndtlUOMDocid") Is System.DBNull.Value Then
