@@ -31,7 +31,7 @@ Partial Public Class clsDBExec
         ' Each reversing movement negates the original quantity, keeps its cost and create date,
         ' and is booked as type 3 for the current branch.
         szAddStr += " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid)  " & _
-                      " (SELECT  (ISNULL((Select max(StoTransid) From TStoTrans),0))+1,-(StoTransQty), StoTransCost ,stoitmid,mnitmid," & stoadjid & ", trnhdrid, trndtlid," & _
+                      " (SELECT  (ISNULL((Select max(StoTransid) From TStoTrans),0))+ROW_NUMBER() OVER (ORDER BY StoTransid),-(StoTransQty), StoTransCost ,stoitmid,mnitmid," & stoadjid & ", trnhdrid, trndtlid," & _
                         3 & ",0,StoTransCreateDate,ktnid,@docUserNameid," & gnBchid & " FROM TStoTrans WHERE stoadjid=" & stoadjid & ") " & vbCrLf
         szAddStr += " COMMIT TRANSACTION " & vbCrLf
         szAddStr += " Select 1 " & vbCrLf

@@ -24,7 +24,7 @@ Partial Public Class clsDBExec
         mdSqlTSql.mdSQLTransSet(szTmp, "TStoAdj", "stoAdjVoidDate=GetDate(),stoadjVoidUserDocid=@docUserNameid ", "stoadjid=" & stoadjid)
         ' Reversal rows negate each quantity, use type 3, and are booked to this branch.
         szTmp += " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid) " & _
-                    " (SELECT  (ISNULL((Select max(StoTransid) From TStoTrans),0))+1,-(StoTransQty), StoTransCost ,stoitmid,mnitmid," & stoadjid & ", trnhdrid, trndtlid," & 3 & ",0,StoTransCreateDate,ktnid,@docUserNameid," & gnBchid & " FROM TStoTrans WHERE stoadjid=" & stoadjid & ") " & vbCrLf
+                    " (SELECT  (ISNULL((Select max(StoTransid) From TStoTrans),0))+ROW_NUMBER() OVER (ORDER BY StoTransid),-(StoTransQty), StoTransCost ,stoitmid,mnitmid," & stoadjid & ", trnhdrid, trndtlid," & 3 & ",0,StoTransCreateDate,ktnid,@docUserNameid," & gnBchid & " FROM TStoTrans WHERE stoadjid=" & stoadjid & ") " & vbCrLf
         szTmp += " COMMIT TRANSACTION " & vbCrLf
         szTmp += " Select 1 " & vbCrLf
         ds = New DataSet

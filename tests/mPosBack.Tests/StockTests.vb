@@ -192,6 +192,29 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub VoidedAdjustmentOfTwoItemsGivesEachItBackUnderItsOwnMovementId()
+        Dim aId() As Integer = {NewStockItem("Kopi Tin", 10D), NewStockItem("Teh Tin", 10D)}
+        ShowAndAnswer(New dlgStoAdj, Sub(dlg)
+                                         For Each nId As Integer In aId
+                                             EditCell(dlg.dgLV, dlg.dgLV.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("stoitmid").Value) = nId).Index, "QtyNew", "7")
+                                         Next
+                                         dlg.btOK.PerformClick()
+                                     End Sub)
+        Using frm As New frmStoAdjList
+            frm.Show()
+            ' The newest adjustment, listed first, is voided: each item's reversing movement takes its own id.
+            frm.dgLV.Rows(0).Selected = True
+            Assert.True(frm.btVoid.Visible AndAlso frm.btVoid.Enabled)
+            Assert.Equal(1, AnswerMessages(Sub() frm.btVoid.PerformClick(), DialogResult.OK))
+        End Using
+        Dim dtVoid As DataTable = Query("SELECT StoTransid FROM TStoTrans WHERE stoitmid IN (@p0,@p1) AND StoTransQty=3", aId(0), aId(1))
+        Assert.Equal(2, dtVoid.Rows.Count)
+        Assert.NotEqual(CInt(dtVoid.Rows(0)(0)), CInt(dtVoid.Rows(1)(0)))
+        Assert.Equal(10D, QtyInStore(aId(0)))
+        Assert.Equal(10D, QtyInStore(aId(1)))
+    End Sub
+
+    <Fact>
     Public Sub AdjustmentDocumentIsListedWithItsLine()
         Dim nId As Integer = NewStockItem("Sardin Tin", 10D)
         Dim nDropped As Integer = NewStockItem("Sardin Besar", 10D)
