@@ -211,7 +211,8 @@ Partial Public Class clsDBExec
         ' and counter reads below from handing the same ids to two sales. The transaction owns
         ' the lock, so it is released on COMMIT or ROLLBACK. Waiting for it stops after 10000
         ' ms.
-        szSQL = szSQL & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " DECLARE @lockRc int EXEC @lockRc = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+        szSQL = szSQL & " IF @lockRc < 0 BEGIN ROLLBACK TRANSACTION SELECT N'Database busy. Please try again.' RETURN END " & vbCrLf
         ' One StoTransid is shared by all stock rows written for a sale line. It advances once
         ' per line that has quantity left.
         szSQL = szSQL & " Set @StoTransid=(ISNULL((Select max(StoTransid) From TStoTrans),0))+1; " & vbCrLf
@@ -424,7 +425,7 @@ Partial Public Class clsDBExec
             szSQL &= " END ELSE BEGIN " & vbCrLf
             szSQL &= " SET @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid) " & vbCrLf
             szSQL &= " END  " & vbCrLf
-            szSQL &= " select @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid); " & vbCrLf
+            szSQL &= " if (@catitmid<>0) select @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid); " & vbCrLf
             szSQL &= " END ELSE BEGIN " & vbCrLf
             ' Lines with neither a menu nor a stock item carry no cost and no commission;
             ' order-discount lines are named 'Discount'.
@@ -439,6 +440,8 @@ Partial Public Class clsDBExec
             '@25
             szSQL &= " SET @trndtlCommission=0 " & vbCrLf
             szSQL &= " SET @trndtlTypeCommissionPercent=0 " & vbCrLf
+            szSQL &= " SET @trndtlPointPrice=0 " & vbCrLf
+            szSQL &= " SET @trndtlTypePointPricePercent=0 " & vbCrLf
             szSQL &= " END  " & vbCrLf
 
             'update rcpname @31
@@ -456,9 +459,10 @@ Partial Public Class clsDBExec
             szSQL &= "   SET @trndtlGSTPercent=(SELECT odrdtlSSTPercent FROM #OdrDtl WHERE odrdtlid=@odrdtlid) " & vbCrLf
             szSQL &= "   SET @trndtlGSTAmt=(SELECT odrdtlSSTAmt FROM #OdrDtl WHERE odrdtlid=@odrdtlid) " & vbCrLf
             szSQL &= "   IF @bGSTInclusive=1 BEGIN " & vbCrLf
-            ' Inclusive SST: a 106.00 line with 6.00 SST keeps 106.00 as both receipt and GST
-            ' line amount. The net line is stored as 100.00.
-            szSQL &= "     SET @trndtlRcpLineAmt=@trndtlLineAmt " & vbCrLf
+            ' Inclusive SST: a 106.00 line with 6.00 SST keeps 106.00 as GST line amount, and
+            ' as receipt line amount when its special category is 0 or 2. The net line is
+            ' stored as 100.00.
+            szSQL &= "     IF (@trndtlSpCat=0 or @trndtlSpCat=2) SET @trndtlRcpLineAmt=@trndtlLineAmt " & vbCrLf
             szSQL &= "     SET @trndtlGSTLineAmt=@trndtlLineAmt " & vbCrLf
             szSQL &= "     SET @trndtlLineAmt=(@trndtlLineAmt-@trndtlGSTAmt) " & vbCrLf
             szSQL &= "   END ELSE BEGIN " & vbCrLf
@@ -917,9 +921,9 @@ Partial Public Class clsDBExec
         mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
 
         ' Only the first cell of the first result is read. Error branches select text, which
-        ' goes to szErr; a non-zero Integer is the new header id.
+        ' goes to szErr; a positive Integer is the new header id.
         If TypeOf (ds.Tables(0).Rows(0)(0)) Is Integer Then
-            If ds.Tables(0).Rows(0)(0) <> 0 Then
+            If ds.Tables(0).Rows(0)(0) > 0 Then
                 lstPntHdrid.Add(CInt(ds.Tables(0).Rows(0)(0)))
                 bval = True
             End If

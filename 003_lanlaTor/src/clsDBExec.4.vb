@@ -348,7 +348,7 @@ Partial Public Class clsDBExec
             szSQL += " END ELSE BEGIN " & vbCrLf
             szSQL += " SET @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid) " & vbCrLf
             szSQL += " END  " & vbCrLf
-            szSQL += " select @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid); " & vbCrLf
+            szSQL += " if (@catitmid<>0) select @catName=(SELECT TStoItmCat.stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid); " & vbCrLf
             ' The line is neither a menu item nor a stock item. A discount line is named Discount,
             ' any other line gets empty names, and cost and commission are zero.
             szSQL += " END ELSE BEGIN " & vbCrLf
@@ -362,6 +362,8 @@ Partial Public Class clsDBExec
             szSQL += " SET @Cost=0 " & vbCrLf
             szSQL += " SET @trndtlCommission=0 " & vbCrLf
             szSQL += " SET @trndtlTypeCommissionPercent=0 " & vbCrLf
+            szSQL += " SET @trndtlPointPrice=0 " & vbCrLf
+            szSQL += " SET @trndtlTypePointPricePercent=0 " & vbCrLf
             szSQL += " END  " & vbCrLf
             SQLGetDocName(szSQL, "@trndtlRcpNameid", "@trndtlRcpName", True)
             ' A null category name becomes empty so that the name lookup below always receives a
@@ -372,8 +374,8 @@ Partial Public Class clsDBExec
             SQLGetDocName(szSQL, "@catNameid", "@catName", True)
             ' When SST is enabled it takes precedence over GST. The SST branch uses the service
             ' and tax amounts already stored on the order line, as prorated into #OdrDtl. Under
-            ' inclusive pricing the receipt amount stays gross and only the stored SST is taken
-            ' off the line amount.
+            ' inclusive pricing the receipt amount of a special category 0 or 2 line stays gross
+            ' and only the stored SST is taken off the line amount.
             szSQL += " IF @bUseSST=1 BEGIN " & vbCrLf
             szSQL += "   SET @trndtlSvcPercent=(SELECT odrdtlSvcChgPercent FROM #OdrDtl WHERE odrdtlid=@odrdtlid) " & vbCrLf
             szSQL += "   SET @trndtlSvcAmt=(SELECT odrdtlSvcChgAmt FROM #OdrDtl WHERE odrdtlid=@odrdtlid) " & vbCrLf
@@ -382,7 +384,7 @@ Partial Public Class clsDBExec
             szSQL += "   SET @trndtlGSTAmt=(SELECT odrdtlSSTAmt FROM #OdrDtl WHERE odrdtlid=@odrdtlid) " & vbCrLf
 
             szSQL += "   IF @bGSTInclusive=1 BEGIN " & vbCrLf
-            szSQL += "     SET @trndtlRcpLineAmt=@trndtlLineAmt " & vbCrLf
+            szSQL += "     IF (@trndtlSpCat=0 or @trndtlSpCat=2) SET @trndtlRcpLineAmt=@trndtlLineAmt " & vbCrLf
             szSQL += "     SET @trndtlGSTLineAmt=@trndtlLineAmt " & vbCrLf
             szSQL += "     SET @trndtlLineAmt=(@trndtlLineAmt-@trndtlGSTAmt) " & vbCrLf
             szSQL += "   END ELSE BEGIN " & vbCrLf
@@ -801,10 +803,10 @@ Partial Public Class clsDBExec
 
         mdSqlComm.mdSQLFillData(szSQL, ds1, Nothing)
 
-        ' Success means the batch returned a non-zero Int32 as its first cell. A text result, such
+        ' Success means the batch returned a positive Int32 as its first cell. A text result, such
         ' as a version, discount or refresh message, is passed back through szErr instead.
         If TypeOf ds1.Tables(0).Rows(0)(0) Is Int32 Then
-            If ds1.Tables(0).Rows(0)(0) <> 0 Then
+            If ds1.Tables(0).Rows(0)(0) > 0 Then
                 lstPntHdrid.Add(ds1.Tables(0).Rows(0)(0))
                 bRet = True
             End If
