@@ -323,14 +323,16 @@ Partial Public Class clsDBExec
 
                         dt = New DataTable
                         ' The price name is the size as two digits plus "人" (8 becomes "08人"). If
-                        ' no such price exists, dt.Rows(0) throws outside the Try.
+                        ' no such price exists, the search goes on with the next formula line.
                         mysql = "select top 1 mapItmPricePrice from VMapItmPrice where mnitmid =" & dtOdrDtl.Rows(i)("mnitmid") & " and mnPriceName=N'" & mdVal(aStrItems(3)).ToString("00") & "人" & "'"
                         mdSqlComm.mdSQLFillData(mysql, dt, Nothing)
 
-                        dtOdrDtl.Rows(i)("odrdtlDesp3") = mdVal(aStrItems(3)).ToString("00") & "人"
-                        dtOdrDtl.Rows(i)("odrdtlPrice") = dt.Rows(0)(0)
-                        bFound = True
-                        Exit For
+                        If dt.Rows.Count > 0 Then
+                            dtOdrDtl.Rows(i)("odrdtlDesp3") = mdVal(aStrItems(3)).ToString("00") & "人"
+                            dtOdrDtl.Rows(i)("odrdtlPrice") = dt.Rows(0)(0)
+                            bFound = True
+                            Exit For
+                        End If
                     End If
 
                 Next
