@@ -343,6 +343,9 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
             ' CLng keeps each term numeric, and a repeated item id only repeats its term.
             szWhereClause = szWhereClause + ("mnitmid=" & CLng(dr("mnitmid")))
         Next
+        If szWhereClause = "" Then
+            szWhereClause = "1=0"
+        End If
 
         Dim strSS As String
         Dim szAddOnBtnName As String = mdRegistry.mdRegGetLocalMachineString("AddOnMenuButtonName", "<Add On>")
@@ -603,7 +606,9 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                 ' same lock run one after another until COMMIT or ROLLBACK. All the max+1 id
                 ' allocations in this batch (odrhdrid, odrdtlid, odrhdrKtnSeq, pnthdrid,
                 ' docnameid) depend on that serialization. The wait is limited to 10000 ms.
-                .AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+                .AppendLine(" declare @LockResult int ")
+                .AppendLine(" EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+                .AppendLine(" if @LockResult < 0 BEGIN  ROLLBACK TRANSACTION  select N'" & mdSQLMkStr(mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
                 ' For a new order, an open order with the same number is reused, so two devices
                 ' opening one table land on the same header. More than one such open order rejects
                 ' the save with TableNumAlreadyInUse.
@@ -701,6 +706,9 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                     End If
                     szWhereClause = szWhereClause + ("odrdtlid=" & CLng(dr("odrdtlid")))
                 Next
+                If szWhereClause = "" Then
+                    szWhereClause = "1=0"
+                End If
                 ' Every line in dtOdrDtl is deleted by id and then re-inserted below with the same
                 ' id, so an edit is a delete plus insert inside one transaction. New lines
                 ' contribute "odrdtlid=0" to this clause. Stored lines of the order whose ids are

@@ -349,6 +349,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
             If szConcate <> "" Then szConcate = szConcate & " OR "
             szConcate = szConcate & "mnitmid=" & drItmPrice("mnitmid")
         Next
+        If szConcate = "" Then szConcate = "1=0"
 
         szAddOnMenuButtonName = mdRegistry.mdRegGetLocalMachineString("AddOnMenuButtonName", "<Add On>")
 
@@ -662,6 +663,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                 If szConcate <> "" Then szConcate = szConcate & " OR "
                 szConcate = szConcate & "odrdtlid=" & drDtlOC.Item("odrdtlid")
             Next
+            If szConcate = "" Then szConcate = "1=0"
             mdSQLTransDelete(sb, "TOdrDtl", szConcate)
 
             Dim HasPosProcWebSvcID As Boolean = False

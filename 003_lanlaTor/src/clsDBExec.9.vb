@@ -193,6 +193,7 @@ Partial Public Class clsDBExec
                 szOdrDtlIds = szOdrDtlIds & CInt(drDtl.Item("odrdtlid")).ToString()
             End If
         Next
+        If szTmp = "" Then szTmp = "1=0"
 
         szSQL = " Select * from VMapItmPrice Where " + szTmp + "; "
         szSQL = szSQL + " Select comString  from TCommon where comid=" & 134 & "; "
