@@ -86,7 +86,7 @@ Partial Public Class clsDBExec
 
         mdSqlComm.mdSQLFillData(sqlTrans, dsItem, Nothing)
 
-        If dsItem.Tables(0).Rows.Count = 0 AndAlso dsItem.Tables(1).Rows.Count = 0 Then
+        If dsItem.Tables(0).Rows.Count = 0 OrElse dsItem.Tables(1).Rows.Count = 0 Then
             clsCommon.LogException("clsDBExec.DeleteTrans.Error : No Records", Nothing)
             Return False
         End If

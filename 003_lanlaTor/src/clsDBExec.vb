@@ -90,7 +90,7 @@ Partial Public Class clsDBExec
         sqlData += " Select * from TTrnDtl where trnhdrid=" & trnhdrid & " order by trndtlIndex" & vbCrLf
         mdSqlComm.mdSQLFillData(sqlData, rtnDs)
 
-        If (rtnDs.Tables(0).Rows.Count = 0 AndAlso rtnDs.Tables(1).Rows.Count = 0) Then
+        If (rtnDs.Tables(0).Rows.Count = 0 OrElse rtnDs.Tables(1).Rows.Count = 0) Then
             clsCommon.LogException("clsDBExec.DeleteTrans.Error : No Records")
             Return False
         End If
