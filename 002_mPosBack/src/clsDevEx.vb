@@ -59,7 +59,7 @@ Public Class clsDevEx
             Dim gridGrpSum As New DevExpress.XtraGrid.GridGroupSummaryItem
             gridGrpSum.FieldName = szFieldName
             gridGrpSum.SummaryType = SummaryType
-            gridGrpSum.DisplayFormat = szFormatString
+            gridGrpSum.DisplayFormat = If(szFormatString = "", szFormatString, "{0:" & szFormatString & "}")
             gridGrpSum.ShowInGroupColumnFooter = newGridCol
             gvList.GroupSummary.Add(gridGrpSum)
         End If
@@ -110,12 +110,13 @@ Public Class clsDevEx
     Public Shared Function ExcelToDataTable(ByVal szFileName As String) As DataTable
         Dim rtn As DataTable = Nothing
         Try
-            Dim SpreadsheetControl1 As DevExpress.XtraSpreadsheet.SpreadsheetControl = New DevExpress.XtraSpreadsheet.SpreadsheetControl()
+            Using SpreadsheetControl1 As DevExpress.XtraSpreadsheet.SpreadsheetControl = New DevExpress.XtraSpreadsheet.SpreadsheetControl()
             Dim workbook As DevExpress.Spreadsheet.IWorkbook = SpreadsheetControl1.Document
             If (workbook.LoadDocument(szFileName) = False) Then
                 Throw New Exception("Error : fail to load document fail")
             End If
             rtn = DoWorkSheet(workbook.Worksheets(0), True)
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -129,7 +130,7 @@ Public Class clsDevEx
     Public Shared Function ExcelToDataSet(ByVal szFileName As String) As DataSet
         Dim rtn As DataSet = Nothing
         Try
-            Dim SpreadsheetControl1 As DevExpress.XtraSpreadsheet.SpreadsheetControl = New DevExpress.XtraSpreadsheet.SpreadsheetControl()
+            Using SpreadsheetControl1 As DevExpress.XtraSpreadsheet.SpreadsheetControl = New DevExpress.XtraSpreadsheet.SpreadsheetControl()
             Dim workbook As DevExpress.Spreadsheet.IWorkbook = SpreadsheetControl1.Document
             If (workbook.LoadDocument(szFileName) = False) Then
                 Throw New Exception("Error : fail to load document fail")
@@ -139,6 +140,7 @@ Public Class clsDevEx
                 dsX.Tables.Add(DoWorkSheet(workSheet, True))
             Next
             rtn = dsX
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -151,8 +153,8 @@ Public Class clsDevEx
     ''' </summary>
     Public Shared Function DataTableToExcel(ByVal szFileName As String, ByVal dt As DataTable, ByVal bUseXlsx As Boolean) As Boolean
         Try
-            Dim dg As New DevExpress.XtraGrid.GridControl
-            Dim dv As New DevExpress.XtraGrid.Views.Grid.GridView
+            Using dg As New DevExpress.XtraGrid.GridControl
+            Using dv As New DevExpress.XtraGrid.Views.Grid.GridView
 
             dg.ViewCollection.Add(dv)
             dg.MainView = dv
@@ -181,6 +183,8 @@ Public Class clsDevEx
 
 
             Return True
+            End Using
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
