@@ -39,6 +39,9 @@ Public Class clsExportExcel
     End Sub
 
     Private Sub dgwrExportToExcel_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles dgwrExportToExcel.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            System.Windows.Forms.MessageBox.Show(m_Owner, "Export to Excel failed: " & e.Error.Message, m_szExcelTitle, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+        End If
     End Sub
 
 End Class
