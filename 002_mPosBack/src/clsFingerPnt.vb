@@ -155,6 +155,8 @@ Public Class clsFingerPnt
         ' The parent is only called back when the capture succeeded.
         If _bScanOK Then
             RaiseEvent CallBackScan(e.Result)
+        Else
+            _bBusy = False
         End If
     End Sub
 
@@ -217,7 +219,7 @@ Public Class clsFingerPnt
                 iError = m_FPM.GetImageEx(fp_image, 3000, 0, _nScanSansitive)
                 If iError = SGFPMError.ERROR_NONE Then
                     iError = m_FPM.CreateTemplate(fp_image, m_RegMin2)
-                    Return True
+                    Return iError = SGFPMError.ERROR_NONE
                 ElseIf iError = 54 Then
                     '--- Continue
                 Else
@@ -240,7 +242,7 @@ Public Class clsFingerPnt
                 iError = m_FPM.GetImageEx(fp_image, 3000, 0, _nScanSansitive)
                 If iError = SGFPMError.ERROR_NONE Then
                     iError = m_FPM.CreateTemplate(fp_image, m_RegMin3)
-                    Return True
+                    Return iError = SGFPMError.ERROR_NONE
                 ElseIf iError = 54 Then
                     '--- Continue
                 Else
