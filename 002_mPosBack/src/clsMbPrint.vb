@@ -262,9 +262,9 @@ Public Class clsMbPrint
                         size = grp.MeasureString(ch, fFont)
 
                         If bDraw = True Then
-                            ' X is (nRight - nLeft - width) / 2, e.g. nLeft 105, nRight 595, width
-                            ' 200 gives X 145.
-                            grp.DrawString(ch, fFont, Brushes.Black, (nRight - nLeft - size.Width) / 2, nTop)
+                            ' X is nLeft + (nRight - nLeft - width) / 2, e.g. nLeft 105, nRight 595, width
+                            ' 200 gives X 250.
+                            grp.DrawString(ch, fFont, Brushes.Black, nLeft + (nRight - nLeft - size.Width) / 2, nTop)
                         End If
 
                         nTop = nTop + size.Height
@@ -276,11 +276,11 @@ Public Class clsMbPrint
                 ch = szRef.Substring(nSIdx, szRef.Length - nSIdx)
                 size = grp.MeasureString(ch, fFont)
                 If bDraw = True Then
-                    grp.DrawString(ch, fFont, Brushes.Black, (nRight - nLeft - size.Width) / 2, nTop)
+                    grp.DrawString(ch, fFont, Brushes.Black, nLeft + (nRight - nLeft - size.Width) / 2, nTop)
                 End If
             Else
                 If bDraw = True Then
-                    grp.DrawString(szRef, fFont, Brushes.Black, (nRight - nLeft - size.Width) / 2, nTop)
+                    grp.DrawString(szRef, fFont, Brushes.Black, nLeft + (nRight - nLeft - size.Width) / 2, nTop)
                 End If
             End If
         Next
