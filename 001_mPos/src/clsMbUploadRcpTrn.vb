@@ -116,7 +116,7 @@ Public Class clsMbUploadRcpTrn
         mtx = New System.Threading.Mutex(False, "mutexuploadrcptrn")
         Try
             Try
-                bAcquired = mtx.WaitOne(2000)
+                bAcquired = mtx.WaitOne()
             Catch ex As AbandonedMutexException
                 bAcquired = True
             End Try
@@ -127,6 +127,7 @@ Public Class clsMbUploadRcpTrn
         Catch ex As AbandonedMutexException
             bAcquired = True
         Catch ex As Exception
+            clsCommon.LogException(ex.ToString(), Nothing)
         Finally
             If bAcquired Then mtx.ReleaseMutex()
             mtx.Close()

@@ -57,27 +57,30 @@ Public Class clsMbUploadRcpTrn
             rwLock = New Threading.Mutex(False, "mutexuploadrcptrn")
 
             Try
-                bLocked = rwLock.WaitOne(2000)
+                Try
+                    bLocked = rwLock.WaitOne(2000)
+                Catch aE As Threading.AbandonedMutexException
+                    ' An abandoned mutex is still acquired by the wait, so it must be released in
+                    ' Finally.
+                    bLocked = True
+                End Try
                 If (bLocked) Then
                     aList = System.IO.File.ReadAllLines(szFileName)
                 End If
-            Catch aE As Threading.AbandonedMutexException
-                ' An abandoned mutex is still acquired by the wait, so it must be released in
-                ' Finally.
-                bLocked = True
             Catch ex As Exception
                 Exit Sub
             Finally
                 If bLocked Then
                     rwLock.ReleaseMutex()
                 End If
+                rwLock.Close()
             End Try
 
 
             szTmpData = ""
             szKey = ""
 
-            If aList.Length < 1000 Then
+            If aList IsNot Nothing AndAlso aList.Length < 1000 Then
                 For Each szStr As String In aList
                     aTrnStr = szStr.Split(New String() {"|#!"}, StringSplitOptions.RemoveEmptyEntries)
                     For nIdx As Integer = 0 To aTrnStr.Length - 1
@@ -125,18 +128,22 @@ Public Class clsMbUploadRcpTrn
         rwLock = New Threading.Mutex(False, "mutexuploadrcptrn")
 
         Try
-            bLocked = rwLock.WaitOne(2000)
+            Try
+                bLocked = rwLock.WaitOne()
+            Catch aE As Threading.AbandonedMutexException
+                bLocked = True
+            End Try
             If (bLocked = True) Then
                 szFileName = GetMbUploadTrnFileName()
                 System.IO.File.AppendAllText(szFileName, szFileData)
             End If
-        Catch aE As Threading.AbandonedMutexException
-            bLocked = True
         Catch ex As Exception
+            clsCommon.LogException(ex.ToString(), Nothing)
         Finally
             If bLocked Then
                 rwLock.ReleaseMutex()
             End If
+            rwLock.Close()
         End Try
 
         clsMbUploadRcpTrn.Run()
@@ -236,25 +243,34 @@ Public Class clsMbUploadRcpTrn
             rwLock = New Threading.Mutex(False, "mutexuploadrcptrn")
 
             Try
-                bLocked = rwLock.WaitOne(2000)
+                Try
+                    bLocked = rwLock.WaitOne(2000)
+                Catch aE As Threading.AbandonedMutexException
+                    bLocked = True
+                End Try
                 If (bLocked = True) Then
                     aList = System.IO.File.ReadAllLines(szFileName)
-                    System.IO.File.Delete(szFileName)
+                    ' Over 1000 lines, the first 1000 make this batch and the rest stay queued.
+                    If aList.Length > 1000 Then
+                        System.IO.File.WriteAllLines(szFileName, aList.Skip(1000).ToArray())
+                        ReDim Preserve aList(999)
+                    Else
+                        System.IO.File.Delete(szFileName)
+                    End If
                 End If
-            Catch aE As Threading.AbandonedMutexException
-                bLocked = True
             Catch ex As Exception
             Finally
                 If bLocked Then
                     rwLock.ReleaseMutex()
                 End If
+                rwLock.Close()
             End Try
 
 
             szKey = ""
             szData = ""
 
-            If (aList.Length > 1000) Then
+            If aList Is Nothing Then
                 Return bLoad
             End If
 
