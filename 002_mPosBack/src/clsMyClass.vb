@@ -38,6 +38,9 @@ Public Class clsGcClass
     ''' Persists the layout before releasing the grid. If Save throws, _gc is not cleared.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        If _gc IsNot Nothing AndAlso TypeOf _gc.MainView Is DevExpress.XtraGrid.Views.Grid.GridView Then
+            RemoveHandler CType(_gc.MainView, DevExpress.XtraGrid.Views.Grid.GridView).ColumnPositionChanged, AddressOf GV_ColumnPositionChanged
+        End If
         Call Save()
         _gc = Nothing
     End Sub
@@ -268,8 +271,11 @@ lbl_Next:
                 szCmd += " SELECT 1 " & vbCrLf
                 ds = New DataTable
                 Call mdUtil.mdWait(True)
-                Using conn As New clsSQLConn(mdGetSQLConnectString)
-                    If conn.IsConnOK(False) Then
+                Using conn As New clsSQLConn(_szSQLConnectionStr)
+                    If Not conn.IsConnOK(False) Then
+                        Call mdUtil.mdWait(False)
+                        Exit Sub
+                    Else
                         Try
                             conn.FillData(szCmd, ds, Nothing)
                         Catch ex As Exception
@@ -632,7 +638,7 @@ Public Class clsLV
 
             ' Columns only ever grow. When the columns already overflow, widths stay as
             ' auto-sized.
-            If nOffset > 0 Then
+            If nOffset > 0 AndAlso nCnt > 0 Then
                 ' The division rounds back to Integer. For example, 238 spread over 3 columns adds
                 ' 79 to each.
                 nOffset /= nCnt
