@@ -53,6 +53,7 @@ Public Class clsPrintDevRpt
             Else
                 _devicesrp.Print(szPrinterName)
             End If
+            _devicesrp.Dispose()
         End If
 
 
@@ -76,6 +77,7 @@ Public Class clsPrintDevRpt
             ' ReportPrintTool.Print goes to the default printer without a print dialog.
             Dim printTool As ReportPrintTool = New ReportPrintTool(_devicesrp)
             printTool.Print()
+            _devicesrp.Dispose()
 
         End If
 
@@ -89,6 +91,7 @@ Public Class clsPrintDevRpt
             dlg._dsXmlSto = _dsXmlSto
             dlg._Action = dlgRptSelect.enumAction.Manage
             Dim dlgResult As DialogResult = dlg.ShowDialog(fParent)
+            dlg.Dispose()
             ' Both results end here; the dialog result changes nothing further.
             If dlgResult = DialogResult.Cancel Then
                 Exit Sub

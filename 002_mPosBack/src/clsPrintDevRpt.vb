@@ -53,8 +53,10 @@ Public Class clsPrintDevRpt
         ElseIf szPrinterName <> "" Then
             rpt.Print(szPrinterName)
         Else
-            Dim printTool1 As New ReportPrintTool(rpt)
-            printTool1.Print()
+            Using printTool1 As New ReportPrintTool(rpt)
+                printTool1.Print()
+            End Using
+            rpt.Dispose()
         End If
     End Sub
     Public Sub DevReportPrint(fParent As Object, _dtList As DataTable, RptType As clsXmlSto.enumXmlStoType, bPreview As Boolean, Optional bShowDialog As Boolean = False)
@@ -76,8 +78,10 @@ Public Class clsPrintDevRpt
                 rpt.ShowPreview()
             End If
         Else
-            Dim printTool1 As New ReportPrintTool(rpt)
-            printTool1.Print()
+            Using printTool1 As New ReportPrintTool(rpt)
+                printTool1.Print()
+            End Using
+            rpt.Dispose()
         End If
     End Sub
 
@@ -92,7 +96,9 @@ Public Class clsPrintDevRpt
         oDlg._XmlStoType = RptType
         oDlg._dsXmlSto = ds
         oDlg._Action = dlgRptSelect.enumAction.Manage
-        If oDlg.ShowDialog(CType(fParent, IWin32Window)) = Windows.Forms.DialogResult.Cancel Then
+        Dim dlgResult = oDlg.ShowDialog(CType(fParent, IWin32Window))
+        oDlg.Dispose()
+        If dlgResult = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
         End If
 
