@@ -55,7 +55,7 @@ select * from @HdridTbl
         Next
         lstOdrhdrid.Clear()
         For i = 0 To dt.Rows.Count - 1
-            lstOdrhdrid.Add(CInt(dt.Rows(i).Item("odrhdrid")))
+            If Not lstOdrhdrid.Contains(CInt(dt.Rows(i).Item("odrhdrid"))) Then lstOdrhdrid.Add(CInt(dt.Rows(i).Item("odrhdrid")))
         Next
         Return True
     End Function
@@ -242,7 +242,7 @@ select * from @HdridTbl
             End If
 
             ' The user's own printer takes precedence over the PC's printer from TPntInfo.
-            If ds.Tables(13).Rows.Count > 0 AndAlso ds.Tables(13).Rows(0).Item(0) <> "" Then
+            If ds.Tables(13).Rows.Count > 0 AndAlso ds.Tables(13).Rows(0).Item(0) IsNot DBNull.Value AndAlso ds.Tables(13).Rows(0).Item(0) <> "" Then
                 szPrinterName = ds.Tables(13).Rows(0).Item(0)
             ElseIf ds.Tables(5).Rows.Count > 0 AndAlso ds.Tables(5).Rows(0).Item(0) IsNot DBNull.Value AndAlso ds.Tables(5).Rows(0).Item(0) <> "" Then
                 szPrinterName = ds.Tables(5).Rows(0).Item(0)
@@ -1227,8 +1227,9 @@ select * from @HdridTbl
                 clsSQLConn.FillData(szSQL, dsTemp, Nothing)
             End If
         End Using
+        If dsTemp.Tables.Count < 2 Then Exit Sub
 
-        If dsTemp.Tables(0).Rows.Count = 0 Then
+        If CInt(dsTemp.Tables(0).Rows(0).Item(0)) = 0 Then
             If dsTemp.Tables(1).Rows.Count = 0 Then
                 Exit Sub
             Else
@@ -1534,13 +1535,15 @@ PrintKtnEnd:
                         szPrinterName = ds.Tables(0).Rows(0).Item("ktnPrinter").Trim
                     End If
                 End If
-                ' A kitchen printer of <MOBILE> needs an image-file target and is refused here.
-                If szPrinterName = "<MOBILE>" Then
+                ' A kitchen printer of <MOBILE> needs an image-file target and is refused here
+                ' without one.
+                If szPrinterName = "<MOBILE>" AndAlso szBmpFileName = "" Then
                     Throw New Exception("subPrintKtn: szBmpFileName empty")
                 End If
 
-                ' A fallback printer always uses the default paper type.
-                nReceiptType = mdConst.enumReceiptPaperType.UseDefault
+                ' A fallback printer uses the default paper type; <MOBILE> keeps the caller's, for
+                ' its image file.
+                If szPrinterName <> "<MOBILE>" Then nReceiptType = mdConst.enumReceiptPaperType.UseDefault
             End If
 
             If szPrinterName = "" Then
@@ -1811,16 +1814,24 @@ PrinterMappingEnd:
         End If
         Dim enumerations() As PrintSystemLibrary.EnumeratedPrintQueueTypes = {PrintSystemLibrary.EnumeratedPrintQueueTypes.Connections}
         ' Get a collection of available print queues  
-        Dim printServer As New PrintSystemLibrary.PrintServer()
-        Dim myPrintQueues As PrintSystemLibrary.PrintQueueCollection = printServer.GetPrintQueues(enumerations)
-        Dim prtqueueArray As List(Of PrintSystemLibrary.PrintQueue)
-        prtqueueArray = myPrintQueues.Select(Function(printer) printer).ToList
-        For i As Integer = 0 To prtqueueArray.Count - 1
-            If prtqueueArray(i).Name.ToLower = PrinterName.ToLower Then
-                PrinterName = prtqueueArray(i).FullName
-                Return True
-            End If
-        Next
+        Using printServer As New PrintSystemLibrary.PrintServer()
+            Using myPrintQueues As PrintSystemLibrary.PrintQueueCollection = printServer.GetPrintQueues(enumerations)
+                Dim prtqueueArray As List(Of PrintSystemLibrary.PrintQueue)
+                prtqueueArray = myPrintQueues.Select(Function(printer) printer).ToList
+                Try
+                    For i As Integer = 0 To prtqueueArray.Count - 1
+                        If prtqueueArray(i).Name.ToLower = PrinterName.ToLower Then
+                            PrinterName = prtqueueArray(i).FullName
+                            Return True
+                        End If
+                    Next
+                Finally
+                    For Each prtqueue As PrintSystemLibrary.PrintQueue In prtqueueArray
+                        prtqueue.Dispose()
+                    Next
+                End Try
+            End Using
+        End Using
         Return False
     End Function
     ''' <summary>

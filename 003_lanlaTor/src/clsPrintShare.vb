@@ -38,8 +38,8 @@ select * from @HdridTbl
    
     ''' <summary>
     ''' Replaces the list contents in place with the ids of all unfinished headers grouped with each
-    ''' given id. Rows from every query pile up in one table, so two ids from the same group give
-    ''' that group's ids twice. Always returns True.
+    ''' given id. Rows from every query pile up in one table, and each id is kept once. Always
+    ''' returns True.
     ''' </summary>
     Public Shared Function GetGrpID(ByVal lstOdrhdrid As List(Of Integer)) As Boolean
 
@@ -55,7 +55,7 @@ select * from @HdridTbl
         ' Cleared only after every query has used the ids it was given.
         lstOdrhdrid.Clear()
         For i As Integer = 0 To dtHdrid.Rows.Count - 1
-            lstOdrhdrid.Add(dtHdrid.Rows(i)("odrhdrid"))
+            If Not lstOdrhdrid.Contains(CInt(dtHdrid.Rows(i)("odrhdrid"))) Then lstOdrhdrid.Add(dtHdrid.Rows(i)("odrhdrid"))
         Next
 
         Return True
@@ -238,7 +238,7 @@ select * from @HdridTbl
             End If
 
             ' The user's own printer wins over the printer set for this machine.
-            If dsIn.Tables(13).Rows.Count > 0 AndAlso dsIn.Tables(13).Rows(0).Item(0) <> "" Then
+            If dsIn.Tables(13).Rows.Count > 0 AndAlso Not dsIn.Tables(13).Rows(0).Item(0) Is DBNull.Value AndAlso dsIn.Tables(13).Rows(0).Item(0) <> "" Then
                 szPrinterName = dsIn.Tables(13).Rows(0).Item(0)
             ElseIf dsIn.Tables(5).Rows.Count > 0 AndAlso Not dsIn.Tables(5).Rows(0).Item(0) Is DBNull.Value AndAlso dsIn.Tables(5).Rows(0).Item(0) <> "" Then
                 szPrinterName = dsIn.Tables(5).Rows(0).Item(0)
@@ -1286,7 +1286,7 @@ EndLabel:
     ''' <summary>
     ''' Appends to the ByRef outputs. The batch returns two result sets: Tables(0) holds the count
     ''' of price mappings for the item, and Tables(1) holds the newest description for that price
-    ''' name and kitchen. If the connection fails, ds holds no tables.
+    ''' name and kitchen. If the connection fails, ds holds no tables and nothing is appended.
     ''' </summary>
     Public Shared Sub ConvertPriceName(ByVal mnitmid As Integer, ByVal szPriceName As String, ByVal ktnid As Integer, ByRef szRetKtnName As String, ByRef szRetRcpName As String)
         Dim szSQL As String
@@ -1299,8 +1299,9 @@ EndLabel:
                 cls.FillData(szSQL, ds)
             End If
         End Using
+        If ds.Tables.Count < 2 Then Exit Sub
 
-        If ds.Tables(0).Rows.Count = 0 Then
+        If CInt(ds.Tables(0).Rows(0).Item(0)) = 0 Then
             If ds.Tables(1).Rows.Count = 0 Then
                 Exit Sub
             End If
@@ -1608,9 +1609,9 @@ EndLbl:
                     End If
                     szPrinterName = dsPnt.Tables(0).Rows(0).Item("ktnPrinter").Trim
                 End If
-                ' "<MOBILE>" is rejected when it comes from the kitchen record, but accepted below
-                ' when it comes from a mapping.
-                If szPrinterName = "<MOBILE>" Then
+                ' "<MOBILE>" from the kitchen record is rejected without an image file, but accepted
+                ' below when it comes from a mapping.
+                If szPrinterName = "<MOBILE>" AndAlso szBmpFileName = "" Then
                     Throw New Exception("subPrintKtn: szBmpFileName empty")
                 End If
 
