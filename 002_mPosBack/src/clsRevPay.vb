@@ -77,7 +77,6 @@ Public Class clsRevPay : Implements IDisposable
 
         Catch ex As Exception
             clsCommon.LogException("clsRevPay.CallBack_DataReceived : ", ex)
-            Throw
         End Try
     End Sub
 
@@ -86,12 +85,11 @@ Public Class clsRevPay : Implements IDisposable
 
             Dim serialPort = CType(sender, SerialPort)
 
-            Dim error_message = serialPort.ReadExisting()
+            Dim error_message = e.EventType.ToString()
             clsCommon.LogException("CallBack_ErrorReceived : " & error_message, Nothing)
 
         Catch ex As Exception
             clsCommon.LogException("clsRevPay.CallBack_ErrorReceived : ", ex)
-            Throw
         End Try
     End Sub
 
