@@ -427,15 +427,24 @@ Public Class clsSQLBackupRestore
 	End Sub
 
 	Private Sub bgwkCreateBackup_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwkCreateBackup.DoWork
-		If bBackup Then
-			DoWorkBackup(e)
-		Else
-			DoWorkRestore(e)
-		End If
+		Try
+			If bBackup Then
+				DoWorkBackup(e)
+			Else
+				DoWorkRestore(e)
+			End If
+		Catch ex As Exception
+			' An error outside the workers' own Try blocks still leaves "error|<message>" in the status file.
+			File.WriteAllText(clsCommon.GetTmpFolder & "temp\" & If(bBackup, "bl_", "rl_") & Path.GetFileNameWithoutExtension(e.Argument) & ".tmp", "error|" & ex.Message)
+			Throw
+		End Try
 	End Sub
 
 	Private Sub bgwkCreateBackup_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwkCreateBackup.RunWorkerCompleted
 		' szError stays empty on success; the form receives it either way.
+		If e.Error IsNot Nothing AndAlso szError = "" Then
+			szError = e.Error.Message
+		End If
 		fBackupRestore.RunComplete(szError)
 	End Sub
 
@@ -453,12 +462,13 @@ Public Class clsSQLBackupRestore
 	End Function
 
 	Private Shared Function SQLOpenConnection(ByVal szConn As String) As SqlConnection
-		Dim conBackup As SqlConnection
+		Dim conBackup As SqlConnection = Nothing
 
 		Try
 			conBackup = New SqlConnection(szConn)
 			conBackup.Open()
 		Catch ex As Exception
+			If conBackup IsNot Nothing Then conBackup.Dispose()
 			Throw New Exception(ex.Message)
 		End Try
 

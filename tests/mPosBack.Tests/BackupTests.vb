@@ -28,4 +28,14 @@ Public Class BackupTests
         Assert.Equal(3D, CDec(ExecSQL(" SELECT stoitmPrice FROM TStoItmAcc WHERE stoitmid=1 ")))
     End Sub
 
+    ' A damaged .rbakx backup (not packed): the worker fails, and its status file says so.
+    <Fact>
+    Public Sub RestoreOfADamagedBackupReportsTheError()
+        UseNewDatabase(DBName)
+        Dim szFile As String = clsCommon.GetTmpFolder() & "mPos_Damaged.rbakx"
+        File.WriteAllText(szFile, "not a backup")
+        Call New clsSQLBackupRestore().Restore(szFile, DBName, False)
+        Assert.StartsWith("error|", File.ReadAllText(clsCommon.GetTmpFolder() & "temp\rl_mPos_Damaged.tmp"))
+    End Sub
+
 End Class
