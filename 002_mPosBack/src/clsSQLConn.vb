@@ -111,6 +111,7 @@ Public Class clsSQLConn : Implements IDisposable
             CloseConnection()
             Return True
         Catch ex As Exception
+            CloseConnection()
             Throw New Exception("ExecuteCommand", ex)
         End Try
 
@@ -138,6 +139,7 @@ Public Class clsSQLConn : Implements IDisposable
             CloseConnection()
             Return True
         Catch ex As Exception
+            CloseConnection()
             Throw New Exception("ExecString", ex)
         End Try
 
@@ -192,6 +194,7 @@ Public Class clsSQLConn : Implements IDisposable
             If _Cmd IsNot Nothing Then
                 clsCommon.LogException("SQL: " & _Cmd.CommandText, ex)
             End If
+            CloseConnection()
             Throw New Exception("FillData", ex)
         End Try
     End Function
@@ -242,6 +245,7 @@ Public Class clsSQLConn : Implements IDisposable
             If _Cmd IsNot Nothing Then
                 clsCommon.LogException("SQL: " & _Cmd.CommandText, ex)
             End If
+            CloseConnection()
             Throw New Exception("ExecuteScalar", ex)
         End Try
 
@@ -256,6 +260,7 @@ Public Class clsSQLConn : Implements IDisposable
         Dim szErr As String = ""
 
         IsConnOK = False
+        CloseConnection()
         If bIsInternet = True Then
             _Conn = New SqlConnection(_szSQLConn + "; Connection Timeout=60;")
         Else
