@@ -37,11 +37,21 @@ Public Class clsSyncData
 
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposed Then
+            If disposing Then
+                If dWaitDlgBox IsNot Nothing Then
+                    dWaitDlgBox.Dispose()
+                    dWaitDlgBox = Nothing
+                End If
+                bgwkSyncData.Dispose()
+            End If
             Me.disposed = True
         End If
     End Sub
 
     Public Function Run() As Boolean
+        If dWaitDlgBox IsNot Nothing Then
+            dWaitDlgBox.Dispose()
+        End If
         dWaitDlgBox = New dlgWaitDlgBox
         bgwkSyncData.RunWorkerAsync()
         dWaitDlgBox.ShowDialog()
@@ -53,6 +63,10 @@ Public Class clsSyncData
     End Sub
 
     Private Sub bgwkCreateBackup_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwkSyncData.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            szError = e.Error.Message
+            clsCommon.LogException("sync : ", e.Error)
+        End If
         dWaitDlgBox.RunComplete(szError)
     End Sub
 
@@ -206,7 +220,9 @@ Public Class clsSyncData
                                     Try
                                         szDocName = GetBranchDocName(szSourceDBName, CInt(mdUtil.mdVal(dsCommOut.Tables(0)(nLoopRows)(szColName))))
                                     Catch ex As Exception
-                                        MsgBox(ex.Message)
+                                        szError = ex.Message
+                                        clsCommon.LogException("Doc Name : ", ex)
+                                        Return False
                                     End Try
                                     clsDBExec.SQLGetDocName(szTempTable, "@doc" & szColName, szDocName, False)
                                     mdDBUtil.mdDBInstString(szFColStr, szVColStr, szColName, "@doc" & szColName, szSQLAddString, True)
@@ -233,6 +249,9 @@ Public Class clsSyncData
                 End If
 
                 If dsCommOut.Tables(1).Rows.Count > 0 Then
+                    If dsCommOut.Tables(0).Rows.Count = 0 Then
+                        szTempTable += " BEGIN TRANSACTION " & vbCrLf
+                    End If
                     For nRCDX As Integer = 0 To dsCommOut.Tables(1).Rows.Count - 1
                         mdSqlTSql.mdSQLTransDelete(szTempTable, szSyncTable, szUniqueCol & "=" & dsCommOut.Tables(1)(nRCDX)("hq_" & szUniqueCol) & " AND bchid=" & nBranchID)
                         bHasData = True
@@ -290,10 +309,12 @@ Public Class clsSyncData
                         bOK = oraDB.FillData(szSQL, dtBranchDocName, Nothing)
                         szCurrentBchName = szBranchDBName
                     Catch ex As Exception
-
+                        clsCommon.LogException("Branch Doc Name : ", ex)
+                        Throw
                     End Try
                 Else
                     bOK = False
+                    Throw New Exception("Branch Doc Name Connection error")
                 End If
             End Using
 
@@ -324,11 +345,11 @@ Public Class clsSyncData
                 Try
                     oraDB.FillData(sSql, dsCommon, Nothing)
                 Catch ex As Exception
-                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-                    Return False
+                    clsCommon.LogException("Compare Column : ", ex)
+                    Throw
                 End Try
             Else
-                Return False
+                Throw New Exception("Compare Column Connection error")
             End If
         End Using
 
