@@ -57,7 +57,7 @@ begin transaction
 
 set @docid =(ISNULL((SELECT top 1 docnameid from TDocName where docName=@UserName and bchid=@bchid),0)) 
 if @docid=0 begin
-		set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+		set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 		Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@UserName,@bchid)
         SET @docid=@docnameid;
 END
@@ -72,6 +72,7 @@ end else begin
 	if(DATEADD(hh,12, @LastLogTime) < @tmattlogTime) begin
 		set @DoLog=1
 	end else begin
+		COMMIT TRANSACTION
 		if(@LogType=1) begin
 			select 'Already Clock In'
 		end else begin
@@ -86,19 +87,19 @@ if(@DoLog=1) begin
 
 	SET @docid1=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szMAC AS varbinary(250)) AND docName=@szMAC AND bchid=@bchid),0)) 
 	if @docid1=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szMAC,@bchid)
 			SET @docid1=@docnameid;
 	END
 	SET @docid2=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szPCName AS varbinary(250)) AND docName=@szPCName AND bchid=@bchid),0)) 
 	if @docid2=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szPCName,@bchid)
 			SET @docid2=@docnameid;
 	END
 	SET @docid3=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szReason AS varbinary(250)) AND docName=@szReason AND bchid=@bchid),0)) 
 	if @docid3=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szReason,@bchid)
 			SET @docid3=@docnameid;
 	END
@@ -174,7 +175,7 @@ begin transaction
 
 set @docid =(ISNULL((SELECT top 1 docnameid from TDocName where docName=@UserName and bchid=@bchid),0)) 
 if @docid=0 begin
-		set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+		set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 		Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@UserName,@bchid)
         SET @docid=@docnameid;
 END
@@ -183,19 +184,19 @@ END
 
 	SET @docid1=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szMAC AS varbinary(250)) AND docName=@szMAC AND bchid=@bchid),0)) 
 	if @docid1=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szMAC,@bchid)
 			SET @docid1=@docnameid;
 	END
 	SET @docid2=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szPCName AS varbinary(250)) AND docName=@szPCName AND bchid=@bchid),0)) 
 	if @docid2=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szPCName,@bchid)
 			SET @docid2=@docnameid;
 	END
 	SET @docid3=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szReason AS varbinary(250)) AND docName=@szReason AND bchid=@bchid),0)) 
 	if @docid3=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szReason,@bchid)
 			SET @docid3=@docnameid;
 	END
@@ -272,7 +273,7 @@ begin transaction
 
 set @docid =(ISNULL((SELECT top 1 docnameid from TDocName where docName=@UserName and bchid=@bchid),0)) 
 if @docid=0 begin
-		set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+		set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 		Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@UserName,@bchid)
         SET @docid=@docnameid;
 END
@@ -283,6 +284,7 @@ IF @LastLogType=0 Begin
     if(@LogType=1) begin
 		set @DoLog=1
 	end else begin
+		COMMIT TRANSACTION
 		select 'Please Clock In First'
         return
 	end
@@ -290,6 +292,7 @@ end else begin
     if(@LastLogType <> @LogType) begin
 	    set @DoLog=1
 	end else begin
+		COMMIT TRANSACTION
 		if(@LogType=1) begin
 			select 'Already Clock In'
 		end else begin
@@ -303,19 +306,19 @@ if(@DoLog=1) begin
 
 	SET @docid1=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szMAC AS varbinary(250)) AND docName=@szMAC AND bchid=@bchid),0)) 
 	if @docid1=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szMAC,@bchid)
 			SET @docid1=@docnameid;
 	END
 	SET @docid2=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szPCName AS varbinary(250)) AND docName=@szPCName AND bchid=@bchid),0)) 
 	if @docid2=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szPCName,@bchid)
 			SET @docid2=@docnameid;
 	END
 	SET @docid3=(ISNULL((Select top 1 docnameid From TDocName where CAST(docName AS varbinary(250))=CAST(@szReason AS varbinary(250)) AND docName=@szReason AND bchid=@bchid),0)) 
 	if @docid3=0 begin
-			set @docnameid=(ISNULL((Select max(docnameid) From TDocName where bchid=@bchid),0))+1;
+			set @docnameid=(ISNULL((Select max(docnameid) From TDocName WITH (UPDLOCK, HOLDLOCK) where bchid=@bchid),0))+1;
 			Insert  TDocName(docnameid, docName,bchid) Values(@docnameid,@szReason,@bchid)
 			SET @docid3=@docnameid;
 	END
