@@ -30,13 +30,15 @@ Public Class clsToWhatsApp
         End Using
 
         With ds.Tables(0)
-            ' Exit Function returns False. Each table needs at least one row.
+            ' Exit Function returns False, also when a table has no row.
+            If .Rows.Count = 0 Then Exit Function
             If .AsEnumerable()(0).Item("comInt32") Is DBNull.Value Then Exit Function
             If .AsEnumerable()(0).Item("comString") Is DBNull.Value Then Exit Function
             If .AsEnumerable()(0).Item("comString") = "" Then Exit Function
         End With
 
         With ds.Tables(1)
+            If .Rows.Count = 0 Then Exit Function
             If .AsEnumerable()(0).Item("cmpMchtId") Is DBNull.Value Then Exit Function
             If .AsEnumerable()(0).Item("cmpMchtId") = "" Then Exit Function
         End With
