@@ -108,10 +108,11 @@ Public Class clsTopic
         Query &= " DECLARE @BalanceAmt money " & vbCrLf
         Query &= " BEGIN TRANSACTION " & vbCrLf
         ' The id is MAX+1 taken inside the transaction, not an identity column.
-        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym),0))+1 " & vbCrLf
+        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym WITH (UPDLOCK, HOLDLOCK)),0))+1 " & vbCrLf
         Query &= " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymCreateuser,bchid) VALUES(@id," & _
                                         cstid & "," & RoundAmt & ",0,0,GETDATE()," & 4 & ",N'" & _
                                         mdSQLMkStr(glUsrName) & "'," & gnBchid & ");" & vbCrLf
+        Query &= " IF @@error <> 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END; " & vbCrLf
         ' This sum excludes the new row, because its cstpymDocStr is still NULL.
         Query &= " SET @BalanceAmt=(select SUM(cstpymDeposit)-SUM(cstpymPay) from TCstPym where cstid= " & cstid & " AND cstpymDocStr IS NOT NULL); " & vbCrLf
         Query &= " IF @@error <> 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END; " & vbCrLf
@@ -126,7 +127,7 @@ Public Class clsTopic
             mdSQLFillData(Query, oData, Nothing)
         End If
 
-        If oData.Rows.Count > 0 AndAlso TypeOf (oData(0)(0)) Is Integer Then
+        If oData.Rows.Count > 0 AndAlso TypeOf (oData(0)(0)) Is Integer AndAlso CInt(oData(0)(0)) > 0 Then
             cstpymid = CInt(oData(0)(0))
             ' The payment is subtracted here to give the balance after it. Example: stored balance
             ' 70 and RoundAmt 25 give 45.
@@ -203,7 +204,7 @@ Public Class clsTopic
         Query &= " If @cstpymid = 0 BEGIN ROLLBACK TRANSACTION Select 'NoRecord' RETURN END " & vbCrLf
         Query &= " SET @cstid=(select cstid from TCstPym where cstpymid=@cstpymid) " & vbCrLf
         Query &= " SET @pymAmt=(select cstpymPay from TCstPym where cstpymid=@cstpymid)  " & vbCrLf
-        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym),0))+1 " & vbCrLf
+        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym WITH (UPDLOCK, HOLDLOCK)),0))+1 " & vbCrLf
         Query &= " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymDocStr,cstpymCreateuser,bchid) VALUES(@id,@cstid,-@pymAmt,0,0,GETDATE()," & 5 & ",N'" & _
                                         mdSQLMkStr(ods(0)(0)) & "',N'" & mdSQLMkStr(glUsrName) & "'," & gnBchid & "); " & vbCrLf
         Query &= " IF @@error <> 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END; " & vbCrLf
@@ -246,7 +247,7 @@ Public Class clsTopic
         Query &= " DECLARE @ActualAmt money " & vbCrLf
         Query &= " DECLARE @DepositAmt money " & vbCrLf
         Query &= " BEGIN TRANSACTION " & vbCrLf
-        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym),0))+1 " & vbCrLf
+        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym WITH (UPDLOCK, HOLDLOCK)),0))+1 " & vbCrLf
         Query &= " SET @ActualAmt=(" & ActualAmount & ") " & vbCrLf
         Query &= " SET @DepositAmt=(" & GivenAmount & ") " & vbCrLf
         Query &= " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymDocStr,cstpymCreateuser,bchid) VALUES(@id," & _
@@ -298,7 +299,7 @@ Public Class clsTopic
         Query &= " SET @cstpymid=ISNULL((select cstpymid from TCstPym where cstpymDocStr=N'" & _
                 mdSQLMkStr(szRcpStr) & "' and bchid=" & gnBchid & "),0) " & vbCrLf
         Query &= " If @cstpymid = 0 BEGIN ROLLBACK TRANSACTION Select 'NoRecord' RETURN END " & vbCrLf
-        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym),0))+1 " & vbCrLf
+        Query &= " SET @id=(ISNULL((SELECT MAX(cstpymid) FROM TCstPym WITH (UPDLOCK, HOLDLOCK)),0))+1 " & vbCrLf
 
         Query &= " select @cstid=cstid, @DepositAmt=-1*cstpymDeposit, @ActualAmt=-1*cstpymDepositActual from TCstPym where cstpymid=@cstpymid " & vbCrLf
         Query &= " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymDocStr,cstpymCreateuser,bchid) VALUES(@id,@cstid,0,@DepositAmt,@ActualAmt,GETDATE()," & _
@@ -324,7 +325,7 @@ Public Class clsTopic
                 End If
             End If
             ' Unlike a payment void, a missing original top-up is treated as success.
-            If oData1(0)(0) = "NoRecord" Then
+            If TypeOf (oData1(0)(0)) Is String AndAlso CStr(oData1(0)(0)) = "NoRecord" Then
                 Return True
             End If
 
