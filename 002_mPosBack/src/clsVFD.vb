@@ -109,7 +109,12 @@ Public Class clsVFD
                     szTmp = szCurr
                     ' A form feed goes first, then both lines split by CR LF.
                     szNewCurr = Chr(12) & szCurr
-                    _serialPort.Write(szNewCurr)
+                    Try
+                        _serialPort.Write(szNewCurr)
+                    Catch ex As Exception
+                        szTmp = String.Empty
+                        PortClose()
+                    End Try
                 End If
             Else
                 If _bExit = True Then
@@ -152,6 +157,11 @@ Public Class clsVFD
             Dim szPort As String
             ' Any failure in here is swallowed. The worker loop sees no open port and tries again.
             szPort = mdRegistry.mdRegGetLocalMachineString("VFDport", "")
+
+            If _serialPort IsNot Nothing Then
+                _serialPort.Dispose()
+                _serialPort = Nothing
+            End If
 
             _serialPort = New SerialPort(szPort, 9600, Parity.None, 8, StopBits.One)
 
