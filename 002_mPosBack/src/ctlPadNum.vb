@@ -2,6 +2,8 @@ Public Class ctlPadNum
     Dim _bKeyDot As Boolean = True
     Dim _bMinus As Boolean = False
     Dim _txtControl As TextBox = Nothing
+    Dim _szDotText As String = Nothing
+    Dim _fntDot As Font = Nothing
     Public Event NumClick(ByVal sender As Object, ByVal szNum As String)
 
     Public Property TextBoxControl() As TextBox
@@ -20,7 +22,15 @@ Public Class ctlPadNum
         Set(ByVal Value As Boolean)
             Me._bKeyDot = Value
             If (Value) Then
+                If Not (Me._fntDot Is Nothing) Then
+                    Me.btDot.Text = Me._szDotText
+                    Me.btDot.Font = Me._fntDot
+                End If
             ElseIf Not (Value) Then
+                If (Me._fntDot Is Nothing) Then
+                    Me._szDotText = Me.btDot.Text
+                    Me._fntDot = Me.btDot.Font
+                End If
                 Me.btDot.Text = "8"
                 Me.btDot.Font = New Font("Wingdings 3", 26)
             End If
