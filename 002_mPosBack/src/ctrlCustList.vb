@@ -643,14 +643,14 @@ ExitFunc:
             End If
         ElseIf cbSchCat.Text = "Created User" Then
             If txtSch.Text = "" Then
-                lcszSch = "(cstCreatedUser = '%')"
+                lcszSch = "(cstCreatedUser like '%')"
             Else
                 lcszSch = "(cstCreatedUser = '" & mdDBUtil.mdSQLMkStr(txtSch.Text) & "')"
             End If
 
         ElseIf cbSchCat.Text = "Modified User" Then
             If txtSch.Text = "" Then
-                lcszSch = "(cstLastModifiedUser = '%')"
+                lcszSch = "(cstLastModifiedUser like '%')"
             Else
                 lcszSch = "(cstLastModifiedUser = '" & mdDBUtil.mdSQLMkStr(txtSch.Text) & "')"
             End If
@@ -1005,8 +1005,9 @@ ExitSub:
         Me.Update()
         ' Stored in a field because DoWork reads the title from the worker thread.
         lcszExcelTitle = szExcelTitle
-        ' RunWorkerAsync throws if the worker is still busy, so a second export cannot start
-        ' before the first ends.
+        ' A second export cannot start before the first ends; the request is ignored while the
+        ' worker is busy.
+        If dgwrExportToExcel.IsBusy Then Exit Sub
         dgwrExportToExcel.RunWorkerAsync(dgLV)
     End Sub
 
@@ -1016,6 +1017,9 @@ ExitSub:
     End Sub
 
     Private Sub dgwrExportToExcel_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles dgwrExportToExcel.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+        End If
     End Sub
 
     Private Sub cmsdgLVExportToExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsdgLVExportToExcel.Click
@@ -1137,6 +1141,7 @@ ExitSub:
         Next
 
         dlg = New dlgSMS()
+        Try
         ' The list is passed by reference, so customers added below are seen by the dialog.
         dlg._lstCst = lstCst
 
@@ -1150,7 +1155,7 @@ ExitSub:
         End If
 
         For j = 0 To dt.Rows.Count - 1
-            szSMS = CStr(dt.Rows(j)("cstSMS")).Trim
+            szSMS = dt.Rows(j)("cstSMS").ToString().Trim
             ' Only 10-character numbers starting with "01" are kept. "0123456789" passes, while an
             ' 11-digit number is skipped.
             If szSMS.Length = 10 Then
@@ -1178,6 +1183,9 @@ ExitSub:
 
         dlg.txtMsg.Text = "{NAME}"
         dlg.ShowDialog(Me)
+        Finally
+            dlg.Dispose()
+        End Try
     End Sub
 
     Private Sub btSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSave.Click

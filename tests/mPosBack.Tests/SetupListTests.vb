@@ -398,6 +398,21 @@ Public Class SetupListTests
     End Sub
 
     <Fact>
+    Public Sub CustomersAreListedByCreatedUserWithAnEmptySearch()
+        ' An empty search lists every customer, whichever category is chosen.
+        Using frm As New frmCustInfo
+            frm.Show()
+            frm.btNew.PerformClick()
+            frm.ctlCustInfo.txtName.Text = "Wong Kah Wai"
+            frm.btSavePrint.PerformClick()
+            frm.ctlCustList.cbSchCat.Text = "Created User"
+            frm.ctlCustList.txtSch.Text = ""
+            frm.ctlCustList.btCustSel.PerformClick()
+            Assert.Contains("Wong Kah Wai", Shown(frm.ctlCustList.dgLV, "Display"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnusedCustomerIsDeleted()
         ' One box: "are you sure". The delete's batch also clears the customer's TCstmg rows; an
         ' error there came as a second box. The list then holds the customers around it, each
