@@ -92,9 +92,9 @@ Public Class ctrlItemScan
             mdSQLFillData(szSQL, _dtAddItem, Nothing)
 
             If _dtAddItem.Rows.Count > 0 Then
-                txtItmName.Text = _dtAddItem(0)("stoitmName")
-                txtUnitName.Text = _dtAddItem(0)("UnitName")
-                txtPrice.Text = _dtAddItem(0)("Price")
+                txtItmName.Text = _dtAddItem.Rows(0)("stoitmName")
+                txtUnitName.Text = _dtAddItem.Rows(0)("UnitName")
+                txtPrice.Text = _dtAddItem.Rows(0)("Price")
                 txtItmName.ForeColor = Color.Black
                 bItemFound = True
                 txtQty.Text = 1
