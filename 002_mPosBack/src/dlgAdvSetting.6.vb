@@ -141,11 +141,11 @@ Partial Public Class dlgAdvSetting
             mdSQLTransSet(sSql, "TCommon", "comString=N'" & mdSQLMkStr(txtSvcChgDisplay.Text.Trim) & "'", "comid=" & 3)
         End If
 
-        ' The date is put into the SQL text using the current culture's default date and time
-        ' format.
+        ' The date is put into the SQL text in the ISO 8601 form, which does not depend on the
+        ' culture.
         If _dsPrev.Tables(2)(0).Item(0) <> dpDayShiftedTime.Value Then
             Bchg = True
-            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpDayShiftedTime.Value & "'", "comid=" & 4)
+            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpDayShiftedTime.Value.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", "comid=" & 4)
         End If
 
         If strXML <> _xmlScaleWeight Then
@@ -656,7 +656,7 @@ Partial Public Class dlgAdvSetting
 
         If GetPrevVal(141, "") <> dpTransDateLock.Value Then
             Bchg = True
-            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTransDateLock.Value & "'", "comid=" & 141)
+            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTransDateLock.Value.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", "comid=" & 141)
         End If
 
         If GetPrevVal(142, "") <> cbOrderListType.SelectedIndex Then
@@ -943,15 +943,15 @@ Partial Public Class dlgAdvSetting
             mdSQLTransSet(sSql, "TCommon", "comInt32=" & 0, "comid=" & 21)
         End If
 
-        ' Time in and time out are written with the current culture's default date format.
+        ' Time in and time out are written in the ISO 8601 form, which does not depend on the culture.
         If GetPrevVal(90, "comDateTime") <> dpTimeIn.Value Then
             Bchg = True
-            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTimeIn.Value & "'", "comid=" & 90)
+            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTimeIn.Value.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", "comid=" & 90)
         End If
 
         If GetPrevVal(91, "comDateTime") <> dpTimeOut.Value Then
             Bchg = True
-            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTimeOut.Value & "'", "comid=" & 91)
+            mdSQLTransSet(sSql, "TCommon", "comDateTime='" & dpTimeOut.Value.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'", "comid=" & 91)
         End If
 
         'nKtnPntFormat

@@ -163,6 +163,26 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub TransactionLockDateIsSavedUnderADayFirstCulture()
+        ' A machine whose dates read day first, as en-GB's: the 13th must not be taken for a month.
+        Dim ciPrev As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Dim nAsked As Integer = ShowAndAnswer(New dlgAdvSetting, Sub(dlg)
+                                                                         dlg.txtDocPrefixRcp.Text = "R"
+                                                                         dlg.txtDocPrefixDeposit.Text = "D"
+                                                                         dlg.txtDocPrefixReturnSales.Text = "RS"
+                                                                         dlg.dpTransDateLock.Value = New Date(2026, 1, 13)
+                                                                         dlg.OK_Button.PerformClick()
+                                                                     End Sub)
+            Assert.Equal(0, nAsked)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciPrev
+        End Try
+        Assert.Equal(New Date(2026, 1, 13), CDate(Query("SELECT comDateTime FROM TCommon WHERE comid=141").Rows(0)(0)).Date)
+    End Sub
+
+    <Fact>
     Public Sub DiscountsAreSetUpPermittedAndLimited()
         ShowAndAnswer(New dlgDiscountInfo, Sub(dlg)
                                                dlg.txtName1.Text = "Staff"
