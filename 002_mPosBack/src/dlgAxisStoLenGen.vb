@@ -124,11 +124,11 @@ Public Class dlgAxisStoLenGen
         For nSphPower = nSPHFrom To nSPHTo Step 25
             For nCylPower = nCYLFrom To nCYLTo Step 25
                 dr = _dtList.NewRow
-                ' The name uses the displayed item name and " -" before each power, while the code
-                ' uses a bare "-". For example, SPH 125 and CYL 50 give "Name -0125 -050" and
-                ' "CODE-0125-050".
-                dr("Name") = sluStoitm.Text & " -" & nSphPower.ToString("0000") & " -" & nCylPower.ToString("000")
-                dr("stoitmCode") = sItemCode & "-" & nSphPower.ToString("0000") & "-" & nCylPower.ToString("000")
+                ' The name uses the displayed item name and a space plus the selected sign before
+                ' each power, while the code uses the bare sign. For example, minus signs with SPH
+                ' 125 and CYL 50 give "Name -0125 -050" and "CODE-0125-050".
+                dr("Name") = sluStoitm.Text & " " & cbSPHSign.Text & nSphPower.ToString("0000") & " " & cbCYLSign.Text & nCylPower.ToString("000")
+                dr("stoitmCode") = sItemCode & cbSPHSign.Text & nSphPower.ToString("0000") & cbCYLSign.Text & nCylPower.ToString("000")
                 _dtList.Rows.Add(dr)
             Next
 
@@ -141,6 +141,7 @@ Public Class dlgAxisStoLenGen
         Dim dtSto As New DataTable
         Dim sSQL As String
         Dim dr As DataRow
+        Dim bSaved As Boolean = False
         If sluStoitm.EditValue Is Nothing Then Return False
 
         ' Every generated item copies its attributes from this base row. Rows(0) fails if it is
@@ -293,7 +294,7 @@ Public Class dlgAxisStoLenGen
                     sSQL = sSQL & " DELETE FROM TStoItmMvg where stoitmid=@stoitmid AND bchid=" & _dtGrpEdit.Rows(nRowGrp)("bchid") & vbCrLf
 
                     sSQL = sSQL & " Insert Into TStoItmMvg(stoitmid,stoitmMvAvg,stoitmCostPrice,bchid) "
-                    sSQL = sSQL & " Values (@stoitmid," & dr("stoitmMvAvg") & "," & dr("stoitmCostPrice") & "," & _dtGrpEdit.Rows(nRowGrp)("bchid") & ") ; " & vbCrLf
+                    sSQL = sSQL & " Values (@stoitmid," & SqlNumber(dr("stoitmMvAvg")) & "," & SqlNumber(dr("stoitmCostPrice")) & "," & _dtGrpEdit.Rows(nRowGrp)("bchid") & ") ; " & vbCrLf
 
 
                 Next
@@ -306,10 +307,11 @@ Public Class dlgAxisStoLenGen
                 sSQL = sSQL & " DELETE FROM TStoItmMvg where stoitmid=@stoitmid AND bchid=" & _nBchid & vbCrLf
 
                 sSQL = sSQL & " Insert Into TStoItmMvg(stoitmid,stoitmMvAvg,stoitmCostPrice,bchid) "
-                sSQL = sSQL & " Values (@stoitmid," & dr("stoitmMvAvg") & "," & dr("stoitmCostPrice") & "," & _nBchid & ") ; " & vbCrLf
+                sSQL = sSQL & " Values (@stoitmid," & SqlNumber(dr("stoitmMvAvg")) & "," & SqlNumber(dr("stoitmCostPrice")) & "," & _nBchid & ") ; " & vbCrLf
 
             End If
-            ' Change-table and TCommon updates are sent once, in the last row's batch. A failure
+            ' Change-table and TCommon updates are sent once, in the last row's batch, or in a batch
+            ' of their own when the last row already exists after earlier rows were saved. A failure
             ' on an earlier row exits before they are sent.
             If nRow = _dtList.Rows.Count - 1 Then
                 If _nBchid = 9999 Then
@@ -331,7 +333,21 @@ Public Class dlgAxisStoLenGen
             Dim RetVal As Object = mdSQLTransEndRet(sSQL)
 
             If TypeOf (RetVal) Is Integer Then
+                If RetVal <> -1 Then bSaved = True
+                If RetVal = -1 AndAlso bSaved AndAlso nRow = _dtList.Rows.Count - 1 Then
+                    sSQL = ""
+                    If _nBchid = 9999 Then
+                        For ngrp = 0 To _dtGrpEdit.Rows.Count - 1
+                            mdDBUpdateChangeTable(sSQL, "TStoItmAcc", _dtGrpEdit.Rows(ngrp)("bchid"))
+                        Next
+                    End If
 
+                    sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+
+                    sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+
+                    mdSQLTransEndRet(sSQL)
+                End If
             Else
                 MsgBox(RetVal, MsgBoxStyle.Exclamation)
                 GoTo SaveEnd
@@ -355,6 +371,7 @@ SaveEnd:
         Dim dtGrp As New DataTable
         Dim sSQL As String
         Dim bDelete As Boolean = False
+        Dim bFailed As Boolean = False
         If sluStoitm.EditValue Is Nothing Then Return False
         sSQL = ""
 
@@ -384,10 +401,12 @@ SaveEnd:
             sSQL = sSQL & " select @Count=(Select count(*) From TStoTrans Where stoitmid=@stoitmid) " & vbCrLf
             sSQL = sSQL & " IF @count=0 AND @stoitmid>0 BEGIN " & vbCrLf
 
-            ' This delete has no bchid filter, so it removes the id from every branch.
-            sSQL = sSQL & " DELETE FROM TStoItmAcc WHERE stoitmid=@stoitmid " & vbCrLf
+            ' In group mode this delete has no bchid filter, so it removes the id from every branch.
+            Dim sBchFilter As String = ""
+            If _nBchid <> 9999 Then sBchFilter = " AND bchid=" & _nBchid
+            sSQL = sSQL & " DELETE FROM TStoItmAcc WHERE stoitmid=@stoitmid" & sBchFilter & " " & vbCrLf
 
-            sSQL = sSQL & " DELETE FROM TStoItmMvg WHERE stoitmid=@stoitmid " & vbCrLf
+            sSQL = sSQL & " DELETE FROM TStoItmMvg WHERE stoitmid=@stoitmid" & sBchFilter & " " & vbCrLf
             sSQL = sSQL & " SET @delete=1 " & vbCrLf
 
             sSQL = sSQL & " END " & vbCrLf
@@ -398,13 +417,17 @@ SaveEnd:
 
             Dim RetVal As Object = mdSQLTransEndRet(sSQL)
 
-            ' A result of 1 means this row was deleted. Other results, including non-Integer ones,
-            ' are not reported.
+            ' A result of 1 means this row was deleted. Other Integer results are not reported. A
+            ' non-Integer result is shown to the user and ends the delete.
             If TypeOf (RetVal) Is Integer Then
                 If RetVal = 1 Then
                     bDelete = True
 
                 End If
+            Else
+                MsgBox(RetVal, MsgBoxStyle.Exclamation)
+                bFailed = True
+                Exit For
             End If
 
         Next
@@ -428,12 +451,21 @@ SaveEnd:
 
         pbProgress.Visible = False
         Me.Update()
+        If bFailed Then
+            mdWait(False)
+            Return False
+        End If
         MsgBox("Successful Delete", MsgBoxStyle.Information)
 
-        ' Always True once the loop finishes, so the dialog closes even when nothing was deleted.
+        ' True unless a batch failed, so the dialog closes even when nothing was deleted.
         DeleteLens = True
         mdWait(False)
 
+    End Function
+
+    Private Function SqlNumber(ByVal oValue As Object) As String
+        If oValue Is DBNull.Value Then Return "null"
+        Return Convert.ToString(oValue, System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Sub btDelete_Click(sender As Object, e As EventArgs) Handles btDelete.Click
