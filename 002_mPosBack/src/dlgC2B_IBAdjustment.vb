@@ -44,6 +44,7 @@ Public Class dlgC2B_IBAdjustment
     Private Function Save() As Boolean
         Dim b As Boolean = False
         Save = False
+        _szErrMsg = ""
 
         If sluBch.EditValue Is Nothing OrElse sluBch.EditValue = 0 Then
             MsgBox("Branch Cannot Empty.", MsgBoxStyle.Exclamation, "Warning")
@@ -76,5 +77,6 @@ Public Class dlgC2B_IBAdjustment
             Me._nCstid = dlg._id
             Me.txtCstName.Text = dlg._szCstName
         End If
+        dlg.Dispose()
     End Sub
 End Class
