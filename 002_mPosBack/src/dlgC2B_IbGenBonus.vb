@@ -40,7 +40,7 @@ WHERE NOT EXISTS (SELECT 1 FROM TIbTrn
         Me.Close()
     End Sub
 
-    Private Sub dlgCustPoint_GivePoint_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgCustPoint_GivePoint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         If _bIsAutoRun Then
             ' Runs the same path as a manual click.
             btGenPoint.PerformClick()
