@@ -97,10 +97,12 @@ Public Class dlgCatInfo
             ' thumbnail. The preview shows the thumbnail.
             _bIsImgDirty = True
 
-            Dim img As Image = Image.FromFile(dlg.FileName)
+            Using img As Image = Image.FromFile(dlg.FileName)
 
-            _imgFS = clsCommon.CroppedSquareImage(img, 600, 600, "")
-            _imgTN = clsCommon.CroppedSquareImage(img, 300, 300, "")
+                _imgFS = clsCommon.CroppedSquareImage(img, 600, 600, "")
+                _imgTN = clsCommon.CroppedSquareImage(img, 300, 300, "")
+
+            End Using
 
             pbxImage.Image = clsCommon.ConvertByteArrayToImage(_imgTN)
 
@@ -245,7 +247,7 @@ Public Class dlgCatInfo
             _nCatid = ss
             ' This runs on its own connection after the commit, so a failed image write leaves the
             ' category saved.
-            Call SaveImage()
+            If Not SaveImage() Then GoTo EndSave
         Else
             MsgBox(ss, MsgBoxStyle.Exclamation)
             ' This jumps past the success flag, so the wait cursor is still cleared and False is
@@ -349,6 +351,10 @@ EndSave:
 
         End If
 
+        If _nCatid > 0 AndAlso _bIsImgDirty AndAlso _imgTN Is Nothing Then
+            mdSqlTSql.mdSQLTransDelete(tSql, "TMnStoImg", "stoitmCatid=@id")
+        End If
+
         tSql &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
 
         tSql &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
@@ -362,7 +368,7 @@ EndSave:
 
         If TypeOf (ss) Is Integer Then
             _nCatid = ss
-            Call SaveImage()
+            If Not SaveImage() Then GoTo EndSave
         Else
             MsgBox(ss, MsgBoxStyle.Exclamation)
             GoTo EndSave
