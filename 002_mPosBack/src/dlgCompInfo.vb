@@ -375,10 +375,10 @@ Public Class dlgCompInfo
             nTempSize = bitMapIn.Height
         End If
 
-        If nTempSize > nWidth Then
+        If nWidth > 0 AndAlso nTempSize > nWidth Then
             ' nWidth caps the longer side, not only the width. For 800x400 with nWidth 200 the
-            ' ratio is 4, giving 200x100. For 300x600 it is 3, giving 100x200. nWidth must be
-            ' above zero.
+            ' ratio is 4, giving 200x100. For 300x600 it is 3, giving 100x200. An nWidth of
+            ' zero or less keeps the original size.
             nRatio = nTempSize / nWidth
             If bitMapIn.Width > bitMapIn.Height Then
                 nNewWidth = nWidth
