@@ -239,11 +239,11 @@ ORDER BY StoTransCreateDate
                     bIsUpdStoTrans = True
                     'Update header total cost and detail cost
                     'Updatedetail
-                    mdSQLTransSet(szSQL, "TTrnDtl", "trndtlCost=" & decUpdMvAmt, "trndtlid=" & dr("trndtlid") & "AND bchid=" & gnBchid)
+                    mdSQLTransSet(szSQL, "TTrnDtl", "trndtlCost=" & decUpdMvAmt.ToString(System.Globalization.CultureInfo.InvariantCulture), "trndtlid=" & dr("trndtlid") & "AND bchid=" & gnBchid)
                     'Updateheader
                     mdSQLTransSet(szSQL, "TTrnHdr", "trnhdrCost=ISNULL((SELECT SUM(trndtlCost) FROM TTrnDtl WHERE trnhdrid=" & dr("trnhdrid") & " AND bchid=" & gnBchid & "),0)", "trnhdrid=" & dr("trnhdrid") & "AND bchid=" & gnBchid)
                     'Update TStoTran
-                    mdSQLTransSet(szSQL, "TStoTrans", "StoTransCost=" & decStoNewCost & ", StoTransIsNegBal=" & If(dr("NewStoTransIsNegBal") = False, 0, 1), "StoTransid=" & dr("StoTransid") & "AND bchid=" & gnBchid)
+                    mdSQLTransSet(szSQL, "TStoTrans", "StoTransCost=" & decStoNewCost.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", StoTransIsNegBal=" & If(dr("NewStoTransIsNegBal") = False, 0, 1), "StoTransid=" & dr("StoTransid") & "AND bchid=" & gnBchid)
                 ElseIf dr("NewStoTransIsNegBal") <> dr("StoTransIsNegBal") Then
                     mdSQLTransSet(szSQL, "TStoTrans", "StoTransIsNegBal=" & If(dr("NewStoTransIsNegBal") = False, 0, 1), "StoTransid=" & dr("StoTransid") & "AND bchid=" & gnBchid)
                 End If
@@ -251,13 +251,13 @@ ORDER BY StoTransCreateDate
                 If bIsUpdStoTrans = False Then
                     ' The extra WHERE condition limits the write to lines whose cost actually
                     ' differs.
-                    mdSQLTransSet(szSQL, "TTrnDtl", "trndtlCost=" & decUpdMvAmt, "trndtlid=" & dr("trndtlid") & "AND bchid=" & gnBchid & " AND trndtlCost<>" & decUpdMvAmt)
+                    mdSQLTransSet(szSQL, "TTrnDtl", "trndtlCost=" & decUpdMvAmt.ToString(System.Globalization.CultureInfo.InvariantCulture), "trndtlid=" & dr("trndtlid") & "AND bchid=" & gnBchid & " AND trndtlCost<>" & decUpdMvAmt.ToString(System.Globalization.CultureInfo.InvariantCulture))
                     mdSQLTransSet(szSQL, "TTrnHdr", "trnhdrCost=ISNULL((SELECT SUM(trndtlCost) FROM TTrnDtl WHERE trnhdrid=" & dr("trnhdrid") & " AND bchid=" & gnBchid & "),0)", "trnhdrid=" & dr("trnhdrid") & "AND bchid=" & gnBchid & " AND trnhdrCost<>ISNULL((SELECT SUM(trndtlCost) FROM TTrnDtl WHERE trnhdrid=" & dr("trnhdrid") & " AND bchid=" & gnBchid & "),0)")
                 End If
 
                 ' This is appended for every row, so each committed batch leaves the item's stored
                 ' average at the final value.
-                mdSQLTransSet(szSQL, "TStoItmMvg", "stoitmMvAvg=" & decMvAvg, "stoitmid=" & nStoitmid & "AND bchid=" & gnBchid)
+                mdSQLTransSet(szSQL, "TStoItmMvg", "stoitmMvAvg=" & decMvAvg.ToString(System.Globalization.CultureInfo.InvariantCulture), "stoitmid=" & nStoitmid & "AND bchid=" & gnBchid)
 
                 ' A batch is committed at row 0, then at rows 500, 1000 and so on, and at the last
                 ' row. The first batch therefore holds one row and the later ones hold 500.
