@@ -42,9 +42,9 @@ Public Class dlgCstResetPwd
         ' Quotes in the encrypted text are doubled so it stays inside the N'' literal.
         szSQL += " UPDATE TCst SET cstPassword=N'" & Replace(clsKeyCode.GetPasswordEncrypt(txtPw.Text.Trim), "'", "''") & "'" & " WHERE cstid=" & id & vbCrLf
 
-        ' SELECT 1 makes the batch return a row, whose first cell is read below as an Integer for
-        ' success.
-        szSQL += " SELECT 1 " & vbCrLf
+        ' SELECT @@ROWCOUNT makes the batch return a row, whose first cell is read below as an Integer;
+        ' a count above zero means success.
+        szSQL += " SELECT @@ROWCOUNT " & vbCrLf
 
         dt = New DataTable
 
@@ -60,7 +60,7 @@ Public Class dlgCstResetPwd
 
         ' A String in the first cell is shown as the message; any other type leaves the result
         ' False.
-        If TypeOf (dt(0)(0)) Is Integer Then
+        If TypeOf (dt(0)(0)) Is Integer AndAlso CInt(dt(0)(0)) > 0 Then
             bResult = True
         ElseIf TypeOf (dt(0)(0)) Is String Then
             MsgBox(dt(0)(0), MsgBoxStyle.Exclamation)

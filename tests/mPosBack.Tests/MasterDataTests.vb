@@ -183,6 +183,38 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub CustomerPasswordIsResetOnlyForAPickedCustomer()
+        Using frm As New frmCustInfo
+            frm.Show()
+            frm.btNew.PerformClick()
+            frm.ctlCustInfo.txtName.Text = "Siti Aminah"
+            Assert.Equal(0, AnswerMessageBoxes(Sub() frm.btSavePrint.PerformClick()))
+        End Using
+        ' OK before a customer is picked saves no password, so the dialog must not close as done.
+        Dim dlgNone As New dlgCstResetPwd
+        ShowAndAnswer(dlgNone, Sub(d)
+                                   d.txtPw.Text = "5678"
+                                   d.txtVerPw.Text = "5678"
+                                   d.OK_Button.PerformClick()
+                               End Sub)
+        Assert.NotEqual(DialogResult.OK, dlgNone.DialogResult)
+        Dim dlg As New dlgCstResetPwd
+        ShowAndAnswer(dlg, Sub(d)
+                               WhenShown(Of dlgCstListSel)(Sub(s)
+                                                               s.txtSch.Text = "Siti Aminah"
+                                                               s.btSearch.PerformClick()
+                                                               s.dgLV.Rows(0).Selected = True
+                                                               s.OK_Button.PerformClick()
+                                                           End Sub, Sub() d.btCstSel.PerformClick())
+                               d.txtPw.Text = "5678"
+                               d.txtVerPw.Text = "5678"
+                               d.OK_Button.PerformClick()
+                           End Sub)
+        Assert.Equal(DialogResult.OK, dlg.DialogResult)
+        Assert.Equal(clsKeyCode.GetPasswordEncrypt("5678"), Query("SELECT cstPassword FROM TCst WHERE cstName=N'Siti Aminah'").Rows(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub DiscountsAreSetUpPermittedAndLimited()
         ShowAndAnswer(New dlgDiscountInfo, Sub(dlg)
                                                dlg.txtName1.Text = "Staff"
