@@ -55,5 +55,6 @@ Public Class dlgCustPoint_Adjustment
             _nCstid = f._id
             txtCstName.Text = f._szCstName
         End If
+        f.Dispose()
     End Sub
 End Class
