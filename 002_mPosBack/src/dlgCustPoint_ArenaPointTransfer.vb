@@ -123,7 +123,7 @@ Public Class dlgCustPoint_ArenaPointTransfer
 
             ' Anything but a positive Integer is reported as a failure; a missing row throws and
             ' is caught below.
-            If TypeOf dtABC(0)(0) Is Integer AndAlso mdUtil.mdVal(dtABC(0)(0)) > 0 Then
+            If TypeOf dtABC.Rows(0)(0) Is Integer AndAlso mdUtil.mdVal(dtABC.Rows(0)(0)) > 0 Then
                 MsgBox("Point Transfer successful.", MsgBoxStyle.Information)
                 ' Clearing the customer forces a fresh selection before another transfer can be
                 ' saved.
@@ -131,7 +131,7 @@ Public Class dlgCustPoint_ArenaPointTransfer
                 Me.txtCstName.Text = ""
                 bRet = True
             Else
-                MsgBox("Transfer fails : " & dtABC(0)(0), MsgBoxStyle.Critical)
+                MsgBox("Transfer fails : " & dtABC.Rows(0)(0), MsgBoxStyle.Critical)
             End If
 
         Catch ex As Exception
