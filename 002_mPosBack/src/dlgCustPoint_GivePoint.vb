@@ -69,9 +69,12 @@ DROP TABLE #tmp
 
     Private Sub dlgCustPoint_GivePoint_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Call mdTools.mdChgCulture(Me, GetType(dlgCustPoint_GivePoint))
-        ' Runs the batch during Load, before the dialog is first shown.
-        If _bIsAutoRun Then btGenPoint.PerformClick()
 
+    End Sub
+
+    Private Sub dlgCustPoint_GivePoint_Shown(sender As Object, e As System.EventArgs) Handles MyBase.Shown
+        ' Runs the batch once the dialog is first shown.
+        If _bIsAutoRun Then btGenPoint.PerformClick()
     End Sub
 
     Private Function Save() As Boolean
@@ -84,7 +87,7 @@ DROP TABLE #tmp
 
             Using sqlConn As New clsSQLConn(mdConst.mdGetSQLConnectString())
                 sqlConn._nCmdTimeOut = 0
-                sqlConn.ExecString(strSQL)
+                Save = sqlConn.ExecString(strSQL)
             End Using
         Catch ex As Exception
             Call clsCommon.LogException("Give Point.Error : ", ex)
@@ -92,6 +95,5 @@ DROP TABLE #tmp
         ' Written after the Try, so the end entry is logged whether or not the batch threw.
         Call clsCommon.LogException("Give Point - End", Nothing)
 
-        Save = True
     End Function
 End Class
