@@ -37,15 +37,15 @@ Public Class dlgOrder_Queue
                 txtNumber.Text = clsCommon.GetQueueNo.ToString
             End If
             btCancel.Enabled = False
-            btDineIn.PerformClick()
+            btDineIn_ClickButtonArea(btDineIn, Nothing)
 
         Else
             If _szTableNo.StartsWith("TA") Then
                 _nTakeAway = 1
-                btTakeAway.PerformClick()
+                btDineIn_ClickButtonArea(btTakeAway, Nothing)
             Else
                 _nTakeAway = 2
-                btDineIn.PerformClick()
+                btDineIn_ClickButtonArea(btDineIn, Nothing)
             End If
 
             ' Removes the "TA" prefix so the box shows only the number.

@@ -61,7 +61,7 @@ Public Class dlgRptOrderList
 
         End If
 
-        btViewTbl.PerformClick()
+        btViewTbl_ClickButtonArea(btViewTbl, Nothing)
         ' _bInit turns true only after every header grid is bound and filled. SelectionChanged
         ' events raised during that setup therefore return early instead of running detail
         ' queries. The three calls below then load each detail grid once, for whatever row its

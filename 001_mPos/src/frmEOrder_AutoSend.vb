@@ -80,7 +80,7 @@ Public Class frmEOrder_AutoSend
                 Else
                     ' The worker starts automatically only when merchant config is returned; Exit
                     ' Sub keeps both buttons enabled in that case.
-                    btStart.PerformClick()
+                    btStart_ClickButtonArea(btStart, Nothing)
                     Exit Sub
                 End If
             Catch ex As Exception

@@ -39,7 +39,7 @@ Public Class dlgCustRepayment
 
         If DispDetail() = False Then
             ' Cancel the dialog if the record to edit no longer exists.
-            btCancel.PerformClick()
+            Cancel_Button_Click(btCancel, EventArgs.Empty)
         End If
     End Sub
 
@@ -159,12 +159,13 @@ L1:
     End Sub
 
     Private Sub btNewCust_Click(sender As System.Object, e As System.EventArgs) Handles btNewCust.Click
-        Dim dg As New dlgCstListSel
+        Using dg As New dlgCstListSel
 
-        If dg.ShowDialog(Me) = DialogResult.OK Then
-            txtCustomer.Text = dg._szCstName
-            nCustId = dg._id
-        End If
+            If dg.ShowDialog(Me) = DialogResult.OK Then
+                txtCustomer.Text = dg._szCstName
+                nCustId = dg._id
+            End If
+        End Using
     End Sub
 
     Private Sub txTtlAmt_TextChanged(sender As System.Object, e As System.EventArgs) Handles txTtlAmt.TextChanged

@@ -30,7 +30,7 @@ Public Class dlgEOrder_ItemInfo
         ' because closing happens before the final mdWait(False) line is reached.
         If Not DispDetail() Then
             Call mdUtil.mdWait(False)
-            btCancel.PerformClick()
+            Cancel_Button_Click(btCancel, EventArgs.Empty)
         End If
 
         Call mdUtil.mdWait(False)

@@ -61,7 +61,7 @@ Public Class dlgEOrder_ScheduleEdit
         ' Keeps the success path from falling into CloseForm.
         Exit Sub
 CloseForm:
-        Cancel_Button.PerformClick()
+        Cancel_Button_Click(Cancel_Button, EventArgs.Empty)
     End Sub
 
     ''' <summary>

@@ -31,7 +31,7 @@ Public Class dlgGSTAccInfo
 
         ' If no record is found for this id and branch, the dialog closes as cancelled.
         If DispDetail() = False Then
-            btCancel.PerformClick()
+            Cancel_Button_Click(btCancel, EventArgs.Empty)
         End If
     End Sub
 

@@ -43,7 +43,7 @@ Public Class dlgSSTAccInfo
         End If
         Me._nBchid = gnBchid
         If Not DispDetail() Then
-            btCancel.PerformClick()
+            Cancel_Button_Click(btCancel, EventArgs.Empty)
         End If
 
     End Sub

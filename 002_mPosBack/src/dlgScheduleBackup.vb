@@ -41,7 +41,7 @@ Public Class dlgScheduleBackup
         End Try
 ' Reached when the row is missing or loading fails; both close the dialog as Cancel.
 FormCancel:
-        Me.Cancel_Button.PerformClick()
+        Cancel_Button_Click(Cancel_Button, EventArgs.Empty)
     End Sub
 
     Private Sub ckUseSchBackup_CheckedChanged(sender As Object, e As EventArgs) Handles ckUseSchBackup.CheckedChanged

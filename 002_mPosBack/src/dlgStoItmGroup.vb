@@ -39,7 +39,7 @@ Public Class dlgStoItmGroup
         End If
         If _lstBchid.Count = 0 Then
             MsgBox(mdTools.mdGetLangString("Global", "CannotFindBranchId", "Cannot Find Branch Id"), MsgBoxStyle.Exclamation)
-            Cancel_Button.PerformClick()
+            Cancel_Button_Click(Cancel_Button, EventArgs.Empty)
             Exit Sub
         End If
 

@@ -39,7 +39,7 @@ Public Class dlgUserInfo
         If _nId <> 0 Then
             Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT TOP 1 * FROM TUser WHERE usrid=@p0 ", _nId).Tables(0)
             If dt.Rows.Count = 0 Then
-                Cancel_Button.PerformClick()
+                Cancel_Button_Click(Cancel_Button, EventArgs.Empty)
                 Exit Sub
             End If
             Dim dr As DataRow = dt.Rows(0)

@@ -11,7 +11,7 @@ Public Class frmMbMbTrnList
         ' This must follow InitListItem, because GetList merges into the columns defined there.
         If _szPhoneNumber <> "" Then
             txtSch.Text = _szPhoneNumber
-            btGO.PerformClick()
+            btGO_Click(btGO, EventArgs.Empty)
         End If
     End Sub
     Private Sub InitListStyle()

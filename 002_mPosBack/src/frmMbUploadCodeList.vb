@@ -12,7 +12,7 @@ Public Class frmMbUploadCodeList
         InitListItem()
 
         ' Runs after InitListItem because GetList writes to the Key column added there.
-        btGO.PerformClick()
+        btGO_Click(btGO, EventArgs.Empty)
     End Sub
 
     Private Sub InitListStyle() 'dgLV
