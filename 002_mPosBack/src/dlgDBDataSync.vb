@@ -40,7 +40,7 @@ Public Class dlgDBDataSync
         End Using
         If dtTCommon.Rows.Count > 0 Then
             If dtTCommon.Rows(0)("comDateTime") Is DBNull.Value OrElse CDate(dtTCommon.Rows(0)("comDateTime")).AddSeconds(_nSyncSeconds) < CDate(dtTCommon.Rows(0)("Now")) Then
-                tmSync.Start()
+                Me.Invoke(New MethodInvoker(AddressOf tmSync.Start))
                 tmSync.Tag = True
                 Using sqlConn As New clsSQLConn(mdConst.mdGetSQLConnectString)
                     sqlConn.ExecString("UPDATE TCommon SET comDateTime=GETDATE() WHERE comid=139")
@@ -88,6 +88,9 @@ Public Class dlgDBDataSync
     End Sub
 
     Private Sub bgwkSync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwkSync.RunWorkerCompleted
+        If e.Error IsNot Nothing AndAlso _szError = "" Then
+            _szError = e.Error.Message
+        End If
         If tmSync.Tag Then
             'for 1.0.5.9 Restore Sync Flag if sync complete 
             tmSync.Stop()
@@ -146,14 +149,16 @@ Public Class dlgDBDataSync
             Else
                 Me.Close()
             End If
+            Exit Sub
         End If
 
-        If CheckUpdateAndInternetConnection(_szCompanyCode, False) = False Then
+        If CheckUpdateAndInternetConnection(_szCompanyCode, _bIsHide) = False Then
             If _bIsHide Then
                 Application.Exit()
             Else
                 Me.Close()
             End If
+            Exit Sub
         End If
 
         If _bIsHide Then
@@ -239,6 +244,7 @@ Public Class dlgDBDataSync
                     DataSet = clsCommon.DecompressData(oRet)
                 Catch ex As Exception
                     clsCommon.LogException("DecompressData : ", ex)
+                    _szError = ex.Message
                     Exit Function
                 End Try
 
@@ -392,7 +398,7 @@ Public Class dlgDBDataSync
                                 Dim oRetScript As Object = sqlConn.ExecuteScalar(szSql)
                                 If mdUtil.mdVal(oRetScript) > 0 Then
                                     bHasUpdate = True
-                                    GoTo DownloadImage
+                                    If _bIsSyncMemberOnly = True Then GoTo DownloadImage
                                 End If
                             Catch ex As Exception
                                 clsCommon.LogException("DoSyncDownload SQL : ", ex)
@@ -1088,6 +1094,7 @@ EndComplete:
         'FromHQ TABLE BACK TO DO TABLE   
         If szStRet = "Complete" Then
             Dim szCode As String = ""
+            szCmd = ""
             If rstrCode.Length > 0 Then
                 For j As Integer = 0 To rstrCode.Length - 1
                     If szCode <> "" Then szCode &= ","
@@ -1413,6 +1420,7 @@ EndComplete:
             If locked Then
                 mut.ReleaseMutex()
             End If
+            mut.Dispose()
         End Try
 
     End Sub
