@@ -150,10 +150,13 @@ Public Class dlgDBManage
                             cmd.FillData(colname, ds)
                         Next
                     Catch ex As Exception
-                        ' This catch only reports. The function still returns True, and it also
-                        ' returns True when IsConnOK is false and nothing ran.
+                        ' This catch reports and returns False. False is also returned when
+                        ' IsConnOK is false and nothing ran.
                         MsgBox("Delete fail: " & ex.Message, MsgBoxStyle.Information)
+                        Return False
                     End Try
+                Else
+                    Return False
                 End If
             End Using
         Catch ex As Exception
@@ -275,7 +278,10 @@ Public Class dlgDBManage
                         Next
                     Catch ex As Exception
                         MsgBox("Delete fail: " & ex.Message, MsgBoxStyle.Information)
+                        Return False
                     End Try
+                Else
+                    Return False
                 End If
             End Using
         Catch ex As Exception
