@@ -169,7 +169,9 @@ Partial Public Class dlgAxisDeposit
             ' The exclusive app lock is owned by the transaction, so COMMIT or ROLLBACK releases
             ' it. It serialises the id counters read below with other batches that lock
             ' 'mutexSQL'. The wait is capped at 10 seconds.
-            szSQLCmd += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            szSQLCmd += " DECLARE @getLockRes int " & vbCrLf
+            szSQLCmd += " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            szSQLCmd += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
             ' The hour of this TCommon datetime marks where the business day starts; see
             ' trnhdrDateTrans below.
@@ -679,6 +681,8 @@ Partial Public Class dlgAxisDeposit
             ' The rethrown message carries the line number of the first stack frame. It is 0 when
             ' no debug symbols are available.
             Throw New Exception("VoidDeposit - mdSQLFillData - Line: " & StackFrame.GetFrame(0).GetFileLineNumber().ToString & " - " & ex.Message, ex)
+        Finally
+            frmCashRecv.Dispose()
         End Try
 
         ' Only the success SELECT returns two columns, with the new header id in the second. Any

@@ -146,7 +146,9 @@ Public Class dlgDpstInfo
             ' An exclusive application lock held until commit, with a 10 second wait. It
             ' serialises every batch that uses the same resource name, so two of them cannot take
             ' the same ids below.
-            _Sql = _Sql & " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            _Sql = _Sql & " DECLARE @getLockRes int " & vbCrLf
+            _Sql = _Sql & " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+            _Sql = _Sql & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
             _Sql = _Sql & " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=4); " & vbCrLf
 
@@ -323,6 +325,19 @@ Public Class dlgDpstInfo
             _Sql = _Sql & " Select 1,@trnhdrid " & vbCrLf
 
             Call mdSqlComm.mdSQLFillData(_Sql, _Da, Nothing)
+            Dim _Ok As Boolean = False
+            If _Da.Tables.Count > 0 Then
+                Dim _Tb As DataTable = _Da.Tables(_Da.Tables.Count - 1)
+                If _Tb.Rows.Count > 0 AndAlso _Tb.Columns.Count = 2 Then
+                    _Ok = True
+                ElseIf _Tb.Rows.Count > 0 Then
+                    dlgMsgBox.ShowMsg(Me, _Tb.Rows(0).Item(0).ToString, MsgBoxStyle.OkOnly)
+                End If
+            End If
+            If _Ok Then
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                Me.Close()
+            End If
            
 
 

@@ -61,7 +61,7 @@ Public Class dlgRptOrderList
 
         End If
 
-        btViewTbl.PerformClick()
+        btViewTbl_ClickButtonArea(btViewTbl, Nothing)
         ' _bInit turns true only after every header grid is bound and filled. SelectionChanged
         ' events raised during that setup therefore return early instead of running detail
         ' queries. The three calls below then load each detail grid once, for whatever row its
@@ -644,12 +644,13 @@ Public Class dlgRptOrderList
         ' OK shows a message and stops. This check comes before the selection checks, so the
         ' prompt can appear even when nothing is selected.
         If (glUsrLevel And enumUsrLevel.LevelCanPrintKitchenReceipt) = 0 Then
-            Dim dlg As New dlgCaptainPw
-            dlg._nViewType = dlgCaptainPw.enumViewType.PermissionRePrintKitchen
-            If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
-                dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoPermissionToRePrintKitchenReceipt", ""), vbOKOnly)
-                Exit Sub
-            End If
+            Using dlg As New dlgCaptainPw
+                dlg._nViewType = dlgCaptainPw.enumViewType.PermissionRePrintKitchen
+                If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                    dlgMsgBox.ShowMsg(Me, mdGetLangString("Global", "NoPermissionToRePrintKitchenReceipt", ""), vbOKOnly)
+                    Exit Sub
+                End If
+            End Using
         End If
 
         ' Visibility decides the view: item first, then table, otherwise printer.

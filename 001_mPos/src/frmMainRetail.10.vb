@@ -298,9 +298,11 @@ Partial Public Class frmMainRetail
 
 
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            ' For the key code or eyewear setups the entered amount replaces the line price
-            ' directly, not as an adjustment.
-            If clsKeyCode.GetKeyCode = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear Then
+            ' For the key code or eyewear setups the entered amount replaces an item line's price
+            ' directly, not as an adjustment. Discount and extra-charge lines go to their branches.
+            If (clsKeyCode.GetKeyCode = "pKhG54" OrElse gStartUpType = enumStartUpType.POS_Eyewear) _
+                AndAlso drt.Item("odrdtlLineType") <> enumTrnDtlLineType.LineDiscount _
+                AndAlso drt.Item("odrdtlLineType") <> enumTrnDtlLineType.LineExtraCharges Then
                 '------- Function: AdminOverride
                 Dim dtMinAmt As New DataTable
                 Dim vRdmPhoneNumber As String
@@ -310,7 +312,7 @@ Partial Public Class frmMainRetail
 
                 ' A null or zero minimum price means no limit. A price below a positive minimum
                 ' needs permission, and the phone number and verifier are saved on the line.
-                If IsDBNull(dtMinAmt(0).Item(0)) Then
+                If dtMinAmt.Rows.Count = 0 OrElse IsDBNull(dtMinAmt(0).Item(0)) Then
                 ElseIf dtMinAmt(0).Item(0) > 0 Then
                     If mdVal(dlg.txtAmt.Text) < dtMinAmt(0).Item(0) Then
                         vRdmPhoneNumber = ""

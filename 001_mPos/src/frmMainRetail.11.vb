@@ -345,6 +345,12 @@ Partial Public Class frmMainRetail
         Else
             lstId.Add(dgOrder.Rows(intSelectIndex).Cells("odrdtlid").Value)
         End If
+        For Each nId As Integer In lstId
+            For Each drDel As DataRow In _dtOdrDtl.Select("odrdtlid=" & nId)
+                drDel.Delete()
+            Next
+        Next
+        _dtOdrDtl.AcceptChanges()
 
         If dgOrder.Rows.Count > 0 Then
             If intSelectIndex >= dgOrder.Rows.Count Then
@@ -530,9 +536,9 @@ Partial Public Class frmMainRetail
             End If
         ElseIf bIsInvoice AndAlso mdConst.gStartUpType = enumStartUpType.POS_Eyewear AndAlso _dtOdrHdr(0)("cstDispName") = "CASH" Then
             ' Eyewear invoices also reopen the dialog while the customer is still the CASH default
-            ' from DoClear. Only cstid 0 is refused afterwards.
+            ' from DoClear. Without another customer chosen, the invoice is refused.
             DoCust()
-            If _dtOdrHdr(0)("cstid") = 0 Then
+            If _dtOdrHdr(0)("cstid") = 0 OrElse _dtOdrHdr(0)("cstid") = _nCashCstid Then
                 dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "PleaseInputCustomer", ""), MsgBoxStyle.OkOnly)
                 Return
             End If

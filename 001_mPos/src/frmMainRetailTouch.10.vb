@@ -258,7 +258,9 @@ Partial Public Class frmMainRetailTouch
         If rtn = Windows.Forms.DialogResult.OK Then
             ' This branch sets the price directly instead of adding an adjustment. The condition
             ' matches the prefill branch above, which does not set _DiscountType.
-            If clsKeyCode.GetKeyCode() = "pKhG54" Or gStartUpType = enumStartUpType.POS_Eyewear Then
+            If (clsKeyCode.GetKeyCode() = "pKhG54" Or gStartUpType = enumStartUpType.POS_Eyewear) _
+                AndAlso oRow("odrdtlLineType") <> enumTrnDtlLineType.LineDiscount _
+                AndAlso oRow("odrdtlLineType") <> enumTrnDtlLineType.LineExtraCharges Then
                 Dim dtData As New DataTable
                 Dim szSQL As String
 
@@ -266,7 +268,7 @@ Partial Public Class frmMainRetailTouch
                 mdSQLFillData(szSQL, dtData, Nothing)
                 ' A NULL or zero stoitmMinPrice means any price is accepted without further
                 ' checks.
-                If IsDBNull(dtData(0)(0)) Then
+                If dtData.Rows.Count = 0 OrElse IsDBNull(dtData(0)(0)) Then
 
                 ElseIf dtData(0)(0) > 0 AndAlso mdVal(_frm.txtAmt.Text) < dtData(0)(0) Then
                     ' A price below the minimum needs DoPermission to succeed. Its phone number

@@ -336,7 +336,8 @@ Partial Public Class clsDBExec
             ' below assume only one settlement runs between here and the commit: the MAX()+1 and
             ' counter+1 ids (receipt number, StoTransid, trnhdrid, trndtlid), the deposit claim
             ' and the paid-quantity guard.
-            sbSQL.AppendLine(" EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sbSQL.AppendLine(" DECLARE @LockResult int EXEC @LockResult = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sbSQL.AppendLine(" IF @LockResult<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END ")
             ' In QR or bank modes, a deposit can be claimed only once. The deposit header must
             ' exist with trnhdrDpstRefid still NULL. It is linked to this receipt further down,
             ' inside the same lock.
@@ -365,6 +366,7 @@ Partial Public Class clsDBExec
                     lnOdrdtlQty = rw("odrdtlQty")
                 End If
                 If lnOdrdtlQty = 0 Then Continue For
+                If dtOdrDtl.Columns.Contains("odrdtlUomRate") AndAlso rw("odrdtlUomRate") IsNot DBNull.Value Then lnOdrdtlQty *= CDec(rw("odrdtlUomRate"))
                 ' A plain item (type 0) is listed when its stock total is below the settled
                 ' quantity. A BOM item (type 3) lists each component whose stock is below
                 ' component quantity times settled quantity. Lines with no stock item or zero
@@ -383,7 +385,7 @@ Partial Public Class clsDBExec
             ' on several lines are summed first, so the check covers the combined demand. Lines
             ' with zero or negative quantity are ignored.
             If bChkMnItmStock Then
-                Dim dicMinuAmount As New Dictionary(Of Integer, Integer)
+                Dim dicMinuAmount As New Dictionary(Of Integer, Decimal)
                 Dim dicItmName As New Dictionary(Of Integer, String)
 
                 For x As Integer = 0 To lstRow.Count - 1

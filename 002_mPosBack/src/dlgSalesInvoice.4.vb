@@ -96,7 +96,8 @@ Partial Public Class dlgSalesInvoice
                 szSQL += " SELECT N'Program Version Not Match. Please use latest version.' RETURN END " & vbCrLf
 
                 szSQL += " begin transaction " & vbCrLf
-                szSQL += " EXEC sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+                szSQL += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
+                szSQL += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
                 szSQL += " Set @TotalCost=0 " & vbCrLf
                 szSQL += " Set @TotalSvcAmt=0 " & vbCrLf
@@ -155,7 +156,7 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " END " & vbCrLf
                     clsDBExec.SQLGetDocName(szSQL, "@docKtnNameid", "@KtnName", True)
                     szSQL += " IF (@stoitmid >0) BEGIN " & vbCrLf
-                    szSQL += " SET @Cost=ISNULL((SELECT SUM( " & decQty & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " & vbCrLf
+                    szSQL += " SET @Cost=ISNULL((SELECT SUM( " & (decQty * decUomRate) & " * stoitmMvAvg)  FROM TStoItmMvg WHERE stoitmid=@stoitmid and bchid=" & _Refbchid & "),0) " & vbCrLf
                     szSQL += " SET @trndtlRcpName=(select stoitmRcpName from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " SET @trndtlCommission=(select stoitmCommission from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " SET @trndtlTypeCommissionPercent=(select stoitmTypeCommissionPercent from TStoItmAcc where stoitmid=@stoitmid and bchid=" & _Refbchid & ") " & vbCrLf
