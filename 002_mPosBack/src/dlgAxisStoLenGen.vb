@@ -136,6 +136,21 @@ Public Class dlgAxisStoLenGen
 
     End Sub
 
+    ''' <summary>
+    ''' The change-table and TCommon updates that end a save or a delete.
+    ''' </summary>
+    Private Sub AddChangeUpdates(ByRef sSQL As String)
+        If _nBchid = 9999 Then
+            For ngrp As Integer = 0 To _dtGrpEdit.Rows.Count - 1
+                mdDBUpdateChangeTable(sSQL, "TStoItmAcc", _dtGrpEdit.Rows(ngrp)("bchid"))
+            Next
+        End If
+
+        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+
+        sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+    End Sub
+
     Private Function Save() As Boolean
         Dim Stotem As New DataSet
         Dim dtSto As New DataTable
@@ -314,15 +329,7 @@ Public Class dlgAxisStoLenGen
             ' of their own when the last row already exists after earlier rows were saved. A failure
             ' on an earlier row exits before they are sent.
             If nRow = _dtList.Rows.Count - 1 Then
-                If _nBchid = 9999 Then
-                    For ngrp = 0 To _dtGrpEdit.Rows.Count - 1
-                        mdDBUpdateChangeTable(sSQL, "TStoItmAcc", _dtGrpEdit.Rows(ngrp)("bchid"))
-                    Next
-                End If
-
-                sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-
-                sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+                AddChangeUpdates(sSQL)
             End If
             sSQL = sSQL & " COMMIT TRANSACTION " & vbCrLf
             sSQL = sSQL & " Select @stoitmid " & vbCrLf
@@ -336,16 +343,7 @@ Public Class dlgAxisStoLenGen
                 If RetVal <> -1 Then bSaved = True
                 If RetVal = -1 AndAlso bSaved AndAlso nRow = _dtList.Rows.Count - 1 Then
                     sSQL = ""
-                    If _nBchid = 9999 Then
-                        For ngrp = 0 To _dtGrpEdit.Rows.Count - 1
-                            mdDBUpdateChangeTable(sSQL, "TStoItmAcc", _dtGrpEdit.Rows(ngrp)("bchid"))
-                        Next
-                    End If
-
-                    sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-
-                    sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
-
+                    AddChangeUpdates(sSQL)
                     mdSQLTransEndRet(sSQL)
                 End If
             Else
@@ -436,16 +434,7 @@ SaveEnd:
         ' deleted.
         If bDelete Then
             sSQL = ""
-            If _nBchid = 9999 Then
-                For ngrp = 0 To _dtGrpEdit.Rows.Count - 1
-                    mdDBUpdateChangeTable(sSQL, "TStoItmAcc", _dtGrpEdit.Rows(ngrp)("bchid"))
-                Next
-            End If
-            'Update 
-            sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-
-            sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
-
+            AddChangeUpdates(sSQL)
             Dim RetVal As Object = mdSQLTransEndRet(sSQL)
         End If
 
