@@ -500,7 +500,7 @@ cleanup:
                             IO.File.Delete(szDownloadFileName)
 
                             Exit Do
-                        ElseIf (ts.Substring(0, 5) = "error") Then
+                        ElseIf (ts.StartsWith("error")) Then
                             _szError = ts
                             IO.File.Delete(clsCommon.GetTmpFolder() & "temp\" & szResultFile)
                             IO.File.Delete(szDownloadFileName)

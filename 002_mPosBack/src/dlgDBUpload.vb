@@ -57,7 +57,10 @@ Public Class dlgDBUpload
     End Sub
 
     Private Sub bgwkSync_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwkSync.RunWorkerCompleted
-        If _szError <> "" Then
+        If e.Error IsNot Nothing Then
+            LogException("Sync : ", e.Error)
+            lblMsg.Text = e.Error.Message
+        ElseIf _szError <> "" Then
             lblMsg.Text = _szError
         End If
         btDownload.Enabled = True
@@ -77,10 +80,12 @@ Public Class dlgDBUpload
         Me.lblMsg.Text = ""
         If Not clsCommon.GetCompanyCode(_szCompanyCode) Then
             Me.Close()
+            Exit Sub
         End If
 
         If Not CheckUpdateAndInternetConnection(_szCompanyCode) Then
             Me.Close()
+            Exit Sub
         End If
 
         If _bAutoSync Then
@@ -147,10 +152,12 @@ Public Class dlgDBUpload
             ElseIf szData = "complete" Then
                 File.Delete(szStatusFile)
                 Exit Do
-            ElseIf szData.Substring(0, 5) = "error" Then
+            ElseIf szData.StartsWith("error") Then
                 File.Delete(szStatusFile)
                 _szError = szData
                 Exit Function
+            Else
+                System.Threading.Thread.Sleep(1000)
 
             End If
         Loop
@@ -255,6 +262,7 @@ Public Class dlgDBUpload
 
         If szResult = "Complete" Then
             Dim szUpdValue As String = ""
+            szSQL = ""
             If szResultArr.Length > 0 Then
                 For m As Integer = 0 To szResultArr.Length - 1
                     If szUpdValue <> "" Then
@@ -413,7 +421,7 @@ ErrTag:
                         File.Delete(szStatusFile)
                         File.Delete(szTempFolder)
                         Exit Do
-                    ElseIf szData.Substring(0, 5) = "error" Then
+                    ElseIf szData.StartsWith("error") Then
                         _szError = szData
                         File.Delete(szStatusFile)
                         File.Delete(szTempFolder)
@@ -453,6 +461,7 @@ ErrTag:
                 data = ""
                 _nProgress = 85
                 d.Invoke("Updating Branch Data .....", _nProgress, 0)
+                Dim bUpdated As Boolean = False
                 If bRet AndAlso dtSync.Rows.Count > 0 Then
                     data = ""
                     data += " BEGIN TRANSACTION" + vbCrLf
@@ -506,30 +515,32 @@ ErrTag:
                             bRet = False
                         End If
                     End Using
+                    bUpdated = bRet
+                End If
 
+                _nProgress = 95
+                d.Invoke("Updating Branch Data .....", _nProgress, 0)
 
+                data = "DROP DATABASE " & szRestoreDBName
+                Using cSB As New clsSQLConn(mdConst.mdGetMasterSQLConnectString)
+                    If cSB.IsConnOK(False) Then
+                        Try
+                            bRet = cSB.ExecString(data)
 
-                    _nProgress = 95
-                    d.Invoke("Updating Branch Data .....", _nProgress, 0)
+                        Catch ex As Exception
+                            LogException("SQL DELETE table : ", ex)
+                            _szError = ex.Message
+                            GoTo ErrTag
 
-                    data = "DROP DATABASE " & szRestoreDBName
-                    Using cSB As New clsSQLConn(mdConst.mdGetMasterSQLConnectString)
-                        If cSB.IsConnOK(False) Then
-                            Try
-                                bRet = cSB.ExecString(data)
+                        End Try
+                    Else
+                        bRet = False
+                    End If
+                End Using
 
-                            Catch ex As Exception
-                                LogException("SQL DELETE table : ", ex)
-                                _szError = ex.Message
-                                GoTo ErrTag
-
-                            End Try
-                        Else
-                            bRet = False
-                        End If
-                    End Using
-
-
+                If Not bUpdated Then
+                    _szError = "Update Branch Data Failed"
+                    GoTo ErrTag
                 End If
 
                 '>> Last Sync Date

@@ -347,7 +347,7 @@ Module mdMain
             ElseIf szStr = "complete" Then
                 System.IO.File.Delete(szStartupDBTmpFile)
                 Exit Do
-            ElseIf szStr.Substring(0, 5) = "error" Then
+            ElseIf szStr.StartsWith("error") Then
                 clsCommon.LogToFile(szSysLogFile, "DoUploadDbToCloud.Error1 : " & szStr)
                 System.IO.File.Delete(szStartupDBTmpFile)
                 Exit Sub
