@@ -133,13 +133,15 @@ Public Class dlgDiscountInfo
             ocbTypeTemp = Controls.Find(oCtrlRef, True)
             oCboTemp = Controls.Find(oCtrlType, True)
 
-            SqlCommand &= " select @Count=(Select count(*) From TDscntRef Where dscntrefid=" & ii & " and bchid=" & gnBchid & ") " & vbCrLf
-            ' An empty name clears the slot: its discount row and its permission rows are removed
-            ' if the slot exists.
+            Dim strBchCond As String = " and bchid=" & gnBchid
+            If gnBchid = 9999 Then strBchCond = " and bchid IN (SELECT bchinfoid FROM TBchInfo WHERE bchid=9999)"
+            SqlCommand &= " select @Count=(Select count(*) From TDscntRef Where dscntrefid=" & ii & strBchCond & ") " & vbCrLf
+            ' An empty name clears the slot: its discount and permission rows for this branch are
+            ' removed if the slot exists.
             If oTxtNameTemp(0).Text = "" Then
                 SqlCommand &= " if @Count>0 BEGIN " & vbCrLf
-                SqlCommand &= "  DELETE FROM TDscntRef where dscntrefid=" & ii & vbCrLf
-                SqlCommand &= "  DELETE FROM TDscntPermission where dscntRefid=" & ii & vbCrLf
+                SqlCommand &= "  DELETE FROM TDscntRef where dscntrefid=" & ii & strBchCond & vbCrLf
+                SqlCommand &= "  DELETE FROM TDscntPermission where dscntRefid=" & ii & strBchCond & vbCrLf
                 SqlCommand &= " END " & vbCrLf
             Else
                 mdDBInstString(strField, strFieldG, "dscntrefid", ii, strSQLCmd, False)

@@ -243,6 +243,20 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub GroupedDiscountIsSavedOnceABranchAndHQClearsOnlyItsOwn()
+        ' HQ's branch list (9999) holds branches 8 and 9; slot 2 saved twice there, then set and cleared at the head office.
+        Query("INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchinfoPriceGroup,bchid) VALUES(8,N'B8',N'Ipoh',1,0,9999),(9,N'B9',N'Klang',1,0,9999)")
+        For Each nBch As Integer In {9999, 9999, 0, 0}
+            gnBchid = nBch
+            ShowAndAnswer(New dlgDiscountInfo, Sub(dlg)
+                                                   dlg.txtName2.Text = If(nBch = 9999 OrElse dlg.txtName2.Text = "", "Member", "")
+                                                   dlg.OK_Button.PerformClick()
+                                               End Sub)
+        Next
+        Assert.Equal({8, 9}, Query("SELECT bchid FROM TDscntRef WHERE dscntrefid=2 ORDER BY bchid").AsEnumerable().Select(Function(r) CInt(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub DiscountOptionRefusesLettersAndSavesTheOtherValues()
         ' User siti added; in Discount Option her percent 10, Enter, her ringgit 5, Enter, xyz, Enter (5 kept), emptied,
         ' Enter, OK: no message, 10 saved and the emptied ringgit as null.
