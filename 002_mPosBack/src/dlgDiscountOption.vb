@@ -196,7 +196,9 @@ Public Class dlgDiscountOption
         sSQL += " select 1 " + vbCrLf
         nRet = mdSqlComm.mdSQLTransEndRet(sSQL)
 
-        bRet = True
+        If nRet IsNot Nothing AndAlso Not IsDBNull(nRet) AndAlso nRet.ToString() = "1" Then
+            bRet = True
+        End If
 
         Call mdUtil.mdWait(False)
         Save = bRet
