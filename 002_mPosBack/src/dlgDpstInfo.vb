@@ -196,7 +196,7 @@ Public Class dlgDpstInfo
             MsgBox(objRet, MsgBoxStyle.Exclamation)
             GoTo EndFunc
         End If
-        txtDocNumber.Text = _dpsthdrid.ToString("000000")
+        txtDocNumber.Text = CInt(mdSQLFillParam(" Select dpsthdrRefid from TDpstHdr where dpsthdrid=@p0 ", _dpsthdrid).Tables(0).Rows(0)(0)).ToString("000000")
 
         bReturn = True
 EndFunc:
