@@ -43,6 +43,7 @@ Public Class dlgEOrder_ImportMenu
         If gszEOderMchtCode = "" Then
             MsgBox(mdTools.mdGetLangString("Global", "MerchantCodeNotFound"))
             Me.Close()
+            Return
         End If
 
         Try
@@ -174,6 +175,7 @@ Public Class dlgEOrder_ImportMenu
         gbxProp.Enabled = True
         gbxQty.Enabled = True
         OK_Button.Enabled = True
+        btStop.Enabled = True
     End Sub
 
     ''' <summary>
@@ -494,8 +496,9 @@ Public Class dlgEOrder_ImportMenu
 
         If clsApiSvc.AddTimeSchd(jar) = False Then
             AddMsg_CallBack("Error ")
+        Else
+            bRet = True
         End If
-        bRet = True
 
 ' Reached on Stop or a cancelled session, and returns False.
 ImportTimeSchd_ExitPoint:
@@ -622,7 +625,7 @@ ORDER BY Department, Category, mnitmName, mnitmid, mnPriceName
                         If dr("mnPriceName") IsNot DBNull.Value Then
                             ' An online price name "-" is matched as "#", the name the export
                             ' query gives it.
-                            Dim szPriceName As String = If(dr("mnPriceName") = "-", "#", mdSQLMkStr(dr("mnPriceName")))
+                            Dim szPriceName As String = If(dr("mnPriceName") = "-", "#", CStr(dr("mnPriceName")))
                             Dim drsTmp As DataRow() = dtRes.Select("ItemID=" & dr("mnitmid") & " AND PriceName='" & mdSQLMkStr(szPriceName) & "' ", "")
                             If drsTmp.Length > 0 Then
                                 drsTmp(0)("WebPriceName") = dr("odrmnprcName")
@@ -1018,6 +1021,7 @@ ImportMnItm_ExitPoint:
                 jo.Add("kp", gszEOderMchtCode)
                 jo.Add("lu", 0)
                 Dim obj As Object = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Order/DelMenuCmb", jo)
+                bRet = True
             Else
                 Dim jo As New JObject
                 jo.Add("av", "5000")
