@@ -300,7 +300,7 @@ Public Class dlgEOrder_ItemInfo
                 Exit Try
             End If
             '--------------------------------------------Check If All Items Price Are Null!--------------------------------------------
-            Dim bIsNULL1 As Boolean = False
+            Dim bIsNULL1 As Boolean = True
 
             For Each drPriceList As DataRow In _dtPrice.Rows
                 If drPriceList.Item("kz") IsNot DBNull.Value AndAlso Not drPriceList.Item("kz").ToString.Trim = "" Then
@@ -324,7 +324,7 @@ Public Class dlgEOrder_ItemInfo
             For Each drPriceList As DataRow In _dtPrice.Rows
                 ' Only prices with a web name are sent. The local name, default flag and
                 ' descriptions go with each one.
-                If drPriceList.Item("kz") Is DBNull.Value OrElse drPriceList.Item("kz") = "" Then
+                If drPriceList.Item("kz") Is DBNull.Value OrElse drPriceList.Item("kz").ToString.Trim = "" Then
                     Continue For
                 End If
 
