@@ -211,7 +211,9 @@ Partial Public Class dlgEOrder_Setting
 
             Using response = request.GetResponse()
                 Using respStream = response.GetResponseStream()
-                    Image = System.Drawing.Bitmap.FromStream(respStream)
+                    Using img = System.Drawing.Image.FromStream(respStream)
+                        Image = New System.Drawing.Bitmap(img)
+                    End Using
                     DownloadImage = True
                 End Using
             End Using
