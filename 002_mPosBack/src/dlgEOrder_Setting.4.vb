@@ -36,6 +36,7 @@ Partial Public Class dlgEOrder_Setting
                 _byteImgBanner = clsCommon.ResizeImage(imgInfo, 1025, 350, "")
                 pbxCmpBanner.Image = clsCommon.ConvertByteArrayToImage(_byteImgBanner)
             End If
+            imgInfo.Dispose()
         End If
     End Sub
 
