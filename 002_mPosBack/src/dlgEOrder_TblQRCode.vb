@@ -154,6 +154,7 @@ Public Class dlgEOrder_TblQRCode
             encImg = encoder.Encode(szToken, System.Text.Encoding.UTF8)
 
             encImg.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
+            encImg.Dispose()
 
             ' On failure the error is shown and Nothing is returned.
             result = ms.ToArray
