@@ -69,6 +69,10 @@ Public Class dlgEditList
     ''' </summary>
     Dim _bdgLVLoading As Boolean = False
     ''' <summary>
+    ''' True when the last DeleteKitchen script completed for every branch it ran for.
+    ''' </summary>
+    Dim _bKtnDeleted As Boolean = False
+    ''' <summary>
     ''' The value dgLV_CellValidating puts back into an emptied cell, which dgLV_CellEndEdit writes once Mono's grid
     ''' has committed the empty text (it takes the text before CellValidating).
     ''' </summary>
@@ -161,7 +165,7 @@ Public Class dlgEditList
             InitListItem_Kitchen()
             If mdConst.gnBchid = 9999 Then
                 ' This runs after InitListItem_Kitchen. Its ReadOnly settings replace the
-                ' permission-based ones for every visible column.
+                ' ones set there, and the permission-based ones are then applied again.
                 SetKitchenListReadOnly(False)
             End If
         ElseIf _DialogType = enumDialogType.TypeMnCat Then
@@ -969,7 +973,13 @@ Public Class dlgEditList
             If dgLV.Rows(i).Cells("mnPriceid").Value Is DBNull.Value Then
                 strSQL2 &= " select @id=@id + 1 " + vbCrLf
             Else
-                mdSQLTransSet(strSQL2, "TMapItmPrice", "mapItmPriceCatName=N'" & mdSQLMkStr(CStr(dgLV.Rows(i).Cells("mnPriceName").Value).Trim) & "'", "mnPriceid=" & dgLV.Rows(i).Cells("mnPriceid").Value)
+                If _nBchid = 9999 Then
+                    For k = 0 To _dtGrpEdit.Rows.Count - 1
+                        mdSQLTransSet(strSQL2, "TMapItmPrice", "mapItmPriceCatName=N'" & mdSQLMkStr(CStr(dgLV.Rows(i).Cells("mnPriceName").Value).Trim) & "'", "mnPriceid=" & dgLV.Rows(i).Cells("mnPriceid").Value & " and ktnid=" & _nKtnId & " and bchid=" & _dtGrpEdit.Rows(k)("bchid"))
+                    Next
+                Else
+                    mdSQLTransSet(strSQL2, "TMapItmPrice", "mapItmPriceCatName=N'" & mdSQLMkStr(CStr(dgLV.Rows(i).Cells("mnPriceName").Value).Trim) & "'", "mnPriceid=" & dgLV.Rows(i).Cells("mnPriceid").Value & " and ktnid=" & _nKtnId & " and bchid=" & _nBchid)
+                End If
             End If
         Next
 
@@ -1317,9 +1327,10 @@ Public Class dlgEditList
                         strSQL1 = ""
                         strSQL3 = ""
 
-                        ' From All only the name is written, and the condition has no bchid, so
-                        ' the rename reaches this department in every branch.
+                        ' From All only the name and position are written, and the condition has
+                        ' no bchid, so the change reaches this department in every branch.
                         mdDBInstString(strSQL, strSQL1, "ktnName", lcdtList.Rows(i)("ktnName"), strSQL3, False)
+                        mdDBInstString(strSQL, strSQL1, "ktnIndex", i + 1, strSQL3, False)
                         mdSQLTransSet(strSQL2, "TKitchen", strSQL3, "ktnid=" & lcdtList.Rows(i)("ktnid"))
                     ElseIf lcdtList.Rows(i).RowState = DataRowState.Deleted Then
                         If Not (lcdtList.Rows(i)("ktnid", DataRowVersion.Original) Is DBNull.Value) Then
@@ -1393,7 +1404,7 @@ Public Class dlgEditList
             For i = 0 To lcdtList.Rows.Count - 1
                 If lcdtList.Rows(i).RowState = DataRowState.Deleted Then
                     If Not (lcdtList.Rows(i)("ktnid", DataRowVersion.Original) Is DBNull.Value) Then
-                        mdSQLTransDelete(strSQL2, "TKitchen", "ktnid=" & lcdtList.Rows(i)("ktnid", DataRowVersion.Original))
+                        mdSQLTransDelete(strSQL2, "TKitchen", "ktnid=" & lcdtList.Rows(i)("ktnid", DataRowVersion.Original) & " AND bchid=" & _nBchid)
                     End If
                 Else
                     strSQL = ""
@@ -1449,14 +1460,14 @@ Public Class dlgEditList
                     mdDBInstString(strSQL, strSQL1, "ktnPntStyle", nKtnPntStyle, strSQL3, False)
                     mdDBInstString(strSQL, strSQL1, "ktnOpenItem", bOpenItem, strSQL3, False)
                     ' New rows get @id and this dialog's branch. Existing rows are updated by
-                    ' ktnid alone.
+                    ' ktnid within this branch.
                     If lcdtList.Rows(i).RowState = DataRowState.Added Then
                         mdDBInstString(strSQL, strSQL1, "ktnid", "@id", strSQL3, True)
                         mdDBInstString(strSQL, strSQL1, "bchid", _nBchid, "|", False)
                         mdSQLTransInsert(strSQL2, "TKitchen", strSQL, strSQL1)
                         strSQL2 &= " SET @id=@id+1 " + vbCrLf
                     Else
-                        mdSQLTransSet(strSQL2, "TKitchen", strSQL3, "ktnid=" & lcdtList.Rows(i)("ktnid"))
+                        mdSQLTransSet(strSQL2, "TKitchen", strSQL3, "ktnid=" & lcdtList.Rows(i)("ktnid") & " AND bchid=" & _nBchid)
                     End If
                 End If
             Next
@@ -1464,10 +1475,17 @@ Public Class dlgEditList
         strSQL2 &= " Update TCommon set comDateTime=GetDate() where comid=6" & vbCrLf
         strSQL2 &= " Update TCommon set comInt32=comInt32+1 where comid=45" & vbCrLf
         strSQL2 &= " COMMIT TRANSACTION " + vbCrLf
+        strSQL2 &= " select 0 " + vbCrLf
 
         mdWait(True)
         Dim Result = mdSQLTransEndRet(strSQL2)
         mdWait(False)
+
+        If TypeOf Result Is Integer Then
+        Else
+            MsgBox(Result, MsgBoxStyle.Exclamation)
+            Return False
+        End If
 
         Save_Kitchen = True
     End Function
@@ -1575,10 +1593,17 @@ Public Class dlgEditList
         strSQL2 &= " Update TCommon set comDateTime=GetDate() where comid=6" & vbCrLf
         strSQL2 &= " Update TCommon set comInt32=comInt32+1 where comid=45" & vbCrLf
         strSQL2 &= " COMMIT TRANSACTION " + vbCrLf
+        strSQL2 &= " select 0 " + vbCrLf
 
         mdWait(True)
         Dim Result = mdSQLTransEndRet(strSQL2)
         mdWait(False)
+
+        If TypeOf Result Is Integer Then
+        Else
+            MsgBox(Result, MsgBoxStyle.Exclamation)
+            Return False
+        End If
 
         Save_Unit = True
     End Function
@@ -1815,9 +1840,11 @@ Public Class dlgEditList
         Dim i As Integer
         Dim drr() As DataRow
 
-        ' Head office sees only its own rows. Outside head office no bchid filter is applied.
+        ' Head office sees only its own rows, and every other branch sees only its own rows.
         If mdConst.gnBchid = 9999 Then
             strWhere = " where bchid=" & mdConst.gnBchid
+        Else
+            strWhere = " where bchid=" & _nBchid
         End If
         strSQL = " Select *, CAST(mnpropRowVer AS bigint) as mnpropRowVer64  from TMnProp " + strWhere + " Order by mnpropIndex; " + vbCrLf
         strSQL &= " Select distinct mnpropid from TMapItmProp Order by mnpropid; " + vbCrLf
@@ -2212,9 +2239,12 @@ Public Class dlgEditList
                 If MsgBox(mdGetLangString("resLang", "AreYouSureToDelete", ""), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
                     Return
                 End If
-                ' After the script, execution falls through to RemoveAt, so the row also leaves
-                ' the grid. As a Deleted row it is included again in the next Save_Kitchen.
+                ' When the script succeeds, execution falls through to RemoveAt, so the row also
+                ' leaves the grid. As a Deleted row it is included again in the next Save_Kitchen.
                 DeleteKitchen(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).Cells("ktnid").Value)
+                If Not _bKtnDeleted Then
+                    Return
+                End If
             Else
                 If Not (IsDBNull(dgLV.Rows(dgLV.SelectedCells(0).RowIndex).Cells("InUses").Value) OrElse (dgLV.Rows(dgLV.SelectedCells(0).RowIndex).Cells("InUses").Value = "")) Then
                     MsgBox(mdGetLangString("resLang", "CannotDeleteItemInUse", ""), MsgBoxStyle.Exclamation)
@@ -2270,8 +2300,9 @@ Public Class dlgEditList
                 ' The resource script takes, in order, the department id, the localized
                 ' CannotDeleteOrderItemMustBeEmpty text and the branch id.
                 strSQL = String.Format(My.Resources.SQL_DeleteKitchen_HQ, ktnid, mdGetLangString(Me.Name, "CannotDeleteOrderItemMustBeEmpty", ""), _dtGrpEdit.Rows(i)("bchid"))
-                ' Each branch runs as its own call. Result keeps only the last branch's outcome.
+                ' Each branch runs as its own call. The loop stops at the first branch that fails.
                 Result = mdSQLTransEndRet(strSQL)
+                If Not (TypeOf Result Is Integer) Then Exit For
             Next
         Else
             strSQL = String.Format(My.Resources.SQL_DeleteKitchen, ktnid, mdGetLangString(Me.Name, "CannotDeleteOrderItemMustBeEmpty", ""), _nBchid)
@@ -2280,6 +2311,7 @@ Public Class dlgEditList
         mdWait(False)
         ' An Integer result means the script reached its numeric select. Any other value is the
         ' text to show.
+        _bKtnDeleted = TypeOf Result Is Integer
         If TypeOf Result Is Integer Then
         Else
             MsgBox(Result, MsgBoxStyle.Exclamation)
@@ -2638,6 +2670,13 @@ Public Class dlgEditList
             End If
         Next
         dgLV.AllowUserToAddRows = Not (bKtnNameReadOnly)
+        If (glUsrLevel And mdConst.enumUsrLevel.LevelCanEditKitchen) = 0 Then
+            dgLV.Columns("ktnName").ReadOnly = True
+            dgLV.Columns("ktnPrinter").ReadOnly = True
+            dgLV.Columns("ktnMobile").ReadOnly = True
+            dgLV.Columns("ktnActive").ReadOnly = True
+            dgLV.AllowUserToAddRows = False
+        End If
     End Sub
 
 End Class
