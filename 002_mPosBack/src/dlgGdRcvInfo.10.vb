@@ -36,15 +36,15 @@ Partial Public Class dlgGdRcvInfo
         lcTSql = lcTSql & " DECLARE @StoQty float " & vbCrLf
         lcTSql = lcTSql & " DECLARE @ktnid int " & vbCrLf
 
-        lcTSql = lcTSql & " Set @Count=(SELECT COUNT(*) FROM TGdRcvHdr WHERE gdRcvhdrSendRefID=" & drHdr("grbuffhdrSendRefID") & ") " & vbCrLf
-
-        lcTSql = lcTSql & " IF @Count>0 BEGIN SELECT -1 RETURN END " & vbCrLf
-
         lcTSql = lcTSql & " begin transaction " & vbCrLf
         lcTSql = lcTSql & " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv'," & _
                                                   "@LockMode = 'Exclusive'," & _
                                                   "@LockOwner = 'Transaction'," & _
                                                   "@LockTimeout = 10000 " & vbCrLf
+
+        lcTSql = lcTSql & " Set @Count=(SELECT COUNT(*) FROM TGdRcvHdr WHERE gdRcvhdrSendRefID=" & drHdr("grbuffhdrSendRefID") & ") " & vbCrLf
+
+        lcTSql = lcTSql & " IF @Count>0 BEGIN ROLLBACK TRANSACTION SELECT -1 RETURN END " & vbCrLf
         lcTSql = lcTSql & " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
         lcTSql = lcTSql & " Set @gdRcvhdrid=(ISNULL((select max(gdRcvhdrid) from TGdRcvHdr where bchid=" & gnBchid & "),0)+1) " & vbCrLf
@@ -178,7 +178,7 @@ Partial Public Class dlgGdRcvInfo
             mdDBUtil.mdDBInstString(lcColumn, lcValue, "gdRcvhdrVoidUserDocid", "@docUserNameid", lcLastInsertId, True)
             mdDBUtil.mdDBInstString(lcColumn, lcValue, "gdRcvhdrVoidRefNo", "@docPrefix + RIGHT('000000' + CAST(@gdRcvhdrRefid AS varchar(6)), 6)", lcLastInsertId, True)
             lcTable = "TGdRcvHdr"
-            mdSqlTSql.mdSQLTransSet(lcTSql, lcTable, lcLastInsertId, "gdRcvhdrRcpStr='" & mdDBUtil.mdSQLMkStr(drHdr("grbuffhdrVoidRefNo").ToString) & "'")
+            mdSqlTSql.mdSQLTransSet(lcTSql, lcTable, lcLastInsertId, "gdRcvhdrRcpStr='" & mdDBUtil.mdSQLMkStr(drHdr("grbuffhdrVoidRefNo").ToString) & "' AND bchid=" & gnBchid)
         End If
 
         lcTSql = lcTSql & " COMMIT TRANSACTION " & vbCrLf

@@ -89,32 +89,34 @@ Partial Public Class dlgGdRcvInfo
             lsSQL = lsSQL + " DECLARE @tmpQty float " + vbCrLf
             lsSQL = lsSQL + " DECLARE @StoQty float " + vbCrLf
 
+            lsSQL = lsSQL + " begin transaction " + vbCrLf
+            ' The exclusive lock is owned by the transaction, so it holds until COMMIT. It makes
+            ' concurrent saves take turns through the checks and the max+1 id allocation below,
+            ' so two saves cannot pick the same ids or accept one transfer twice. The wait is
+            ' capped at 10 seconds.
+            lsSQL = lsSQL + " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
+            lsSQL = lsSQL + " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
+
             If _RefDocNo <> "" Then
                 ' If a receipt already carries this invoice number, the batch only marks the
-                ' transfer accepted, selects 1 and returns before the transaction begins, so no
-                ' new document is written.
+                ' transfer accepted, commits, selects 1 and returns, so no new document is
+                ' written.
                 lsSQL = lsSQL + " IF (SELECT count(*) from TGdRcvHdr where gdRcvhdrInvNo=N'" + mdDBUtil.mdSQLMkStr(txtInvNo.Text) + "' )>0  BEGIN " + vbCrLf
                 lsSQL = lsSQL + " UPDATE TDOTrnDtl SET dotrndtlIsAccept=1 where dotrnhdrRefDocNo='" + mdDBUtil.mdSQLMkStr(_RefDocNo) + "'; " + vbCrLf
                 lsSQL = lsSQL + " UPDATE TDOTrnHdr SET dotrnhdrIsAccept=1 where dotrnhdrRefDocNo='" + mdDBUtil.mdSQLMkStr(_RefDocNo) + "'; " + vbCrLf
-                lsSQL = lsSQL + " SELECT 1 RETURN END " + vbCrLf
+                lsSQL = lsSQL + " COMMIT TRANSACTION SELECT 1 RETURN END " + vbCrLf
 
                 If _bVoid Then
                     ' If the document named for voiding has not been received, the batch returns a
                     ' text message instead of an id. Save shows that message as is.
                     lsSQL = lsSQL + " IF (SELECT count(*) from TGdRcvHdr where gdRcvhdrInvNo=N'" + mdDBUtil.mdSQLMkStr(txtVoidRef.Text.Trim()) + "' )=0  BEGIN " + vbCrLf
-                    lsSQL = lsSQL + " SELECT N'" + mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "PlsAcceptDocNo", "")) + mdDBUtil.mdSQLMkStr(txtVoidRef.Text.Trim()) + mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "first", "")) + "' RETURN END " + vbCrLf
-                    ' The voided document's receipt string and id are captured before the
-                    ' transaction, for the header stamp and the later update.
+                    lsSQL = lsSQL + " ROLLBACK TRANSACTION SELECT N'" + mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "PlsAcceptDocNo", "")) + mdDBUtil.mdSQLMkStr(txtVoidRef.Text.Trim()) + mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "first", "")) + "' RETURN END " + vbCrLf
+                    ' The voided document's receipt string and id are captured here, for the
+                    ' header stamp and the later update.
                     lsSQL = lsSQL + " SET @VoidRefNo=(SELECT gdRcvhdrRcpStr from TGdRcvHdr where gdRcvhdrInvNo=N'" + mdDBUtil.mdSQLMkStr(txtVoidRef.Text.Trim()) + "' ) " + vbCrLf
                     lsSQL = lsSQL + " SET @VoidRefId=(SELECT gdRcvhdrid from TGdRcvHdr where gdRcvhdrInvNo=N'" + mdDBUtil.mdSQLMkStr(txtVoidRef.Text.Trim()) + "' ) " + vbCrLf
                 End If
             End If
-            lsSQL = lsSQL + " begin transaction " + vbCrLf
-            ' The exclusive lock is owned by the transaction, so it holds until COMMIT. It makes
-            ' concurrent saves take turns through the max+1 id allocation below, so two saves
-            ' cannot pick the same ids. The wait is capped at 10 seconds.
-            lsSQL = lsSQL + " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQLGdRcv',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
-            lsSQL = lsSQL + " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
             ' The next header id is the per-branch max plus one. With max 41 it is 42; with no
             ' rows it is 1.
             lsSQL = lsSQL + " Set @gdRcvhdrid=(ISNULL((select max(gdRcvhdrid) from TGdRcvHdr where bchid=" & gnBchid & "),0)+1) " + vbCrLf
