@@ -51,7 +51,7 @@ Partial Public Class dlgGdRcvInfo
 
             _bIsLock = If(IsDBNull(dr.Item("grbuffhdrLockDate")), 0, 1)
             If _bIsLock Then
-                txtLockUser.Text = dr.Item("grbuffhdrLockUser") & " @ " & String.Format(dr.Item("grbuffhdrLockDate"), gszDateTimeShortFormat)
+                txtLockUser.Text = dr.Item("grbuffhdrLockUser") & " @ " & String.Format("{0:" & gszDateTimeShortFormat & "}", dr.Item("grbuffhdrLockDate"))
             Else
                 txtLockUser.Text = ""
             End If
@@ -93,7 +93,7 @@ Partial Public Class dlgGdRcvInfo
 
             _bIsLock = If(IsDBNull(dr.Item("gdRcvhdrLockDate")), 0, 1)
             If _bIsLock Then
-                txtLockUser.Text = dr.Item("gdRcvhdrLockUser") & " @ " & String.Format(dr.Item("gdRcvhdrLockDate"), gszDateTimeShortFormat)
+                txtLockUser.Text = dr.Item("gdRcvhdrLockUser") & " @ " & String.Format("{0:" & gszDateTimeShortFormat & "}", dr.Item("gdRcvhdrLockDate"))
             Else
                 txtLockUser.Text = ""
             End If
