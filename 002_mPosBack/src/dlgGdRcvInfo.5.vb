@@ -100,6 +100,7 @@ Partial Public Class dlgGdRcvInfo
             DoRowCal(dgLV.Columns("gdRcvdtlUnitAmt").Index, rowIndex)
             CalTotal()
         End If
+        dlg.Dispose()
     End Sub
 
     Private Function CheckBalQty() As Boolean

@@ -406,6 +406,7 @@ Partial Public Class dlgSalesInvoice
             DoRowCal(0, rowIndex)
             CalTotal()
         End If
+        lcdlg.Dispose()
     End Sub
 
     Private Function CashRecv() As Boolean

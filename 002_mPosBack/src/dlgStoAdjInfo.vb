@@ -408,6 +408,7 @@ Public Class dlgStoAdjInfo
             _bLVDirtyRow = rowIndex + 1
             Call DoRowCal()
         End If
+        dlg.Dispose()
     End Sub
 
 

@@ -606,6 +606,7 @@ Public Class dlgStoBchStockTrans
             dgLV.Rows(rowIndex).Cells("stoissdtlLineAmt").Value = a * b
             CalTotal()
         End If
+        dlg.Dispose()
     End Sub
     Private Sub dgLV_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDoubleClick
         If _bUseUOM = False Then Exit Sub

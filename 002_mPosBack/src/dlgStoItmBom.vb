@@ -169,6 +169,7 @@ Public Class dlgStoItmBom
             dgLV.Rows(rowIndex).Cells("stoitmbomUnit").Value = dlg._drRet("unitName")
             dgLV.Rows(rowIndex).Cells("stoitmbomMapUomid").Value = dlg._drRet("stoitmuomid")
         End If
+        dlg.Dispose()
 
     End Sub
 
