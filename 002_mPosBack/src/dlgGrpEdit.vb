@@ -34,10 +34,12 @@ Public Class dlgGrpEdit
                 End Try
             End If
         End Using
-        Me.cbxGrpEdit.DataSource = DTable.DefaultView
-        Me.cbxGrpEdit.DisplayMember = DTable.Columns("grpeditName").ColumnName
-        Me.cbxGrpEdit.ValueMember = DTable.Columns("grpeditName").ColumnName
-        ' Set after DataSource and ValueMember so "ALL" can be matched against the bound names.
-        Me.cbxGrpEdit.SelectedValue = "ALL"
+        If DTable.Columns.Contains("grpeditName") Then
+            Me.cbxGrpEdit.DataSource = DTable.DefaultView
+            Me.cbxGrpEdit.DisplayMember = DTable.Columns("grpeditName").ColumnName
+            Me.cbxGrpEdit.ValueMember = DTable.Columns("grpeditName").ColumnName
+            ' Set after DataSource and ValueMember so "ALL" can be matched against the bound names.
+            Me.cbxGrpEdit.SelectedValue = "ALL"
+        End If
     End Sub
 End Class
