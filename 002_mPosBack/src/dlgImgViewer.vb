@@ -28,12 +28,14 @@ Public Class dlgImgViewer
         openFileDialog1.Filter = "Image files (*.jpg, *.jpeg, *.png, *.jfif) | *.jpg; *.jpeg; *.png; *.jfif"
         openFileDialog1.Multiselect = False
         If openFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            Dim _img As Image = Image.FromFile(openFileDialog1.FileName)
+            Dim _img As Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(openFileDialog1.FileName)))
             ' Both copies come from the same loaded image, 600x600 and 300x300; the preview shows
             ' the uncropped original.
             _byteImgFS = clsCommon.CroppedSquareImage(_img, 600, 600, "")
             _byteImgTN = clsCommon.CroppedSquareImage(_img, 300, 300, "")
+            Dim _oldImg As Image = pbxImg.Image
             pbxImg.Image = _img
+            If _oldImg IsNot Nothing Then _oldImg.Dispose()
         End If
     End Sub
 
