@@ -4,6 +4,7 @@ Imports Newtonsoft.Json.Linq
 Imports System.Data.SqlClient
 Imports Newtonsoft
 Imports Microsoft.Office.Interop
+Imports System.Runtime.InteropServices
 
 Public Class dlgImportCustomer
     ''' <summary>
@@ -275,6 +276,7 @@ Public Class dlgImportCustomer
     Private Sub btBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBrowser.Click
         ' Clears a previous Stop so a new run can proceed.
         _bStop = False
+        bError.Enabled = True
         Dim dRes As DialogResult
         Dim o As OpenFileDialog = New OpenFileDialog()
         o.RestoreDirectory = True
@@ -291,6 +293,7 @@ Public Class dlgImportCustomer
             ' controls.
             _szFileName = o.FileName
             _bCanDupName = ckCanDupName.Checked
+            ClrBuffer()
 
             BackgroundWorker1.RunWorkerAsync()
         End If
@@ -348,6 +351,7 @@ Public Class dlgImportCustomer
             AddMsg_CallBack(CStr(i + 1) + " -EXCEL- " + ShtLst(i))
             ' A sheet that fails to load is not saved, and the loop moves to the next one.
             If ImportExcelSheet(szFile, ShtLst(i)) = False Then
+                ClrBuffer()
                 Continue For
             End If
             ' Stop is only checked between steps, so a sheet already being read or saved runs to
@@ -412,9 +416,9 @@ Public Class dlgImportCustomer
                 szVal = cRow.GetValFromCol("Birthday")
                 If szVal <> "" Then
                     Dim dt As DateTime
-                    ' With a null provider the current culture applies. "dd" and "MM" need two
+                    ' With the invariant culture the slash is taken literally. "dd" and "MM" need two
                     ' digits, so "05/03/1990" passes and "5/3/1990" fails.
-                    Dim res As Boolean = DateTime.TryParseExact(szVal, "dd/MM/yyyy", Nothing, System.Globalization.DateTimeStyles.None, dt)
+                    Dim res As Boolean = DateTime.TryParseExact(szVal, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dt)
                     If res = False Then
                         AddMsg_CallBack("Birthday Format Error. Must be dd/mm/yyyy. Row number: " + CStr(cRow.GetRowindex()))
                         bRes = False
@@ -425,7 +429,7 @@ Public Class dlgImportCustomer
                 szVal = cRow.GetValFromCol("Expired Date")
                 If szVal <> "" Then
                     Dim dt As DateTime
-                    Dim res As Boolean = DateTime.TryParseExact(szVal, "dd/MM/yyyy", Nothing, System.Globalization.DateTimeStyles.None, dt)
+                    Dim res As Boolean = DateTime.TryParseExact(szVal, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dt)
                     If res = False Then
                         AddMsg_CallBack("Expired Date Cannot Format Error. Must be dd/mm/yyyy. Row number: " + CStr(cRow.GetRowindex()))
                         bRes = False
@@ -555,7 +559,7 @@ Public Class dlgImportCustomer
             szVal = cRow.GetValFromCol("Birthday")
             ' The parse result can be ignored because VerifyCustomer has already rejected any
             ' non-empty date in another format.
-            DateTime.TryParseExact(szVal, "dd/MM/yyyy", Nothing, System.Globalization.DateTimeStyles.None, dtBirthday)
+            DateTime.TryParseExact(szVal, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtBirthday)
             If szVal <> "" Then
                 mdDBInstString(szFldsName, szFldsVal, "cstBirthday", mdSQLDateTime(dtBirthday, False), szPara, True)
             Else
@@ -572,7 +576,7 @@ Public Class dlgImportCustomer
             szVal = cRow.GetValFromCol("Card Num")
             mdDBInstString(szFldsName, szFldsVal, "cstCardNum", szVal, szPara, False)
             szVal = cRow.GetValFromCol("Expired Date")
-            DateTime.TryParseExact(szVal, "dd/MM/yyyy", Nothing, System.Globalization.DateTimeStyles.None, dtExpiredDate)
+            DateTime.TryParseExact(szVal, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dtExpiredDate)
             If szVal <> "" Then
                 mdDBInstString(szFldsName, szFldsVal, "cstExpiredDate", mdSQLDateTime(dtExpiredDate, False), szPara, True)
             Else
@@ -658,6 +662,7 @@ Public Class dlgImportCustomer
                 objRes = mdSQLTransEndRet(szSQL)
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Continue For
             End Try
             ' Success returns the cstid as an integer. Other results are logged, and all except
             ' "Item Already Exist" messages also open a box.
@@ -731,6 +736,7 @@ Public Class dlgImportCustomer
                 objRes = mdSQLTransEndRet(szSQL)
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Continue For
             End Try
             If TypeOf (objRes) Is Integer Then
 
@@ -756,6 +762,7 @@ Public Class dlgImportCustomer
         ExcelApp = New Excel.Application()
         ' Each call starts its own Excel instance and opens the workbook read-only. It is closed
         ' and quit before returning.
+        Try
         ExcelBook = ExcelApp.Workbooks.Open(szFileName, ReadOnly:=True, Editable:=False)
         ReDim szWsLst(ExcelBook.Worksheets.Count - 1)
         For i = 0 To ExcelBook.Worksheets.Count - 1
@@ -764,8 +771,14 @@ Public Class dlgImportCustomer
             szWsLst(i) = szWsName
         Next
 
-        ExcelBook.Close()
-        ExcelApp.Quit()
+        Finally
+            If ExcelBook IsNot Nothing Then
+                ExcelBook.Close()
+                If Marshal.IsComObject(ExcelBook) Then Marshal.ReleaseComObject(ExcelBook)
+            End If
+            ExcelApp.Quit()
+            If Marshal.IsComObject(ExcelApp) Then Marshal.ReleaseComObject(ExcelApp)
+        End Try
 
 
         Return szWsLst
@@ -776,11 +789,12 @@ Public Class dlgImportCustomer
         Dim bHaveCustomer As Boolean = False
         Dim ExcelApp As Excel.Application = Nothing
         Dim ExcelBook As Excel.Workbook = Nothing
-        Dim ExcelSheet As Excel.Worksheet
+        Dim ExcelSheet As Excel.Worksheet = Nothing
         Dim s1 As String
         Dim i As Integer, c As Integer
         Dim cRow As CRowItem
         ExcelApp = New Excel.Application()
+        Try
         ExcelBook = ExcelApp.Workbooks.Open(szFileName, ReadOnly:=True, Editable:=False)
 
         ' The workbook is reopened in a fresh Excel instance for every sheet.
@@ -844,7 +858,12 @@ Public Class dlgImportCustomer
                             If _lstEmptyCol.Contains(c) Then
                                 Continue For
                             End If
-                            s1 = ExcelSheet.Cells(i, c).Value
+                            Dim vCell As Object = ExcelSheet.Cells(i, c).Value
+                            If TypeOf vCell Is DateTime Then
+                                s1 = CDate(vCell).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
+                            Else
+                                s1 = vCell
+                            End If
                             If s1 Is Nothing Then
                                 s1 = ""
                             End If
@@ -879,8 +898,17 @@ Public Class dlgImportCustomer
             End If
         End If
 
-        ExcelBook.Close()
-        ExcelApp.Quit()
+        Finally
+            If ExcelSheet IsNot Nothing Then
+                If Marshal.IsComObject(ExcelSheet) Then Marshal.ReleaseComObject(ExcelSheet)
+            End If
+            If ExcelBook IsNot Nothing Then
+                ExcelBook.Close()
+                If Marshal.IsComObject(ExcelBook) Then Marshal.ReleaseComObject(ExcelBook)
+            End If
+            ExcelApp.Quit()
+            If Marshal.IsComObject(ExcelApp) Then Marshal.ReleaseComObject(ExcelApp)
+        End Try
 
         If bRes = False Then
             ' OK turns the result into True, so the caller goes on to verify and save this same
@@ -923,7 +951,7 @@ Public Class dlgImportCustomer
         If mdSQLFillData(szSQL, dt, Nothing) = False Then bErr = True
         ' The first cell of the query result must be 0, otherwise the version is treated as
         ' mismatched.
-        If dt.AsEnumerable.ElementAtOrDefault(0)(0) = 0 Then
+        If dt.AsEnumerable.ElementAtOrDefault(0) IsNot Nothing AndAlso dt.AsEnumerable.ElementAtOrDefault(0)(0) = 0 Then
         Else
             MsgBox("Version Not Match. Please Updated version first.", MsgBoxStyle.Exclamation)
             bErr = True

@@ -2175,14 +2175,17 @@ Public Class dlgImportMenu
         oXL = New Microsoft.Office.Interop.Excel.Application()
         ' Opened read-only without adding the file to the recent list. Worksheets is 1-based,
         ' hence i + 1.
+        Try
         oWB = oXL.Workbooks.Open(szFileName, , True, , , , , , , False) 'File path, Missings, Read only True/False
         ReDim szSheetName(oWB.Worksheets.Count - 1)
         For i As Integer = 0 To oWB.Worksheets.Count - 1
             szStr = CType(oWB.Worksheets(i + 1), Microsoft.Office.Interop.Excel.Worksheet).Name
             szSheetName(i) = szStr
         Next
-        oWB.Close()
-        oXL.Quit()
+        Finally
+            If oWB IsNot Nothing Then oWB.Close()
+            oXL.Quit()
+        End Try
         Return szSheetName
     End Function
     ''' <summary>
