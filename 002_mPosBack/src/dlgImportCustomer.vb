@@ -330,6 +330,10 @@ Public Class dlgImportCustomer
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            AddMsg(e.Error.Message)
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+        End If
         btBrowser.Enabled = True
         OK_Button.Enabled = True
         ckCanDupName.Enabled = True

@@ -314,6 +314,10 @@ Public Class dlgImportMenu
     ''' Also re-enables the Stop button that btStop_Click disabled.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            AddMsg(e.Error.Message)
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+        End If
         btBrowser.Enabled = True
         OK_Button.Enabled = True
         txtPrefixCode.Enabled = True
@@ -342,6 +346,7 @@ Public Class dlgImportMenu
             ' The stop flag is checked only between steps; a sheet already being read or saved
             ' runs to the end.
             If _bStop Then Exit For
+            If _lstRow.Count = 0 Then Continue For
             AddMsg_CallBack(i + 1 & " -SAVE- " & a(i))
             If _bStore Then
                 If VerifyStoItem() Then
@@ -905,6 +910,10 @@ Public Class dlgImportMenu
                 bGotOne = False
             End If
         Next
+        If szPropName Is Nothing Then
+            MsgBox(mdTools.mdGetLangString("Global", "ErrorProp", "") & szFullName, MsgBoxStyle.Critical)
+            Return 0
+        End If
         'Prop has []
         Dim a() As String
         Dim szPropRcp As String
@@ -1209,11 +1218,11 @@ Public Class dlgImportMenu
             If TypeOf objVal Is Integer Then
             Else
                 Dim szStr As String = objVal
-                ' A message containing "Barcode" (case-sensitive) clears the row's barcode and
-                ' lets the row through; any other message fails the sheet. The messages above
-                ' include the translated "Barcode" text, so which branch is taken depends on that
-                ' translation.
-                If szStr.Contains("Barcode") Then
+                ' A message containing "Barcode" (case-sensitive), other than the PLU message,
+                ' clears the row's barcode and lets the row through; any other message fails the
+                ' sheet. The messages above include the translated "Barcode" text, so which branch
+                ' is taken depends on that translation.
+                If szStr.Contains("Barcode") AndAlso Not szStr.StartsWith(mdTools.mdGetLangString("Global", "PLUAlreadyInUseRowNumber", "")) Then
                     rowlst.SetValFromCol("barcode", "")
                 Else
                     AddMsg_CallBack(objVal)
@@ -1272,9 +1281,9 @@ Public Class dlgImportMenu
         szVal = rowlst.GetValFromCol("Barcode").Trim
         If szVal <> "" Then
             mySQLTran &= " select @Count=(Select count(*) From TStoItmAcc Where stoitmCanSell=1 and stoitmBarCode=N'" & mdSQLMkStr(szVal) & "' AND bchid=" & gnBchid & ") " & vbCrLf
-            mySQLTran &= " if @Count>0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "UOMSQLBarcodeAlreadyInUse", "")) & "' RETURN END " & vbCrLf
+            mySQLTran &= " if @Count>0 BEGIN select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "UOMSQLBarcodeAlreadyInUse", "")) & "' RETURN END " & vbCrLf
             mySQLTran &= " select @Count=(Select count(*) From TStoItmUom Where stoitmuomBarCode=N'" & mdSQLMkStr(szVal) & "' AND bchid=" & gnBchid & ") " & vbCrLf
-            mySQLTran &= " if @Count>0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "UOMSQLBarcodeAlreadyInUse", "")) & "' RETURN END " & vbCrLf
+            mySQLTran &= " if @Count>0 BEGIN select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("Global", "UOMSQLBarcodeAlreadyInUse", "")) & "' RETURN END " & vbCrLf
         End If
 
         mySQLTran &= " select @stoitmuomid=(ISNULL((Select max(stoitmuomid) From TStoItmUom),0)) " & vbCrLf
@@ -1408,7 +1417,7 @@ Public Class dlgImportMenu
 
             szVal = rowlst1.GetValFromCol("ItemCode").Trim
             If szVal <> "" Then
-                mySQLTran &= " select @Count=(Select count(*) From TStoItmAcc Where  (stoitmCode=N'" & mdDBUtil.mdSQLMkStr(szVal) & "') ) " & vbCrLf
+                mySQLTran &= " select @Count=(Select count(*) From TStoItmAcc Where  (stoitmCode=N'" & mdDBUtil.mdSQLMkStr(szVal) & "') and stoitmid<>@stoitmid) " & vbCrLf
                 mySQLTran &= " if @Count>0 BEGIN select N'" & mdDBUtil.mdSQLMkStr("Item Code Already In Use: " & szVal) & "' RETURN END " & vbCrLf
             End If
             If nStoItmID = 0 Then
@@ -2203,6 +2212,7 @@ Public Class dlgImportMenu
         ' Every sheet opens its own Excel instance and read-only workbook, which are closed again
         ' at CloseWorkbook.
         oXL = New Microsoft.Office.Interop.Excel.Application()
+        Try
         oWB = oXL.Workbooks.Open(szFileName, , True, , , , , , , False) 'File path, Missings, Read only True/False
         oSheet = oWB.Worksheets(szSheet)
         Dim rowlst As CRowItem
@@ -2455,12 +2465,16 @@ Public Class dlgImportMenu
 ' Reached both normally and by GoTo when a property heading fails; the workbook and the Excel
 ' instance are closed either way.
 CloseWorkbook:
-        oWB.Close()
-        oXL.Quit()
-        ' On failure the user chooses: OK returns True so DoWork carries on, and Cancel returns
-        ' False so the loop stops. On success the result is bStart.
+        Finally
+            If oWB IsNot Nothing Then oWB.Close()
+            oXL.Quit()
+        End Try
+        ' On failure the user chooses: OK drops this sheet's rows and returns True so DoWork
+        ' moves to the next sheet, and Cancel returns False so the loop stops. On success the
+        ' result is bStart.
         If bSucc = False Then
             If MsgBox(mdTools.mdGetLangString("Global", "DoYouWantToContinueToNextSheet", ""), MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
+                ClrBuffer()
                 bSucc = True
             Else
 
@@ -2500,14 +2514,17 @@ CloseWorkbook:
         End If
         ' A non-zero first cell from SQL_UPDATE_REQ means the database needs updating, and the
         ' application is then closed.
-        If dt(0)(0) = 0 Then
+        If bExit OrElse dt.Rows.Count = 0 Then
+            bExit = True
+        ElseIf dt(0)(0) = 0 Then
         Else
             MsgBox(mdTools.mdGetLangString("Global", "VersionNotMatchPleaseUpdatedVersionFirst", ""), MsgBoxStyle.Exclamation)
             bExit = True
         End If
         If bExit Then
-            ' Application.Exit returns to this handler, so the code below still runs.
+            ' Application.Exit returns to this handler, so the handler returns right after it.
             Application.Exit()
+            Return
         End If
 
         '----------- Bch Group Edit --------
