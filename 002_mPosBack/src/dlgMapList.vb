@@ -112,8 +112,8 @@ Public Class dlgMapList
     End Sub
 
     ''' <summary>
-    ''' This runs after the branch check in Load, so the dialog type decides the final visibility of
-    ''' the New button.
+    ''' This runs after the branch check in Load, so the dialog type and the branch together decide
+    ''' the final visibility of the New button.
     ''' </summary>
     Private Sub InitForm()
         If _DialogType = enumDialogType.TypeUsrKitchen Then
@@ -121,9 +121,9 @@ Public Class dlgMapList
         ElseIf _DialogType = enumDialogType.TypeItmCat Then
             btAdd.Visible = False
         ElseIf _DialogType = enumDialogType.TypeItmPrice Then
-            btAdd.Visible = True
+            btAdd.Visible = (gnBchid = 9999 OrElse gnBchid = 0)
         ElseIf _DialogType = enumDialogType.TypeItmProp Then
-            btAdd.Visible = True
+            btAdd.Visible = (gnBchid = 9999 OrElse gnBchid = 0)
         End If
 
     End Sub
