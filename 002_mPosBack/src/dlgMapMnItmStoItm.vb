@@ -167,7 +167,7 @@ Public Class dlgMapMnItmStoItm
 
         Dim dtMvAvg As New DataTable
         deCost = 0
-        sSql = " select stoitmMvAvg,stoitmid from VStoItmAcc where bchid=" & _nRefBchid & " and " & sSql
+        sSql = " select stoitmMvAvg,stoitmid from VStoItmAcc where bchid=" & _nRefBchid & " and (" & sSql & ")"
         mdUtil.mdWait(True)
 
         mdSqlComm.mdSQLFillData(sSql, dtMvAvg, Nothing)
