@@ -45,6 +45,7 @@ Public Class dlgMatrixGen
         Dim drTmp As DataRow
 
         Dim I As Integer
+        Dim bSave As Boolean = False
 
         If sluStoitm.EditValue Is Nothing Then Return False
 
@@ -187,20 +188,6 @@ Public Class dlgMatrixGen
                 strSQL &= " Values (@stoitmid," & drTmp("stoitmMvAvg") & "," & drTmp("stoitmCostPrice") & "," & _nBchid & ") ; " & vbCrLf
             End If
 
-            ' The change-table and TCommon updates go only into the last row's batch, so they run
-            ' once per save, inside that batch's transaction.
-            If I = _dtList.Rows.Count - 1 Then
-                If _nBchid = 9999 Then
-                    Dim nIndex As Integer
-                    For nIndex = 0 To _dtGrpEdit.Rows.Count - 1
-                        mdDBUpdateChangeTable(strSQL, "TStoItmAcc", _dtGrpEdit.Rows(nIndex)("bchid"))
-                    Next
-                End If
-
-                strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-                strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
-            End If
-
             strSQL &= " COMMIT TRANSACTION " & vbCrLf
             strSQL &= " Select @stoitmid " & vbCrLf
             Dim objret As Object = mdSQLTransEndRet(strSQL)
@@ -210,7 +197,24 @@ Public Class dlgMatrixGen
                 MsgBox(objret, MsgBoxStyle.Exclamation)
                 GoTo NoSave
             End If
+            If CInt(objret) > 0 Then bSave = True
         Next
+
+        ' The change-table and TCommon updates run once per save, after the rows, when any row
+        ' was inserted.
+        If bSave = True Then
+            strSQL = ""
+            If _nBchid = 9999 Then
+                Dim nIndex As Integer
+                For nIndex = 0 To _dtGrpEdit.Rows.Count - 1
+                    mdDBUpdateChangeTable(strSQL, "TStoItmAcc", _dtGrpEdit.Rows(nIndex)("bchid"))
+                Next
+            End If
+
+            strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+            mdSQLTransEndRet(strSQL)
+        End If
 
         pbProgress.Visible = False
         Me.Update()
@@ -233,6 +237,7 @@ NoSave:
         Dim bDelete, bSave As Boolean
 
         bDelete = False : bSave = False
+        Dim strBchCond As String = If(_nBchid = 9999, "", " AND bchid=" & _nBchid)
 
         If sluStoitm.EditValue Is Nothing Then Return False
 
@@ -258,12 +263,12 @@ NoSave:
             strTmp = "" : strFld = "" : strVal = ""
 
             strSQL &= " select @stoitmid=(ISNULL((Select stoitmid From TStoItmAcc where stoitmCode='" & _dtList.Rows(I)("stoitmCode").ToString().Replace("'", "''") & "' AND bchid=" & _nBchid & "),0)) " & vbCrLf
-            strSQL &= " select @Count=(Select count(*) From TStoTrans Where stoitmid=@stoitmid) " & vbCrLf
+            strSQL &= " select @Count=(Select count(*) From TStoTrans Where stoitmid=@stoitmid" & strBchCond & ") " & vbCrLf
             ' An item is removed only when it exists in this branch (0 means none was found) and
             ' has no stock transactions.
             strSQL &= " IF @count=0 AND @stoitmid>0 BEGIN " & vbCrLf
-            strSQL &= " DELETE FROM TStoItmAcc WHERE stoitmid=@stoitmid " & vbCrLf
-            strSQL &= " DELETE FROM TStoItmMvg WHERE stoitmid=@stoitmid " & vbCrLf
+            strSQL &= " DELETE FROM TStoItmAcc WHERE stoitmid=@stoitmid" & strBchCond & " " & vbCrLf
+            strSQL &= " DELETE FROM TStoItmMvg WHERE stoitmid=@stoitmid" & strBchCond & " " & vbCrLf
             strSQL &= " SET @delete=1 " & vbCrLf
             strSQL &= " END " & vbCrLf
 
