@@ -178,7 +178,7 @@ Public Class dlgMbPutRdmItem
         ds.Tables.Add(dtRdm)
         ' Day options set through the Optional button travel in the same XML as the main row.
         If Not _dtRdmEx Is Nothing Then
-            ds.Tables.Add(_dtRdmEx)
+            ds.Tables.Add(_dtRdmEx.Copy)
         End If
 
         Dim sw As New StringWriter
