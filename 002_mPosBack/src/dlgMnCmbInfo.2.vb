@@ -153,7 +153,7 @@ Partial Public Class dlgMnCmbInfo
         Next
 
         '** Popup ComboItemSel Window
-        Dim dlgCIS As New dlgMnItmSel
+        Using dlgCIS As New dlgMnItmSel
         dlgCIS.ctlMnItm._FormType = ctrlMnItm.enumFormType.TypeSel
         ' The selection control reports each chosen item back through CallBack_Select on this
         ' form.
@@ -161,6 +161,7 @@ Partial Public Class dlgMnCmbInfo
         dlgCIS.ctlMnItm._nRefBachid = _nRefBchid
         ' Modal. Items picked while it is open are added to _cItemActive.
         dlgCIS.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btImg1_Click(sender As Object, e As EventArgs) Handles btImg1.Click, btImg2.Click, btImg3.Click, btImg4.Click, btImg5.Click, btImg6.Click, btImg7.Click, btImg8.Click, btImg9.Click, btImg10.Click, btImg11.Click, btImg12.Click, btImg13.Click, btImg14.Click, btImg15.Click
@@ -174,7 +175,7 @@ Partial Public Class dlgMnCmbInfo
             End If
         Next
 
-        Dim dlgIV As New dlgImgViewer
+        Using dlgIV As New dlgImgViewer
         With dlgIV
             ' The viewer starts with the group's current thumbnail.
             ._byteImgTN = _cItemActive._imgTN
@@ -182,6 +183,7 @@ Partial Public Class dlgMnCmbInfo
             If dlgIV.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
             _cItemActive.AddImage(._byteImgTN)
         End With
+        End Using
 
     End Sub
 
