@@ -165,6 +165,8 @@ Partial Public Class dlgMnCmbInfo
                             mdSQLTransInsert(szSQL, "TMnCmb", szGrpFields, szGrpLine1)
                         Next
                     End If
+                    ' Each row takes the next id; grouped branches share that row's id.
+                    szSQL &= " select @id=@id + 1 " & vbCrLf
                 Next
             End If
         Next
