@@ -180,6 +180,7 @@ Partial Public Class dlgMnItmInfo
                     _DirtyPrice = True
                     drow = _dtItmPrice.NewRow
                     drow("mnPriceid") = dlg._lstMapID(j1)
+                    szNewName = ""
                     ' Only active picker rows supply a name. Without Exit For, the last matching
                     ' row wins.
                     For k = 0 To dlg.lcdtList.Rows.Count - 1
@@ -229,6 +230,7 @@ Partial Public Class dlgMnItmInfo
             End If
             clsLV.LVAutoColumn(dgLVItmPrice)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btAddMnCat_Click(sender As System.Object, e As System.EventArgs) Handles btAddMnCat.Click
@@ -261,6 +263,8 @@ Partial Public Class dlgMnItmInfo
                     _DirtyCat = True
                     drow = _dtItmCat.NewRow
                     drow("mncatid") = dlg._lstMapID(j1)
+                    szNewName = ""
+                    nKtnId = 0
                     For k = 0 To dlg.lcdtList.Rows.Count - 1
                         If Not IsDBNull(dlg.lcdtList.Rows(k).Item("Active")) AndAlso dlg.lcdtList.Rows(k).Item("Active") = True AndAlso dlg.lcdtList.Rows(k).Item("mncatid") = dlg._lstMapID(j1) Then
                             szNewName = dlg.lcdtList.Rows(k).Item("mncatHierachyName")
@@ -290,6 +294,7 @@ Partial Public Class dlgMnItmInfo
             Next
             clsLV.LVAutoColumn(dgLVMnCat)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btAddItmProp_Click(sender As System.Object, e As System.EventArgs) Handles btAddItmProp.Click
@@ -323,6 +328,7 @@ Partial Public Class dlgMnItmInfo
                     _DirtyProp = True
                     drow = _dtItmProp.NewRow
                     drow("mnpropid") = dlg._lstMapID(j1)
+                    szNewName = ""
                     For k = 0 To dlg.lcdtList.Rows.Count - 1
                         If Not IsDBNull(dlg.lcdtList.Rows(k).Item("Active")) AndAlso dlg.lcdtList.Rows(k).Item("Active") = True AndAlso dlg.lcdtList.Rows(k).Item("mnpropid") = dlg._lstMapID(j1) Then
                             szNewName = dlg.lcdtList.Rows(k).Item("mnpropName")
@@ -349,6 +355,7 @@ Partial Public Class dlgMnItmInfo
             Next
             clsLV.LVAutoColumn(dgLVItmProp)
         End If
+        dlg.Dispose()
     End Sub
 
 End Class
