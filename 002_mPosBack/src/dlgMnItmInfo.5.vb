@@ -45,6 +45,7 @@ Partial Public Class dlgMnItmInfo
         If cbPriceType.SelectedIndex = 1 Then
             ' The rate must be above zero. Otherwise the save stops here and returns False.
             If mdUtil.mdVal(txtPriceUseRate.Text) <= 0 Then
+                MsgBox(mdTools.mdGetLangString("Global", "PriceRateCannotEmpty", "Price Rate Cannot Empty"), vbExclamation)
                 Exit Function
             End If
         ElseIf cbPriceType.SelectedIndex = 0 Then
