@@ -102,7 +102,7 @@ Partial Public Class dlgMnItmInfo
     End Sub
 
     Private Sub btBackColor_Click(sender As System.Object, e As System.EventArgs) Handles btColor.Click
-        Dim ldlg As New dlgColor
+        Using ldlg As New dlgColor
         If ldlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' With no active button picked, the button goes back to the form's own colours.
             If ldlg._btActive Is Nothing Then
@@ -113,6 +113,7 @@ Partial Public Class dlgMnItmInfo
                 btColor.BackColor = ldlg._btActive.BackColor
             End If
         End If
+        End Using
     End Sub
 
     Private Sub btCopyItmProp_Click(sender As System.Object, e As System.EventArgs) Handles btCopyItmProp.Click
