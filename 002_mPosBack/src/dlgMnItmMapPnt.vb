@@ -136,6 +136,11 @@ Public Class dlgMnItmMapPnt
     Private Sub DispDetail(ByVal nBchid As Integer)
         If _bDirty = True Then
             If MsgBox("Not yet save. Do you wish to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+                If sluBch.Visible AndAlso nBchid <> _nBchid Then
+                    RemoveHandler sluBch.EditValueChanged, AddressOf sluBch_EditValueChanged
+                    sluBch.EditValue = _nBchid
+                    AddHandler sluBch.EditValueChanged, AddressOf sluBch_EditValueChanged
+                End If
                 Return
             End If
         End If
