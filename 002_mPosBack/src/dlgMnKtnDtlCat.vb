@@ -107,7 +107,7 @@ Public Class dlgMnKtnDtlCat
         dgLV.Columns("mncatHierachyName").ReadOnly = True
         dgLV.Columns("mnitmName").ReadOnly = True
 
-        dgLV.Columns("mnitmName").HeaderText = mdTools.mdGetLangString(Me.Name, "mncatHierachyName", "Name")
+        dgLV.Columns("mnitmName").HeaderText = mdTools.mdGetLangString(Me.Name, "mnitmName", "Name")
         dgLV.Columns("mncatHierachyName").HeaderText = mdTools.mdGetLangString(Me.Name, "mncatHierachyName", "Category")
 
         dgLV.AlternatingRowsDefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(249, 244, 232)
@@ -166,6 +166,7 @@ Public Class dlgMnKtnDtlCat
             ' DropDown lets the user type a name not in the list; Combo_Validating handles it.
             cb.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
 
+            RemoveHandler cb.Validating, AddressOf Combo_Validating
             AddHandler cb.Validating, AddressOf Combo_Validating
 
         End If
@@ -213,7 +214,7 @@ Public Class dlgMnKtnDtlCat
         ' ***************************************************
 
 
-        If Not cb.Items.IndexOf(newValue) = -1 Then
+        If Not cb.FindStringExact(newValue) = -1 Then
             Exit Sub
         End If
 
