@@ -94,6 +94,7 @@ Public Class dlgMnMapImage
         Dim _fsql As String = ""
         Dim _sqlInsertPict As String = ""
         Dim itm As Object
+        Dim cnct As SqlClient.SqlConnection = Nothing
 
         mdUtil.mdWait(True)
 
@@ -126,12 +127,12 @@ Public Class dlgMnMapImage
             Next
 
 
-            Dim cnct As SqlClient.SqlConnection
             Dim comm As SqlClient.SqlCommand
             cnct = New SqlClient.SqlConnection(mdConst.mdGetSQLConnectString)
 
             _sqlInsertPict = " INSERT INTO TMnStoImg (mnitmid, mncatid, stoitmid, stoitmCatid, mnstoimgIndex, mnstoimgTN, mnstoimgFS, bchid) "
             _sqlInsertPict = _sqlInsertPict & " VALUES(" & _mnitmid & ", 0, " & _stoitmid & ", 0, @Index, @imgTN, @imgFS, @bchid)"
+            _sqlInsertPict = _sqlInsertPict & "; SELECT CAST(SCOPE_IDENTITY() AS int)"
 
             ' New rows (id 0) are inserted on their own connection before the batch below, using
             ' their new index directly.
@@ -146,7 +147,7 @@ Public Class dlgMnMapImage
                         comm.Parameters.Add("@imgFS", SqlDbType.Image).Value = _dr.Item("mnstoimgFS")
                         comm.Parameters.Add("@bchid", SqlDbType.Int).Value = gnBchid
                         If comm.Connection.State <> ConnectionState.Open Then comm.Connection.Open()
-                        comm.ExecuteNonQuery()
+                        _dr.Item("mnstoimgid") = comm.ExecuteScalar()
                     End If
                 End If
             Next
@@ -184,6 +185,8 @@ Public Class dlgMnMapImage
 
         Catch ex As Exception
             ' Any error makes Save return False, which keeps the dialog open.
+            If cnct IsNot Nothing Then cnct.Close()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             GoTo EXIT_FUNC
         End Try
 
@@ -217,6 +220,7 @@ EXIT_FUNC:
                 ' thumbnails at 128 px.
                 imgBytesBig = clsCommon.CroppedSquareImage(img, 1200, 1200, "")
                 imgBytesSmall = clsCommon.CroppedSquareImage(img, 300, 300, "")
+                img.Dispose()
 
                 _dr = _dtList.NewRow
                 _dr("mnstoimgid") = 0
