@@ -87,7 +87,7 @@ Public Class dlgMnPriceGroup
 
         If vdlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
             ' An empty name, or closing dlgEditInfo without OK, returns False and writes nothing.
-            If vdlg.txtName.Text = "" Then
+            If Trim(vdlg.txtName.Text) = "" Then
                 Exit Function
             End If
 
@@ -166,7 +166,7 @@ Public Class dlgMnPriceGroup
                         mdDBUpdateChangeTable(vMySqlString, "TMnPriceGrp", vdrEdit.Item("bchid"))
                     Next
                 Else
-                    mdSqlTSql.mdSQLTransSet(vMySqlString, "TMnPriceGrp", vValues, "mnpricegrpid=@mnpricegrpid")
+                    mdSqlTSql.mdSQLTransSet(vMySqlString, "TMnPriceGrp", vValues, "mnpricegrpid=@mnpricegrpid AND bchid=" & mdConst.gnBchid)
                 End If
 
             End If
@@ -253,7 +253,7 @@ Public Class dlgMnPriceGroup
                 mdDBUpdateChangeTable(vMySqlString, "TMnPriceGrp", vdrEdit.Item("bchid"))
             Next
         Else
-            mdSqlTSql.mdSQLTransDelete(vMySqlString, "TMnPriceGrp", "mnpricegrpid=@mnpricegrpid")
+            mdSqlTSql.mdSQLTransDelete(vMySqlString, "TMnPriceGrp", "mnpricegrpid=@mnpricegrpid AND bchid=" & mdConst.gnBchid)
         End If
 
 
