@@ -162,6 +162,7 @@ Public Class dlgMnPropAddNew
                 btColor.BackColor = nFrm._btActive.BackColor
             End If
         End If
+        nFrm.Dispose()
     End Sub
 
 
