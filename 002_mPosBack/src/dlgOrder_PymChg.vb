@@ -94,13 +94,13 @@ Public Class dlgOrder_PymChg
         strsql = strsql & " declare @RepymAmt money " & vbCrLf
         strsql = strsql & " declare @BalAmt money " & vbCrLf
         ' Next id is the current maximum plus one, so an empty TRepym gives 1.
-        strsql = strsql & " select @repymid=(ISNULL((Select max(repymid) From TRepym),0)) " & vbCrLf
+        strsql = strsql & " begin transaction " & vbCrLf
+        strsql = strsql & " select @repymid=(ISNULL((Select max(repymid) From TRepym WITH (UPDLOCK, HOLDLOCK)),0)) " & vbCrLf
         strsql = strsql & " select @repymid=@repymid + 1 " & vbCrLf
         ' If no VTrnHdr row matches, these variables stay NULL and the insert still runs with
         ' them.
         strsql = strsql & " SELECT @cstid=cstid, @cstName=cstDispName, @RcpStr=trnhdrRcpStr, @TtlAmt=trnhdrRoundAmt from VTrnHdr where trnhdrid=" & nHdrid & vbCrLf
-        strsql = strsql & " select @RepymAmt=(" & decRepayAmt & ") " & vbCrLf
-        strsql = strsql & " begin transaction " & vbCrLf
+        strsql = strsql & " select @RepymAmt=(" & decRepayAmt.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") " & vbCrLf
 
         Call mdDBUtil.mdDBInstString(szValue, szField, "repymCstid", "@cstid", szParam, True)
         Call mdDBUtil.mdDBInstString(szValue, szField, "repymCstName", "@cstName", szParam, True)
