@@ -33,8 +33,9 @@ Public Class dlgCustPoint_ChkBal
             mySql = mySql & " SELECT cstName FROM TCst WHERE cstid=" & _nCstid & ";"
             ds = New DataSet
             Call mdSqlComm.mdSQLFillData(mySql, ds, Nothing)
-            ' Each query must return at least one row, or this indexing throws.
-            _nRedeemRate = mdUtil.mdVal(ds.Tables(0)(0)(0))
+            ' If no rate row matches this branch, the rate keeps its default of zero. The customer
+            ' query must return a row.
+            If ds.Tables(0).Rows.Count > 0 Then _nRedeemRate = mdUtil.mdVal(ds.Tables(0)(0)(0))
             _nBalancePoint = clsCustPoint.CheckBalancePoint(_nCstid)
 
             txtCustName.Text = ds.Tables(1)(0)(0)

@@ -34,8 +34,9 @@ Public Class dlgCustPoint_ChkBal_C2B
             mdSqlComm.mdSQLFillData(nSQL, ds, Nothing)
 
             Call clsCustPoint_C2B.CheckBalancePoint(_nCstid, _nBalancePoint, _nFloatPoint)
-            ' Indexing (0)(0) expects each query to return at least one row.
-            _nRedeemRate = CDec(mdUtil.mdVal((ds.Tables(0))(0)(0)))
+            ' If no rate row matches this branch, the rate keeps its default of zero. The name
+            ' query must return a row.
+            If ds.Tables(0).Rows.Count > 0 Then _nRedeemRate = CDec(mdUtil.mdVal((ds.Tables(0))(0)(0)))
             txtCustName.Text = (ds.Tables(1))(0)(0)
             txtAvailPoint.Text = _nBalancePoint
             txtFloatPoint.Text = _nFloatPoint

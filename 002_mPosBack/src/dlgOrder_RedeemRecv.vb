@@ -52,8 +52,10 @@ Public Class dlgOrder_RedeemRecv
         sSql = sSql & " Select comMoney FROM TSyncCommon WHERE comid=" & 6 & " and bchid=" & gnBchid & " ; "
         Call mdSQLFillData(sSql, oDS, Nothing)
 
-        ' If no row matches this branch, indexing the first row throws.
-        _decCustPointRedeemRate = mdVal(oDS.Tables(0)(0)(0))
+        ' If no row matches this branch, the rate keeps its default of zero.
+        If oDS.Tables(0).Rows.Count > 0 Then
+            _decCustPointRedeemRate = mdVal(oDS.Tables(0)(0)(0))
+        End If
 
         '--------------- Get Cust Balance Point ------------
         If clsKeyCode.GetKeyCode = "BkJ8" Then
