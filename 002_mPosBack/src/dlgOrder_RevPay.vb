@@ -264,10 +264,12 @@ Public Class dlgOrder_RevPay
             _cRevPay.Dispose()
             Me.DialogResult = DialogResult.OK
             Me.Close()
+            Exit Sub
         ElseIf _nStatus = 2 Then
             _cRevPay.Dispose()
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
+            Exit Sub
         ElseIf _szDisplayMsg <> "" Then
             lbMsg.Text = _szDisplayMsg
         End If
