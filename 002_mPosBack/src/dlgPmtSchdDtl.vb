@@ -48,6 +48,7 @@ Public Class dlgPmtSchdDtl
     End Sub 'OK button
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        If Not _bNew AndAlso _dr IsNot Nothing AndAlso _dr.HasVersion(DataRowVersion.Proposed) Then _dr.CancelEdit()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub 'Cancel button
@@ -212,6 +213,8 @@ Public Class dlgPmtSchdDtl
         Dim nFun As Boolean = False
         If _bNew Then
             _dr = _dtPmtSchdDtl.NewTPmtSchdDtlRow
+        Else
+            _dr.BeginEdit()
         End If
         ' Both flags are cleared first, so only the active pricing mode's flag can end up True.
         _dr.pmtschdItmSinglePriceUseDiscount = False
@@ -254,6 +257,10 @@ Public Class dlgPmtSchdDtl
         End If
 
         ' The numbers written to pmtschdItmType match enumPmtItemType.
+        _dr.pmtschdAllItem = 0
+        For Each szCol As String In {"mncatid", "mnitmid", "stoitmid", "itmgrpid", "itmtypeid", "stoitmCatid"}
+            _dr(szCol) = DBNull.Value
+        Next
         If cbItemType.Text = "All Item" Then
             _dr.pmtschdAllItem = 1
             _dr.DispName = "All Item"
@@ -295,6 +302,7 @@ Public Class dlgPmtSchdDtl
 
         ' An existing row is already in the table, so only a new row is added.
         If _bNew Then _dtPmtSchdDtl.Rows.Add(_dr)
+        If Not _bNew Then _dr.EndEdit()
 
 
         Return True

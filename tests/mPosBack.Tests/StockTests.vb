@@ -533,4 +533,29 @@ Public Class StockTests
         Assert.Equal({"Item type", "Stock Item", "Item name", "Blue Pen"}, aShown)
     End Sub
 
+    ' A schedule's All Item line edited to a stock item applies to that item alone.
+    <Fact>
+    Public Sub PromotionLineEditedFromAllItemsToAnItemNoLongerCoversAllItems()
+        Dim nItem As Integer = NewStockItem("Red Pen", 5D)
+        Using frm As New frmPmtSchd
+            frm.Show()
+            WhenShown(Of dlgPmtSchdInfo)(Sub(dlg)
+                                             dlg.txtName.Text = "Pen Week"
+                                             For Each szType As String In {"All Item", "Stock Item"}
+                                                 WhenShown(Of dlgPmtSchdDtl)(Sub(dlgDtl)
+                                                                                 dlgDtl.cbItemType.Text = szType
+                                                                                 dlgDtl.sluStoitm.EditValue = nItem
+                                                                                 dlgDtl.txtSinglePrice.Text = "10"
+                                                                                 dlgDtl.OK_Button.PerformClick()
+                                                                             End Sub, Sub()
+                                                                                          If szType = "All Item" Then dlg.btAdd.PerformClick() Else dlg.dgLV.CurrentCell = dlg.dgLV.Rows(0).Cells("DispName") : dlg.btEdit.PerformClick()
+                                                                                      End Sub)
+                                             Next
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Dim dr As DataRow = Query("SELECT pmtschdAllItem, stoitmid FROM TPmtSchdDtl WHERE pmtschdhdrid=(SELECT MAX(pmtschdhdrid) FROM TPmtSchdHdr WHERE pmtschdhdrName=N'Pen Week')").Rows(0)
+        Assert.Equal({0, nItem}, {CInt(dr(0)), CInt(dr(1))})
+    End Sub
+
 End Class
