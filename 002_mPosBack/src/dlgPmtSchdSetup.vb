@@ -198,6 +198,9 @@ Public Class dlgPmtSchdSetup
                 Else
                     mdSQLTransSet(strsql, "TPmtSchdRef", strSum, "pmtschdrefid=@id")
                 End If
+            Else
+                mdWait(False)
+                Exit Function
             End If
         End If
 
