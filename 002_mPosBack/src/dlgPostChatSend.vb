@@ -55,24 +55,31 @@ Public Class dlgPostChatSend
 
         'write the payload to the request stream
         Dim rs As IO.Stream = rqPOST.GetRequestStream
-        rs.Write(jsonBuffer, 0, jsonBuffer.Length)
-        ' The request stream must be closed before GetResponse is called.
-        rs.Close()
+        Try
+            rs.Write(jsonBuffer, 0, jsonBuffer.Length)
+        Finally
+            ' The request stream must be closed before GetResponse is called.
+            rs.Close()
+        End Try
 
         'send the request
         Dim rpPOST As Net.WebResponse = rqPOST.GetResponse()
-        ' GetResponse throws WebException on error status codes, so only successful replies reach
-        ' here.
-        Console.WriteLine(CType(rpPOST, Net.HttpWebResponse).StatusDescription)
+        Dim serverresponse As String = Nothing
+        Try
+            ' GetResponse throws WebException on error status codes, so only successful replies reach
+            ' here.
+            Console.WriteLine(CType(rpPOST, Net.HttpWebResponse).StatusDescription)
 
-        'read back the response
-        rs = rpPOST.GetResponseStream()
-        Dim sr As New IO.StreamReader(rs)
-        Dim serverresponse As String = sr.ReadToEnd()
-        Console.WriteLine(serverresponse)
-        sr.Close()
-        rs.Close()
-        rpPOST.Close()
+            'read back the response
+            rs = rpPOST.GetResponseStream()
+            Dim sr As New IO.StreamReader(rs)
+            serverresponse = sr.ReadToEnd()
+            Console.WriteLine(serverresponse)
+            sr.Close()
+            rs.Close()
+        Finally
+            rpPOST.Close()
+        End Try
 
         Return serverresponse
     End Function
