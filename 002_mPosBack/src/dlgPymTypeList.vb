@@ -216,7 +216,7 @@ Public Class dlgPymTypeList
                 szKey = ""
                 szCol = ""
                 ' The saved index is the row position plus one, so it is 1-based. Deleted rows are
-                ' skipped but still use up a position: with four rows and the second deleted, the
+                ' skipped but still use up a position: with four rows in the table and the second marked deleted, the
                 ' indexes written are 1, 3 and 4.
                 mdDBUtil.mdDBInstString(szSQL, szKey, "pymtypeIndex", i + 1, szCol, False)
                 mdSqlTSql.mdSQLTransSet(szVal, "TPymType", szCol, "pymtypeid=" & CInt(lcdtList.Rows(i).Item("pymtypeid")))
@@ -304,6 +304,7 @@ select 0
         ' The row is removed from the grid only, without reloading, so the positions that Save
         ' writes later come from the remaining rows.
         mdTools.mdDeleteSelRow(dgLV)
+        lcdtList.AcceptChanges()
 
     End Sub
 
