@@ -103,6 +103,7 @@ Public Class dlgRcvCashDebit
 
                 If _formType = enumFormType.WritePersonalInfo Then
                     RunExit()
+                    Exit Sub
                 ElseIf _formType = enumFormType.CheckBalance Then
                     If clsTopic.CheckBalanceAmount(serial, _nCstid, _decBalanceAmt) = True Then
                         RunExit()
@@ -149,8 +150,10 @@ Public Class dlgRcvCashDebit
                     Exit Sub
                 ElseIf _formType = enumFormType.DeleteData Then
                     RunExit()
+                    Exit Sub
                 ElseIf _formType = enumFormType.NewCard Then
                     RunExit()
+                    Exit Sub
                 End If
             End If
         ElseIf szResult = "Error: No Card" Then
