@@ -152,9 +152,9 @@ Public Class dlgRptSelect
                     Call _sqlConn.FillData(_TSql, result, Nothing)
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-                    ' After the message, the exception is rethrown, so a failed save leaves this
+                    ' After the message, False is returned, so a failed save leaves this
                     ' handler without closing the dialog.
-                    Throw New Exception("Save Fail", ex)
+                    _ret = False
                 Finally
                     Call mdWait(False)
                 End Try
