@@ -213,7 +213,7 @@ Partial Public Class dlgSalesCreditNote
             btSaveTemp.Visible = False
             OK_Button.Visible = False
             dgLV.ReadOnly = True
-            dgKnkOff.ReadOnly = False
+            dgKnkOff.ReadOnly = True
             sluCst.Properties.ReadOnly = True
             txtRefNo.ReadOnly = True
             dpInvDate.Enabled = False
