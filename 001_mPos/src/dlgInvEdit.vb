@@ -840,7 +840,7 @@ errMark:
     Private Sub dgLV_CellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDoubleClick
         ' Unit changes are offered only when the UOM module flag was set at load.
         If _bUseUOM = True Then
-            If dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
+            If e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
                 Dim rowNum As Integer
                 rowNum = CInt(dgLV.Rows(e.RowIndex).Cells("stoitmid").Value)
                 DoUomEdit(rowNum, e.RowIndex)
@@ -933,10 +933,12 @@ errMark:
         frm._FormType = dlgVoidReason.enumFormType.TypeBillUserName
         frm._lstData = lcStr
         If frm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+            frm.Dispose()
             Exit Sub
         End If
 
         Dim strRet As String = frm._strRet
+        frm.Dispose()
         Dim selRowList() As DataRow
 
         selRowList = dtUom.Select("unitName='" & strRet & "'")

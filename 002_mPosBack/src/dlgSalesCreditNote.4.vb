@@ -88,7 +88,7 @@ Partial Public Class dlgSalesCreditNote
 
         Dim stoitmid As Integer
 
-        If _bUseUOM AndAlso dgLV.Columns(e.ColumnIndex).Name = "trndtldtlUom" Then
+        If _bUseUOM AndAlso e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "trndtldtlUom" Then
             stoitmid = dgLV.Rows(e.RowIndex).Cells("stoitmid").Value
             DoUomEdit(stoitmid, e.RowIndex)
         End If
@@ -188,6 +188,7 @@ Partial Public Class dlgSalesCreditNote
             DoRowCal(0, rowIndex)
             CalTotal()
         End If
+        frm.Dispose()
 
     End Sub
 
