@@ -71,6 +71,7 @@ Partial Public Class dlgSalesCreditNote
 
         Catch ex As Exception
             Dim st As New StackTrace(ex, True)
+            mdUtil.mdWait(False)
             ' GetFileLineNumber gives 0 when no debug symbols are available.
             Throw New System.Exception("Delete CN - mdSQLFillData - Line: " _
                                        & st.GetFrame(0).GetFileLineNumber.ToString() & " - " & ex.Message, ex)
@@ -142,14 +143,14 @@ Partial Public Class dlgSalesCreditNote
         End If
 
 
-        ' The invoice list is only reloaded in knock-off mode (index 0).
-        If cbKnkOffType.SelectedIndex = 0 Then
-            DisplayCustomerInvoice(sluCst.EditValue)
-        End If
+        ' The invoice list is reloaded in either mode, so it matches the customer when
+        ' knock-off mode (index 0) is selected.
+        DisplayCustomerInvoice(sluCst.EditValue)
 
         ' Changing customer drops the item lines, since they came from the previous customer's
         ' history.
         lcdtList.Clear()
+        CalTotal()
     End Sub
 
     Private Sub DisplayCustomerInvoice(cstid As Integer)

@@ -77,4 +77,26 @@ Public Class CreditNoteTests
         Assert.Equal(5D, CDec(Query("SELECT SUM(StoTransQty) FROM TStoTrans WHERE stoitmid=101 AND StoTransType=14").Rows(0)(0)))
     End Sub
 
+    <Fact>
+    Public Sub KnockOffListIsOfTheCustomerPickedWhileRefundWasChosen()
+        ' Elena picked, then Refund, then Farid, then Knock Off again: Farid's invoice is the one listed.
+        AddStoItem(301, "TEA301", "Tea", 3D, 1D)
+        ExecSQL(" INSERT INTO TCst(cstid,cstName,cstDispName,cstActive,cstType,bchid) VALUES(302,N'Elena',N'Elena',1,0,0),(304,N'Farid',N'Farid',1,0,0) ")
+        AddSale(301, 4, Now.AddHours(-1), 302, 301, 1D, 3D, 1D, "SR", 0D, 0D, 19)
+        AddSale(303, 4, Now.AddHours(-1), 304, 301, 1D, 3D, 1D, "SR", 0D, 0D, 19)
+        ExecSQL(" DELETE FROM TTrnPym WHERE trnhdrid IN (301,303) ")
+        Dim aShown As String() = Nothing
+        Using frm As New frmSalesTransactionReport With {._nViewType = frmSalesTransactionReport.enumViewType.CN}
+            frm.Show()
+            WhenShown(Of dlgSalesCreditNote)(Sub(dlg)
+                                                 dlg.sluCst.EditValue = 302
+                                                 dlg.cbKnkOffType.SelectedIndex = 1
+                                                 dlg.sluCst.EditValue = 304
+                                                 dlg.cbKnkOffType.SelectedIndex = 0
+                                                 aShown = dlg.dgKnkOff.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("trnhdrRcpStr").Value)).ToArray()
+                                             End Sub, Sub() frm.btNewCn.PerformClick())
+        End Using
+        Assert.Equal({"R00303"}, aShown)
+    End Sub
+
 End Class
