@@ -321,7 +321,7 @@ Partial Public Class dlgSalesInvoice
     Private Sub dgLV_CellMouseDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDoubleClick
         If _bUseUOM Then
             ' The unit picker opens only on the UOM column, and only when units are in use.
-            If dgLV.Columns(e.ColumnIndex).Name = "trndtldtlUom" Then
+            If e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
                 DoUomEdit(dgLV.Rows(e.RowIndex).Cells("stoitmid").Value, e.RowIndex)
             End If
         End If
