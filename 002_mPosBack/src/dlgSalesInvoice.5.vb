@@ -485,6 +485,7 @@ Partial Public Class dlgSalesInvoice
                 MsgBox(tmp, MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
+            mdUtil.mdWait(False)
             ' GetFileLineNumber returns 0 when no debug symbols are available.
             Throw New Exception("Save Sales Invoice - mdSQLFillData - Line: " & New System.Diagnostics.StackTrace(ex, True).GetFrame(0).GetFileLineNumber.ToString & " - " & ex.Message, ex)
         End Try
