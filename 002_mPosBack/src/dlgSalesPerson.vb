@@ -73,7 +73,7 @@ Public Class dlgSalesPerson
             If _dtList.Rows(i).RowState = DataRowState.Deleted Then
                 fchg = True
                 Call mdSqlTSql.mdSQLTransDelete(szSQL, "TRefVal", "refvalid=" & _dtList.Rows(i).Item("refvalid", DataRowVersion.Original))
-            ElseIf _dtList.Rows(i).Item("refvalValue").trim() = "" Then
+            ElseIf _dtList.Rows(i).IsNull("refvalValue") OrElse _dtList.Rows(i).Item("refvalValue").trim() = "" Then
                 Continue For
             Else
                 szCol = ""
