@@ -178,7 +178,21 @@ FormCancel:
 
         pFolder = pService.GetFolder("\")
 
-        pFolder.DeleteTask(_taskName, 0)
+        Try
+            pFolder.DeleteTask(_taskName, 0)
+        Catch ex As System.IO.FileNotFoundException
+            ' No task of this name is registered, so there is nothing to delete.
+        End Try
+
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pFolder) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pFolder) <> 0)
+            System.Windows.Forms.Application.DoEvents()
+        End While
+        pFolder = Nothing
+
+        While (System.Runtime.InteropServices.Marshal.IsComObject(pService) AndAlso System.Runtime.InteropServices.Marshal.ReleaseComObject(pService) <> 0)
+            System.Windows.Forms.Application.DoEvents()
+        End While
+        pService = Nothing
 
     End Sub
 
