@@ -142,6 +142,7 @@ Public Class dlgSendLogFile
             ProcessObj = System.Diagnostics.Process.Start(startInfo)
             ' The zip must be complete before the folder is deleted and the file uploaded.
             ProcessObj.WaitForExit()
+            ProcessObj.Dispose()
 
             ' A folder that fails to delete only leaves temporary files, so the upload still goes
             ' ahead.
@@ -249,6 +250,7 @@ Public Class dlgSendLogFile
             Dim ProcessObj As System.Diagnostics.Process
             ProcessObj = System.Diagnostics.Process.Start(startInfo)
             ProcessObj.WaitForExit()
+            ProcessObj.Dispose()
 
             Try
                 System.IO.Directory.Delete(szFilePath, True)
