@@ -42,5 +42,6 @@ Public Class dlgSpCatInfo
                 btColor.BackColor = dlg._btActive.BackColor
             End If
         End If
+        dlg.Dispose()
     End Sub
 End Class
