@@ -70,7 +70,7 @@ FROM	#temphdr left join TCst on #temphdr.cstid=TCst.cstid and #temphdr.bchid=TCs
 order by DocDate 
 
 SELECT * FROM TCompany 
-SELECT * FROM #temptable
+SELECT * FROM #temptable ORDER BY RowNo
 SELECT MonthYear, SUM(trnhdrBalanceAmt) as OutstandingAmt FROM #previousBal GROUP BY MonthYear
 
 
