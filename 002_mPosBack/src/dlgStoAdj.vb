@@ -31,7 +31,7 @@ Public Class dlgStoAdj
     End Sub
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         If IsDirty() = True Then
-            Save()
+            If Save() = False Then Exit Sub
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
@@ -294,14 +294,14 @@ Public Class dlgStoAdj
                 ' inserts -3.
                 sSQLs &= " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType," & _
                          "StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid)  " & vbCrLf
-                sSQLs &= " VALUES (@StoTransid, " & lcdtList.Rows(dRow)("QtyDiff") & ", @Cost" & _
+                sSQLs &= " VALUES (@StoTransid, " & CDec(lcdtList.Rows(dRow)("QtyDiff")).ToString(System.Globalization.CultureInfo.InvariantCulture) & ", @Cost" & _
                                       " ,@stoitmid,0,@stoadjid, 0, 0," & mdConst.enumStoTransType.StoAdj & ",0,GetDate(),"
                 sSQLs &= lcdtList.Rows(dRow)("ktnid") & ",@docUserNameid," & mdConst.gnBchid & " ) " & vbCrLf
 
                 sSQLs &= " select @StoTransid=@StoTransid + 1; " & vbCrLf
                 ' The header total is the sum of cost times difference: -3 at a cost of 2.5 adds
                 ' -7.5.
-                sSQLs &= " select @TotalCost=(@TotalCost+ (@Cost*" & lcdtList.Rows(dRow)("QtyDiff") & ")); " & vbCrLf
+                sSQLs &= " select @TotalCost=(@TotalCost+ (@Cost*" & CDec(lcdtList.Rows(dRow)("QtyDiff")).ToString(System.Globalization.CultureInfo.InvariantCulture) & ")); " & vbCrLf
             End If
         Next dRow
         sFieldList = ""
