@@ -605,8 +605,10 @@ Quit_Err:
             Call CalTotal()
             clsLV.LVAutoColumn(dgLV)
             ' Puts the cursor on the last row's adjustment quantity and opens it for editing.
-            dgLV.Rows(dgLV.RowCount - 1).Cells("stoadtdtlQty").Selected = True
-            dgLV.BeginEdit(True)
+            If dgLV.RowCount > 0 Then
+                dgLV.CurrentCell = dgLV.Rows(dgLV.RowCount - 1).Cells("stoadtdtlQty")
+                dgLV.BeginEdit(True)
+            End If
 
         End If
 
@@ -849,8 +851,8 @@ Quit_Err:
                     End Try
 
                     ' A repeated code keeps the last quantity read, not the sum.
-                    If listItem.ContainsKey(sLine) Then
-                        listItem.Item(sLine) = dQty
+                    If listItem.ContainsKey(sLine.Trim) Then
+                        listItem.Item(sLine.Trim) = dQty
                     Else
                         listItem.Add(sLine.Trim, dQty)
                     End If
@@ -893,9 +895,13 @@ Quit_Err:
                 _dtList.Rows.Add(drNew)
 
                 _bEstRow = True
-                ' Points DoRowCal at the last grid row. That is the row just added only while the
-                ' grid shows rows in table order.
+                ' Points DoRowCal at the grid row that shows the row just added.
                 _bLVDirtyRow = dgLV.RowCount
+                For Each gvRow As DataGridViewRow In dgLV.Rows
+                    If CType(gvRow.DataBoundItem, DataRowView).Row Is drNew Then
+                        _bLVDirtyRow = gvRow.Index + 1
+                    End If
+                Next
                 DoRowCal()
 
             End If
