@@ -146,9 +146,12 @@ Partial Public Class dlgGdRcvInfo
                     lcdtList.Rows(lnR)("gdRcvdtlUomRate") = If(ldtUomTmp.Rows(0)("stoitmuomRate") Is DBNull.Value, 1, ldtUomTmp.Rows(0)("stoitmuomRate"))
                 End If
             End If
-            ' Quantity in base units. For example, 2 units at a rate of 12 checks 24 against the
-            ' balance.
+            ' Quantity in base units, with the lines above for the same item. For example, 2 units
+            ' at a rate of 12 checks 24 against the balance.
             dQty = mdVal(lcdtList.Rows(lnR)("gdRcvdtlQty")) * lcdtList.Rows(lnR)("gdRcvdtlUomRate")
+            For j As Integer = 0 To lnR - 1
+                If lcdtList.Rows(j)("stoitmid") = lcdtList.Rows(lnR)("stoitmid") Then dQty += mdVal(lcdtList.Rows(j)("gdRcvdtlQty")) * lcdtList.Rows(j)("gdRcvdtlUomRate")
+            Next
 
             lsSql = ""
             lsSql &= " declare @stoBalQty int" & vbCrLf
@@ -168,7 +171,7 @@ Partial Public Class dlgGdRcvInfo
 
             ' A result that is not an Integer is not listed as short.
             If TypeOf chkBalStockNotMin Is Integer Then
-                If chkBalStockNotMin = 1 Then
+                If chkBalStockNotMin = 1 AndAlso Not lsItmLs.Contains(lcdtList.Rows(lnR)("gdRcvdtlItemName")) Then
                     lsItmLs.Add(lcdtList.Rows(lnR)("gdRcvdtlItemName"))
                 End If
             End If

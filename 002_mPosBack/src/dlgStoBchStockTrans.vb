@@ -668,12 +668,17 @@ Public Class dlgStoBchStockTrans
         Dim szStoitmCode As String = ""
         Dim szMsg As String = ""
         Dim nReqQty As Decimal
-        ' Each line is checked on its own against the full balance, so the same item on two lines
-        ' is not summed before the check.
+        ' Each line is checked against the full balance using the sum of all lines for the same
+        ' item.
         For i As Integer = 0 To _dtList.Rows.Count - 1
             ' The requested quantity is in base units: 3 at uom rate 12 is 36. It is compared with
             ' the SUM of StoTransQty for this item at gnBchid.
-            nReqQty = mdUtil.mdVal(_dtList.Rows(i)("stoissdtlQty") * _dtList.Rows(i)("stoissdtlUomRate"))
+            nReqQty = 0
+            For j As Integer = 0 To _dtList.Rows.Count - 1
+                If _dtList.Rows(j)("stoitmid").Equals(_dtList.Rows(i)("stoitmid")) Then
+                    nReqQty += mdUtil.mdVal(_dtList.Rows(j)("stoissdtlQty") * _dtList.Rows(j)("stoissdtlUomRate"))
+                End If
+            Next
             szQtyChk = ""
             szQtyChk &= " declare @stoBalQty int" & vbNewLine
             szQtyChk &= " declare @IsNoStock int" & vbNewLine
@@ -690,7 +695,7 @@ Public Class dlgStoBchStockTrans
             szQtyChk &= " SELECT @IsNoStock " & vbNewLine
             objChk = mdSqlComm.mdSQLTransEndRet(szQtyChk)
             ' Only an Integer 1 counts as short. Any other result lets the line pass.
-            If TypeOf objChk Is Integer AndAlso objChk = 1 Then
+            If TypeOf objChk Is Integer AndAlso objChk = 1 AndAlso szErrList.Contains(_dtList.Rows(i)("stoitmCode")) = False Then
                 szErrList.Add(_dtList.Rows(i)("stoitmCode"))
             End If
         Next
@@ -1507,6 +1512,7 @@ Public Class dlgStoBchStockTrans
             CalTotal()
             clsLV.LVAutoColumn(dgLV)
         Catch ex As Exception
+            mdExceptionHandler.mdLogException(ex, True, True, "Error on Branches Stock Transfer - Item Scan ")
         End Try
     End Sub
 

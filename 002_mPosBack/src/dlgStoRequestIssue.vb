@@ -299,8 +299,12 @@ Public Class dlgStoRequestIssue
                 If (.Item("storeqdtlComplete") = False AndAlso .Item("storeqdtlDvQty") Is DBNull.Value) Then Continue For
                 If (.Item("storeqdtlComplete")) Then Continue For
 
-                ' Stock is checked in base units. Example: 3 cartons at rate 12 are checked as 36.
+                ' Stock is checked in base units, with the open lines above for the same item.
+                ' Example: 3 cartons at rate 12 are checked as 36.
                 Dim decDvQty As Decimal = mdVal(.Item("storeqdtlDvQty") * .Item("storeqdtlUomRate"))
+                For j As Integer = 0 To i - 1
+                    If _dtList.Rows(j)("stoitmid") = .Item("stoitmid") AndAlso Not _dtList.Rows(j)("storeqdtlComplete") Then decDvQty += mdVal(_dtList.Rows(j)("storeqdtlDvQty")) * mdVal(_dtList.Rows(j)("storeqdtlUomRate"))
+                Next
 
                 sSQL = ""
                 sSQL &= " declare @stoBalQty int" & vbCrLf
@@ -333,7 +337,7 @@ Public Class dlgStoRequestIssue
                 ' The unit amount is refreshed only when the first result is an Integer.
                 If TypeOf ds.Tables(0)(0).Item(0) Is Integer Then
                     bIsNoStock = ds.Tables(0)(0).Item(0)
-                    If bIsNoStock = 1 Then colItemBal.Add(.Item("storeqdtlItemName"))
+                    If bIsNoStock = 1 AndAlso Not colItemBal.Contains(.Item("storeqdtlItemName")) Then colItemBal.Add(.Item("storeqdtlItemName"))
 
                     If ds.Tables.Count > 1 AndAlso ds.Tables(1).Rows.Count > 0 Then
                         .Item("storeqdtlUnitAmt") = mdVal(ds.Tables(1)(0)(0))

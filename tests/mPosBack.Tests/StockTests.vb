@@ -331,6 +331,24 @@ Public Class StockTests
                                   End Sub)
     End Sub
 
+    <Fact>
+    Public Sub BranchIssueChecksTwoLinesOfOneItemAgainstItsStockTogether()
+        Dim nId As Integer = NewStockItem("Kopi Tin", 5D)
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = 2
+                                                  For i As Integer = 0 To 1
+                                                      PickItem(dlg.btItmAdd, "Kopi", nId)
+                                                      EditCell(dlg.dgLV, i, "stoissdtlQty", "3")
+                                                  Next
+                                                  MessagesOf(Sub() dlg.OK_Button.PerformClick())
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        ' 3 and 3 are more than the 5 in store, so nothing is issued.
+        Assert.Equal(5D, QtyInStore(nId))
+    End Sub
+
     ''' <summary>Picks the stock item in the item list a document's Add button opens.</summary>
     Friend Shared Sub PickItem(ByVal btAdd As Button, ByVal szSearch As String, ByVal nStoItmId As Integer)
         WhenShown(Of dlgItmListSel)(Sub(dlgSel)
