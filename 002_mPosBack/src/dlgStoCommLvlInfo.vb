@@ -68,11 +68,11 @@ Public Class dlgStoCommLvlInfo
 
         If dtData.Rows.Count > 0 Then
             txtName.Text = dtData(0).Item("stocommlvlName")
-            ' At most one decimal place is shown, so 12.34 appears as 12.3, and saving without
-            ' retyping writes 12.3 back.
-            txtCommLvl1.Text = Format(dtData(0).Item("stocommlvlLevel1"), "##0.#")
-            txtCommLvl2.Text = Format(dtData(0).Item("stocommlvlLevel2"), "##0.#")
-            txtCommLvl3.Text = Format(dtData(0).Item("stocommlvlLevel3"), "##0.#")
+            ' Rates are shown at their stored precision, so 12.34 appears as 12.34, and saving
+            ' without retyping writes 12.34 back.
+            txtCommLvl1.Text = Format(dtData(0).Item("stocommlvlLevel1"), "General Number")
+            txtCommLvl2.Text = Format(dtData(0).Item("stocommlvlLevel2"), "General Number")
+            txtCommLvl3.Text = Format(dtData(0).Item("stocommlvlLevel3"), "General Number")
             ckActive.Checked = dtData(0).Item("stocommlvlActive")
             If dtData(0).Item("itmtypeid") IsNot DBNull.Value Then
                 sluType.EditValue = dtData(0).Item("itmtypeid")
