@@ -33,9 +33,10 @@ Public Class dlgStoDepositRelease
         Next
 
         With cbRlsCaptain
-            ' With no active non-Admin user the list is empty, and setting index 0 throws
-            ' ArgumentOutOfRangeException.
-            .SelectedIndex = 0
+            ' With no active non-Admin user the list is empty, so no captain is preselected.
+            If .Items.Count > 0 Then
+                .SelectedIndex = 0
+            End If
         End With
 
     End Sub
