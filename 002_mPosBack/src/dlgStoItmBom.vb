@@ -182,7 +182,7 @@ Public Class dlgStoItmBom
         If (gModuleType And enumModuleType.UOM) <> 0 Then
 
             '' get real uomid
-            If dgLV.Columns(e.ColumnIndex).Name = "stoitmbomUnit" Then
+            If e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "stoitmbomUnit" Then
 
                 Call DoUomEdit(CInt(dgLV.Rows(e.RowIndex).Cells("stoitmbomMapItmid").Value), e.RowIndex)
                 Exit Sub
