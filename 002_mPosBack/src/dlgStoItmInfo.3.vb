@@ -118,6 +118,7 @@ Partial Public Class dlgStoItmInfo
                 MsgBox("Loading Fail : " & ex.Message, MsgBoxStyle.Critical)
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 Me.Close()
+                Exit Sub
             End Try
         End If
 
