@@ -216,10 +216,9 @@ Partial Public Class dlgStoItmInfo
             dlg._szSprDisp = szSprDisp
             dlg._bCst = False
             If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' The list gets the name confirmed by the editor, but the box shows the name that
-                ' was typed.
+                ' The list and the box both get the name confirmed by the editor.
                 cbSpr.Properties.Items.Add(dlg._szSprDisp)
-                cbSpr.Text = szSprDisp
+                cbSpr.Text = dlg._szSprDisp
             End If
         End If
     End Sub
