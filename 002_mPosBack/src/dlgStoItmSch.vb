@@ -3,7 +3,7 @@ Public Class dlgStoItmSch
     Public _stoitmid As Int32 = 0
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        If dgLV.RowCount = 0 Then Exit Sub
+        If dgLV.RowCount = 0 OrElse dgLV.SelectedRows.Count = 0 Then Exit Sub
         ' stoitmid is hidden in the grid but still present, so the identifier can be read from the
         ' selected row.
         _stoitmid = dgLV.SelectedRows(0).Cells("stoitmid").Value
