@@ -287,6 +287,7 @@ Public Class dlgStoItmUom
     End Function
 
     Private Sub dgLV_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellContentClick
+        If e.RowIndex < 0 Then Return
         If Me.dgLV.Columns(e.ColumnIndex).Name = "stoitmuomSpyDefault" OrElse Me.dgLV.Columns(e.ColumnIndex).Name = "stoitmuomPchDefault" Then
             ' The check box's value is still the old one during this event, so False means the
             ' user is ticking it. All rows in that column are cleared first, so at most one row is
