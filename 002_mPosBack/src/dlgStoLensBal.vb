@@ -95,16 +95,17 @@ Public Class dlgStoLensBal
 
     Private Function GenLensBal() As Boolean
         Dim ret As Boolean = False
-        mdWait(True)
 
         If sluStoitm.EditValue Is Nothing Then
             MsgBox("Item Cannot Empty", MsgBoxStyle.Exclamation)
             Exit Function
         End If
 
-        If txtSPHPFrom.Text.Trim = "" Then Exit Function
-        If txtSPHPTo.Text.Trim = "" Then Exit Function
+        If txtSPHPFrom.Text.Trim = "" Then MsgBox("SPH From Cannot Empty", MsgBoxStyle.Exclamation) : Exit Function
+        If txtSPHPTo.Text.Trim = "" Then MsgBox("SPH To Cannot Empty", MsgBoxStyle.Exclamation) : Exit Function
         If gnBchid = 9999 AndAlso sluBch.EditValue Is Nothing Then Exit Function
+
+        mdWait(True)
 
         Dim iBchid As Integer
         If gnBchid = 9999 Then
@@ -122,7 +123,7 @@ Public Class dlgStoLensBal
         Dim strSQL As String = "" & _
                 vbLf & vbLf & _
                 " Select a.stoitmCode, a.stoitmName, a.bchid, ISNULL((Select SUM(StoTransQty) From TStoTrans Where bchid=a.bchid and stoitmid=a.stoitmid),0) as BL" & vbLf & _
-                " From TStoItmAcc AS a Where a.bchid={0} AND a.stoitmCode LIKE '{1}%-____-___'" & vbLf & _
+                " From TStoItmAcc AS a Where a.bchid={0} AND a.stoitmCode LIKE '{1}-____-___'" & vbLf & _
                 vbLf & vbLf & _
                 "     "
 
