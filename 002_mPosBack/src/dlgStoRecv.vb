@@ -97,7 +97,7 @@ Public Class dlgStoRecv
         cTmp += " select @Count=(Select count(*) From TStoItmAcc Where stoitmRowVer=" + CStr(_nRowVer) + ") " & vbCrLf
         cTmp += " if @Count=0 BEGIN select N'" + mdDBUtil.mdSQLMkStr(mdGetLangString("resLang", "ItemUpdatedNeedRefresh", "")) + "' RETURN END " & vbCrLf
         cTmp += " select @stoitmMvAvg=(Select stoitmMvAvg From TStoItmMvg Where stoitmid=@stoitmid) " & vbCrLf
-        cTmp += " select @QtyLeft=(Select SUM(StoTransQty) From TStoTrans Where stoitmid=@stoitmid) " & vbCrLf
+        cTmp += " select @QtyLeft=(Select ISNULL(SUM(StoTransQty),0) From TStoTrans Where stoitmid=@stoitmid) " & vbCrLf
         ' Negative stock counts as zero, so the average is weighted by the new receipt alone.
         cTmp += " if @QtyLeft<0 BEGIN select @QtyLeft=0 END " & vbCrLf
         cTmp += " select @QtyTotal=(@QtyLeft+" + CStr(mdVal(txtQtyRecv.Text)) + ")"
@@ -113,7 +113,7 @@ Public Class dlgStoRecv
         cTmp += " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,stotransSprid,bchid)  " & vbCrLf
         cTmp += " VALUES (@StoTransid," & mdVal(txtQtyRecv.Text) & ", " & mdVal(txtPrice.Text) & " ,@stoitmid,0, 0, 0, 0,@type,0,GetDate()," & _nKtnId & ",@docUserNameid,@sprid ," & gnBchid & ") " & vbCrLf
 
-        ' With no TStoItmMvg row or no prior transactions, a NULL operand makes this test false
+        ' With no TStoItmMvg row, a NULL operand makes this test false
         ' and the average and cost price are left unchanged.
         cTmp += " if @NewstoitmMvAvg>0 BEGIN " & vbCrLf
         mdSQLTransSet(cTmp, "TStoItmMvg", "stoitmMvAvg=@NewstoitmMvAvg,stoitmCostPrice=" & CStr(mdVal(txtPrice.Text)), "stoitmid=@stoitmid")
