@@ -310,11 +310,11 @@ Public Class dlgStoRequestInfo
             If _nId = 0 Then '*** Add
                 ' New header and detail ids are MAX+1, read inside the same batch transaction that
                 ' inserts them.
-                sSQLHdrSet &= " Set @storeqhdrid=(ISNULL((select MAX(storeqhdrid) from TStoReqHdr),0)+1); " & vbNewLine
-                sSQLHdrSet &= " Set @storeqdtlid=(ISNULL((select MAX(storeqdtlid) from TStoReqDtl),0)+1); " & vbNewLine
+                sSQLHdrSet &= " Set @storeqhdrid=(ISNULL((select MAX(storeqhdrid) from TStoReqHdr WITH (UPDLOCK, HOLDLOCK)),0)+1); " & vbNewLine
+                sSQLHdrSet &= " Set @storeqdtlid=(ISNULL((select MAX(storeqdtlid) from TStoReqDtl WITH (UPDLOCK, HOLDLOCK)),0)+1); " & vbNewLine
             Else '*** Edit
                 sSQLHdrSet &= " Set @storeqhdrid=(" & _nId & "); " & vbNewLine
-                sSQLHdrSet &= " Set @storeqdtlid=(ISNULL((select MAX(storeqdtlid) from TStoReqDtl),0)+1); " & vbNewLine
+                sSQLHdrSet &= " Set @storeqdtlid=(ISNULL((select MAX(storeqdtlid) from TStoReqDtl WITH (UPDLOCK, HOLDLOCK)),0)+1); " & vbNewLine
             End If
             sSQLHdrSet &= " Set @docPrefix='SRQ'; " & vbNewLine
             ' The document number is SRQ plus the header id padded to six digits; id 42 gives
@@ -454,6 +454,7 @@ Public Class dlgStoRequestInfo
         sSQLHdrSet &= " COMMIT TRANSACTION " & vbNewLine
         sSQLHdrSet &= " Select @storeqhdrid " & vbNewLine
 
+        Try
         dsResult = New DataTable
         mdSqlComm.mdSQLFillDataByCloud(sSQLHdrSet, dsResult, Nothing)
         If TypeOf (dsResult.Rows(0)(0)) Is Integer Then
@@ -465,6 +466,10 @@ Public Class dlgStoRequestInfo
         Else
             MsgBox(dsResult.Rows(0)(0), MsgBoxStyle.Exclamation)
         End If
+        Catch ex As Exception
+            clsCommon.LogException("dlgStoRequest.Void.Error : ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
 
         mdUtil.mdWait(False)
         Return bOK
