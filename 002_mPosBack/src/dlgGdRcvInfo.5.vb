@@ -154,7 +154,7 @@ Partial Public Class dlgGdRcvInfo
             Next
 
             lsSql = ""
-            lsSql &= " declare @stoBalQty int" & vbCrLf
+            lsSql &= " declare @stoBalQty float" & vbCrLf
             lsSql &= " declare @IsNoStock int" & vbCrLf
             ' Items whose stoitmType is not 0 return 0 at once, so they are never listed as short.
             lsSql &= " IF (" &

@@ -680,7 +680,7 @@ Public Class dlgStoBchStockTrans
                 End If
             Next
             szQtyChk = ""
-            szQtyChk &= " declare @stoBalQty int" & vbNewLine
+            szQtyChk &= " declare @stoBalQty float" & vbNewLine
             szQtyChk &= " declare @IsNoStock int" & vbNewLine
 
             ' An item whose stoitmType is not 0 returns 0 at once, so it is never reported as

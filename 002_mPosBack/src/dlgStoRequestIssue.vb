@@ -13,6 +13,10 @@ Public Class dlgStoRequestIssue
     ''' Row index plus one, so 0 means no pending edit.
     ''' </summary>
     Dim _bLVDirtyRow As Integer = 0
+    ''' <summary>
+    ''' Branch whose lines are currently loaded.
+    ''' </summary>
+    Dim _oLoadedBch As Object = Nothing
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If sluBch.EditValue Is Nothing Then
@@ -204,6 +208,7 @@ Public Class dlgStoRequestIssue
                         & " WHERE bchid=" & nBchid & " AND storeqdtlComplete=0" _
                         & " ORDER BY storeqhdrDateCreated, storeqdtlIndex " & vbCrLf
             Call mdSqlComm.mdSQLFillData(sSQL, ds, Nothing)
+            _dtList.Clear()
             _dtList.Merge(ds.Tables(0), False, MissingSchemaAction.Ignore)
         Catch ex As Exception
             Call mdExceptionHandler.mdLogException(ex, False, False, "Stock Request - DispDetail : ")
@@ -255,16 +260,21 @@ Public Class dlgStoRequestIssue
         If sluBch.EditValue Is Nothing Then
             Exit Sub
         End If
+        If Object.Equals(sluBch.EditValue, _oLoadedBch) Then
+            Exit Sub
+        End If
 
         If _bDirty Then
-            ' Answering No skips the reload and leaves the current lines and the dirty flag as
-            ' they are.
+            ' Answering No skips the reload, restores the previous branch and leaves the current
+            ' lines and the dirty flag as they are.
             If MsgBox("Item not yet save. Do you wish to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+                sluBch.EditValue = _oLoadedBch
                 Exit Sub
             End If
         End If
 
         Call DispDetail(sluBch.EditValue)
+        _oLoadedBch = sluBch.EditValue
         _bDirty = False
     End Sub
 
@@ -307,7 +317,7 @@ Public Class dlgStoRequestIssue
                 Next
 
                 sSQL = ""
-                sSQL &= " declare @stoBalQty int" & vbCrLf
+                sSQL &= " declare @stoBalQty float" & vbCrLf
                 sSQL &= " declare @IsNoStock int" & vbCrLf
 
                 ' For items whose stoitmType is non-zero, the batch returns 0 and stops. Their
