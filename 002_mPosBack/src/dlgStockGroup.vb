@@ -99,12 +99,14 @@ Public Class dlgStockGroup
 
         End If
 
-        If dlgEdit.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Function
-
-        If dlgEdit.txtName.Text = "" Then Exit Function
-
+        Dim dlgRet As System.Windows.Forms.DialogResult = dlgEdit.ShowDialog(Me)
         Dim strNewName As String = Trim(dlgEdit.txtName.Text)
         Dim strNewDesp As String = Trim(dlgEdit.txtDesp.Text)
+        dlgEdit.Dispose()
+
+        If dlgRet <> System.Windows.Forms.DialogResult.OK Then Exit Function
+
+        If strNewName = "" Then Exit Function
 
         Dim dsTmp As DataSet
         Dim objRetVal As Object
