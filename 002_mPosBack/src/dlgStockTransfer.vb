@@ -172,7 +172,7 @@ Public Class dlgStockTransfer
         Next
 
         ' Remembers the quantity already applied, so the next edit adds only the difference.
-        Me.dgLV.Rows(e.RowIndex).Cells("QtyTransPrev").Value = Me.dgLV.Rows(e.RowIndex).Cells("QtyTrans").Value
+        Me.dgLV.Rows(e.RowIndex).Cells("QtyTransPrev").Value = lcQtyTrans
     End Sub
     ''' <summary>
     ''' Normalizes the typed text with mdVal before it is committed to the Decimal column. Empty
@@ -282,7 +282,7 @@ Public Class dlgStockTransfer
 
 
                 lcSQLstr += " select @QtyTotal=(@QtyLeft+(" & lcdQtyFrom & "))"
-                lcSQLstr += " select @QtyLeft=(Select SUM(StoTransQty) From TStoTrans Where stoitmid=@stoitmidFrom) " & vbCrLf
+                lcSQLstr += " select @QtyLeft=ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=@stoitmidFrom),0) " & vbCrLf
                 ' A negative stock balance counts as zero, so it cannot reduce the weighted
                 ' average.
                 lcSQLstr += " if @QtyLeft<0 BEGIN select @QtyLeft=0 END " & vbCrLf
@@ -300,7 +300,7 @@ Public Class dlgStockTransfer
 
                 lcSQLstr += " select @QtyTotal=(@QtyLeft+(" & Me.dgLV.Rows(lcCount).Cells("QtyTrans").Value & "))"
 
-                lcSQLstr += " select @QtyLeft=(Select SUM(StoTransQty) From TStoTrans Where stoitmid=@stoitmidTo) " & vbCrLf
+                lcSQLstr += " select @QtyLeft=ISNULL((Select SUM(StoTransQty) From TStoTrans Where stoitmid=@stoitmidTo),0) " & vbCrLf
                 lcSQLstr += " if @QtyLeft<0 BEGIN select @QtyLeft=0 END " & vbCrLf
 
                 lcSQLstr += " select @QtyTotal=(@QtyLeft+(" & Me.dgLV.Rows(lcCount).Cells("QtyTrans").Value & "))"
