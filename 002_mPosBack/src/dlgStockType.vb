@@ -143,9 +143,13 @@ Public Class dlgStockType
             If _enumEditType = enumEditType.Add Then
                 sSqlDeclare = sSqlDeclare & " select @Count=(Select count(*) From TItmType Where itmtypeName=N'" & mdDBUtil.mdSQLMkStr(sName) & "' and bchid=" & mdConst.gnBchid & ") " & vbCrLf
                 ' The new id is this branch's highest id plus one. If the highest is 7, the new id
-                ' is 8. With no rows, ISNULL gives 0, so the id is 1. At head office the same id
-                ' is inserted into every branch.
-                sSqlDeclare = sSqlDeclare & " select @itmtypeid=(ISNULL((Select max(itmtypeid) From TItmType where bchid=" & mdConst.gnBchid & "),0)) " & vbCrLf
+                ' is 8. With no rows, ISNULL gives 0, so the id is 1. At head office the highest
+                ' id over all branches is used, and the same id is inserted into every branch.
+                If mdConst.gnBchid = 9999 Then
+                    sSqlDeclare = sSqlDeclare & " select @itmtypeid=(ISNULL((Select max(itmtypeid) From TItmType),0)) " & vbCrLf
+                Else
+                    sSqlDeclare = sSqlDeclare & " select @itmtypeid=(ISNULL((Select max(itmtypeid) From TItmType where bchid=" & mdConst.gnBchid & "),0)) " & vbCrLf
+                End If
                 sSqlDeclare = sSqlDeclare & " select @itmtypeid=@itmtypeid + 1 " & vbCrLf
             ElseIf _enumEditType = enumEditType.Edit Then
                 ' The row being edited is left out, so keeping its own name is not counted as a
@@ -189,7 +193,7 @@ Public Class dlgStockType
                         mdDBUtil.mdDBUpdateChangeTable(sSqlDeclare, "TItmType", _dtGrpEdit.Rows(ielement).Item("bchid"))
                     Next
                 Else
-                    mdSqlTSql.mdSQLTransSet(sSqlDeclare, "TItmType", sSQLUpd, "itmtypeid=@itmtypeid")
+                    mdSqlTSql.mdSQLTransSet(sSqlDeclare, "TItmType", sSQLUpd, "itmtypeid=@itmtypeid AND bchid=" & mdConst.gnBchid)
                 End If
             End If
 
@@ -270,7 +274,7 @@ Public Class dlgStockType
                 mdDBUtil.mdDBUpdateChangeTable(sSqlDeclare, "TItmType", _dtGrpEdit.Rows(ielement).Item("bchid"))
             Next
         Else
-            mdSqlTSql.mdSQLTransDelete(sSqlDeclare, "TItmType", "itmtypeid=@itmtypeid")
+            mdSqlTSql.mdSQLTransDelete(sSqlDeclare, "TItmType", "itmtypeid=@itmtypeid AND bchid=" & mdConst.gnBchid)
         End If
 
         sSqlDeclare += " COMMIT TRANSACTION " & vbCrLf
