@@ -127,7 +127,7 @@ Partial Class dlgTmAttDefSchd
         Me.lbDate.Name = "lbDate"
         Me.lbDate.Size = New System.Drawing.Size(41, 13)
         Me.lbDate.TabIndex = 0
-        Me.lbDate.Text = "Time in"
+        Me.lbDate.Text = "Date"
         '
         'dlgTmAttDefSchd
         '
