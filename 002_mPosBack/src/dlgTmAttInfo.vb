@@ -97,13 +97,17 @@ Public Class dlgTmAttInfo
             mdSQLFillData(sSQL, tmp, Nothing)
         Catch ex As Exception
             clsCommon.LogException("DoTimeAtt Fill Data", ex)
+            Return False
         End Try
+        ' A failed query leaves the table empty; mdSQLFillData has already logged its error.
+        If tmp.Rows.Count = 0 Then Return False
 
         ' An integer in the first cell means the save succeeded; anything else is shown as the
         ' error text.
         If TypeOf tmp.Rows(0).Item(0) Is Integer Then
         Else
             MsgBox(mdGetLangString("Global", "Error", "") & tmp.Rows(0).Item(0), vbInformation)
+            Return False
         End If
 
         bSave = True
