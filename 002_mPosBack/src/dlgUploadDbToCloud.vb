@@ -34,6 +34,10 @@ Public Class dlgUploadDbToCloud
         Me.Close()
     End Sub
 
+    Private Sub dlgUploadDbToCloud_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If bgwkSync.IsBusy AndAlso e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then e.Cancel = True
+    End Sub
+
     Private Sub dlgDBUpload_Load(sender As Object, e As EventArgs) Handles Me.Load
         lblMsg.Text = ""
         lblMainMsg.Text = ""
@@ -75,7 +79,7 @@ Public Class dlgUploadDbToCloud
             ElseIf szLine = "complete" Then
                 File.Delete(szTempFileFullLoc)
                 Exit Do
-            ElseIf szLine.Substring(0, 5) = "error" Then
+            ElseIf szLine.StartsWith("error") Then
                 _szError = "Backup Error : " + szLine
                 clsCommon.LogToFile(_szLogLoc, "DoUploadDbToCloud.Error1 : " + szLine)
                 File.Delete(szTempFileFullLoc)
@@ -131,6 +135,7 @@ Public Class dlgUploadDbToCloud
     ''' </summary>
     Private Sub bgwkSync_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwkSync.RunWorkerCompleted
         Cancel_Button.Enabled = True
+        If e.Error IsNot Nothing AndAlso _szError = "" Then _szError = e.Error.Message
         If _szError = "" Then
             Me.Close()
         Else
