@@ -44,7 +44,9 @@ Public Class dlgUserFingerPnt
             ret = _FingerPnt.Run(Me)
         Catch ex As Exception
             LogException("dlgUserFingerPnt_Load: Run ", ex)
+            mdWait(False)
             MsgBox(ex.Message)
+            Me.Close()
             Exit Sub
         End Try
         LogException("dlgUserFingerPnt_Load: " & 2, Nothing)
