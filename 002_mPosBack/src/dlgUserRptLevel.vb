@@ -83,7 +83,7 @@ Public Class dlgUserRptLevel
             .EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
             .ShowCellToolTips = False
 
-            .AllowUserToDeleteRows = True
+            .AllowUserToDeleteRows = False
             .AllowUserToAddRows = False
 
             .ReadOnly = True
@@ -342,11 +342,10 @@ Public Class dlgUserRptLevel
 
         For ty As Integer = 0 To 3
 
-            ' Starts with every bit set, and each unticked row clears its own bit. A bit with no
-            ' row in the grid, because it has no name or EnableVal rejects it, therefore always
-            ' ends up set, whatever it held before. Example: usrLevel rows 0x1 ticked and 0x2 and
-            ' 0x8 unticked give -1 Xor 2 Xor 8 = &HFFFFFFFFFFFFFFF5 (-11).
-            nVal = &HFFFFFFFFFFFFFFFFL
+            ' Starts from the stored value, and each row sets or clears its own bit. A bit with no
+            ' row in the grid, because it has no name or EnableVal rejects it, therefore keeps
+            ' whatever it held before. Example: stored usrLevel 0x6 with rows 0x1 ticked and 0x2
+            ' unticked gives 0x5.
 
             If ty = 0 Then
                 szField = "usrLevel"
@@ -358,12 +357,14 @@ Public Class dlgUserRptLevel
             Else
                 szField = "usrRptLevel2"
             End If
+            nVal = CLng(_drSel(szField))
 
             For nXY As Integer = 0 To _dtListDtl.Rows.Count - 1
-                ' Xor works as a clear only because LoadVal adds each bit at most once per field.
-                ' A second row for the same bit would set it again.
+                ' LoadVal adds each bit at most once per field, so each row decides its own bit.
                 If _dtListDtl.Rows(nXY)("Active") = False And _dtListDtl.Rows(nXY)("Field") = szField Then
-                    nVal = nVal Xor _dtListDtl.Rows(nXY)("Level")
+                    nVal = nVal And Not CLng(_dtListDtl.Rows(nXY)("Level"))
+                ElseIf _dtListDtl.Rows(nXY)("Field") = szField Then
+                    nVal = nVal Or CLng(_dtListDtl.Rows(nXY)("Level"))
                 End If
             Next nXY
 
@@ -851,6 +852,9 @@ Public Class dlgUserRptLevel
     ''' </summary>
     Private Function btSaveAsTemplate_Click(ByVal sender As Object, ByVal e As System.EventArgs) As Object Handles btSaveAsTemplate.Click
 
+        If _drSel Is Nothing Then
+            Return False
+        End If
         Dim frm As New dlgRptSaveAsName
         If frm.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
             Return False
@@ -886,7 +890,7 @@ Public Class dlgUserRptLevel
 
         Call mdDBUtil.mdDBInstString(szSQL, szStr, "RefLocalType", 1, szFld, False)
 
-        Call mdDBUtil.mdDBInstString(szSQL, szStr, "RefLocalName", frm.txtName.Text, szFld, False)
+        Call mdDBUtil.mdDBInstString(szSQL, szStr, "RefLocalName", frm.txtName.Text.Trim, szFld, False)
 
         Call mdDBUtil.mdDBInstString(szSQL, szStr, "RefLocalValUInt641", CLng(_drSel("usrLevel")), szFld, False)
         Call mdDBUtil.mdDBInstString(szSQL, szStr, "RefLocalValUInt642", CLng(_drSel("usrRptLevel")), szFld, False)

@@ -90,6 +90,17 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub UserLevelConfirmedUnchangedGrantsNothing()
+        Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'runner',N'x',N'',1,0,0,0,0,0)", 53)
+        ShowAndAnswer(New dlgUserRptLevel, Sub(dlg)
+                                               dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "runner").Selected = True
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub)
+        ' Bits the list does not show (no name, or not in this edition) keep their stored 0.
+        Assert.Equal({0L, 0L, 0L, 0L}, Query("SELECT usrLevel,usrRptLevel,usrLevel2,usrRptLevel2 FROM TUser WHERE usrid=@p0", 53).Rows(0).ItemArray.Select(Function(o) CLng(o)))
+    End Sub
+
+    <Fact>
     Public Sub UserLevelIsSetFromATemplate()
         Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'cook',N'x',N'',1,0,0,0,0,0)", 51)
         Query("INSERT INTO TRefLocal(RefLocalName,RefLocalType,RefLocalValUInt641,RefLocalValUInt642,RefLocalValUInt643,RefLocalValUInt644,bchid) VALUES(N'Kitchen staff',1,5,6,7,8,0)")
