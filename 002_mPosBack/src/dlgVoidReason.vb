@@ -196,8 +196,11 @@ Public Class dlgVoidReason
 
     Private Sub btOK_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btOK.ClickButtonArea
 
-        ' A row must be selected when OK is pressed, and SelectedRows(0) is that single row
+        ' OK does nothing unless a row is selected, and SelectedRows(0) is that single row
         ' because MultiSelect is off.
+        If dgLV.SelectedRows.Count = 0 Then
+            Return
+        End If
         Me._idRet = dgLV.SelectedRows(0).Cells("id").Value
         Me._strRet = dgLV.SelectedRows(0).Cells("Msg").Value
 
