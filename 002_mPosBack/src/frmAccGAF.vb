@@ -150,6 +150,7 @@ finished:
         Dim dc As DataRow
         Dim df As DataRow
         Dim lCurRow As Integer
+        Dim lTrigRow As Integer
         Dim szCurRcpStr As String
         Dim x As Integer
 
@@ -251,7 +252,7 @@ finished:
 
                         ' The last receipt has no following row to trigger the change branch, so
                         ' its service fee is written here after its final line.
-                        If lCurRow = ds.Tables(enumDsAC.Customer).Rows.Count - 1 Then
+                        If IsLastDetailRow(ds.Tables(enumDsAC.Customer), lCurRow) Then
                             If ds.Tables(enumDsAC.Customer)(lCurRow).Item("trnhdrServiceFee") > 0 Then
                                 x = mdVal(_dsGAF.Tables("Supplies").Compute("MAX(Supplies_Id)", "")) + 1
                                 dc = _dsGAF.Tables("Supplies").NewRow
@@ -281,8 +282,13 @@ finished:
                             End If
                         End If
                     Else
-                        lCurRow = lCurRow - 1
-                        If ds.Tables(enumDsAC.Customer)(lCurRow).Item("trnhdrServiceFee") > 0 Then
+                        ' Step back past header rows without detail lines to the previous
+                        ' receipt's last detail line.
+                        lTrigRow = lCurRow
+                        Do
+                            lCurRow = lCurRow - 1
+                        Loop While lCurRow >= 0 AndAlso ds.Tables(enumDsAC.Customer)(lCurRow).Item("trndtlIndex") Is DBNull.Value
+                        If lCurRow >= 0 AndAlso ds.Tables(enumDsAC.Customer)(lCurRow).Item("trnhdrServiceFee") > 0 Then
                             dc = _dsGAF.Tables("Supplies").NewRow
                             ' x was computed for the triggering row before stepping back, so the
                             ' fee row takes that id and the reprocessed row gets a new one.
@@ -306,9 +312,10 @@ finished:
                             dc("Supplies_Id") = x
                             _dsGAF.Tables("Supply").Rows.Add(dc)
                         End If
-                        ' lCurRow + 1 is the row that triggered the change, so the next pass
-                        ' matches it.
-                        szCurRcpStr = ds.Tables(enumDsAC.Customer)(lCurRow + 1).Item("trnhdrRcpStr")
+                        ' lTrigRow is the row that triggered the change. Resuming just before it
+                        ' makes the next pass match it.
+                        szCurRcpStr = ds.Tables(enumDsAC.Customer)(lTrigRow).Item("trnhdrRcpStr")
+                        lCurRow = lTrigRow - 1
                     End If
                 Next
             Catch ex As Exception
@@ -337,6 +344,12 @@ finished:
         End Try
 
     End Sub
+    Private Function IsLastDetailRow(ByVal dt As DataTable, ByVal lRow As Integer) As Boolean
+        For i As Integer = lRow + 1 To dt.Rows.Count - 1
+            If dt.Rows(i).Item("trndtlIndex") IsNot DBNull.Value Then Return False
+        Next
+        Return True
+    End Function
     Private Sub ExportToXML()
         Dim szFileName As String = ""
         Dim ofdFileDlg As New SaveFileDialog
