@@ -66,7 +66,7 @@ Public Class frmCustPoint_Balance
     End Sub
 
     Private Sub btReportPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -93,7 +93,9 @@ Public Class frmCustPoint_Balance
             dlg._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptCustPointBalance
             dlg._dsXmlSto = ds
             dlg._Action = dlgRptSelect.enumAction.Manage
-            If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+            Dim dlgResult As Windows.Forms.DialogResult = dlg.ShowDialog(Me)
+            dlg.Dispose()
+            If dlgResult = Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
             End If
         End If
