@@ -77,7 +77,7 @@ Public Class frmCustPoint_TransHistory
         Dim rptDesigner As clsRptDesigner
         Dim rpt As XtraReport
         Dim ds As DataSet
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
