@@ -101,7 +101,7 @@ Public Class frmCustPoint_TransHistorySum
         Dim rptPrint As DevExpress.XtraReports.UI.XtraReport
         Dim di As clsRptDesigner
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
