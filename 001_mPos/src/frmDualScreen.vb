@@ -9,8 +9,13 @@ Public Class frmDualScreen
         End If
         picFly.SizeMode = PictureBoxSizeMode.Zoom
 
-        ' The setting is in seconds: "3" gives 3000 ms.
-        tmPicture.Interval = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("DualScnPictureTime", "3")) * 1000
+        ' The setting is in seconds: "3" gives 3000 ms. A result below 1 stops the timer.
+        Dim nInterval = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("DualScnPictureTime", "3")) * 1000
+        If nInterval >= 1 Then
+            tmPicture.Interval = nInterval
+        Else
+            tmPicture.Stop()
+        End If
         DoPicture()
 
         picFly.Visible = False
@@ -34,7 +39,11 @@ Public Class frmDualScreen
 
         Dim szFiles() As String
         ' The folder is re-read on every call, so added or removed files are picked up.
-        szFiles = System.IO.Directory.GetFiles(_szPicFolder)
+        Try
+            szFiles = System.IO.Directory.GetFiles(_szPicFolder)
+        Catch ex As System.IO.DirectoryNotFoundException
+            Exit Sub
+        End Try
         If szFiles.Length = 0 Then Exit Sub
         ' The folder may have shrunk since the last call.
         If _nIndex >= szFiles.Length Then

@@ -15,8 +15,11 @@ Public Class frmDualScreen
         _nIndex = 0
         ' The setting is in seconds with a default of "3", so 3 gives 3000 ms. A result below 1
         ' makes Timer.Interval throw.
-        tmPicture.Interval = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("DualScnPictureTime", "3")) * 1000
-        tmPicture.Start()
+        Dim nInterval = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("DualScnPictureTime", "3")) * 1000
+        If nInterval >= 1 Then
+            tmPicture.Interval = nInterval
+            tmPicture.Start()
+        End If
         DoPicture()
     End Sub
 
@@ -27,7 +30,11 @@ Public Class frmDualScreen
     Private Sub DoPicture()
 
         Dim aszPicList As String()
-        aszPicList = System.IO.Directory.GetFiles(_szPicFolder)
+        Try
+            aszPicList = System.IO.Directory.GetFiles(_szPicFolder)
+        Catch ex As System.IO.DirectoryNotFoundException
+            Exit Sub
+        End Try
 
         If aszPicList.Length = 0 Then Exit Sub
         ' The folder is re-read on every tick and may have shrunk, so the index wraps before use.
