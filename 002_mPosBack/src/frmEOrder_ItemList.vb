@@ -277,13 +277,14 @@ Partial Public Class frmEOrder_ItemList
         grpItem.Items.Clear()
         _dtImgList.Clear()
         mdWait(True)
+        Dim bErr As Boolean = False
+        Try
 
         Dim ImgPathBg As String() = GetFiles(szPath, "*.jpg|*.png|*.jpeg|*.jfif", SearchOption.TopDirectoryOnly)
         Dim nCount As Integer = 0
-        Dim bErr As Boolean = False
 
         For nn = 0 To ImgPathBg.Length - 1
-            Dim FullSizeImage As System.Drawing.Image = System.Drawing.Image.FromFile(ImgPathBg(nn))
+            Using FullSizeImage As System.Drawing.Image = System.Drawing.Image.FromFile(ImgPathBg(nn))
             Dim FSFileImg() As Byte = clsCommon.CroppedSquareImage(FullSizeImage, _nFSWidth, _nFSHeight, "")
             ' Each file gives two square crops: a full-size one at the registry size and a 300x300
             ' thumbnail.
@@ -313,10 +314,13 @@ Partial Public Class frmEOrder_ItemList
             grpItem.Items.Add(newItem)
             GalleryControl1.Update()
 
+            End Using
         Next
 
         _dtImgList.AcceptChanges()
-        mdWait(False)
+        Finally
+            mdWait(False)
+        End Try
 
         If bErr Then MsgBox("Some images are not square size.", MsgBoxStyle.Information, "Information")
     End Sub
