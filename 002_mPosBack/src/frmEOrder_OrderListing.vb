@@ -85,7 +85,7 @@ Public Class frmEOrder_OrderListing
         Dim dt As DataSet
         Dim rpt As XtraReport
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If
