@@ -17,7 +17,7 @@ Public Class frmEOrder_Sorting
             If bAns = MsgBoxResult.Cancel Then
                 e.Cancel = True
             ElseIf bAns = MsgBoxResult.Yes Then
-                SaveIndex()
+                If Not SaveIndex() Then e.Cancel = True
             End If
         End If
     End Sub
@@ -163,6 +163,11 @@ Public Class frmEOrder_Sorting
             Exit Sub
         End Try
 
+        If ds.Tables.Count > 0 AndAlso Not ds.Tables(0).Columns.Contains("odrmncatid") Then
+            MsgBox(ds.Tables(0).Rows(0).Item(0).ToString)
+            Exit Sub
+        End If
+
         Try
             lcdtList.Merge(ds.Tables(0))
         Catch ex As Exception
@@ -197,6 +202,11 @@ Public Class frmEOrder_Sorting
             Exit Sub
         End Try
 
+        If ds.Tables.Count > 0 AndAlso Not ds.Tables(0).Columns.Contains("odrmnitmid") Then
+            MsgBox(ds.Tables(0).Rows(0).Item(0).ToString)
+            Exit Sub
+        End If
+
         Try
             lcdtList.Merge(ds.Tables(0))
         Catch ex As Exception
@@ -219,6 +229,7 @@ Public Class frmEOrder_Sorting
         For j As Integer = 0 To dgLV.SelectedRows.Count - 1
             lVals.Add(dgLV.SelectedRows.Item(j).Index)
         Next j
+        If lVals.Count = 0 Then Exit Sub
 
         ' The move order matters. Moving up walks selected rows from the top, and moving down
         ' walks them from the bottom, so a swap never disturbs a selected row already moved.
@@ -357,14 +368,15 @@ EndMove:
             Using db As New clsSQLConn(mdGetEOrderSQLConnectString("gatethis"))
                 db.ExecString(szSQL)
             End Using
+            bRet = True
 
         Catch ex As Exception
             clsCommon.LogException("frmEOrder_Sorting.SaveIndex.Error ", ex)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         mdUtil.mdWait(False)
 
-        bRet = True
         Return bRet
     End Function
 
@@ -407,15 +419,15 @@ EndMove:
                     Dim a = Val(j)
                     Dim b = Val(j + 1)
                     If bAsc = True Then
-                        ' Whether to compare as numbers is decided from the left value only.
+                        ' Values are compared as numbers only when both sides are numeric.
                         ' Non-numeric values are compared case-insensitively.
-                        If IsNumeric(a) Then
+                        If IsNumeric(a) AndAlso IsNumeric(b) Then
                             If a > b Then bChg = True
                         Else
                             If String.Compare(a, b, True) = 1 Then bChg = True
                         End If
                     Else
-                        If IsNumeric(a) Then
+                        If IsNumeric(a) AndAlso IsNumeric(b) Then
                             If a < b Then bChg = True
                         Else
                             If String.Compare(a, b, True) = -1 Then bChg = True
