@@ -91,7 +91,7 @@ Public Class frmEOrder_SummaryListing
         Dim XtraReport As DevExpress.XtraReports.UI.XtraReport
         Dim dsData As DataSet
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -170,7 +170,7 @@ Public Class frmEOrder_SummaryListing
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrSchdDate", "Schedule Date", True, False, gszDateTimeShortFormat, DevExpress.Data.SummaryItemType.None, True)
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrSchdType", "odrtrnhdrSchdType", False, False, "", DevExpress.Data.SummaryItemType.None, True)
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrSchdTypeStr", "Schedule Type", True, False, "", DevExpress.Data.SummaryItemType.None, True)
-        clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrGrossAmt", "Gross Amount", True, False, "##0.#", DevExpress.Data.SummaryItemType.Sum, True)
+        clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrGrossAmt", "Gross Amount", True, False, "#,##0.00;-#,##0.00", DevExpress.Data.SummaryItemType.Sum, True)
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrTaxAmt", "Tax Amount", True, False, "#,##0.00;-#,##0.00", DevExpress.Data.SummaryItemType.Sum, True)
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrSvcAmt", "Service Charges", True, False, "#,##0.00;-#,##0.00", DevExpress.Data.SummaryItemType.Sum, True)
         clsDevEx.GridViewAddColumn(gvList, "odrtrnhdrTotalAmt", "Total Amount", True, False, "#,##0.00;-#,##0.00", DevExpress.Data.SummaryItemType.Sum, True)
