@@ -41,5 +41,6 @@ Public Class frmDOTrnList
         dlg._bchid = gnBchid
         dlg._Type = enumRcvhdrLineType.RcvhdrLineRecv
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then LoadDetail()
+        dlg.Dispose()
     End Sub
 End Class

@@ -192,6 +192,7 @@ Public Class frmGdRcvList
         If dlg.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(dlg._gdRcvHdrid)
         End If
+        dlg.Dispose()
 
     End Sub
 
@@ -202,6 +203,7 @@ Public Class frmGdRcvList
         If dlg.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(dlg._gdRcvHdrid)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btView_Click(sender As System.Object, e As System.EventArgs) Handles btView.Click
@@ -224,6 +226,7 @@ Public Class frmGdRcvList
         If dlg.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(dlg._gdRcvHdrid)
         End If
+        dlg.Dispose()
 
     End Sub
 

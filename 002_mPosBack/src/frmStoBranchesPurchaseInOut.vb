@@ -320,6 +320,7 @@ Public Class frmStoBranchesPurchaseInOut
         If f.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(f._gdRcvHdrid)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btAddReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAddReturn.Click
@@ -331,6 +332,7 @@ Public Class frmStoBranchesPurchaseInOut
         If f.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(f._gdRcvHdrid)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btView.Click
@@ -348,6 +350,7 @@ Public Class frmStoBranchesPurchaseInOut
         If f.ShowDialog(Me) = DialogResult.OK Then
             DispDetail(f._gdRcvHdrid)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btExport.Click

@@ -585,6 +585,7 @@ FROM    VGdRcvHdr
         If (frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
             DispDetail(frm._gdRcvHdrid)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btAddReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAddReturn.Click
@@ -597,6 +598,7 @@ FROM    VGdRcvHdr
         If (frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
             DispDetail(frm._gdRcvHdrid)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btView.Click
@@ -625,6 +627,7 @@ FROM    VGdRcvHdr
         If (frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
             DispDetail(frm._gdRcvHdrid)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btExport.Click
