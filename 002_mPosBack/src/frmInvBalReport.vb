@@ -100,7 +100,7 @@ DROP TABLE #temptable;
     End Sub
 
     Private Sub btReportPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation) : Exit Sub
         End If
 
@@ -208,9 +208,9 @@ DROP TABLE #temptable;
         colList = New List(Of String)
         clsSQLColumn.GetField("VTrnHdr", objCol, Me.Name, _
                               colList, Nothing)
-        For i = 0 To objCol.Count - 1
+        For Each szKey As Object In objCol.Keys
             If szColWithComma <> "" Then szColWithComma &= ", "
-            szColWithComma += " " & objCol.Keys(i) & ""
+            szColWithComma += " " & szKey & ""
         Next
         For i = 0 To colList.Count - 1
             If szColWithComma <> "" Then szColWithComma &= ", "
@@ -297,6 +297,7 @@ DROP TABLE #temptable;
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             txtCustName.Text = dlg._szCstName : _nCstid = dlg._id
         End If
+        dlg.Dispose()
 
     End Sub
 End Class

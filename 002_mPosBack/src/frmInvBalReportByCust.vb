@@ -106,8 +106,8 @@ DROP TABLE #temptable
         Dim _rptDesigner As clsRptDesigner
         Dim report As DevExpress.XtraReports.UI.XtraReport
 
-        ' Same guard as Design: a search must have run first.
-        If (_dtList.Columns.Count = 0) Then
+        ' Nothing to print before a search, or after one that found no rows.
+        If (_dtList.Rows.Count = 0) Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
