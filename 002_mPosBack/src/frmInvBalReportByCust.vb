@@ -136,12 +136,14 @@ DROP TABLE #temptable
         ' does nothing.
         If (ds.Tables("TXmlSto").Rows.Count > 0) Then
             frmSel = New dlgRptSelect
-            frmSel._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptInvBalanceReportByCust
-            frmSel._dsXmlSto = ds
-            frmSel._Action = dlgRptSelect.enumAction.Manage
-            If frmSel.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            End If
+            Using frmSel
+                frmSel._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptInvBalanceReportByCust
+                frmSel._dsXmlSto = ds
+                frmSel._Action = dlgRptSelect.enumAction.Manage
+                If frmSel.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+                    Exit Sub
+                End If
+            End Using
         End If
     End Sub
     ''' <summary>
