@@ -106,7 +106,7 @@ DROP TABLE #temptable;
     End Sub
 
     Private Sub btReportPrint_Click(sender As System.Object, e As System.EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             '==== No Item to Print
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Return
@@ -210,9 +210,9 @@ DROP TABLE #temptable;
         Dim szSQLFields As String = ""
         lsMajor = New List(Of String)
         clsSQLColumn.GetField("VTrnHdr", htLvl, Me.Name, lsMajor, Nothing)
-        For i = 0 To htLvl.Count - 1
-            szSQLFields = szSQLFields & If(szSQLFields <> "", ", ", "") & " " & htLvl.Keys(i) & ""
-        Next i
+        For Each oKey As Object In htLvl.Keys
+            szSQLFields = szSQLFields & If(szSQLFields <> "", ", ", "") & " " & oKey.ToString() & ""
+        Next
         For j = 0 To lsMajor.Count - 1
             szSQLFields = szSQLFields & If(szSQLFields <> "", ", ", "") & " " & lsMajor(j) & ""
         Next
