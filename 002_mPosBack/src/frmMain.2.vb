@@ -36,7 +36,9 @@ Partial Public Class frmMain
             End If
         End If
 
-        ' Reached only after the prompt was accepted or skipped, so mdMain.fMain no longer points
+        If e.Cancel Then Exit Sub
+
+        ' Reached only after the prompt was accepted, so mdMain.fMain no longer points
         ' at this window.
         mdMain.fMain = Nothing
     End Sub
