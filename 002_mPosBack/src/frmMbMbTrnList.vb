@@ -78,8 +78,9 @@ Public Class frmMbMbTrnList
         If lcds Is Nothing Then
             Return
         End If
-        ' Incoming columns not defined above are dropped. With no primary key, rows are added
-        ' after those already listed.
+        ' Incoming columns not defined above are dropped. Rows from an earlier search are
+        ' cleared first, so only this search is listed.
+        lcdtList.Clear()
         lcdtList.Merge(lcds.Tables(0), False, MissingSchemaAction.Ignore)
     End Sub
     Private Sub btGO_Click(sender As System.Object, e As System.EventArgs) Handles btGO.Click

@@ -148,6 +148,23 @@ Public Class MemberSvcTests
     End Sub
 
     <Fact>
+    Public Sub MemberScanListSearchedAgainListsTheReceiptOnce()
+        Dim szPhone As String = NewNumber("606"), szKey As String = NewNumber("")
+        Dim ws As New MemberWebSvc.Service1
+        ws.Url = mdConst.mdGetMemberWebSvcURL(ws.Url)
+        Assert.Equal("OK", ws.MMMchtTrnRcp("0.0.0.0", _szMcht, "", szKey, "R000124;8.00;8"))
+        MemberApp("join," & _szMcht & "," & szPhone & ",Faye", "scan," & _szMcht & "," & szPhone & "," & szKey)
+        MenuJobTests.OnMain(Sub(main)
+                   main.mnMainLoyeltyMemberScanList.PerformClick()
+                   Dim frm As frmMbMbTrnList = Assert.IsType(Of frmMbMbTrnList)(Assert.Single(main.MdiChildren))
+                   frm.txtSch.Text = szPhone
+                   frm.btGO.PerformClick()
+                   frm.btGO.PerformClick()
+                   Assert.Single(frm.dgLV.Rows.Cast(Of DataGridViewRow))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ActivateProductLeavesTheProductUnactivated()
         ' The request goes to the service, which refuses it: its one message, and no key is kept.
         Dim lstMsg As List(Of String) = Nothing
