@@ -135,7 +135,7 @@ Public Class frmMemberBalance
         Dim dlgReportSelect As clsRptDesigner
         Dim rptSummary As XtraReport
      
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -201,7 +201,7 @@ Public Class frmMemberBalance
             .FieldName = "LastActiveDate"
             .Caption = mdGetLangString(Me.Name, "LastActiveDate", "")
             .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
-            .DisplayFormat.FormatString = "dd/MM/yyyy hh:mm"
+            .DisplayFormat.FormatString = "dd/MM/yyyy HH:mm"
             .Visible = True
         End With
 
@@ -297,12 +297,12 @@ GROUP BY TCstPym.cstid,TCst.cstDispName
 
         sqlWhere = ""
 
-        ' When mdVal gives zero, no WHERE is added and every branch is listed. Otherwise rows are
+        ' When the search box is blank, no WHERE is added and every branch is listed. Otherwise rows are
         ' limited to gnBchid and matched on card number or display name.
-        If mdVal(txtMemberID.Text) = 0 Then
+        If Trim(txtMemberID.Text) = "" Then
 
         Else
-            sqlWhere = sqlWhere & " where TCst.bchid=" & gnBchid & " and (TCst.cstCardNum like '%" & mdVal(txtMemberID.Text) & "%' or TCst.cstDispName like '%" & mdVal(txtMemberID.Text) & "%')"
+            sqlWhere = sqlWhere & " where TCst.bchid=" & gnBchid & " and (TCst.cstCardNum like '%" & Replace(Trim(txtMemberID.Text), "'", "''") & "%' or TCst.cstDispName like '%" & Replace(Trim(txtMemberID.Text), "'", "''") & "%')"
 
         End If
 
@@ -327,6 +327,7 @@ GROUP BY TCstPym.cstid,TCst.cstDispName
 
         Catch ex
             clsCommon.LogException("UpdateSQL - Save to local", ex)
+            MsgBox(mdGetLangString(Me.Name, "SearchFailed", "Unable to load member balances"), MsgBoxStyle.Exclamation)
             ' On failure, control jumps past the binding step to Quit so the wait state is still
             ' turned off. The grid then shows the cleared table.
             GoTo Quit

@@ -130,8 +130,7 @@ Public Class frmStoDpstBalanceReport
         _Col.FieldName = "LastActiveDate"
         _Col.Caption = mdGetLangString(Me.Name, "LastActiveDate", "")
         _Col.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
-        ' hh is a 12-hour clock with no AM/PM marker, so 14:30 shows as 02:30.
-        _Col.DisplayFormat.FormatString = "dd/MM/yyyy hh:mm"
+        _Col.DisplayFormat.FormatString = "dd/MM/yyyy HH:mm"
         _Col.Visible = True
 
         _Col = gvList.Columns.AddField("ItemName")
