@@ -120,7 +120,7 @@ Public Class frmMemberTransactionHistory
         Dim Rpt As XtraReport
         Dim design As clsRptDesigner
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Name, "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If
@@ -257,7 +257,7 @@ Public Class frmMemberTransactionHistory
         ' the new ones.
         _dtList.Clear()
 
-        ' A failed fill is only logged. bLoaded stays False, so the list remains cleared and no
+        ' A failed fill is logged and shown to the user. bLoaded stays False, so the list remains cleared and no
         ' grid or header update happens for this load.
         bLoaded = False
         Using conn As New clsSQLConn(_szConString)
@@ -265,7 +265,8 @@ Public Class frmMemberTransactionHistory
                 conn.FillData(szSQL, _dtList, Nothing)
                 bLoaded = True
             Catch ex As Exception
-                clsCommon.LogException("UpdateSQL - Save to local", ex)
+                clsCommon.LogException("DoSch_TransAll - Load TCstPym", ex)
+                MsgBox(mdTools.mdGetLangString(Name, "LoadFailed", "Failed to load transactions") & vbCrLf & ex.Message, vbExclamation)
             End Try
         End Using
 
