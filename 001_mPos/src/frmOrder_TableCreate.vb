@@ -319,8 +319,9 @@ Public Class frmOrder_TableCreate
         ' rectangles only while the form's top is at screen y 0.
         _ptCursor = Cursor.Position
         _ptCursor.Offset(-Me.Left, 0)
-        ' The items are disabled for every non-hit table before a hit is found. With no tables at
-        ' all, the items keep their previous state.
+        ' The items stay disabled unless a table is under the cursor.
+        DeleteTableToolStripMenuItem.Enabled = False
+        TableNumberToolStripMenuItem.Enabled = False
         For n As Integer = 0 To _TblData.Length - 1
             If _TblData(n) Is Nothing Then
                 Continue For

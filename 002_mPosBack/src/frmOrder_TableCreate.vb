@@ -192,8 +192,9 @@ Public Class frmOrder_TableCreate
         If _bCreate OrElse Not _bPaintBackground Then
             ' The registry value is parsed as a hexadecimal ARGB number, and the default
             ' "FF000000" gives opaque black. A value that is not valid hex throws here.
-            Dim semBrush As New SolidBrush(Color.FromArgb(Convert.ToInt32(mdRegistry.mdRegGetLocalMachineString("TableBkgnColor", "FF000000"), 16)))
-            e.Graphics.FillRectangle(semBrush, e.ClipRectangle)
+            Using semBrush As New SolidBrush(Color.FromArgb(Convert.ToInt32(mdRegistry.mdRegGetLocalMachineString("TableBkgnColor", "FF000000"), 16)))
+                e.Graphics.FillRectangle(semBrush, e.ClipRectangle)
+            End Using
         End If
     End Sub
 
@@ -272,6 +273,9 @@ Public Class frmOrder_TableCreate
         ' Draw the result onto the output bitmap.
         ReDim Preserve pts(2)
         gr_XFormed.DrawImage(objBmp, pts)
+        gr_XFormed.Dispose()
+        objBmp.Dispose()
+        objImg.Dispose()
 
         Return bm_XFormed
 
@@ -306,6 +310,9 @@ Public Class frmOrder_TableCreate
         _ptCursor = Cursor.Position
         _ptCursor.Offset(-Me.Left, 0)
 
+        DeleteTableToolStripMenuItem.Enabled = False
+        TableNumberToolStripMenuItem.Enabled = False
+
         Dim i As Integer
         For i = 0 To _TblData.Length - 1
 
@@ -318,8 +325,8 @@ Public Class frmOrder_TableCreate
                 TableNumberToolStripMenuItem.Enabled = True
                 Exit For
             Else
-                ' The items are set per table that is checked. With no tables at all, they keep
-                ' whatever state they had last time.
+                ' The items are set per table that is checked. With no tables at all, they stay
+                ' disabled.
                 DeleteTableToolStripMenuItem.Enabled = False
                 TableNumberToolStripMenuItem.Enabled = False
             End If
@@ -522,6 +529,7 @@ SaveEnd:
         If nDragPos = -1 Then Exit Sub
 
         Dim pt As Point = Cursor.Position
+        pt.Offset(-Me.Left, 0)
         Dim rect1 As Rectangle = _TblData(nDragPos)._rectPos
         _TblData(nDragPos)._rectPos.Offset(pt - CType(_ptCursor, Size))
         Dim rect2 As Rectangle = _TblData(nDragPos)._rectPos
@@ -730,6 +738,7 @@ OpenTable1:
         End If
 
         ' Image.FromFile keeps the file open for as long as the image is held.
+        If _Picture IsNot Nothing Then _Picture.Dispose()
         _Picture = Image.FromFile(dw.FileName)
         Me.Invalidate()
 
@@ -737,6 +746,7 @@ OpenTable1:
 
     Private Sub btClear_Click(sender As Object, e As EventArgs) Handles btClear.Click
         pnlTemplete.Visible = False
+        If _Picture IsNot Nothing Then _Picture.Dispose()
         _Picture = Nothing
         Me.Invalidate()
     End Sub
