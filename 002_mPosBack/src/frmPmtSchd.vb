@@ -40,14 +40,14 @@ Public Class frmPmtSchd
         Call mdChgCulture(Me, GetType(frmPmtSchd))
 
         ' Add and Delete stay visible only when gnBchid is 9999 or 0; every other branch can still
-        ' open schedules through Edit.
+        ' open schedules through btEdit, captioned View.
         If gnBchid = 9999 Or gnBchid = 0 Then
             btAdd.Visible = True
             btDel.Visible = True
         Else
             btAdd.Visible = False
             btDel.Visible = False
-            btEdit.Name = "View"
+            btEdit.Text = "View"
         End If
 
 
