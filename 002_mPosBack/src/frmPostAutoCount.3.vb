@@ -64,7 +64,7 @@ Partial Public Class frmPostAutoCount
         ' TChrTrn rows get a chrtrnFlag column set to 0 so the loop below can mark shifts it has
         ' already handled. chrtrnType 2 is used when posting by closing date, otherwise 1. The
         ' upper bound is dtTo plus one day so shifts created on the last chosen day are included.
-        szChrCashier = szChrCashier & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & If(_nCashierDateType = enumPostAccCashierDateType.ClosingDate, 2, 1) & szChr & " and chrtrnCreateTime between " & mdSQLDateTime(dtFrom, False) & " and " & mdSQLDateTime(dtTo.AddDays(1), False)
+        szChrCashier = szChrCashier & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & If(_nCashierDateType = enumPostAccCashierDateType.ClosingDate, 2, 1) & szChr & " and chrtrnCreateTime between " & mdSQLDateTime(dtFrom, False) & " and " & mdSQLDateTime(dtTo.AddDays(1), False) & " order by chrtrnCreateTime"
         mdSqlComm.mdSQLFillData(szChrCashier, _dtChrTrn, Nothing)
 
         Dim nBchid As Integer
@@ -79,7 +79,7 @@ Partial Public Class frmPostAutoCount
             ' Groups every shift of the same branch created from this row's time up to 24 hours
             ' later. For example, a shift at 08:00 pulls in shifts up to 07:59:59 the next day,
             ' and they are posted together under this row's date.
-            Dim drBatch As DataRow() = _dtChrTrn.Select("chrtrnCreateTime >= " & mdDBUtil.mdSQLDateTime(_dtChrTrn(i)("chrtrnCreateTime"), False) & " and chrtrnCreateTime < " & mdDBUtil.mdSQLDateTime(CDate(_dtChrTrn(i)("chrtrnCreateTime")).AddDays(1), False) & " and bchid=" & nBchid)
+            Dim drBatch As DataRow() = _dtChrTrn.Select("chrtrnCreateTime >= " & mdDBUtil.mdSQLDateTime(_dtChrTrn(i)("chrtrnCreateTime"), False) & " and chrtrnCreateTime < " & mdDBUtil.mdSQLDateTime(CDate(_dtChrTrn(i)("chrtrnCreateTime")).AddDays(1), False) & " and bchid=" & nBchid & " and chrtrnFlag=0")
             If drBatch.Length > 0 Then
                 szChr = ""
                 For iBatch As Integer = 0 To drBatch.Length - 1
@@ -176,7 +176,7 @@ Partial Public Class frmPostAutoCount
                 End If
             Catch ex As Exception
                 MsgBox(ex.Message)
-                Exit Sub
+                GoTo EndGenerate
             End Try
 
             GenInvMsg()
