@@ -180,12 +180,12 @@ Partial Public Class frmPostAutoCount
 
                     ' TAXINCLUSIVE is 0 either way; for inclusive pricing the tax is taken out
                     ' here instead, e.g. 106.00 with 6.00 tax gives AMOUNT 100.00 and TAXABLEAMT
-                    ' 106.00.
+                    ' 100.00.
                     If gbTaxInclusive Then
                         dRow("TAXINCLUSIVE") = 0
                         dRow("AMOUNT") = curTotalLineAmt - curTaxAmt
                         dRow("LOCALAMOUNT") = curTotalLineAmt - curTaxAmt
-                        dRow("TAXABLEAMT") = curTotalLineAmt
+                        dRow("TAXABLEAMT") = curTotalLineAmt - curTaxAmt
                     Else
                         dRow("TAXINCLUSIVE") = 0
                         dRow("AMOUNT") = curTotalLineAmt
