@@ -341,7 +341,7 @@ GooooEndee:
             detailRow("sdsKnockOff_Id") = newSdsKnockOffId
             _dsAC.Tables("ROWsdsKnockOff").Rows.Add(detailRow)
 
-            If ExportSQLAccXml(_dsAC, SQLAccBizObject.ARPayment, invDocNo, cusCode) = False Then
+            If ExportSQLAccXml(_dsAC, SQLAccBizObject.ARPayment, invDocNo, ds.Tables(3)(I)("cstDebtorCode").ToString) = False Then
                 MsgBox(mdGetLangString("Global", "ErrorReadSQLAccXmlARInvoice", ""), MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
@@ -641,7 +641,7 @@ GooooEndee:
 
                     'Insert into detail ID 'DOCKEY' = 'header ID
                     refundRow = dsRefund.Tables("sdsKnockOff").NewRow
-                    refundRow("ROW_Id") = newRowId
+                    refundRow("ROW_Id") = newRowRefundId
                     dsRefund.Tables("sdsKnockOff").Rows.Add(refundRow)
                     newSdsKnockOffRefundId = dsRefund.Tables("sdsKnockOff").Compute("MAX(sdsKnockOff_Id)", "") ' get max ID from Detail Table
 
