@@ -92,9 +92,8 @@ Partial Public Class frmPostAutoCount
 
             '''''''''''''' ROWsdsBranch Table ''''''''''''''
             Try
-                ' A NULL column fails the String conversion here and ends the run through the
-                ' Catch below.
-                Dim addr3 As String = ds.Tables(0)(i).Item("cstAddr3")
+                ' A NULL column is read as an empty string here.
+                Dim addr3 As String = ds.Tables(0)(i).Item("cstAddr3").ToString
                 If (addr3 <> "") Then
                     addr3 += ", "
                 End If
@@ -103,13 +102,13 @@ Partial Public Class frmPostAutoCount
                 addr3 += ds.Tables(0)(i).Item("cstAddr4")
 
                 Dim addr4 As String = ds.Tables(0)(i).Item("cstAddr5")
-                If (addr4 <> "") Then
+                If (addr4 <> "" AndAlso ds.Tables(0)(i).Item("cstAddr6").ToString <> "") Then
                     addr4 += ", "
                 End If
                 addr4 += ds.Tables(0)(i).Item("cstAddr6")
-                ' The check looks at the joined text so far, not at Addr6. Addr5 "A", Addr6 "B",
+                ' The check looks at the joined text so far and at the next part. Addr5 "A", Addr6 "B",
                 ' Addr7 "C" give "A, B, C".
-                If (addr4 <> "") Then
+                If (addr4 <> "" AndAlso ds.Tables(0)(i).Item("cstAddr7").ToString <> "") Then
                     addr4 += ", "
                 End If
                 addr4 += ds.Tables(0)(i).Item("cstAddr7")
@@ -261,9 +260,9 @@ Partial Public Class frmPostAutoCount
         Dim ds As New DataSet
 
         Dim sSql As String = ""
-        ' BETWEEN is inclusive, so a To date of day 3 runs up to the start of day 4. An entry
-        ' stamped exactly at that midnight is also listed.
-        sSql = "SELECT * FROM TInvlog where invlogTime BETWEEN " & mdDBUtil.mdSQLDateTime(dateFrom.DateTime) & " AND " & mdDBUtil.mdSQLDateTime(dateTo.DateTime.AddDays(1)) & " order by invlogTime"
+        ' A To date of day 3 runs up to the start of day 4. An entry
+        ' stamped exactly at that midnight is not listed.
+        sSql = "SELECT * FROM TInvlog where invlogTime >= " & mdDBUtil.mdSQLDateTime(dateFrom.DateTime) & " AND invlogTime < " & mdDBUtil.mdSQLDateTime(dateTo.DateTime.AddDays(1)) & " order by invlogTime"
         mdSqlComm.mdSQLFillData(sSql, ds)
         txtMsg.Text = ""
         For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
