@@ -200,9 +200,10 @@ Partial Public Class frmPostAutoCount
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden
                 startInfo.CreateNoWindow = True
 
-                Dim p = Process.Start(startInfo)
-                ' Waits for zipping to finish before the work folder is deleted.
-                p.WaitForExit()
+                Using p = Process.Start(startInfo)
+                    ' Waits for zipping to finish before the work folder is deleted.
+                    p.WaitForExit()
+                End Using
             Catch ex As Exception
                 mdExceptionHandler.mdLogException(ex, True, True, " Error Zip Xml File: ")
                 GoTo EndGenerate

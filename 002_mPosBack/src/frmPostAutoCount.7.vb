@@ -148,7 +148,9 @@ Partial Public Class frmPostAutoCount
         For i As Integer = 0 To syncfile.Length - 1
             Dim ds As New DataSet
             Dim szMsg As String = ""
-            ImportSQLAccXml(ds, syncfile(i))
+            If Not ImportSQLAccXml(ds, syncfile(i)) Then
+                Continue For
+            End If
             ' The match is case-sensitive and applies to the whole path. Files matching neither
             ' name are still parsed but are then ignored.
             If syncfile(i).Contains("AR_Customer") Then
@@ -283,8 +285,9 @@ Partial Public Class frmPostAutoCount
 
                 processStartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 processStartInfo.CreateNoWindow = True
-                Dim pcs As Process = Process.Start(processStartInfo)
-                pcs.WaitForExit()
+                Using pcs As Process = Process.Start(processStartInfo)
+                    pcs.WaitForExit()
+                End Using
             Catch ex As Exception
                 mdLogException(ex, True, True, " Error Zip Xml File: ")
                 Exit Function
@@ -306,8 +309,9 @@ Partial Public Class frmPostAutoCount
 
                 processStartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 processStartInfo.CreateNoWindow = True
-                Dim pcs As Process = Process.Start(processStartInfo)
-                pcs.WaitForExit()
+                Using pcs As Process = Process.Start(processStartInfo)
+                    pcs.WaitForExit()
+                End Using
             Catch ex As Exception
                 mdLogException(ex, True, True, " Error Unzip Xml File: ")
                 Exit Function
