@@ -85,7 +85,7 @@ Imports System.Security.Cryptography
     Private _szTransactionByBatch As String = <a><![CDATA[
 
 IF OBJECT_ID('tempdb..#tSalesTrn', 'U') IS NOT NULL DROP TABLE #tSalesTrn;
-IF OBJECT_ID('tempdb..#tmp', 'U') IS NOT NULL DROP TABLE #tmp;
+IF OBJECT_ID('tempdb..#tmp1', 'U') IS NOT NULL DROP TABLE #tmp1;
 
 Declare @startid int ;
 Declare @endid int ;
