@@ -318,7 +318,7 @@ EndGenerate:
             Dim dtCNPym As DataTable = ds.Tables(enumDsAC.CNPayment)
             If dtCNPym.Rows.Count > 0 AndAlso nCNid <> 0 Then
                 Dim aryCond() As String = {"pymtypeid=1", "pymtypeid<>1 And pymtypeid<>18", "pymtypeid=18"}
-                Dim aryNet(2) As Decimal
+                Dim aryNet() As Decimal = {-1, -1, -1}
                 Dim decUsed As Decimal = 0
                 Dim bOverRefund As Boolean = False
                 For i As Integer = 0 To 2
@@ -329,7 +329,7 @@ EndGenerate:
                 Next
                 If Not bOverRefund Then
                     For i As Integer = 0 To 2
-                        If aryNet(i) <= 0 Then Continue For
+                        If aryNet(i) < 0 Then Continue For
                         _dsAC.Tables("ARPaymentDetail").Select("ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & szPymMth(i + 1) & "'")(0)("PaymentAmt") = aryNet(i)
                     Next
                     AddACRow("KnockOffDetail", "KnockOffDocNo", _szPrefixSO & szDocNo, "KnockOffDocType", "AR Invoice", "Amount", Math.Abs(decUsed), "DiscountAmt", 0, "ARCN_Id", nCNid)

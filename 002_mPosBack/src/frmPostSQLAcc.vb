@@ -214,7 +214,8 @@ DROP TABLE #tSalesTrn;
         ' chrtrnFlag is added as 0 so processed rows can be marked. The upper bound is midnight
         ' after the To date, so the whole To day is included.
         sSQL = sSQL & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & 2 & _
-                " and chrtrnCreateTime between " & mdDBUtil.mdSQLDateTime(dtFrom, False) & " and " & mdDBUtil.mdSQLDateTime(dtTo.AddDays(1), False)
+                " and chrtrnCreateTime between " & mdDBUtil.mdSQLDateTime(dtFrom, False) & " and " & mdDBUtil.mdSQLDateTime(dtTo.AddDays(1), False) & _
+                " order by chrtrnCreateTime"
         mdSqlComm.mdSQLFillData(sSQL, dtBatch, Nothing)
 
         Dim nRow As Integer = 0
@@ -232,7 +233,7 @@ DROP TABLE #tSalesTrn;
             ' order returned by the query decides which row starts each group.
             drs = dtBatch.Select("chrtrnCreateTime >= " & mdDBUtil.mdSQLDateTime(dtBatch(nRow)("chrtrnCreateTime"), False) & _
                                 " and chrtrnCreateTime < " & mdDBUtil.mdSQLDateTime(CDate(dtBatch(nRow)("chrtrnCreateTime")).AddDays(1), False) & _
-                                " and bchid=" & nBchid)
+                                " and bchid=" & nBchid & " and chrtrnFlag=0")
 
             If drs.Length > 0 Then
 
@@ -515,9 +516,9 @@ ExitGenerate:
             ' refund of -120 give dPymCash 380 and dUsedPaymentAmt -120. Pay type 1 is cash, 18 is
             ' deposit, and any other type counts as card.
             If ds.Tables(enumDsAC.CNPayment).Rows.Count > 0 Then
-                Dim dPymCash As Decimal = 0
-                Dim dPymCard As Decimal = 0
-                Dim dPymDepo As Decimal = 0
+                Dim dPymCash As Decimal = -1
+                Dim dPymCard As Decimal = -1
+                Dim dPymDepo As Decimal = -1
                 Dim bIsOverRefund As Boolean = False
                 Dim dUsedPaymentAmt As Decimal = 0
                 Dim dCNPayment As Decimal = 0
@@ -562,18 +563,18 @@ ExitGenerate:
                 ' payment is reduced and no knock-off is written for the credit notes.
                 If bIsOverRefund = False Then 'Remove Original Sales Payment
                     Dim drSalesPayment() As DataRow
-                    ' Only a positive net rewrites the original detail line.
-                    If dPymCash > 0 Then
+                    ' Only a method with a credit note payment rewrites the original detail line.
+                    If dPymCash >= 0 Then
                         drSalesPayment = _dsAC.Tables("ARPaymentDetail").Select("ARPayment_Id=" & nPaymentHdrid & _
                                                                                 " And PaymentMethod='" & drsCash(0)("PymMth") & "'")
                         drSalesPayment(0)("PaymentAmt") = dPymCash
                     End If
-                    If dPymCard > 0 Then
+                    If dPymCard >= 0 Then
                         drSalesPayment = _dsAC.Tables("ARPaymentDetail").Select("ARPayment_Id=" & nPaymentHdrid & _
                                                                                 " And PaymentMethod='" & drsCard(0)("PymMth") & "'")
                         drSalesPayment(0)("PaymentAmt") = dPymCard
                     End If
-                    If dPymDepo > 0 Then
+                    If dPymDepo >= 0 Then
                         drSalesPayment = _dsAC.Tables("ARPaymentDetail").Select("ARPayment_Id=" & nPaymentHdrid & _
                                                                                 " And PaymentMethod='" & drsDepo(0)("PymMth") & "'")
                         drSalesPayment(0)("PaymentAmt") = dPymDepo
