@@ -145,7 +145,7 @@ Update TCommon set comInt32=comInt32+1 where comid=45;
      ]]></a>.Value
 
             ds = New DataSet
-            sVal = String.Format(s, dr("mnitmid"), dr("mnPriceid"), dr("mapItmPricePrice"), dr("mapItmPriceRate"))
+            sVal = String.Format(System.Globalization.CultureInfo.InvariantCulture, s, dr("mnitmid"), dr("mnPriceid"), dr("mapItmPricePrice"), dr("mapItmPriceRate"))
 
             mdSqlComm.mdSQLFillData(sVal, ds, Nothing)
 
