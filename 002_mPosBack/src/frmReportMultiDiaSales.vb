@@ -296,6 +296,9 @@ Public Class frmReportMultiDiaSales
     ''' </summary>
     Private Sub LoadHeader()
         For i As Integer = 0 To _dtList.Columns.Count - 1 Step 1
+            If _dtList.Columns.Item(i).ColumnName = "trnhdrCreateDate" Then
+                Continue For
+            End If
             Dim Column As DevExpress.XtraPivotGrid.PivotGridField = PivotGridControl1.Fields(_dtList.Columns.Item(i).ColumnName)
             If _htCol.Item(_dtList.Columns.Item(i).ColumnName) Is Nothing Then
                 Column.Caption = _htCstCol.Item(_dtList.Columns.Item(i).ColumnName)
