@@ -110,7 +110,7 @@ Public Class frmRptCashierStatus
         Dim r As clsRptDesigner
         Dim Report As XtraReport
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
             Exit Sub
         End If
@@ -139,9 +139,13 @@ Public Class frmRptCashierStatus
             frmDlgRptSelect._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptCashierStatus
             frmDlgRptSelect._dsXmlSto = dsXmlSto
             frmDlgRptSelect._Action = dlgRptSelect.enumAction.Manage
-            If frmDlgRptSelect.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            End If
+            Try
+                If frmDlgRptSelect.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+                    Exit Sub
+                End If
+            Finally
+                frmDlgRptSelect.Dispose()
+            End Try
         End If
     End Sub
     Sub InitList()
