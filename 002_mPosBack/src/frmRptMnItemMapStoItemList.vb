@@ -137,7 +137,7 @@ Public Class frmRptMnItemMapStoItemList
     End Sub
 
     Private Sub btReportPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btReportPrint.Click
-        If (_dtList.Columns.Count = 0) Then
+        If (_dtList.Rows.Count = 0) Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -307,8 +307,8 @@ Public Class frmRptMnItemMapStoItemList
         If Me.cbSch.Text.Trim() <> "" Then
             If szCriteria <> "" Then szCriteria &= " AND "
             szCriteria += "(mnitmName like N'" & mdSQLMakeSearchString(Me.cbSch.Text.Trim()) & "' or "
-            szCriteria += " stoitmName like '" & mdSQLMakeSearchString(Me.cbSch.Text.Trim()) & "' or "
-            szCriteria += " stoitmBarCode like '" & mdSQLMakeSearchString(Me.cbSch.Text.Trim()) & "') "
+            szCriteria += " stoitmName like N'" & mdSQLMakeSearchString(Me.cbSch.Text.Trim()) & "' or "
+            szCriteria += " stoitmBarCode like N'" & mdSQLMakeSearchString(Me.cbSch.Text.Trim()) & "') "
 
             If Not Me.cbSch.Properties.Items.Contains(Me.cbSch.Text.Trim()) Then
                 Me.cbSch.Properties.Items.Add(Me.cbSch.Text.Trim())
