@@ -83,7 +83,7 @@ DROP TABLE #temptable
     End Sub
 
     Private Sub btReportDesign_Click(sender As Object, e As EventArgs) Handles btReportDesign.Click
-        If (_dtList.Columns.Count = 0) Then
+        If (_dtRptList.Columns.Count = 0) Then
             Call MsgBox(mdTools.mdGetLangString("Global", "NoItemTodesign", "No Item to design"), vbExclamation)
             Exit Sub
         End If
@@ -95,7 +95,7 @@ DROP TABLE #temptable
     End Sub
 
     Private Sub btReportPrint_Click(sender As Object, e As EventArgs) Handles btReportPrint.Click
-        If (_dtList.Columns.Count = 0) Then
+        If (_dtRptList.Rows.Count = 0) Then
             Call MsgBox(mdTools.mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If
@@ -212,7 +212,7 @@ DROP TABLE #temptable
         dtTo = clsCommon.GetDayShiftedTime(dpTo.Value, False)
 
 
-        Dim szSQL As String = String.Format(szSQL_Statment, dtFrom, dtTo, _nCstid)
+        Dim szSQL As String = String.Format(szSQL_Statment, dtFrom.ToString("yyyy-MM-ddTHH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture), dtTo.ToString("yyyy-MM-ddTHH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture), _nCstid)
         Dim ds As DataSet
 
         Call mdUtil.mdWait(True)
