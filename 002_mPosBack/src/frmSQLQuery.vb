@@ -48,7 +48,7 @@ Public Class frmSQLQuery
         szQuery &= " EXEC('TRUNCATE TABLE TStoItmMvg') ; " & vbCrLf
         szQuery &= " Insert into TStoItmMvg(stoitmid,stoitmMvAvg,stoitmCostPrice,bchid,stoitmReOrder,stoitmOrderQty) "
         szQuery &= " Select stoitmid,stoitmMvAvg,stoitmCostPrice,bchid,stoitmReOrder,stoitmOrderQty from TStoItmAcc ; " & vbCrLf
-        mdSqlComm.mdDBExecString(szQuery)
+        If (mdSqlComm.mdDBExecString(szQuery) = False) Then Return
         dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "PatchSuccessful", ""), MsgBoxStyle.OkOnly)
         clsCommon.LogException("frmSQLQuery.btPatch1.PerformClick : Username : " & mdConst.glUsrName, Nothing)
     End Sub
@@ -116,7 +116,7 @@ Public Class frmSQLQuery
         Dim szQuery As String = ""
         szQuery &= " UPDATE TStoItmMvg SET stoitmCostPrice=(SELECT stoitmCostPrice FROM TStoItmAcc where TStoItmAcc.stoitmid=TStoItmMvg.stoitmid AND TStoItmAcc.bchid=TStoItmMvg.bchid) WHERE stoitmCostPrice=0 " & vbCrLf
         szQuery &= " UPDATE TStoItmMvg SET stoitmMvAvg = stoitmCostPrice WHERE stoitmMvAvg <> stoitmCostPrice  " & vbCrLf
-        mdSqlComm.mdDBExecString(szQuery)
+        If (mdSqlComm.mdDBExecString(szQuery) = False) Then Return
         dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "PatchSuccessful", ""), MsgBoxStyle.OkOnly)
         clsCommon.LogException("frmSQLQuery.btPatchMvg.PerformClick : Username : " & mdConst.glUsrName, Nothing)
     End Sub
@@ -213,7 +213,7 @@ if(SELECT count(*) FROM TPymType WHERE pymtypeid=20)=0 begin
 end
 
         ]]></a>.Value
-        mdSqlComm.mdDBExecString(szQuery)
+        If (mdSqlComm.mdDBExecString(szQuery) = False) Then Return
         dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "ResetSuccessful", ""), MsgBoxStyle.OkOnly)
         clsCommon.LogException("frmSQLQuery.btResetPymType.PerformClick : Username : " & mdConst.glUsrName, Nothing)
     End Sub
@@ -262,7 +262,7 @@ end
 
         ]]></a>.Value
         szQuery = String.Format(szFormat, bchId)
-        mdSqlComm.mdDBExecString(szQuery)
+        If (mdSqlComm.mdDBExecString(szQuery) = False) Then Return
         dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("Global", "BranchIDChangeSuccessful", ""), MsgBoxStyle.OkOnly)
         clsCommon.LogException("frmSQLQuery.btResetBchId.PerformClick : Username : " & mdConst.glUsrName & " New Branch ID : " & bchId, Nothing)
     End Sub

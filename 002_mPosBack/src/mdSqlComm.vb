@@ -53,10 +53,10 @@ Module mdSqlComm
             End If
             Cmd.CommandTimeout = mdUtil.mdVal(mdRegGetLocalMachineString("SQLExecTimeout", "210"))
 
-            subDBExecString()
+            Dim bRet As Boolean = subDBExecString()
             mdSQLCloseConnection()
 
-            Return True
+            Return bRet
         Catch ex As Exception
             mdExceptionHandler.mdLogException(ex, , , "SQL: " & SQL)
             Throw New System.Exception("mdDBExecString", ex)
