@@ -121,7 +121,7 @@ Public Class frmSalesClosingReport
     End Sub
 
     Private Sub btReportPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If

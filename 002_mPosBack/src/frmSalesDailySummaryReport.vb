@@ -142,7 +142,7 @@ Public Class frmSalesDailySummaryReport
     End Sub
 
     Private Sub btReportPrint_Click(sender As Object, e As EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If

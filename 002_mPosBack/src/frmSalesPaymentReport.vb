@@ -154,7 +154,7 @@ Public Class frmSalesPaymentReport
         Dim oRpt As clsRptDesigner
         Dim oRptIns As XtraReport
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Return
         End If
