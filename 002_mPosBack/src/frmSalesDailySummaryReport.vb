@@ -238,7 +238,6 @@ Public Class frmSalesDailySummaryReport
         Else
             col.Caption = mdGetLangString(Me.Name, "ServiceFee", "")
         End If
-        col.Caption = mdGetLangString(Me.Name, "ServiceFee", "")
         col.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
         col.DisplayFormat.FormatString = "{0:c2}"
         col.Visible = True
