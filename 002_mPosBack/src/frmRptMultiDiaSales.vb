@@ -118,6 +118,7 @@ Public Class frmRptMultiDiaSales
         Dim _dayFromCondition As String = ""
         Dim nEODFromBchNo As Integer = 0
         Dim nEODToBchNo As Integer = 0
+        Dim szEODBch As String = ""
 
         ' These indexes must match the order of the items added in Form1_Load: 0 for Receipt Date,
         ' 1 for Create Date, 2 for EOD.
@@ -155,6 +156,7 @@ Public Class frmRptMultiDiaSales
             ' no type 6 row in TChrTrn yields 0 through ISNULL.
             nEODFromBchNo = CInt(mdUtil.mdVal(cbEODFrom.EditValue) - 1)
             nEODToBchNo = CInt(mdUtil.mdVal(cbEODTo.EditValue))
+            If mdConst.gnBchid = 9999 Then szEODBch = " and bchid=" & sluBch.EditValue.ToString
 
             ' The @ variables are declared and set at the head of the SQL batch built below, so
             ' this text only works inside that batch. For the other date types both batch numbers
@@ -214,8 +216,8 @@ Public Class frmRptMultiDiaSales
         _dtList.Clear()
         ' The DECLARE and SET statements run on every search whatever the date type. Only the
         ' final SELECT returns rows into _dtList, and it selects exactly the columns in _szField.
-        Dim _szSql As String = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int;  SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEODFromBchNo & " and chrtrnType=6),0); " & _
-                   " SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEODToBchNo & " and chrtrnType=6),0); " & _
+        Dim _szSql As String = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int;  SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEODFromBchNo & " and chrtrnType=6" & szEODBch & "),0); " & _
+                   " SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEODToBchNo & " and chrtrnType=6" & szEODBch & "),0); " & _
                     " Select " & _szField & " from VTrnFull where " & _dayFromCondition
 
         ' Updates are held until the derived columns are filled in, so the pivot recalculates

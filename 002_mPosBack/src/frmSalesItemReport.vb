@@ -172,7 +172,7 @@ Public Class frmSalesItemReport
         Dim rptDesigner As clsRptDesigner
         Dim rpt As DevExpress.XtraReports.UI.XtraReport
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -360,6 +360,7 @@ Public Class frmSalesItemReport
         Dim dt1, dt2 As DateTime
 
         Dim nEodFrom As Integer = 0 : Dim nEodTo As Integer = 0
+        Dim szEodBch As String = ""
         Dim szSql, szSchFilter, szExtraFilter As String
         Dim main As XElement
 
@@ -372,7 +373,7 @@ Public Class frmSalesItemReport
         ' The batch runs three steps. It copies matching headers into #temptable, joins their
         ' detail lines into #tempfull, then selects the configured columns. {0} is the header
         ' filter on VTrnHdr. {1} is the column list. {2} is an optional WHERE on #tempfull. {3}
-        ' and {4} are the end-of-day batch numbers. The temp tables are dropped first so a rerun
+        ' and {4} are the end-of-day batch numbers, {5} their branch. The temp tables are dropped first so a rerun
         ' on the same connection does not fail on an existing table.
         main = <a><![CDATA[
 
@@ -381,8 +382,8 @@ IF OBJECT_ID('tempdb..#tempfull', 'U') IS NOT NULL DROP TABLE #tempfull;
 
 DECLARE @trhhdridStart int; 
 DECLARE @trhhdridEnd int;
-SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch={3} and chrtrnType=6),0); 
-SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch={4} and chrtrnType=6),0); 
+SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch={3} and chrtrnType=6{5}),0); 
+SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch={4} and chrtrnType=6{5}),0); 
 
 SELECT  VTrnHdr.*, TTrnHdr.trnhdrType AS DpstRefType, TTrnHdr.trnhdrRcpStr AS DpstRefRcpStr, TTrnHdr.trnhdrCreateDate AS DpstRefDate, OrderNoDisp AS OrderNo
 INTO    #temptable 
@@ -473,6 +474,9 @@ DROP TABLE #tempfull;
             ' first and up to the second. A batch with no end-of-day row makes ISNULL return 0.
             nEodFrom = mdVal(cbEODFrom.EditValue) - 1
             nEodTo = mdVal(cbEODTo.EditValue)
+            If gnBchid = 9999 Then
+                szEodBch = " AND bchid=" & sluBch.EditValue.ToString
+            End If
 
             szSchFilter = szSchFilter & " VTrnHdr.trnhdrid>@trhhdridStart AND VTrnHdr.trnhdrid<=@trhhdridEnd "
         End If
@@ -669,7 +673,7 @@ DROP TABLE #tempfull;
         Next
 
         ' DatabindingGrid
-        szSql = String.Format(szFinalsql, szSchFilter, szSchFields, szExtraFilter, nEodFrom, nEodTo)
+        szSql = String.Format(szFinalsql, szSchFilter, szSchFields, szExtraFilter, nEodFrom, nEodTo, szEodBch)
 
         'Searching ...
         mdUtil.mdWait(True)

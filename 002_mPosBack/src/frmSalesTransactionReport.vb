@@ -449,6 +449,7 @@ Public Class frmSalesTransactionReport
         Dim szSQL As String, szFieldname As String, szSQLx As String, szFilter As String = ""
         Dim nCnt As Integer, htColumn As Hashtable, nStartBatch As Integer = 0, nEndBatch As Integer = 0
         Dim lsColumn As Generic.List(Of String)
+        Dim szEODBch As String = ""
 
         ' A single-row reload ignores every other filter. It matches the id within gnBchid only.
         If trnhdrid <> 0 Then 'get single trn row
@@ -489,6 +490,7 @@ Public Class frmSalesTransactionReport
                 ' including batch 7's last id.
                 nStartBatch = CInt(mdVal(cbEODFrom.EditValue) - 1)
                 nEndBatch = CInt(mdVal(cbEODTo.EditValue))
+                If gnBchid = 9999 Then szEODBch = " and bchid=" & sluBch.EditValue.ToString
 
                 szFilter &= " trnhdrid>@trhhdridStart AND trnhdrid<=@trhhdridEnd "
             End If
@@ -638,7 +640,7 @@ Public Class frmSalesTransactionReport
         ' Both bound variables are declared on every search but only referenced when the EOD
         ' clause is in the filter. If TChrTrn has no type 6 row for a batch, its bound falls back
         ' to 0. So EOD From 1 (start batch 0) usually starts from the first id.
-        szSQL = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int; SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nStartBatch & " and chrtrnType=6),0); SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEndBatch & " and chrtrnType=6),0); select " & szFieldname & ", trnhdrTotalAmt-trnhdrTaxFee as TotalAmtNoGST, '' as cstPriceGroupStr, " & szSQLx & "ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='DISCOUNT'),0) AS TotalDiscount, ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='EXTRA CHARGES'),0) AS TotalExtraCharges from VTrnHdr where {0} Order by trnhdrCreateDate desc"
+        szSQL = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int; SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nStartBatch & " and chrtrnType=6" & szEODBch & "),0); SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEndBatch & " and chrtrnType=6" & szEODBch & "),0); select " & szFieldname & ", trnhdrTotalAmt-trnhdrTaxFee as TotalAmtNoGST, '' as cstPriceGroupStr, " & szSQLx & "ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='DISCOUNT'),0) AS TotalDiscount, ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='EXTRA CHARGES'),0) AS TotalExtraCharges from VTrnHdr where {0} Order by trnhdrCreateDate desc"
         ' The finished filter replaces {0}. Callers must leave szFilter non-empty, because "where"
         ' is always emitted.
         szSQL = String.Format(szSQL, szFilter)

@@ -64,9 +64,12 @@ Public Class MenuJobTests
 
     <Fact>
     Public Sub CommissionReportPrintsThroughTheCommissionLayouts()
+        ' A sale of last month, which the day's receipts leave out.
+        AddSale(2, 1, Today.AddMonths(-1), 1, 1, 2D, 3D, 1D, "SR", 0D, 0.5D, 1)
         OnMain(Sub(main)
                    Dim frm = Opened(Of frmSalesItemReport)(main, main.CommissionReportToolStripMenuItem)
-                   Assert.Equal({"Commission by item", "Commission by staff"}, LayoutsOffered(Nothing, frm.btReportPrint))
+                   frm.dpFrom.Value = Today.AddMonths(-1)
+                   Assert.Equal({"Commission by item", "Commission by staff"}, LayoutsOffered(frm.btSch, frm.btReportPrint))
                End Sub)
     End Sub
 
