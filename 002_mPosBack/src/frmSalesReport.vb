@@ -484,7 +484,7 @@ Public Class frmSalesReport
     Private Sub RefreshLV()
         If gModuleType And enumModuleType.MultiPricing Then
             For i As Integer = 0 To _dtList.Rows.Count - 1
-                If _dtList(i)("cstPriceGroup") Is DBNull.Value Then
+                If _dtList(i)("cstPriceGroup") Is DBNull.Value OrElse _szPriceGrpName Is Nothing Then
                     _dtList(i)("cstPriceGroupStr") = ""
                 Else
                     ' The cstPriceGroup value is used as an index into the names split from
@@ -574,6 +574,7 @@ Public Class frmSalesReport
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             DoSch_TransAll(dlg._trnhdrid)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btView.Click
@@ -592,5 +593,6 @@ Public Class frmSalesReport
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             DoSch_TransAll(dlg._trnhdrid)
         End If
+        dlg.Dispose()
     End Sub
 End Class

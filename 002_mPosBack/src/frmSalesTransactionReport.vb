@@ -831,6 +831,7 @@ Public Class frmSalesTransactionReport
         If DlgCnView.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Call DoSch_TransAll(DlgCnView._trnhdrid)
         End If
+        DlgCnView.Dispose()
     End Sub
 
     Private Sub btView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btView.Click
@@ -849,6 +850,7 @@ Public Class frmSalesTransactionReport
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Call DoSch_TransAll(dlg._trnhdrid)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub cbDateType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDateType.SelectedIndexChanged
