@@ -154,7 +154,7 @@ DROP TABLE #temptable;
         Dim rptdesigner As clsRptDesigner
         Dim rptid As Integer
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
             Exit Sub
         End If
