@@ -285,8 +285,8 @@ Public Class frmSalesSummaryReportByGST
         gcCol.Caption = mdTools.mdGetLangString(Me.Name, "Cost", "")
         gcCol.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
         gcCol.DisplayFormat.FormatString = "{0:c2}"
-        ' The cost column is still added and filled. Without LevelCanViewSalesCost it is only
-        ' hidden from the grid.
+        ' The cost column is still added here. Without LevelCanViewSalesCost it is hidden from
+        ' the grid and removed from the list after each search.
         If (mdConst.glUsrLevel And mdConst.enumUsrLevel.LevelCanViewSalesCost) = 0 Then
             gcCol.Visible = False
         Else
@@ -485,7 +485,7 @@ Public Class frmSalesSummaryReportByGST
 
         If _nType = enumViewType.Sales Then
             If (mdConst.glUsrLevel And mdConst.enumUsrLevel.LevelCanViewSalesCost) = 0 Then
-                If _dtList.Columns.Contains("trnhdrCost") Then _dtList.Columns.Remove("trnhdrCost")
+                If _dtList.Columns.Contains("trndtlCost") Then _dtList.Columns.Remove("trndtlCost")
             End If
         End If
 
@@ -574,7 +574,7 @@ WHERE {0}
 GROUP BY    trnhdrDateTrans, trndtlGSTCode, trndtlGSTPercent
 ORDER BY    trnhdrDateTrans, trndtlGSTCode, trndtlGSTPercent
 
-DROP TABLE #temptable; 
+IF OBJECT_ID('tempdb..#temptable', 'U') IS NOT NULL DROP TABLE #temptable; 
 
         ]]></a>.Value
 
