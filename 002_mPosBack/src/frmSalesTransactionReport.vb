@@ -4,6 +4,7 @@ Public Class frmSalesTransactionReport
     Private _dtList As DataTable, _gcClass As clsGcClass
     Private _szPriceGrpName() As String = Nothing
     Private _nRedeemPymTypeid As Integer = 0
+    Private _nRefreshFrom As Integer = 0
     Private _bRefreshEOD As Boolean = True
     Private _dtEODDate As New DataTable
     Private _htSchBch As New Hashtable
@@ -451,10 +452,16 @@ Public Class frmSalesTransactionReport
         Dim lsColumn As Generic.List(Of String)
         Dim szEODBch As String = ""
 
-        ' A single-row reload ignores every other filter. It matches the id within gnBchid only.
+        ' A single-row reload ignores every other filter. It matches the id within the branch of
+        ' its listed row, or within gnBchid when the row is not listed.
         If trnhdrid <> 0 Then 'get single trn row
+            Dim szRowBch As String = gnBchid.ToString
+            If gnBchid = 9999 AndAlso _dtList.Columns.Contains("bchid") Then
+                Dim drSel() As DataRow = _dtList.Select("trnhdrid=" & trnhdrid)
+                If drSel.Length > 0 Then szRowBch = drSel(0)("bchid").ToString
+            End If
             If szFilter <> "" Then szFilter &= " AND "
-            szFilter &= " trnhdrid=" & trnhdrid & " AND bchid=" & gnBchid
+            szFilter &= " trnhdrid=" & trnhdrid & " AND bchid=" & szRowBch
         Else
             ' Only Create Date can use the time edits. Receipt Date always uses the picker values
             ' as they are.
@@ -662,6 +669,7 @@ Public Class frmSalesTransactionReport
             ' Clear keeps the columns, so the grid bound to this same table keeps its layout.
             _dtList.Clear()
         End If
+        _nRefreshFrom = _dtList.Rows.Count
         mdSqlComm.mdSQLFillData(szSQL, _dtList, Nothing)
 
         Me.RefreshLV()
@@ -698,14 +706,14 @@ Public Class frmSalesTransactionReport
                     .Item("PymStatus") = "Partial"
                 End If
 
-                If bDeductSST Then
+                If bDeductSST AndAlso nCnt >= _nRefreshFrom Then
                     ' This shows gross without tax. Example: gross 106.00 with tax fee 6.00
                     ' displays 100.00.
                     .Item("trnhdrGrossAmt") = mdVal(.Item("trnhdrGrossAmt")) - mdVal(.Item("trnhdrTaxFee"))
                 End If
 
                 If (gModuleType And enumModuleType.MultiPricing) <> 0 Then
-                    If .Item("cstPriceGroup") Is DBNull.Value Then
+                    If .Item("cstPriceGroup") Is DBNull.Value OrElse _szPriceGrpName Is Nothing Then
                         .Item("cstPriceGroupStr") = ""
                     Else
                         ' cstPriceGroup is used directly as an index into the names split in
@@ -806,12 +814,12 @@ Public Class frmSalesTransactionReport
 
     Private Sub cbDateType_EditValueChanging(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles cbDateType.EditValueChanging
         ' Under gnBchid 9999, EOD needs a branch, because the batch list is read for one bchid.
-        ' Only Nothing and -1 are rejected; group entries below -1 pass.
+        ' Nothing, -1 and the group entries below -1 are rejected.
         If gnBchid = 9999 AndAlso e.NewValue.ToString.ToLower = "eod" Then
             If sluBch.EditValue Is Nothing Then
                 MsgBox("Please Select Branch first.", MsgBoxStyle.Exclamation)
                 e.Cancel = True
-            ElseIf sluBch.EditValue = -1 Then
+            ElseIf sluBch.EditValue <= -1 Then
                 MsgBox("All Branch is not allow to use EOD date type.", MsgBoxStyle.Exclamation)
                 e.Cancel = True
             End If
