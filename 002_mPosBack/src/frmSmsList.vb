@@ -71,7 +71,7 @@ Public Class frmSmsList
         Dim frm As clsRptDesigner
         Dim rpt As DevExpress.XtraReports.UI.XtraReport
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
