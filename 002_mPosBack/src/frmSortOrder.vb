@@ -130,7 +130,7 @@ Public Class frmSortOrder
         dgLV.EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
         dgLV.ShowCellToolTips = False ' decrease loading time
 
-        dgLV.AllowUserToDeleteRows = True
+        dgLV.AllowUserToDeleteRows = False
         dgLV.AllowUserToAddRows = False
 
         ' Cell edits are disabled, so the row order changes only through the move and sort
@@ -812,9 +812,9 @@ Public Class frmSortOrder
                     Dim s1 As Object = dtA(j)
                     Dim s2 As Object = dtA(j + 1)
                     If bAsc Then
-                        ' The choice between numeric and text comparison is made from the left
-                        ' value only. Text is compared without regard to case.
-                        If IsNumeric(s1) Then
+                        ' Numeric comparison is used only when both values are numeric.
+                        ' Text is compared without regard to case.
+                        If IsNumeric(s1) AndAlso IsNumeric(s2) Then
                             If s1 > s2 Then
                                 bSwap = True
                             End If
@@ -822,7 +822,7 @@ Public Class frmSortOrder
                             bSwap = True
                         End If
                     Else
-                        If IsNumeric(s1) Then
+                        If IsNumeric(s1) AndAlso IsNumeric(s2) Then
                             If s1 < s2 Then
                                 bSwap = True
                             End If

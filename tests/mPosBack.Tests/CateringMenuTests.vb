@@ -216,6 +216,22 @@ Public Class CateringMenuTests
     End Sub
 
     <Fact>
+    Public Sub OrderListSortsByPriceWithAnItemWithoutPrice()
+        ' An item with no default price has an empty Price; sorting by Price puts it first.
+        Dim nIds() As Integer = TwoItems(310)
+        Query("DELETE FROM TMapItmPrice WHERE mnitmid=@p0", nIds(1))
+        Dim frm As New frmSortOrder With {._FormType = frmSortOrder.enumFormType.TypeMnItemSortOrder}
+        frm.Show()
+        WhenShown(Of dlgSortOrder)(Sub(dlg)
+                                       dlg.cbLv1.Text = "Price"
+                                       dlg.OK_Button.PerformClick()
+                                   End Sub, Sub() frm.btSort.PerformClick())
+        Dim nOrder As List(Of Integer) = frm.dgLV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CInt(r.Cells("mnitmid").Value)).ToList()
+        AnswerMessages(Sub() frm.Close(), DialogResult.No)
+        Assert.True(nOrder.IndexOf(nIds(1)) < nOrder.IndexOf(nIds(0)))
+    End Sub
+
+    <Fact>
     Public Sub PriceGroupIsAdded()
         ShowAndAnswer(New dlgMnPriceGroup, Sub(dlg)
                                                WhenShown(Of dlgEditInfo)(Sub(dlgInfo)
