@@ -374,7 +374,10 @@ Public Class frmStoAdjList
             ' The row is marked in place rather than re-queried. Under the NonVoid view it stays
             ' listed until the next search.
             dgLV.SelectedRows(0).Cells("stoAdjVoidDate").Value = Now
+            btVoid.Enabled = False
             Call LVRefresh()
+        Else
+            MsgBox(lsErr, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
         End If
 
     End Sub
@@ -433,5 +436,6 @@ Public Class frmStoAdjList
         If dlgGdRcv.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
         Else
         End If
+        dlgGdRcv.Dispose()
     End Sub
 End Class
