@@ -205,9 +205,9 @@ Public Class frmStoAdjustDetailList
             '----------
             If strFil <> "" Then strFil &= " AND "
             ' Adding one day lets rows dated on the To day match; e.g. From 01/03/2024 To
-            ' 05/03/2024 gives a range ending at 06/03/2024. The date clause is always added, so
+            ' 05/03/2024 gives a range ending before 06/03/2024. The date clause is always added, so
             ' the query always has a WHERE.
-            strFil &= "stoadthdrDocDate between " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
+            strFil &= "stoadthdrDocDate >= " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND stoadthdrDocDate < " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
             '----------
             If txtSchVal.Text.Trim() <> "" Then
                 ' Each clause is joined with AND only when something precedes it.

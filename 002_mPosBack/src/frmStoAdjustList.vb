@@ -75,7 +75,7 @@ Public Class frmStoAdjustList
 
         ' Uses the range saved by the last search and adds one day to the end, matching the list
         ' query.
-        strSQLwhere = strSQLwhere & "Where stoadthdrDocDate between " & mdDBUtil.mdSQLDateTime(_dateFrom, False) & " AND " & mdDBUtil.mdSQLDateTime(_dateTo.AddDays(1), False)
+        strSQLwhere = strSQLwhere & "Where stoadthdrDocDate >= " & mdDBUtil.mdSQLDateTime(_dateFrom, False) & " AND stoadthdrDocDate < " & mdDBUtil.mdSQLDateTime(_dateTo.AddDays(1), False)
 
         If gnBchid = 9999 Then
             If sluBch.EditValue <> -1 Then
@@ -266,7 +266,7 @@ Public Class frmStoAdjustList
             If sWhere <> "" Then sWhere = sWhere + " AND "
             ' One day is added to the upper bound so documents dated later on the last chosen day
             ' are still listed.
-            sWhere = sWhere + "stoadthdrDocDate between " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND " & mdDBUtil.mdSQLDateTime(CDate(dpTo.Value).AddDays(1), False)
+            sWhere = sWhere + "stoadthdrDocDate >= " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND stoadthdrDocDate < " & mdDBUtil.mdSQLDateTime(CDate(dpTo.Value).AddDays(1), False)
         End If
 
         If sWhere <> "" Then sWhere = "WHERE " + sWhere

@@ -243,6 +243,25 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub AdjustmentDatedTomorrowIsNotListedUpToToday()
+        Dim nId As Integer = NewStockItem("Sardin Kecil", 10D)
+        Using frm As New frmStoAdjustList
+            frm.Show()
+            WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
+                                            PickItem(dlg.btItmAdd, "Sardin Kecil", nId)
+                                            dlg.dateDocDate.DateTime = Today.AddDays(1)
+                                            dlg.OK_Button.PerformClick()
+                                        End Sub, Sub() frm.btAddRecv.PerformClick())
+        End Using
+        Assert.Equal(11D, QtyInStore(nId))
+        Using frm As New frmStoAdjustDetailList
+            frm.Show()
+            frm.btSch.PerformClick()
+            Assert.DoesNotContain(CType(frm.gcList.DataSource, DataTable).AsEnumerable(), Function(r) CInt(r("stoitmid")) = nId)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReorderListsItemsBelowTheirLevelWithTheQuantityToOrder()
         Dim nLow As Integer = NewStockItem("Gula 1kg", 6D, nReOrder:=10)
         Dim nEnough As Integer = NewStockItem("Garam 1kg", 20D, nReOrder:=10)
