@@ -9,6 +9,10 @@ Public Class frmStoAdjustList
     ''' </summary>
     Dim _dateFrom As DateTime = Today
     Dim _dateTo As DateTime = Today
+    ''' <summary>
+    ''' The branch picker value that the last search used.
+    ''' </summary>
+    Dim _bchEditValue As Object = Nothing
     Private Sub frmSalesReport_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Releases the grid helper made in InitList when the form closes.
@@ -78,8 +82,8 @@ Public Class frmStoAdjustList
         strSQLwhere = strSQLwhere & "Where stoadthdrDocDate >= " & mdDBUtil.mdSQLDateTime(_dateFrom, False) & " AND stoadthdrDocDate < " & mdDBUtil.mdSQLDateTime(_dateTo.AddDays(1), False)
 
         If gnBchid = 9999 Then
-            If sluBch.EditValue <> -1 Then
-                strSQLtmpWhere = strSQLtmpWhere + (" WHERE bchid=" & sluBch.EditValue)
+            If Not _bchEditValue Is Nothing AndAlso _bchEditValue <> -1 Then
+                strSQLtmpWhere = strSQLtmpWhere + (" WHERE bchid=" & _bchEditValue)
 
             End If
         Else
@@ -257,8 +261,9 @@ Public Class frmStoAdjustList
             ' Quotes are doubled so the reference number stays one SQL string literal.
             sWhere = sWhere + "stoadthdrRefDocNo='" & Replace(id, "'", "''") & "'"
         Else
-            ' The range of this search is kept so that report data and its heading follow the list
+            ' The range and branch of this search are kept so that report data and its heading follow the list
             ' on screen, not whatever the pickers show later.
+            _bchEditValue = sluBch.EditValue
             _dateFrom = dpFrom.Value
             _dateTo = dpTo.Value
 
