@@ -263,7 +263,7 @@ Public Class frmStoBranchesPurchaseInOut
             _dateFrom = dpFrom.Value
             _dateTo = dpTo.Value
             ' -1 is the "(All)" row added at load, so no branch filter is applied.
-            If sluBch.EditValue <> -1 Then
+            If gnBchid = 9999 AndAlso sluBch.EditValue <> -1 Then
                 If sqlCondition <> "" Then sqlCondition &= " AND "
                 sqlCondition += " bchid=" & CInt(sluBch.EditValue) & ""
             End If
