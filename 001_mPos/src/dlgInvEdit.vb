@@ -514,6 +514,7 @@ Public Class dlgInvEdit
 
                     cmds &= " END ELSE BEGIN " & vbCrLf
                     cmds &= " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(CStr(lcdtList.Rows(nCnt)("trndtlDesp1"))) & "'" & vbCrLf
+                    cmds &= " SET @catitmid=0 " & vbCrLf
                     cmds &= " SET @catName='' " & vbCrLf
                     cmds &= " SET @Cost=0 " & vbCrLf
 

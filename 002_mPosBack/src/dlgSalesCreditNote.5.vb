@@ -81,7 +81,8 @@ Partial Public Class dlgSalesCreditNote
                 ' notes still carry a time of day. Example: date set to the 3rd and saved at
                 ' 14:05:09 gives the 3rd at 14:05:09. This value is used for the header, stock
                 ' movement and knock-off dates.
-                Dim dCreatetime As New DateTime(dpInvDate.Value.Year, dpInvDate.Value.Month, dpInvDate.Value.Day, Now.Hour, Now.Minute, Now.Second, Now.Millisecond)
+                Dim dNow As DateTime = Now
+                Dim dCreatetime As New DateTime(dpInvDate.Value.Year, dpInvDate.Value.Month, dpInvDate.Value.Day, dNow.Hour, dNow.Minute, dNow.Second, dNow.Millisecond)
                 Dim dtTmp As DataTable
                 Dim nRow As Integer
 
@@ -169,20 +170,20 @@ Partial Public Class dlgSalesCreditNote
 
                 szSql += " SET @docPrefix=(SELECT comString from TCommon where comid=" & 107 & ")" & vbCrLf
                 szSql += " SET @refundPrefix=(SELECT comString from TCommon where comid=" & 119 & ")" & vbCrLf
-                ' Refund numbers run per branch among TTrnKnkOff rows of type 2, separate from
-                ' receipt numbers. Example: a highest value of 41 gives id 42 and doc no
-                ' @refundPrefix followed by 00000042.
-                szSql += " SET @refundId=ISNULL((SELECT MAX(trnknkoffRefid) from TTrnKnkOff where bchid=" & mdConst.gnBchid & " AND trnknkoffType=" & 2 & "),0)" & vbCrLf
-                szSql += " SET @refundId=@refundId + 1; " & vbCrLf
-                szSql += " SET @refundDocNo=@refundPrefix + RIGHT('000000' + CAST(@refundId AS varchar(8)), 8)" + vbCrLf
 
                 szSql += " begin transaction " + vbCrLf
                 ' This is an exclusive application lock owned by the transaction. Every save that
                 ' asks for 'mutexSQL' waits here, up to 10000 ms, until this one commits, so the
                 ' counter reads and MAX()+1 ids below are taken one save at a time. The settings
-                ' reads and the refund number above are taken before the lock.
+                ' reads above are taken before the lock.
                 szSql += " DECLARE @getLockRes int EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " + vbCrLf
                 szSql += " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " + vbCrLf
+                ' Refund numbers run per branch among TTrnKnkOff rows of type 2, separate from
+                ' receipt numbers. Example: a highest value of 41 gives id 42 and doc no
+                ' @refundPrefix followed by 00000042.
+                szSql += " SET @refundId=ISNULL((SELECT MAX(trnknkoffRefid) from TTrnKnkOff where bchid=" & mdConst.gnBchid & " AND trnknkoffType=" & 2 & "),0)" & vbCrLf
+                szSql += " SET @refundId=@refundId + 1; " & vbCrLf
+                szSql += " SET @refundDocNo=@refundPrefix + RIGHT('00000000' + CAST(@refundId AS varchar(8)), 8)" + vbCrLf
                 ' This is the business-day cutoff. trnhdrDateTrans takes the previous day when the
                 ' server hour is below this hour. With cutoff 4, a save at 02:30 is dated the day
                 ' before, and one at 09:00 the same day. It follows the server clock, not
@@ -235,6 +236,8 @@ Partial Public Class dlgSalesCreditNote
 
                     If Not lcdtList.Rows(nRow)("trndtlUOM") Is DBNull.Value Then
                         szSql += " SET @trndtlUOM=N'" & mdDBUtil.mdSQLMkStr(lcdtList.Rows(nRow)("trndtlUOM") & "") & "'; " + vbCrLf
+                    Else
+                        szSql += " SET @trndtlUOM=N''; " + vbCrLf
                     End If
 
                     szSql += " if (@trndtlUOM is null) BEGIN " + vbCrLf
@@ -280,6 +283,7 @@ Partial Public Class dlgSalesCreditNote
                     szSql += " SET @catName=(SELECT stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid and bchid=" & _Refbchid & ") " + vbCrLf
                     szSql += " END ELSE BEGIN " + vbCrLf
                     szSql += " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(lcdtList.Rows(nRow)("trndtlDesp1")) & "'" + vbCrLf
+                    szSql += " SET @catitmid=0 " + vbCrLf
                     szSql += " SET @catName='' " + vbCrLf
                     szSql += " SET @Cost=0 " + vbCrLf
                     szSql += " SET @trndtlCommission=0 " + vbCrLf
@@ -671,6 +675,7 @@ Partial Public Class dlgSalesCreditNote
 
             Catch ex As Exception
                 ' The rethrown message carries the line number from the first stack frame.
+                mdUtil.mdWait(False)
                 Dim st As StackTrace = New StackTrace(ex, True)
                 Throw New Exception("Save Sales Invoice - mdSQLFillData - " & "Line: " & st.GetFrame(0).GetFileLineNumber().ToString() & " - " + ex.Message, ex)
             End Try

@@ -166,6 +166,7 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " SET @catName=(SELECT stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " END ELSE BEGIN " & vbCrLf
                     szSQL += " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(drwData("trndtlDesp1")) & "'" & vbCrLf
+                    szSQL += " SET @catitmid=0 " & vbCrLf
                     szSQL += " SET @catName='' " & vbCrLf
                     szSQL += " SET @Cost=0 " & vbCrLf
                     szSQL += " SET @trndtlCommission=0 " & vbCrLf

@@ -166,6 +166,7 @@ Partial Public Class dlgSalesInvoice
                 ssql &= " SET @catName=(SELECT stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid and bchid=" & _Refbchid & ") " & vbCrLf
                 ssql &= " END ELSE BEGIN " & vbCrLf
                 ssql &= " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(CStr(lcdtList.Rows(a).Item("trndtlDesp1"))) & "'" & vbCrLf
+                ssql &= " SET @catitmid=0 " & vbCrLf
                 ssql &= " SET @catName='' " & vbCrLf
                 ssql &= " SET @Cost=0 " & vbCrLf
                 ssql &= " SET @trndtlCommission=0 " & vbCrLf

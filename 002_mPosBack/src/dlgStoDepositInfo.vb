@@ -730,7 +730,8 @@ Public Class dlgStoDepositInfo
         ' Keeps the picked day but takes the current clock time. Example: picked 10th, saved at
         ' 14:05:30, stored as the 10th 14:05:30. This runs before validation, so it changes the
         ' control even when the save is refused.
-        dateDocDate.DateTime = New Date(dateDocDate.DateTime.Year, dateDocDate.DateTime.Month, dateDocDate.DateTime.Day, Now.Hour, Now.Minute, Now.Second)
+        Dim dNow As DateTime = Now
+        dateDocDate.DateTime = New Date(dateDocDate.DateTime.Year, dateDocDate.DateTime.Month, dateDocDate.DateTime.Day, dNow.Hour, dNow.Minute, dNow.Second)
         ' Grid deletions leave rows in the Deleted state. Accepting changes drops them, so the
         ' loops and Compute below see only live lines.
         _dtList.AcceptChanges()
