@@ -486,6 +486,7 @@ Partial Public Class dlgSalesInvoice
                     GoTo Exit_Save
                 End If
             Catch ex As Exception
+                Call mdUtil.mdWait(False)
                 Dim trace As StackTrace = New StackTrace(ex, True)
                 Throw New Exception("Save Sales Invoice - mdSQLFillData - Line: " & trace.GetFrame(0).GetFileLineNumber.ToString & " - " & ex.Message, ex)
             End Try
