@@ -234,9 +234,9 @@ Partial Public Class dlgStoItmInfo
             szSQL += " SET @stoitmCatid=0 ; " & vbNewLine
         End If
 
-        ' This is the next StoTransid for this branch, read under the lock. Only the opening-stock
-        ' insert uses it.
-        szSQL += " Set @StoTransid=(ISNULL((Select max(StoTransid) From TStoTrans where bchid=" & _nRefBchid & " ),0))+1; " & vbNewLine
+        ' This is the next StoTransid for the login branch gnBchid, read under the lock. Only the
+        ' opening-stock insert uses it.
+        szSQL += " Set @StoTransid=(ISNULL((Select max(StoTransid) From TStoTrans where bchid=" & gnBchid & " ),0))+1; " & vbNewLine
 
         ' Calls passing True supply SQL expressions such as @stoitmid, null or GETDATE() rather
         ' than typed values.
@@ -459,7 +459,7 @@ Partial Public Class dlgStoItmInfo
 
             ' The moving average is written only while its box is editable. Expenses always
             ' overwrite both cost and moving average with the cost price.
-            If Not Me.txtMvAvg.ReadOnly Then
+            If Not Me.txtMvAvg.ReadOnly AndAlso cbStoItmType.Text <> "Expenses" Then
                 mdDBInstString(szField, szValue, "stoitmMvAvg", mdVal(Me.txtMvAvg.Text), szWhere)
             End If
 
