@@ -514,6 +514,7 @@ Public Class dlgInvEdit
 
                     cmds &= " END ELSE BEGIN " & vbCrLf
                     cmds &= " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(CStr(lcdtList.Rows(nCnt)("trndtlDesp1"))) & "'" & vbCrLf
+                    cmds &= " SET @catitmid=0 " & vbCrLf
                     cmds &= " SET @catName='' " & vbCrLf
                     cmds &= " SET @Cost=0 " & vbCrLf
 
@@ -840,7 +841,7 @@ errMark:
     Private Sub dgLV_CellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgLV.CellMouseDoubleClick
         ' Unit changes are offered only when the UOM module flag was set at load.
         If _bUseUOM = True Then
-            If dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
+            If e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "trndtlUOM" Then
                 Dim rowNum As Integer
                 rowNum = CInt(dgLV.Rows(e.RowIndex).Cells("stoitmid").Value)
                 DoUomEdit(rowNum, e.RowIndex)
@@ -933,10 +934,12 @@ errMark:
         frm._FormType = dlgVoidReason.enumFormType.TypeBillUserName
         frm._lstData = lcStr
         If frm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+            frm.Dispose()
             Exit Sub
         End If
 
         Dim strRet As String = frm._strRet
+        frm.Dispose()
         Dim selRowList() As DataRow
 
         selRowList = dtUom.Select("unitName='" & strRet & "'")

@@ -166,6 +166,7 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " SET @catName=(SELECT stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid and bchid=" & _Refbchid & ") " & vbCrLf
                     szSQL += " END ELSE BEGIN " & vbCrLf
                     szSQL += " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(drwData("trndtlDesp1")) & "'" & vbCrLf
+                    szSQL += " SET @catitmid=0 " & vbCrLf
                     szSQL += " SET @catName='' " & vbCrLf
                     szSQL += " SET @Cost=0 " & vbCrLf
                     szSQL += " SET @trndtlCommission=0 " & vbCrLf
@@ -485,6 +486,7 @@ Partial Public Class dlgSalesInvoice
                     GoTo Exit_Save
                 End If
             Catch ex As Exception
+                Call mdUtil.mdWait(False)
                 Dim trace As StackTrace = New StackTrace(ex, True)
                 Throw New Exception("Save Sales Invoice - mdSQLFillData - Line: " & trace.GetFrame(0).GetFileLineNumber.ToString & " - " & ex.Message, ex)
             End Try

@@ -166,6 +166,7 @@ Partial Public Class dlgSalesInvoice
                 ssql &= " SET @catName=(SELECT stoitmCatName FROM TStoItmCat WHERE stoitmCatid=@catitmid and bchid=" & _Refbchid & ") " & vbCrLf
                 ssql &= " END ELSE BEGIN " & vbCrLf
                 ssql &= " SET @trndtlRcpName=N'" & mdDBUtil.mdSQLMkStr(CStr(lcdtList.Rows(a).Item("trndtlDesp1"))) & "'" & vbCrLf
+                ssql &= " SET @catitmid=0 " & vbCrLf
                 ssql &= " SET @catName='' " & vbCrLf
                 ssql &= " SET @Cost=0 " & vbCrLf
                 ssql &= " SET @trndtlCommission=0 " & vbCrLf
@@ -485,6 +486,7 @@ Partial Public Class dlgSalesInvoice
                 MsgBox(tmp, MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
+            mdUtil.mdWait(False)
             ' GetFileLineNumber returns 0 when no debug symbols are available.
             Throw New Exception("Save Sales Invoice - mdSQLFillData - Line: " & New System.Diagnostics.StackTrace(ex, True).GetFrame(0).GetFileLineNumber.ToString & " - " & ex.Message, ex)
         End Try

@@ -169,6 +169,7 @@ Public Class dlgStoItmBom
             dgLV.Rows(rowIndex).Cells("stoitmbomUnit").Value = dlg._drRet("unitName")
             dgLV.Rows(rowIndex).Cells("stoitmbomMapUomid").Value = dlg._drRet("stoitmuomid")
         End If
+        dlg.Dispose()
 
     End Sub
 
@@ -181,7 +182,7 @@ Public Class dlgStoItmBom
         If (gModuleType And enumModuleType.UOM) <> 0 Then
 
             '' get real uomid
-            If dgLV.Columns(e.ColumnIndex).Name = "stoitmbomUnit" Then
+            If e.RowIndex >= 0 AndAlso dgLV.Columns(e.ColumnIndex).Name = "stoitmbomUnit" Then
 
                 Call DoUomEdit(CInt(dgLV.Rows(e.RowIndex).Cells("stoitmbomMapItmid").Value), e.RowIndex)
                 Exit Sub

@@ -13,6 +13,10 @@ Public Class dlgStoRequestIssue
     ''' Row index plus one, so 0 means no pending edit.
     ''' </summary>
     Dim _bLVDirtyRow As Integer = 0
+    ''' <summary>
+    ''' Branch whose lines are currently loaded.
+    ''' </summary>
+    Dim _oLoadedBch As Object = Nothing
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If sluBch.EditValue Is Nothing Then
@@ -204,6 +208,7 @@ Public Class dlgStoRequestIssue
                         & " WHERE bchid=" & nBchid & " AND storeqdtlComplete=0" _
                         & " ORDER BY storeqhdrDateCreated, storeqdtlIndex " & vbCrLf
             Call mdSqlComm.mdSQLFillData(sSQL, ds, Nothing)
+            _dtList.Clear()
             _dtList.Merge(ds.Tables(0), False, MissingSchemaAction.Ignore)
         Catch ex As Exception
             Call mdExceptionHandler.mdLogException(ex, False, False, "Stock Request - DispDetail : ")
@@ -255,16 +260,21 @@ Public Class dlgStoRequestIssue
         If sluBch.EditValue Is Nothing Then
             Exit Sub
         End If
+        If Object.Equals(sluBch.EditValue, _oLoadedBch) Then
+            Exit Sub
+        End If
 
         If _bDirty Then
-            ' Answering No skips the reload and leaves the current lines and the dirty flag as
-            ' they are.
+            ' Answering No skips the reload, restores the previous branch and leaves the current
+            ' lines and the dirty flag as they are.
             If MsgBox("Item not yet save. Do you wish to continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+                sluBch.EditValue = _oLoadedBch
                 Exit Sub
             End If
         End If
 
         Call DispDetail(sluBch.EditValue)
+        _oLoadedBch = sluBch.EditValue
         _bDirty = False
     End Sub
 
@@ -299,11 +309,15 @@ Public Class dlgStoRequestIssue
                 If (.Item("storeqdtlComplete") = False AndAlso .Item("storeqdtlDvQty") Is DBNull.Value) Then Continue For
                 If (.Item("storeqdtlComplete")) Then Continue For
 
-                ' Stock is checked in base units. Example: 3 cartons at rate 12 are checked as 36.
+                ' Stock is checked in base units, with the open lines above for the same item.
+                ' Example: 3 cartons at rate 12 are checked as 36.
                 Dim decDvQty As Decimal = mdVal(.Item("storeqdtlDvQty") * .Item("storeqdtlUomRate"))
+                For j As Integer = 0 To i - 1
+                    If _dtList.Rows(j)("stoitmid") = .Item("stoitmid") AndAlso Not _dtList.Rows(j)("storeqdtlComplete") Then decDvQty += mdVal(_dtList.Rows(j)("storeqdtlDvQty")) * mdVal(_dtList.Rows(j)("storeqdtlUomRate"))
+                Next
 
                 sSQL = ""
-                sSQL &= " declare @stoBalQty int" & vbCrLf
+                sSQL &= " declare @stoBalQty float" & vbCrLf
                 sSQL &= " declare @IsNoStock int" & vbCrLf
 
                 ' For items whose stoitmType is non-zero, the batch returns 0 and stops. Their
@@ -333,7 +347,7 @@ Public Class dlgStoRequestIssue
                 ' The unit amount is refreshed only when the first result is an Integer.
                 If TypeOf ds.Tables(0)(0).Item(0) Is Integer Then
                     bIsNoStock = ds.Tables(0)(0).Item(0)
-                    If bIsNoStock = 1 Then colItemBal.Add(.Item("storeqdtlItemName"))
+                    If bIsNoStock = 1 AndAlso Not colItemBal.Contains(.Item("storeqdtlItemName")) Then colItemBal.Add(.Item("storeqdtlItemName"))
 
                     If ds.Tables.Count > 1 AndAlso ds.Tables(1).Rows.Count > 0 Then
                         .Item("storeqdtlUnitAmt") = mdVal(ds.Tables(1)(0)(0))

@@ -106,8 +106,8 @@ DROP TABLE #temptable
         Dim _rptDesigner As clsRptDesigner
         Dim report As DevExpress.XtraReports.UI.XtraReport
 
-        ' Same guard as Design: a search must have run first.
-        If (_dtList.Columns.Count = 0) Then
+        ' Nothing to print before a search, or after one that found no rows.
+        If (_dtList.Rows.Count = 0) Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -136,12 +136,14 @@ DROP TABLE #temptable
         ' does nothing.
         If (ds.Tables("TXmlSto").Rows.Count > 0) Then
             frmSel = New dlgRptSelect
-            frmSel._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptInvBalanceReportByCust
-            frmSel._dsXmlSto = ds
-            frmSel._Action = dlgRptSelect.enumAction.Manage
-            If frmSel.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
-            End If
+            Using frmSel
+                frmSel._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptInvBalanceReportByCust
+                frmSel._dsXmlSto = ds
+                frmSel._Action = dlgRptSelect.enumAction.Manage
+                If frmSel.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
+                    Exit Sub
+                End If
+            End Using
         End If
     End Sub
     ''' <summary>

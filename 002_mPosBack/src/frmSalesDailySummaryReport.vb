@@ -142,7 +142,7 @@ Public Class frmSalesDailySummaryReport
     End Sub
 
     Private Sub btReportPrint_Click(sender As Object, e As EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), vbExclamation)
             Exit Sub
         End If
@@ -238,7 +238,6 @@ Public Class frmSalesDailySummaryReport
         Else
             col.Caption = mdGetLangString(Me.Name, "ServiceFee", "")
         End If
-        col.Caption = mdGetLangString(Me.Name, "ServiceFee", "")
         col.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
         col.DisplayFormat.FormatString = "{0:c2}"
         col.Visible = True

@@ -4,6 +4,7 @@ Public Class frmSalesTransactionReport
     Private _dtList As DataTable, _gcClass As clsGcClass
     Private _szPriceGrpName() As String = Nothing
     Private _nRedeemPymTypeid As Integer = 0
+    Private _nRefreshFrom As Integer = 0
     Private _bRefreshEOD As Boolean = True
     Private _dtEODDate As New DataTable
     Private _htSchBch As New Hashtable
@@ -449,11 +450,18 @@ Public Class frmSalesTransactionReport
         Dim szSQL As String, szFieldname As String, szSQLx As String, szFilter As String = ""
         Dim nCnt As Integer, htColumn As Hashtable, nStartBatch As Integer = 0, nEndBatch As Integer = 0
         Dim lsColumn As Generic.List(Of String)
+        Dim szEODBch As String = ""
 
-        ' A single-row reload ignores every other filter. It matches the id within gnBchid only.
+        ' A single-row reload ignores every other filter. It matches the id within the branch of
+        ' its listed row, or within gnBchid when the row is not listed.
         If trnhdrid <> 0 Then 'get single trn row
+            Dim szRowBch As String = gnBchid.ToString
+            If gnBchid = 9999 AndAlso _dtList.Columns.Contains("bchid") Then
+                Dim drSel() As DataRow = _dtList.Select("trnhdrid=" & trnhdrid)
+                If drSel.Length > 0 Then szRowBch = drSel(0)("bchid").ToString
+            End If
             If szFilter <> "" Then szFilter &= " AND "
-            szFilter &= " trnhdrid=" & trnhdrid & " AND bchid=" & gnBchid
+            szFilter &= " trnhdrid=" & trnhdrid & " AND bchid=" & szRowBch
         Else
             ' Only Create Date can use the time edits. Receipt Date always uses the picker values
             ' as they are.
@@ -489,6 +497,7 @@ Public Class frmSalesTransactionReport
                 ' including batch 7's last id.
                 nStartBatch = CInt(mdVal(cbEODFrom.EditValue) - 1)
                 nEndBatch = CInt(mdVal(cbEODTo.EditValue))
+                If gnBchid = 9999 Then szEODBch = " and bchid=" & sluBch.EditValue.ToString
 
                 szFilter &= " trnhdrid>@trhhdridStart AND trnhdrid<=@trhhdridEnd "
             End If
@@ -638,7 +647,7 @@ Public Class frmSalesTransactionReport
         ' Both bound variables are declared on every search but only referenced when the EOD
         ' clause is in the filter. If TChrTrn has no type 6 row for a batch, its bound falls back
         ' to 0. So EOD From 1 (start batch 0) usually starts from the first id.
-        szSQL = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int; SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nStartBatch & " and chrtrnType=6),0); SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEndBatch & " and chrtrnType=6),0); select " & szFieldname & ", trnhdrTotalAmt-trnhdrTaxFee as TotalAmtNoGST, '' as cstPriceGroupStr, " & szSQLx & "ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='DISCOUNT'),0) AS TotalDiscount, ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='EXTRA CHARGES'),0) AS TotalExtraCharges from VTrnHdr where {0} Order by trnhdrCreateDate desc"
+        szSQL = " DECLARE @trhhdridStart int; DECLARE @trhhdridEnd int; SET @trhhdridStart=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nStartBatch & " and chrtrnType=6" & szEODBch & "),0); SET @trhhdridEnd=ISNULL((Select top 1 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & nEndBatch & " and chrtrnType=6" & szEODBch & "),0); select " & szFieldname & ", trnhdrTotalAmt-trnhdrTaxFee as TotalAmtNoGST, '' as cstPriceGroupStr, " & szSQLx & "ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='DISCOUNT'),0) AS TotalDiscount, ISNULL((SELECT SUM(trndtlLineAmt) FROM VTrnDtl WHERE VTrnDtl.trnhdrid=VTrnHdr.trnhdrid AND VTrnDtl.bchid=VTrnHdr.bchid AND stoitmCode='EXTRA CHARGES'),0) AS TotalExtraCharges from VTrnHdr where {0} Order by trnhdrCreateDate desc"
         ' The finished filter replaces {0}. Callers must leave szFilter non-empty, because "where"
         ' is always emitted.
         szSQL = String.Format(szSQL, szFilter)
@@ -660,6 +669,7 @@ Public Class frmSalesTransactionReport
             ' Clear keeps the columns, so the grid bound to this same table keeps its layout.
             _dtList.Clear()
         End If
+        _nRefreshFrom = _dtList.Rows.Count
         mdSqlComm.mdSQLFillData(szSQL, _dtList, Nothing)
 
         Me.RefreshLV()
@@ -696,14 +706,14 @@ Public Class frmSalesTransactionReport
                     .Item("PymStatus") = "Partial"
                 End If
 
-                If bDeductSST Then
+                If bDeductSST AndAlso nCnt >= _nRefreshFrom Then
                     ' This shows gross without tax. Example: gross 106.00 with tax fee 6.00
                     ' displays 100.00.
                     .Item("trnhdrGrossAmt") = mdVal(.Item("trnhdrGrossAmt")) - mdVal(.Item("trnhdrTaxFee"))
                 End If
 
                 If (gModuleType And enumModuleType.MultiPricing) <> 0 Then
-                    If .Item("cstPriceGroup") Is DBNull.Value Then
+                    If .Item("cstPriceGroup") Is DBNull.Value OrElse _szPriceGrpName Is Nothing Then
                         .Item("cstPriceGroupStr") = ""
                     Else
                         ' cstPriceGroup is used directly as an index into the names split in
@@ -804,12 +814,12 @@ Public Class frmSalesTransactionReport
 
     Private Sub cbDateType_EditValueChanging(ByVal sender As System.Object, ByVal e As DevExpress.XtraEditors.Controls.ChangingEventArgs) Handles cbDateType.EditValueChanging
         ' Under gnBchid 9999, EOD needs a branch, because the batch list is read for one bchid.
-        ' Only Nothing and -1 are rejected; group entries below -1 pass.
+        ' Nothing, -1 and the group entries below -1 are rejected.
         If gnBchid = 9999 AndAlso e.NewValue.ToString.ToLower = "eod" Then
             If sluBch.EditValue Is Nothing Then
                 MsgBox("Please Select Branch first.", MsgBoxStyle.Exclamation)
                 e.Cancel = True
-            ElseIf sluBch.EditValue = -1 Then
+            ElseIf sluBch.EditValue <= -1 Then
                 MsgBox("All Branch is not allow to use EOD date type.", MsgBoxStyle.Exclamation)
                 e.Cancel = True
             End If
@@ -829,6 +839,7 @@ Public Class frmSalesTransactionReport
         If DlgCnView.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Call DoSch_TransAll(DlgCnView._trnhdrid)
         End If
+        DlgCnView.Dispose()
     End Sub
 
     Private Sub btView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btView.Click
@@ -847,6 +858,7 @@ Public Class frmSalesTransactionReport
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Call DoSch_TransAll(dlg._trnhdrid)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub cbDateType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDateType.SelectedIndexChanged

@@ -90,6 +90,17 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub UserLevelConfirmedUnchangedGrantsNothing()
+        Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'runner',N'x',N'',1,0,0,0,0,0)", 53)
+        ShowAndAnswer(New dlgUserRptLevel, Sub(dlg)
+                                               dlg.dgLVHdr.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("usrName").Value) = "runner").Selected = True
+                                               dlg.OK_Button.PerformClick()
+                                           End Sub)
+        ' Bits the list does not show (no name, or not in this edition) keep their stored 0.
+        Assert.Equal({0L, 0L, 0L, 0L}, Query("SELECT usrLevel,usrRptLevel,usrLevel2,usrRptLevel2 FROM TUser WHERE usrid=@p0", 53).Rows(0).ItemArray.Select(Function(o) CLng(o)))
+    End Sub
+
+    <Fact>
     Public Sub UserLevelIsSetFromATemplate()
         Query("INSERT INTO TUser(usrid,usrName,usrPassword,usrMegnaticCard,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,bchid) VALUES(@p0,N'cook',N'x',N'',1,0,0,0,0,0)", 51)
         Query("INSERT INTO TRefLocal(RefLocalName,RefLocalType,RefLocalValUInt641,RefLocalValUInt642,RefLocalValUInt643,RefLocalValUInt644,bchid) VALUES(N'Kitchen staff',1,5,6,7,8,0)")
@@ -240,6 +251,20 @@ Public Class MasterDataTests
                                                  dlg.OK_Button.PerformClick()
                                              End Sub)
         Assert.Equal(15D, CDec(Query("SELECT dscntoptionMaxPercent FROM TDscntOption WHERE usrid=@p0", 60).Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub GroupedDiscountIsSavedOnceABranchAndHQClearsOnlyItsOwn()
+        ' HQ's branch list (9999) holds branches 8 and 9; slot 2 saved twice there, then set and cleared at the head office.
+        Query("INSERT INTO TBchInfo(bchinfoid,bchinfoCode,bchinfoName,bchinfoActive,bchinfoPriceGroup,bchid) VALUES(8,N'B8',N'Ipoh',1,0,9999),(9,N'B9',N'Klang',1,0,9999)")
+        For Each nBch As Integer In {9999, 9999, 0, 0}
+            gnBchid = nBch
+            ShowAndAnswer(New dlgDiscountInfo, Sub(dlg)
+                                                   dlg.txtName2.Text = If(nBch = 9999 OrElse dlg.txtName2.Text = "", "Member", "")
+                                                   dlg.OK_Button.PerformClick()
+                                               End Sub)
+        Next
+        Assert.Equal({8, 9}, Query("SELECT bchid FROM TDscntRef WHERE dscntrefid=2 ORDER BY bchid").AsEnumerable().Select(Function(r) CInt(r(0))))
     End Sub
 
     <Fact>

@@ -243,6 +243,25 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub AdjustmentDatedTomorrowIsNotListedUpToToday()
+        Dim nId As Integer = NewStockItem("Sardin Kecil", 10D)
+        Using frm As New frmStoAdjustList
+            frm.Show()
+            WhenShown(Of dlgStoAdjInfo)(Sub(dlg)
+                                            PickItem(dlg.btItmAdd, "Sardin Kecil", nId)
+                                            dlg.dateDocDate.DateTime = Today.AddDays(1)
+                                            dlg.OK_Button.PerformClick()
+                                        End Sub, Sub() frm.btAddRecv.PerformClick())
+        End Using
+        Assert.Equal(11D, QtyInStore(nId))
+        Using frm As New frmStoAdjustDetailList
+            frm.Show()
+            frm.btSch.PerformClick()
+            Assert.DoesNotContain(CType(frm.gcList.DataSource, DataTable).AsEnumerable(), Function(r) CInt(r("stoitmid")) = nId)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReorderListsItemsBelowTheirLevelWithTheQuantityToOrder()
         Dim nLow As Integer = NewStockItem("Gula 1kg", 6D, nReOrder:=10)
         Dim nEnough As Integer = NewStockItem("Garam 1kg", 20D, nReOrder:=10)
@@ -329,6 +348,24 @@ Public Class StockTests
                                                                                                 End Sub, Sub() frmIss.btAddIssue.PerformClick())
                                                           End Sub)
                                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BranchIssueChecksTwoLinesOfOneItemAgainstItsStockTogether()
+        Dim nId As Integer = NewStockItem("Kopi Tin", 5D)
+        Using frm As New frmStoIssList
+            frm.Show()
+            WhenShown(Of dlgStoBchStockTrans)(Sub(dlg)
+                                                  dlg.sluBch.EditValue = 2
+                                                  For i As Integer = 0 To 1
+                                                      PickItem(dlg.btItmAdd, "Kopi", nId)
+                                                      EditCell(dlg.dgLV, i, "stoissdtlQty", "3")
+                                                  Next
+                                                  MessagesOf(Sub() dlg.OK_Button.PerformClick())
+                                              End Sub, Sub() frm.btAddIssue.PerformClick())
+        End Using
+        ' 3 and 3 are more than the 5 in store, so nothing is issued.
+        Assert.Equal(5D, QtyInStore(nId))
     End Sub
 
     ''' <summary>Picks the stock item in the item list a document's Add button opens.</summary>
@@ -531,6 +568,31 @@ Public Class StockTests
                                          Sub() frm.btEdit.PerformClick())
         End Using
         Assert.Equal({"Item type", "Stock Item", "Item name", "Blue Pen"}, aShown)
+    End Sub
+
+    ' A schedule's All Item line edited to a stock item applies to that item alone.
+    <Fact>
+    Public Sub PromotionLineEditedFromAllItemsToAnItemNoLongerCoversAllItems()
+        Dim nItem As Integer = NewStockItem("Red Pen", 5D)
+        Using frm As New frmPmtSchd
+            frm.Show()
+            WhenShown(Of dlgPmtSchdInfo)(Sub(dlg)
+                                             dlg.txtName.Text = "Pen Week"
+                                             For Each szType As String In {"All Item", "Stock Item"}
+                                                 WhenShown(Of dlgPmtSchdDtl)(Sub(dlgDtl)
+                                                                                 dlgDtl.cbItemType.Text = szType
+                                                                                 dlgDtl.sluStoitm.EditValue = nItem
+                                                                                 dlgDtl.txtSinglePrice.Text = "10"
+                                                                                 dlgDtl.OK_Button.PerformClick()
+                                                                             End Sub, Sub()
+                                                                                          If szType = "All Item" Then dlg.btAdd.PerformClick() Else dlg.dgLV.CurrentCell = dlg.dgLV.Rows(0).Cells("DispName") : dlg.btEdit.PerformClick()
+                                                                                      End Sub)
+                                             Next
+                                             dlg.OK_Button.PerformClick()
+                                         End Sub, Sub() frm.btAdd.PerformClick())
+        End Using
+        Dim dr As DataRow = Query("SELECT pmtschdAllItem, stoitmid FROM TPmtSchdDtl WHERE pmtschdhdrid=(SELECT MAX(pmtschdhdrid) FROM TPmtSchdHdr WHERE pmtschdhdrName=N'Pen Week')").Rows(0)
+        Assert.Equal({0, nItem}, {CInt(dr(0)), CInt(dr(1))})
     End Sub
 
 End Class
