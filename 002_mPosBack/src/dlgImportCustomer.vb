@@ -755,6 +755,17 @@ Public Class dlgImportCustomer
         Next
 
     End Sub
+
+    ' Closes the workbook (when one was opened), quits Excel and releases both.
+    Private Shared Sub CloseExcel(ByVal ExcelBook As Excel.Workbook, ByVal ExcelApp As Excel.Application)
+        If ExcelBook IsNot Nothing Then
+            ExcelBook.Close()
+            If Marshal.IsComObject(ExcelBook) Then Marshal.ReleaseComObject(ExcelBook)
+        End If
+        ExcelApp.Quit()
+        If Marshal.IsComObject(ExcelApp) Then Marshal.ReleaseComObject(ExcelApp)
+    End Sub
+
     Public Function GetAllWorkSheetName(ByVal szFileName As String) As String()
         Dim bRes As Boolean = True
         Dim szWsName As String
@@ -776,12 +787,7 @@ Public Class dlgImportCustomer
         Next
 
         Finally
-            If ExcelBook IsNot Nothing Then
-                ExcelBook.Close()
-                If Marshal.IsComObject(ExcelBook) Then Marshal.ReleaseComObject(ExcelBook)
-            End If
-            ExcelApp.Quit()
-            If Marshal.IsComObject(ExcelApp) Then Marshal.ReleaseComObject(ExcelApp)
+            CloseExcel(ExcelBook, ExcelApp)
         End Try
 
 
@@ -906,12 +912,7 @@ Public Class dlgImportCustomer
             If ExcelSheet IsNot Nothing Then
                 If Marshal.IsComObject(ExcelSheet) Then Marshal.ReleaseComObject(ExcelSheet)
             End If
-            If ExcelBook IsNot Nothing Then
-                ExcelBook.Close()
-                If Marshal.IsComObject(ExcelBook) Then Marshal.ReleaseComObject(ExcelBook)
-            End If
-            ExcelApp.Quit()
-            If Marshal.IsComObject(ExcelApp) Then Marshal.ReleaseComObject(ExcelApp)
+            CloseExcel(ExcelBook, ExcelApp)
         End Try
 
         If bRes = False Then

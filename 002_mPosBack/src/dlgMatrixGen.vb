@@ -36,6 +36,19 @@ Public Class dlgMatrixGen
     End Sub
 
     Dim _dtGrpEdit As DataTable
+    ' The change-table updates of each grouped branch (at HQ) and the TCommon updates that a save
+    ' or a delete of items ends with.
+    Private Sub AddChangeUpdates(ByRef strSQL As String)
+        If _nBchid = 9999 Then
+            For nIndex As Integer = 0 To _dtGrpEdit.Rows.Count - 1
+                mdDBUpdateChangeTable(strSQL, "TStoItmAcc", _dtGrpEdit.Rows(nIndex)("bchid"))
+            Next
+        End If
+
+        strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+    End Sub
+
     Private Function Save() As Boolean
         Dim strSQL As String
         Dim strTmp, strFld, strVal As String
@@ -204,15 +217,7 @@ Public Class dlgMatrixGen
         ' was inserted.
         If bSave = True Then
             strSQL = ""
-            If _nBchid = 9999 Then
-                Dim nIndex As Integer
-                For nIndex = 0 To _dtGrpEdit.Rows.Count - 1
-                    mdDBUpdateChangeTable(strSQL, "TStoItmAcc", _dtGrpEdit.Rows(nIndex)("bchid"))
-                Next
-            End If
-
-            strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-            strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+            AddChangeUpdates(strSQL)
             mdSQLTransEndRet(strSQL)
         End If
 
@@ -285,14 +290,7 @@ NoSave:
         ' When nothing was deleted, the change-table and TCommon updates are skipped.
         If bDelete = True Then
             strSQL = ""
-            If _nBchid = 9999 Then
-                For nIndex = 0 To _dtGrpEdit.Rows.Count - 1
-                    mdDBUpdateChangeTable(strSQL, "TStoItmAcc", _dtGrpEdit.Rows(nIndex)("bchid"))
-                Next
-            End If
-
-            strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-            strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+            AddChangeUpdates(strSQL)
             retObj = mdSQLTransEndRet(strSQL)
         End If
 
