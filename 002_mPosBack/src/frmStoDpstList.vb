@@ -103,6 +103,9 @@ Public Class frmStoDpstList
         If gnBchid = 9999 AndAlso sluBch.EditValue <> -1 Then
             If sFilter <> "" Then sFilter &= " AND "
             sFilter = sFilter + " bchid=" & sluBch.EditValue
+        ElseIf gnBchid <> 9999 Then
+            If sFilter <> "" Then sFilter &= " AND "
+            sFilter = sFilter + " bchid=" & CStr(gnBchid)
         End If
 
 
@@ -157,7 +160,7 @@ Public Class frmStoDpstList
     End Function
 
     Private Sub btReportDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportDesign.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Columns.Count = 0 OrElse _dateSchFrom = Date.MinValue Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemTodesign", "No Item to design"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
