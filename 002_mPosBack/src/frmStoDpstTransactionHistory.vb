@@ -78,7 +78,7 @@ Public Class frmStoDpstTransactionHistory
     End Sub
 
     Private Sub btReportPrint_Click(sender As System.Object, e As System.EventArgs) Handles btReportPrint.Click
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString(Me.Name, "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Return
         End If
@@ -166,6 +166,7 @@ Public Class frmStoDpstTransactionHistory
             stLst = New List(Of String)
 
             clsSQLColumn.GetField("VStoDpstTrn", htTmp, Me.Name, stLst, Nothing)
+            Dim arKeys As New ArrayList(htTmp.Keys)
             _ColList = ""
             ' Columns from the Hashtable come first, then those from stLst. Hashtable key order is
             ' not defined, so the select-list order can vary.
@@ -173,7 +174,7 @@ Public Class frmStoDpstTransactionHistory
                 If _ColList <> "" Then
                     _ColList = _ColList & ", "
                 End If
-                _ColList = _ColList + " " & htTmp.Keys(s) & ""
+                _ColList = _ColList + " " & arKeys(s) & ""
             Next
             For s As Integer = 0 To stLst.Count - 1
                 If _ColList <> "" Then
@@ -234,6 +235,7 @@ Public Class frmStoDpstTransactionHistory
             _nCstid = dlg._id
             DoSch_TransAll()
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub btSch_Click(sender As System.Object, e As System.EventArgs) Handles btSch.Click
