@@ -190,7 +190,11 @@ Public Class frmStoIssDtlList
         fReportdesign._XmlStoType = clsXmlSto.enumXmlStoType.TypeRptStockIssueDetailList
         fReportdesign._dsXmlSto = ds
         fReportdesign._Action = dlgRptSelect.enumAction.Manage
-        If fReportdesign.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Try
+            If fReportdesign.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        Finally
+            fReportdesign.Dispose()
+        End Try
 
     End Sub
 #End Region
@@ -288,13 +292,12 @@ Public Class frmStoIssDtlList
 
         End If
 
-        ' Removes the first existing row with this document number, so the refill below does not
-        ' leave a second copy of it.
+        ' Removes every existing row with this document number, so the refill below does not
+        ' leave a second copy of them.
         If id <> "" Then
-            For n = 0 To _dtList.Rows.Count - 1
+            For n = _dtList.Rows.Count - 1 To 0 Step -1
                 If _dtList.Rows(n).Item("stoisshdrRefDocNo") = id Then
                     _dtList.Rows.RemoveAt(n)
-                    Exit For
                 End If
             Next
         End If
