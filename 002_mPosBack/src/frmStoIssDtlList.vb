@@ -253,7 +253,7 @@ Public Class frmStoIssDtlList
             _dtList.Clear()
             ' One day is added to the To date so rows dated later on that day are still included,
             ' e.g. To = 05/03/yyyy gives an upper bound of 06/03/yyyy.
-            strSQL &= "where stoisshdrDocDate between " & mdSQLDateTime(dpFrom.Value, False) & " AND " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
+            strSQL &= "where stoisshdrDocDate >= " & mdSQLDateTime(dpFrom.Value, False) & " AND stoisshdrDocDate < " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
 
             ' This compares the displayed text, so renaming the cbView items in the designer
             ' silently disables the direction filter.

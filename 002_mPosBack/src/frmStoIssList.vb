@@ -120,9 +120,9 @@ Public Class frmStoIssList
         Dim strSQL As String = ""
         Dim strCond As String = ""
 
-        ' The upper bound is the day after dpTo, so transfers dated on the To day are included in
+        ' The exclusive upper bound is the day after dpTo, so transfers dated on the To day are included in
         ' full. For example, To = 05/03/2024 gives an upper bound of 06/03/2024.
-        strCond = strCond & "where stoisshdrDocDate between " & mdSQLDateTime(dpFrom.Value, False) & " AND " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
+        strCond = strCond & "where stoisshdrDocDate >= " & mdSQLDateTime(dpFrom.Value, False) & " AND stoisshdrDocDate < " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
         If cbView.Text = "Issued" Then
             strCond += " AND stoisshdrType=1 "
         ElseIf cbView.Text = "Received" Then
@@ -152,6 +152,7 @@ Public Class frmStoIssList
 
         If txtSchVal.Text.Trim <> "" Then
             strCond = strCond + " AND (stoisshdrRefNo LIKE '" + mdSQLMakeSearchString(txtSchVal.Text.Trim) + "' OR "
+            strCond = strCond + " stoisshdrRefDocNo LIKE '" + mdSQLMakeSearchString(txtSchVal.Text.Trim) + "' OR "
             strCond = strCond + " stoisshdrRefInvNo LIKE '" + mdSQLMakeSearchString(txtSchVal.Text.Trim) + "') "
         End If
 
@@ -369,7 +370,7 @@ Public Class frmStoIssList
 
             _dtList.Clear()
 
-            sql = sql + "where stoisshdrDocDate between " & mdSQLDateTime(dpFrom.Value, False) & " AND " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
+            sql = sql + "where stoisshdrDocDate >= " & mdSQLDateTime(dpFrom.Value, False) & " AND stoisshdrDocDate < " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
             If cbView.Text = "Issued" Then
                 sql = sql + " AND stoisshdrType=1 "
             ElseIf cbView.Text = "Received" Then
