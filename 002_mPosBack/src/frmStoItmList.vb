@@ -721,6 +721,10 @@ Public Class frmStoItmList
         Dim bOk As Boolean
 
         If e.KeyCode = Keys.Delete Then
+            If gnBchid <> 9999 AndAlso gnBchid <> 0 Then
+                e.Handled = True
+                Exit Sub
+            End If
             If MsgBox(mdGetLangString("Global", "AreYouSureToDeleteThisItem"), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly) = MsgBoxResult.No Then
                 e.Handled = True
                 Exit Sub
@@ -810,6 +814,7 @@ Public Class frmStoItmList
             Else
                 MsgBox(mdGetLangString("Global", "ErrorToFindEditGroup"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
                 ' Returns False here, which also stops the caller's delete loop.
+                mdWait(False)
                 Exit Function
             End If
         Else
@@ -1014,6 +1019,7 @@ Public Class frmStoItmList
                     Next
                 Else
                     MsgBox(mdGetLangString("Global", "ErrorToFindEditGroup"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+                    mdWait(False)
                     Exit Sub
                 End If
             Else
@@ -1056,6 +1062,7 @@ Public Class frmStoItmList
                     Next
                 Else
                     MsgBox(mdGetLangString("Global", "ErrorToFindEditGroup"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+                    mdWait(False)
                     Exit Sub
                 End If
             Else
