@@ -263,6 +263,7 @@ Public Class frmStoRequestList
             ' Only the edited row is reloaded. The other rows keep the data from the last search.
             Call DispDetail(dlg._nId)
         End If
+        dlg.Dispose()
 
     End Sub
 
