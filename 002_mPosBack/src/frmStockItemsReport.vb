@@ -71,12 +71,10 @@ Public Class frmStockItemsReport
             sluCat.Width = cbCat.Width
             lbGrp.Text = mdTools.mdGetLangString(Me.Name, "Type", "")
         End If
-        ' InitList loads the departments and sets _bInit. The department handler is wired to
-        ' Click, so it is called directly afterwards to load the categories of the first
-        ' department.
+        ' InitList loads the departments and sets _bInit. Selecting the first department then
+        ' runs the department handler, which loads its categories.
         InitList()
         cbKtn.SelectedIndex = 0
-        cbKtn_SelectedIndexChanged(Nothing, Nothing)
 
         ' A nonzero And result converts to True, so each control is shown only when its rights bit
         ' is set.
@@ -197,7 +195,7 @@ Public Class frmStockItemsReport
         cbExport.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor
 
 
-        ' This is set last so the department handler ignores clicks until the lookups are loaded.
+        ' This is set last so the department handler ignores changes until the lookups are loaded.
         _bInit = True
     End Sub
 
@@ -295,8 +293,8 @@ Public Class frmStockItemsReport
         If cbSch.Text.Trim <> "" Then
             If strSchWhere <> "" Then strSchWhere = strSchWhere & " and "
             strSchWhere = strSchWhere & "(stoitmCode like N'" & mdSqlTSql.mdSQLMakeSearchString(cbSch.Text.Trim) & "' or "
-            strSchWhere = strSchWhere & " stoitmName like '" & mdSqlTSql.mdSQLMakeSearchString(cbSch.Text.Trim) & "' or "
-            strSchWhere = strSchWhere & " stoitmBarCode like '" & mdSqlTSql.mdSQLMakeSearchString(cbSch.Text.Trim) & "') "
+            strSchWhere = strSchWhere & " stoitmName like N'" & mdSqlTSql.mdSQLMakeSearchString(cbSch.Text.Trim) & "' or "
+            strSchWhere = strSchWhere & " stoitmBarCode like N'" & mdSqlTSql.mdSQLMakeSearchString(cbSch.Text.Trim) & "') "
 
             If cbSch.Properties.Items.Contains(cbSch.Text.Trim) = False Then
                 cbSch.Properties.Items.Add(cbSch.Text.Trim)
@@ -324,7 +322,7 @@ Public Class frmStockItemsReport
         DoSch_TransAll()
     End Sub
 
-    Private Sub cbKtn_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbKtn.Click
+    Private Sub cbKtn_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbKtn.SelectedIndexChanged
         If _bInit = False Then Exit Sub
 
         Dim strSQL As String

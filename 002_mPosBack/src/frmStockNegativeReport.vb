@@ -182,7 +182,7 @@ Public Class frmStockNegativeReport
             If sSch <> "" Then sSch += " and "
             sSch += "(stoitmCode like N'" & mdSQLMakeSearchString(cbSch.Text.Trim) & "' or "
             sSch += " stoitmName like N'" & mdSQLMakeSearchString(cbSch.Text.Trim) & "' or "
-            sSch += " stoitmBarCode like '" & mdSQLMakeSearchString(cbSch.Text.Trim) & "') "
+            sSch += " stoitmBarCode like N'" & mdSQLMakeSearchString(cbSch.Text.Trim) & "') "
             If cbSch.Properties.Items.Contains(cbSch.Text.Trim) = False Then
                 cbSch.Properties.Items.Add(cbSch.Text.Trim)
             End If
