@@ -235,7 +235,7 @@ Partial Public Class frmStockPriceAdj
                 szOth &= " bchid=" & gnBchid
             End If
 
-            If Not (cbStockType.EditValue Is Nothing) OrElse cbStockType.SelectedIndex >= 0 Then
+            If Not (cbStockType.EditValue Is Nothing) AndAlso cbStockType.SelectedIndex >= 0 Then
                 If szOth <> "" Then
                     szOth &= " AND "
                 End If
