@@ -190,9 +190,9 @@ SaveEnd:
         mdUtil.mdWait(True)
 
         ' The staging table is an ordinary user table, not a # temporary table, so it outlives the
-        ' connection and must be dropped at DropTmpTable. Its name ends in the current
-        ' millisecond, 0 to 999; at 10:15:02.457 it is tmpTStoItmAcc457.
-        szTTB = "tmpTStoItmAcc" & Now().Millisecond.ToString
+        ' connection and must be dropped at DropTmpTable. Its name ends in a new GUID written as
+        ' 32 hex digits, so each save stages its rows in a table of its own.
+        szTTB = "tmpTStoItmAcc" & Guid.NewGuid().ToString("N")
 
         ' Drops any leftover table of the same name before creating it.
         szQry = " IF (OBJECT_ID(N'" & szTTB & "', N'U') IS NOT NULL) BEGIN DROP TABLE " & szTTB & " END " & vbCrLf
@@ -468,7 +468,7 @@ DropTmpTable:
 
 #Region "Handler"
 
-    Private Sub cbKtn_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbKtn.Click
+    Private Sub cbKtn_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbKtn.SelectedIndexChanged
         Dim szQry As String
         Dim dt As New DataTable
 
