@@ -229,7 +229,7 @@ Public Class frmStockTransList
         dgLV.Columns("TransVoidCost").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransVoidCost").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransVoidCost").DefaultCellStyle.Format = "#,##0.00;-#,##0.00"
-        dgLV.Columns("TransRefundCost").HeaderText = mdTools.mdGetLangString(Me.Name, "TransVoidCost", "")
+        dgLV.Columns("TransRefundCost").HeaderText = mdTools.mdGetLangString(Me.Name, "TransRefundCost", "")
         dgLV.Columns("TransRefundCost").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransRefundCost").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransRefundCost").DefaultCellStyle.Format = "#,##0.00;-#,##0.00"
@@ -251,7 +251,7 @@ Public Class frmStockTransList
         dgLV.Columns("TransVoidQty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransVoidQty").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransVoidQty").DefaultCellStyle.Format = "##0.####"
-        dgLV.Columns("TransRefundQty").HeaderText = mdTools.mdGetLangString(Me.Name, "TransVoidQty", "")
+        dgLV.Columns("TransRefundQty").HeaderText = mdTools.mdGetLangString(Me.Name, "TransRefundQty", "")
         dgLV.Columns("TransRefundQty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransRefundQty").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
         dgLV.Columns("TransRefundQty").DefaultCellStyle.Format = "##0.####"
@@ -350,6 +350,7 @@ Public Class frmStockTransList
         Catch ex
             clsCommon.LogException("DispDetail - clsCommon.SQLStoreTransList(dtFrom, dtTo, cbView.SelectedIndex, cbKtn.SelectedValue)", ex)
         Finally
+            _bhdrLoading = False
             mdUtil.mdWait(False)
         End Try
 
@@ -453,6 +454,7 @@ Public Class frmStockTransList
         dgLV.Columns("TransAdjCost").Visible = ckShowCost.Checked
         dgLV.Columns("TransferCost").Visible = ckShowCost.Checked
         dgLV.Columns("TransVoidCost").Visible = ckShowCost.Checked
+        dgLV.Columns("TransRefundCost").Visible = ckShowCost.Checked
     End Sub
 
     ''' <summary>
