@@ -65,6 +65,7 @@ Public Class frmSyncUpload
 
             ' Only tables whose branch column names all exist at HQ are synced. Other tables are
             ' skipped silently.
+            szError = ""
             If CompareColumn(szTableName, szHQDBName, szBranchDBName) = True Then
 
                 Dim alGetColumn As New List(Of String)
@@ -80,6 +81,7 @@ Public Class frmSyncUpload
                 ' batch on the same session are dropped first.
                 szSQL &= " IF OBJECT_ID('tempdb..#tempAddtbl', 'U') IS NOT NULL DROP TABLE #tempAddtbl;" & vbCrLf
                 szSQL &= " IF OBJECT_ID('tempdb..#tempDeltbl', 'U') IS NOT NULL DROP TABLE #tempDeltbl;" & vbCrLf
+                szSQL &= " SET XACT_ABORT ON; BEGIN TRANSACTION;" & vbCrLf
 
                 szSQL &= " SELECT  a." & szUniqueCol & " AS hq_" & szUniqueCol & ",a." & szHqRowVerCol & " AS hq_" & szHqRowVerCol & ",b." & szUniqueCol & " AS bch_" & szUniqueCol & ",CAST(b." & szBchRowVerCol & " as bigint) AS bch_" & szHqRowVerCol & vbCrLf
                 szSQL &= " INTO #tempAddtbl FROM " & szHQDBName & ".." & szTableName & " AS a RIGHT JOIN " & szBranchDBName & ".." & szTableName & " AS b " & vbCrLf
@@ -108,6 +110,7 @@ Public Class frmSyncUpload
 
                 szSQL &= " DROP TABLE #tempAddtbl; " & vbCrLf
                 szSQL &= " DROP TABLE #tempDeltbl; " & vbCrLf
+                szSQL &= " COMMIT TRANSACTION;" & vbCrLf
 
                 Dim dset As New DataSet
                 ' The master connection is used because the batch names both databases with
@@ -129,6 +132,8 @@ Public Class frmSyncUpload
                 End Using
 
 
+            ElseIf szError <> "" Then
+                Return False
             End If
 
         Next
@@ -193,6 +198,7 @@ Public Class frmSyncUpload
                     Return False
                 End Try
             Else
+                szError = "Compare Column Connection error "
                 Return False
             End If
         End Using
