@@ -295,10 +295,13 @@ Public Class frmTmtSchd
                 dgLVDef.SelectedRows(0).Cells("tmattschdTimeOut").Value = DBNull.Value
             End If
             dgLVDef.SelectedRows(0).Cells("tmattschdWorkDay").Value = editform.ckWorkDay.Checked
+            LVRefreshHeader()
         End If
+        editform.Dispose()
     End Sub
 
     Private Sub dgLVSchd_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLVSchd.CellDoubleClick
+        If dgLVSchd.SelectedRows.Count = 0 Then Exit Sub
         Dim editform As New dlgTmAttDefSchd
         Dim day As DateTime
         editform._bDef = False
@@ -319,12 +322,14 @@ Public Class frmTmtSchd
                    & " set tmattschdWorkDay=" & If(editform.ckWorkDay.Checked, 1, 0) _
                    & ",tmattschdTimeIn=" & mdSQLDateTime(editform.dpTimeIn.Value, True) _
                    & ",tmattschdTimeOut=" & mdSQLDateTime(editform.dpTimeOut.Value, True) _
+                   & ",tmattschdDate=" & mdSQLDateTime(editform.dpDate.Value, False) _
                    & "  where tmattschdid=" & dgLVSchd.SelectedRows(0).Cells("tmattschdid").Value
             Else
                 sSQL = " update TTmAttSchd" _
                   & " set tmattschdWorkDay=" & If(editform.ckWorkDay.Checked, 1, 0) _
                   & ",tmattschdTimeIn=null" _
                   & ",tmattschdTimeOut=null" _
+                  & ",tmattschdDate=" & mdSQLDateTime(editform.dpDate.Value, False) _
                   & "  where tmattschdid=" & dgLVSchd.SelectedRows(0).Cells("tmattschdid").Value
             End If
 
@@ -341,6 +346,7 @@ Public Class frmTmtSchd
             ' Rewrites the DOW and WorkDay text from the edited cells.
             LVRefreshHeader()
         End If
+        editform.Dispose()
     End Sub
 
     Private Sub btAdd_Click(sender As Object, e As EventArgs) Handles btAdd.Click
@@ -375,6 +381,7 @@ Public Class frmTmtSchd
             ' The row read back has no DOW or WorkDay text, so those are filled here.
             LVRefreshHeader()
         End If
+        editform.Dispose()
     End Sub
 
     Private Sub btDelete_Click(sender As Object, e As EventArgs) Handles btDelete.Click
@@ -383,6 +390,7 @@ Public Class frmTmtSchd
 
         ' Only dated schedules can be deleted. The default weekday rows are in dgLVDef, which has
         ' no delete path.
+        If dgLVSchd.SelectedRows.Count = 0 Then Exit Sub
         sSQL = " delete from TTmAttSchd where tmattschdid=" & dgLVSchd.SelectedRows(0).Cells("tmattschdid").Value
 
         mdSQLFillData(sSQL, dtData, Nothing)
