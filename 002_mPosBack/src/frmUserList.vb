@@ -7,7 +7,7 @@ Public Class frmUserList
         ' Any gnBchid other than 9999 or 0 hides Add and Delete, so only Edit can open a record.
         If gnBchid <> 9999 And gnBchid <> 0 Then
             btAdd.Visible = False : btDel.Visible = False
-            btEdit.Name = "View"
+            btEdit.Text = "View"
         End If
 
         ' The table and grid columns must exist before SelectedIndex is set below, because that
@@ -18,7 +18,7 @@ Public Class frmUserList
         cbView.DropDownStyle = ComboBoxStyle.DropDownList
         ' LoadDetail compares the selected text with mdGetLangString for Active and Inactive. Text
         ' matching neither, such as All, applies no status filter.
-        cbView.Items.Add("Active") : cbView.Items.Add("Inactive")
+        cbView.Items.Add(mdGetLangString(Me.Name, "Active", "")) : cbView.Items.Add(mdGetLangString(Me.Name, "Inactive", ""))
         cbView.Items.Add("All")
         cbView.SelectedIndex = 0
 
