@@ -14,9 +14,11 @@ Module mdExceptionHandler
     ''' </param>
     Public Sub mdLogException(ByVal ex As Exception, Optional ByVal bMsgBox As Boolean = False, _
                               Optional ByVal bExit As Boolean = False, Optional ByVal szLogMsg As String = "")
-        ' Logs first, then shows a critical message box with the same text joined by ", ".
+        ' Logs first, then shows a critical message box with the same text joined by ", " when bMsgBox is set.
         Call clsCommon.LogException(ex.Message & ", " & szLogMsg, ex)
-        MsgBox(ex.Message & ", " & szLogMsg, MsgBoxStyle.Critical)
+        If bMsgBox Then
+            MsgBox(ex.Message & ", " & szLogMsg, MsgBoxStyle.Critical)
+        End If
     End Sub
 
 End Module
