@@ -158,7 +158,7 @@ Module mdRegistry
         End If
     End Function
     Public Function mdRegSetLastDate(ByVal szName As String, ByVal dtDate As DateTime) As Boolean
-        Return mdRegSetString(szName, dtDate.ToString("dd-MMM-yyyy hh:mm:ss tt"))
+        Return mdRegSetString(szName, dtDate.ToString("dd-MMM-yyyy HH:mm:ss"))
     End Function
     Public Function mdRegGetLastDate(ByVal szName As String) As DateTime
         Dim tmpStr As String
