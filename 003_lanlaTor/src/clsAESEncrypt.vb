@@ -38,7 +38,7 @@ Public Class clsAESEncrypt
 
         y = Convert.ToInt32(str.Chars(str.Length - 1))
         y = y + (7 + x)
-        str = str.Remove(str.Length - 1, 1).Insert(str.Length - 1, Chr(y))
+        str = str.Remove(str.Length - 1, 1).Insert(str.Length - 1, ChrW(y))
 
         str = m_szAES_Key_Prefix & str
         Return str
@@ -81,6 +81,9 @@ Public Class clsAESEncrypt
         Catch ex As Exception
             MsgBox(ex.Message)
             Return ""
+        Finally
+            If cryptoTransform IsNot Nothing Then cryptoTransform.Dispose()
+            aes.Clear()
         End Try
 
         Return szRet
@@ -134,12 +137,15 @@ Public Class clsAESEncrypt
 
             decTrans = aes.CreateDecryptor()
             unencryptedData = decTrans.TransformFinalBlock(Bytes, 0, Bytes.Length)
+            decTrans.Dispose()
 
 
             Return System.Text.Encoding.UTF8.GetString(unencryptedData)
         Catch ex As Exception
             clsCommon.LogException("AES_Decrypt Error", ex)
             Return ""
+        Finally
+            aes.Clear()
         End Try
 
     End Function
