@@ -18,8 +18,10 @@ Public Class clsApiSvc
     ''' </summary>
     Public Shared Function GetJsonResponse_WebReq(ByVal szUrl As String, ByVal objData As Object)
         Dim objRetVal As Object
-        Dim stReqStream As System.IO.Stream
-        Dim stResStream As System.IO.Stream
+        Dim stReqStream As System.IO.Stream = Nothing
+        Dim stResStream As System.IO.Stream = Nothing
+        Dim wrRes As WebResponse = Nothing
+        Dim srResponse As System.IO.StreamReader = Nothing
         Dim dtStart As DateTime
         Dim dtTmStart As DateTime
 
@@ -39,7 +41,6 @@ Public Class clsApiSvc
             ' not the character count. For example, "é" is one character but two UTF-8 bytes.
             wrReq.ContentLength = byteArray.Length
 
-            Dim wrRes As WebResponse
 
             ' Each numbered entry logs milliseconds since the previous mark: 1 build, 2 send body,
             ' 3 wait for response, 4 open stream, 5 read, 6 parse. ALL is measured from dtTmStart.
@@ -65,7 +66,7 @@ Public Class clsApiSvc
             clsCommon.LogException(szUrl & " : GetJsonResponse.4.TotalMilliseconds : " & (Now - dtStart).TotalMilliseconds)
             dtStart = Now
 
-            Dim srResponse As New System.IO.StreamReader(stResStream)
+            srResponse = New System.IO.StreamReader(stResStream)
             szJSON = srResponse.ReadToEnd()
 
             clsCommon.LogException(szUrl & " : GetJsonResponse.5.TotalMilliseconds : " & (Now - dtStart).TotalMilliseconds)
@@ -86,6 +87,14 @@ Public Class clsApiSvc
         Catch ex As Exception
             objRetVal = ex.Message
             clsCommon.LogException("clsApiSvc.GetJsonResponse.Error : ", ex)
+        Finally
+            Try
+                If srResponse IsNot Nothing Then srResponse.Close()
+                If stResStream IsNot Nothing Then stResStream.Close()
+                If wrRes IsNot Nothing Then wrRes.Close()
+                If stReqStream IsNot Nothing Then stReqStream.Close()
+            Catch
+            End Try
         End Try
 
         GetJsonResponse_WebReq = objRetVal
