@@ -218,9 +218,16 @@ Partial Public Class clsDBExec
                 szSqlM = szSqlM & " Select @DestTableNo=N'" & mdDBUtil.mdSQLMkStr(szDstTbl) & "'; " & vbNewLine
             End If
 
-            ' This check applies to generated names as well as given ones. The given name is
-            ' compared as a whole string against other open orders.
-            szSqlM = szSqlM & " select @Count=(Select count(*) From TOdrHdr Where odrhdrFinish=0 and odrhdrOrderNo=@DestTableNo); " & vbNewLine
+            ' This check applies to generated names as well as given ones. Each given table is
+            ' looked for in the table list of every other open order.
+            If szDstTbl = "" Then
+                szSqlM = szSqlM & " select @Count=(Select count(*) From TOdrHdr Where odrhdrFinish=0 and odrhdrOrderNo=@DestTableNo); " & vbNewLine
+            Else
+                szSqlM = szSqlM & " select @Count=0; " & vbNewLine
+                For Each szChkTbl As String In szDstTbl.Split({","}, StringSplitOptions.RemoveEmptyEntries)
+                    szSqlM = szSqlM & " select @Count=@Count+(Select count(*) From TOdrHdr Where odrhdrFinish=0" & If(szCmd = "MoveTable", " and odrhdrid<>@hdrid", "") & " and CHARINDEX(N'," & mdDBUtil.mdSQLMkStr(szChkTbl) & ",', N','+odrhdrOrderNo+N',')>0); " & vbNewLine
+                Next
+            End If
             szSqlM = szSqlM & " if @Count>0 BEGIN " & " ROLLBACK TRANSACTION " & " select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "TableAlreadyOccupy", "")) & "' RETURN END " & vbNewLine
 
         ElseIf szCmd = "JoinTable" Then
@@ -417,6 +424,10 @@ Partial Public Class clsDBExec
 
                 mdDBInstString(szSqlF, szSqlFV, "odrhdrid", "@DestOdrhdrid", szSqlFieldValues, True)
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlIndex", " @MaxOdrDtlIndex", szSqlFieldValues, True)
+                If yDtl = True Then
+                    mdDBInstString(szSqlF, szSqlFV, "pnthdrid", "@pnthdrid", szSqlFieldValues, True)
+                    mdDBInstString(szSqlF, szSqlFV, "pntdtlIndex", "@pntdtlIndex", szSqlFieldValues, True)
+                End If
 
                 mdSQLTransSet(szSqlM, "TOdrDtl", szSqlFieldValues, "odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid"))
 
@@ -431,10 +442,10 @@ Partial Public Class clsDBExec
                 szSqlM += " insert into TOdrDtl(odrdtlid,odrhdrid,odrdtlIndex,odrdtlQty,odrdtlLineAmt,odrdtlQtyPaid," & szDtlListDtl & ") " & _
                     " (select @dtlid,@DestOdrhdrid,@MaxOdrDtlIndex," & CStr(lstOdrQty(nQtyIdx)) & ",odrdtlLineAmt/odrdtlQty*" & CStr(lstOdrQty(nQtyIdx)) & ",0," & szDtlListDtl & _
                     " FROM TOdrDtl Where odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid") & ")"
+                If yDtl = True Then szSqlM = szSqlM & vbNewLine & " update TOdrDtl set pnthdrid=@pnthdrid,pntdtlIndex=@pntdtlIndex where odrdtlid=@dtlid " & vbNewLine
 
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlQty", "@Qty-" & CStr(lstOdrQty(nQtyIdx)), szSqlFieldValues, True)
                 mdDBInstString(szSqlF, szSqlFV, "odrdtlLineAmt", "odrdtlLineAmt/odrdtlQty*(@Qty-" & CStr(lstOdrQty(nQtyIdx)) & ")", szSqlFieldValues, True)
-                mdDBInstString(szSqlF, szSqlFV, "odrdtlIndex", " @MaxOdrDtlIndex", szSqlFieldValues, True)
 
                 mdSQLTransSet(szSqlM, "TOdrDtl", szSqlFieldValues, "odrdtlid=" & dtOdrDtl.Rows(n)("odrdtlid"))
 

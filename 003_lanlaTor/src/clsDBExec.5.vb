@@ -166,7 +166,14 @@ Partial Public Class clsDBExec
 
                 ' Repeated inside the lock because the check at 35 ran outside the transaction. A
                 ' generated TA number always passes here.
-                szSQL &= " select @Count=(Select count(*) From TOdrHdr Where odrhdrFinish=0 and odrhdrOrderNo=@DestTableNo); " & vbCrLf
+                If szDstTbl = "" Then
+                    szSQL &= " select @Count=(Select count(*) From TOdrHdr Where odrhdrFinish=0 and odrhdrOrderNo=@DestTableNo); " & vbCrLf
+                Else
+                    szSQL &= " select @Count=0; " & vbCrLf
+                    For Each szChkTbl As String In szDstTbl.Split({","}, StringSplitOptions.RemoveEmptyEntries)
+                        szSQL &= " select @Count=@Count+(Select count(*) From TOdrHdr Where odrhdrFinish=0" & If(szCmd = "MoveTable", " and odrhdrid<>@hdrid", "") & " and CHARINDEX(N'," & mdDBUtil.mdSQLMkStr(szChkTbl) & ",', N','+odrhdrOrderNo+N',')>0); " & vbCrLf
+                    Next
+                End If
                 szSQL &= " if @Count>0 BEGIN  ROLLBACK TRANSACTION  select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "TableAlreadyOccupy", "")) & "' RETURN END " & vbCrLf
             ElseIf szCmd = "JoinTable" Then
                 ' The destination order must still be open.
@@ -338,6 +345,10 @@ Partial Public Class clsDBExec
                     szSQL &= " if @Qty=" & lstOdrQty(nIdxZ) & " Begin " & vbCrLf
                     mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrhdrid", "@DestOdrhdrid", szSQL_Index, True)
                     mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlIndex", " @MaxOdrDtlIndex", szSQL_Index, True)
+                    If bHasRow Then
+                        mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "pnthdrid", "@pnthdrid", szSQL_Index, True)
+                        mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "pntdtlIndex", "@pntdtlIndex", szSQL_Index, True)
+                    End If
                     mdSqlTSql.mdSQLTransSet(szSQL, "TOdrDtl", szSQL_Index, "odrdtlid=" & CLng(dtOdrDtl.Rows(nDtlIdx).Item("odrdtlid")))
                     szSQL &= " END ELSE Begin " & vbCrLf
                     szSQLInsCol = ""
@@ -347,8 +358,10 @@ Partial Public Class clsDBExec
                     ' and QtyPaid 0. Example: qty 3 with amount 30, split 1, gives a new row of
                     ' qty 1 and amount 10, and the original keeps qty 2.
                     szSQL &= " insert into TOdrDtl(odrdtlid,odrhdrid,odrdtlIndex,odrdtlQty,odrdtlLineAmt,odrdtlQtyPaid," & szHdrField & ") " & " (select @dtlid,@DestOdrhdrid,@MaxOdrDtlIndex," & lstOdrQty(nIdxZ) & ",odrdtlLineAmt/odrdtlQty*" & lstOdrQty(nIdxZ) & ",0," & szHdrField & " FROM TOdrDtl Where odrdtlid=" & CLng(dtOdrDtl.Rows(nDtlIdx).Item("odrdtlid")) & ")"
+                    If bHasRow Then szSQL &= vbCrLf & " update TOdrDtl set pnthdrid=@pnthdrid,pntdtlIndex=@pntdtlIndex where odrdtlid=@dtlid " & vbCrLf
                     mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlQty", "@Qty-" & lstOdrQty(nIdxZ), szSQL_Index, True)
-                    mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlIndex", " @MaxOdrDtlIndex", szSQL_Index, True)
+                    mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlLineAmt", "odrdtlLineAmt-odrdtlLineAmt/odrdtlQty*" & lstOdrQty(nIdxZ), szSQL_Index, True)
+                    mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlIndex", " odrdtlIndex", szSQL_Index, True)
                     mdSqlTSql.mdSQLTransSet(szSQL, "TOdrDtl", szSQL_Index, "odrdtlid=" & CLng(dtOdrDtl.Rows(nDtlIdx).Item("odrdtlid")))
                     szSQL &= " END " & vbCrLf
 
