@@ -210,14 +210,14 @@ Partial Public Class clsDBExec
                         szOrderItemSortField = "mnitmSortRcp"
                     End If
 
-                    Dim nKitchenIds() As Integer = New Integer() {0}
+                    Dim nKitchenIds() As Integer = New Integer() {}
                     Dim szKitchenIds As String = ""
                     Dim szParse As String = ""
                     ' An empty store type still splits into one empty entry, so the list is never
                     ' empty and holds at least N''.
                     For Each szParse In szStoreType.Trim.Split(","c)
                         If szKitchenIds <> "" Then szKitchenIds &= ", "
-                        szKitchenIds &= "N'" & mdDBUtil.mdSQLMkStr(szParse) & "'"
+                        szKitchenIds &= "N'" & mdDBUtil.mdSQLMkStr(szParse.Trim) & "'"
                     Next
 
                     If szKitchenIds <> "" Then
@@ -227,10 +227,7 @@ Partial Public Class clsDBExec
                         Call mdSqlComm.mdSQLFillData(szKitchenSQL, dtKItchen, Nothing)
 
                         If dtKItchen.Rows.Count > 0 Then
-                            ' ReDim with Count as the upper bound gives Count + 1 slots, so the
-                            ' last slot stays 0 and kitchen id 0 always passes the filter below.
-                            ' For example, 3 kitchens found gives 4 ids, the last being 0.
-                            ReDim nKitchenIds(dtKItchen.Rows.Count)
+                            ReDim nKitchenIds(dtKItchen.Rows.Count - 1)
                             For i As Integer = 0 To dtKItchen.Rows.Count - 1
                                 Dim drKitchen As DataRow = dtKItchen.Rows(i)
                                 nKitchenIds(i) = drKitchen("ktnid")

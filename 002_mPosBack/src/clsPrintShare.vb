@@ -2050,22 +2050,20 @@ PrinterMappingEnd:
                 sSorting = "mnitmSortRcp"
             End If
 
-            ' VB array bounds are upper indices, so New Integer(0) {} holds a single 0. New
-            ' Integer(n) {} has n + 1 slots, with the last one left at 0. Lines with ktnid 0
-            ' therefore always pass the kitchen filter below.
-            iKtnid = New Integer(0) {}
+            ' When no kitchen matches, iKtnid stays empty and every kitchen's lines are listed.
+            iKtnid = New Integer() {}
             szSingleKtnid = ""
             szSQL = ""
             For Each szTmpPrinter2 As String In szTmpPrinter.Trim.Split(",")
                 If szSingleKtnid <> "" Then szSingleKtnid += ", "
-                szSingleKtnid = szSingleKtnid & "N'" & mdDBUtil.mdSQLMkStr(szTmpPrinter2) & "'"
+                szSingleKtnid = szSingleKtnid & "N'" & mdDBUtil.mdSQLMkStr(szTmpPrinter2.Trim) & "'"
             Next
             If szSingleKtnid <> "" Then
                 szSQL = "SELECT ktnid FROM TKitchen WHERE ktnName IN (" & szSingleKtnid & ")"
                 dtKtn = New DataTable
                 mdSqlComm.mdSQLFillData(szSQL, dtKtn, Nothing)
                 If dtKtn.Rows.Count > 0 Then
-                    iKtnid = New Integer(dtKtn.Rows.Count) {}
+                    iKtnid = New Integer(dtKtn.Rows.Count - 1) {}
                     For iCtr = 0 To dtKtn.Rows.Count - 1
                         drKtn = dtKtn.Rows(iCtr)
                         iKtnid(iCtr) = drKtn("ktnid")

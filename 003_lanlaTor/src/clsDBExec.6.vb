@@ -195,7 +195,7 @@ Partial Public Class clsDBExec
                     szSortFieldName = "mnitmSortRcp"
                 End If
 
-                Dim nListID(0) As Integer
+                Dim nListID(-1) As Integer
 
                 Dim szItemIDList As String = ""
                 Dim arrKitchenPrinter As String() = szKitchenPrinter1.Trim.Split(",")
@@ -204,7 +204,7 @@ Partial Public Class clsDBExec
                     If szItemIDList <> "" Then
                         szItemIDList += ", "
                     End If
-                    szItemIDList += "N'" + mdDBUtil.mdSQLMkStr(szKitchenPrinter3) + "'"
+                    szItemIDList += "N'" + mdDBUtil.mdSQLMkStr(szKitchenPrinter3.Trim) + "'"
                 Next
 
                 If szItemIDList <> "" Then
@@ -213,7 +213,7 @@ Partial Public Class clsDBExec
 
                     mdSqlComm.mdSQLFillData(szSQL, tbl, Nothing)
                     If tbl.Rows.Count > 0 Then
-                        ReDim nListID(tbl.Rows.Count)
+                        ReDim nListID(tbl.Rows.Count - 1)
                         For nIndex As Integer = 0 To tbl.Rows.Count - 1
                             Dim dr As DataRow = tbl.Rows(nIndex)
                             nListID(nIndex) = dr("ktnid")

@@ -2033,7 +2033,7 @@ skip:
                 If szValueVatName <> "" Then
                     szValueVatName &= ", " 'sqlin values(start from second)
                 End If
-                szValueVatName &= "N'" & mdDBUtil.mdSQLMkStr(val) & "'"
+                szValueVatName &= "N'" & mdDBUtil.mdSQLMkStr(val.Trim) & "'"
             Next
 
             If szValueVatName <> "" Then
