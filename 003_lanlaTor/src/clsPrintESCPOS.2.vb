@@ -272,7 +272,7 @@ Partial Public Class clsPrintESCPOS
                         szCompCstAddr1 = dtHdr.Rows(0).Item("compcstAddr" & 1)
 
                         For iY As Integer = 2 To 7
-                            szCompCstAddr2 = dtHdr.Rows(0).Item("compcstAddr" & iY)
+                            szCompCstAddr2 = dtHdr.Rows(0).Item("compcstAddr" & iY).ToString()
 
                             If szCompCstAddr2.Trim <> "" Then
 
