@@ -231,7 +231,7 @@ Partial Public Class clsPrintESCPOS
             ElseIf nShowItemPriceStyle = 3 Then
                 szString = CDec(mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) + mdUtil.mdVal(headerRow.Rows(index)("pntdtlPropAddAmt"))).ToString("#,##0.00;-#,##0.00")
             ElseIf nShowItemPriceStyle = 4 Then
-                szString = CDec((mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) + mdUtil.mdVal(headerRow.Rows(index)("pntdtlPropAddAmt"))) * headerRow.Rows(index)("pntdtlQty")).ToString("#,##0.00;-#,##0.00")
+                szString = CDec((mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) + mdUtil.mdVal(headerRow.Rows(index)("pntdtlPropAddAmt"))) * mdUtil.mdVal(headerRow.Rows(index)("pntdtlQty"))).ToString("#,##0.00;-#,##0.00")
             ElseIf nShowItemPriceStyle = 2 Then
                 szString = CDec(mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) * mdUtil.mdVal(headerRow.Rows(index)("pntdtlQty"))).ToString("#,##0.00;-#,##0.00")
             Else
@@ -282,7 +282,7 @@ Partial Public Class clsPrintESCPOS
 
             ' This adds (price + option add) × qty for every row, whatever the price style and
             ' whether bit &H20 is set. Example: 10 + 2 at qty 3 adds 36.
-            grandTotal = grandTotal + ((mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) + mdUtil.mdVal(headerRow.Rows(index)("pntdtlPropAddAmt"))) * headerRow.Rows(index)("pntdtlQty"))
+            grandTotal = grandTotal + ((mdUtil.mdVal(headerRow.Rows(index)("pntdtlPrice")) + mdUtil.mdVal(headerRow.Rows(index)("pntdtlPropAddAmt"))) * mdUtil.mdVal(headerRow.Rows(index)("pntdtlQty")))
 
         Next
 
