@@ -219,14 +219,14 @@ Partial Public Class clsPrintESCPOS
                            ByRef fontsize As enumFontSize, ByVal nextline As enumNextLine)
         ' Each line of a multi-line text becomes its own row with the same alignment and size;
         ' text without a break gives one row.
-        For Each szData As String In szRef.Split(vbCrLf)
+        For Each szData As String In szRef.Split(New String() {vbCrLf}, StringSplitOptions.None)
             PrintKtnAddRow(0, szDevIP, enumMarginType.Center, 0, fontsize, enumFontType.Normal, nextline, szData)
         Next
 
     End Sub
     Private Sub DrawRight(ByVal szRef As String, ByVal szDevIP As String, _
                           ByRef fontsize As enumFontSize, ByVal nextline As enumNextLine)
-        For Each szData As String In szRef.Split(vbCrLf)
+        For Each szData As String In szRef.Split(New String() {vbCrLf}, StringSplitOptions.None)
             PrintKtnAddRow(0, szDevIP, enumMarginType.Right, 0, fontsize, enumFontType.Normal, nextline, szData)
         Next
     End Sub
@@ -243,7 +243,7 @@ Partial Public Class clsPrintESCPOS
         ' Text is split into lines only when there is no padding; padded text stays one row, line
         ' breaks included.
         If padding = 0 Then
-            For Each szData As String In szRef.Split(vbCrLf)
+            For Each szData As String In szRef.Split(New String() {vbCrLf}, StringSplitOptions.None)
                 PrintKtnAddRow(0, szDevIP, enumMarginType.Left, padding, fontsize, fonttype, nextline, szData)
             Next
         Else
