@@ -363,12 +363,12 @@ Partial Public Class clsPrintPOS
         ' the header type and style.
         nCurTop += sz.Height + 5
         szMsg = "-"
-        ' Dashes are added one at a time until the measured width reaches MarginBounds.Right. The
+        ' Dashes are added one at a time until the measured width reaches the margin width. The
         ' rule is always at least two dashes long.
         While True
             szMsg += "-"
             sz = g.MeasureString(szMsg, ft1)
-            If e.MarginBounds.Right <= sz.Width Then
+            If e.MarginBounds.Right - e.MarginBounds.Left <= sz.Width Then
                 Exit While
             End If
         End While
@@ -390,7 +390,7 @@ Partial Public Class clsPrintPOS
             While True
                 szMsg += "-"
                 sz = g.MeasureString(szMsg, ft1)
-                If e.MarginBounds.Right <= sz.Width Then
+                If e.MarginBounds.Right - e.MarginBounds.Left <= sz.Width Then
                     Exit While
                 End If
             End While
@@ -425,7 +425,7 @@ Partial Public Class clsPrintPOS
                     While True
                         szMsg += "-"
                         sz = g.MeasureString(szMsg, ft1)
-                        If e.MarginBounds.Right - 25 <= sz.Width Then
+                        If e.MarginBounds.Right - e.MarginBounds.Left - 25 <= sz.Width Then
                             Exit While
                         End If
                     End While
@@ -469,7 +469,7 @@ Partial Public Class clsPrintPOS
                             mdUtil.mdVal(fdt.Rows(i)("pntdtlPropAddAmt"))).ToString("#,##0.00;-#,##0.00")
                 Case nKtnShowItemPriceStyle = 4
                     szMsg = CDec((mdUtil.mdVal(fdt.Rows(i)("pntdtlPrice")) + _
-                            mdUtil.mdVal(fdt.Rows(i)("pntdtlPropAddAmt"))) * fdt.Rows(i)("pntdtlQty")).ToString("#,##0.00;-#,##0.00")
+                            mdUtil.mdVal(fdt.Rows(i)("pntdtlPropAddAmt"))) * mdUtil.mdVal(fdt.Rows(i)("pntdtlQty"))).ToString("#,##0.00;-#,##0.00")
                 Case nKtnShowItemPriceStyle = 2
                     szMsg = CDec((mdUtil.mdVal(fdt.Rows(i)("pntdtlPrice")) * _
                     mdUtil.mdVal(fdt.Rows(i)("pntdtlQty")))).ToString("#,##0.00;-#,##0.00")
@@ -496,7 +496,7 @@ Partial Public Class clsPrintPOS
             ' The total always uses (price + option amount) × quantity, whatever price style is
             ' shown. The example above adds 36.
             nTotal += (mdUtil.mdVal(fdt.Rows(i)("pntdtlPrice")) + _
-                        mdUtil.mdVal(fdt.Rows(i)("pntdtlPropAddAmt"))) * fdt.Rows(i)("pntdtlQty")
+                        mdUtil.mdVal(fdt.Rows(i)("pntdtlPropAddAmt"))) * mdUtil.mdVal(fdt.Rows(i)("pntdtlQty"))
 
             ' Print-style bit 8 puts the options on the same line after " : ". Otherwise they go
             ' on the next line, indented 25.
@@ -667,7 +667,7 @@ Partial Public Class clsPrintPOS
         ' method.
         _nPrintPageWidth = e.PageBounds.Width : _nPrintPageHeight = e.PageBounds.Height
         _nPrevTop = 0 : _nPrintHeight = nCurTop + 30
-        ft1.Dispose() : ftKtnAddrItem.Dispose() : ftKtnOriOrderHdr.Dispose() : ftKtnOrderHdr.Dispose()
+        ft1.Dispose() : ftKtnAddrItem.Dispose() : ftKtnOriOrderHdr.Dispose() : ftKtnOrderHdr.Dispose() : ftDrawing.Dispose()
         ' The ticket is always a single page. Content past the page bottom is not carried to
         ' another page.
         e.HasMorePages = False

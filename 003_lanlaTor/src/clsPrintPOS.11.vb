@@ -127,12 +127,14 @@ Partial Public Class clsPrintPOS
         Dim szMeasureSize As SizeF
 
         szLine = "-"
-        ' CInt rounds to the nearest even integer, so an odd nRight gives a half width rounded to
+        ' From here nRight holds the width between nLeft and nRight, the line being drawn from nLeft.
+        nRight = nRight - nLeft
+        ' CInt rounds to the nearest even integer, so an odd width gives a half width rounded to
         ' even.
         If bHalf Then nRight = CInt(nRight / 2)
 
-        ' The string starts at two dashes and grows until it is at least nRight wide, measured
-        ' from zero rather than from nLeft. With bHalf and nRight = 300, the target width is 150.
+        ' The string starts at two dashes and grows until it is at least nRight wide. With bHalf
+        ' and a width of 300, the target width is 150.
         Do
             szLine += "-"
             szMeasureSize = grp.MeasureString(szLine, fFont)

@@ -145,12 +145,12 @@ Partial Public Class clsPrintPOS
         intTop = CInt(intTop + CharSize.Height + 5)
 
         ' The rule grows one dash at a time until its width is no longer less than
-        ' MarginBounds.Right. The body runs before the test, so it always has at least two dashes.
+        ' MarginBounds.Width. The body runs before the test, so it always has at least two dashes.
         strLine = "-"
         Do
             strLine = strLine + "-"
             CharSize = gr.MeasureString(strLine, fntHead4)
-        Loop While e.MarginBounds.Right > CharSize.Width
+        Loop While e.MarginBounds.Width > CharSize.Width
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
         intTop = CInt(intTop + CharSize.Height + 4)
 
@@ -161,7 +161,7 @@ Partial Public Class clsPrintPOS
                 Do
                     strLine = strLine + "-"
                     CharSize = gr.MeasureString(strLine, fntHead4)
-                Loop While e.MarginBounds.Right - 25 > CharSize.Width
+                Loop While e.MarginBounds.Width - 25 > CharSize.Width
                 gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left + 25), CSng(intTop))
                 intTop = CInt(intTop + CharSize.Height)
             End If
@@ -209,7 +209,7 @@ Partial Public Class clsPrintPOS
             Do
                 strLine = strLine + "-"
                 CharSize = gr.MeasureString(strLine, fntHead4)
-            Loop While e.MarginBounds.Right > CharSize.Width
+            Loop While e.MarginBounds.Width > CharSize.Width
             gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
             intTop = CInt(intTop + CharSize.Height)
 
@@ -232,7 +232,7 @@ Partial Public Class clsPrintPOS
             Do
                 strLine = strLine + "-"
                 CharSize = gr.MeasureString(strLine, fntHead4)
-            Loop While e.MarginBounds.Right > CharSize.Width
+            Loop While e.MarginBounds.Width > CharSize.Width
             gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
             intTop = CInt(intTop + CharSize.Height)
 
@@ -252,7 +252,7 @@ Partial Public Class clsPrintPOS
         Do
             strLine = strLine + "-"
             CharSize = gr.MeasureString(strLine, fntHead4)
-        Loop While e.MarginBounds.Right > CharSize.Width
+        Loop While e.MarginBounds.Width > CharSize.Width
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
         intTop = intTop + 3
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
@@ -345,7 +345,7 @@ Partial Public Class clsPrintPOS
         Do
             strLine = strLine + "-"
             CharSize = gr.MeasureString(strLine, fntHead4)
-        Loop While e.MarginBounds.Right > CharSize.Width
+        Loop While e.MarginBounds.Width > CharSize.Width
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
         intTop = CInt(intTop + CharSize.Height + 4)
 
@@ -355,7 +355,7 @@ Partial Public Class clsPrintPOS
                 Do
                     strLine = strLine + "-"
                     CharSize = gr.MeasureString(strLine, fntHead4)
-                Loop While e.MarginBounds.Right - 25 > CharSize.Width
+                Loop While e.MarginBounds.Width - 25 > CharSize.Width
                 gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left + 25), CSng(intTop))
                 intTop = CInt(intTop + CharSize.Height)
             End If
@@ -399,7 +399,7 @@ Partial Public Class clsPrintPOS
         Do
             strLine = strLine + "-"
             CharSize = gr.MeasureString(strLine, fntHead4)
-        Loop While e.MarginBounds.Right > CharSize.Width
+        Loop While e.MarginBounds.Width > CharSize.Width
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
         intTop = intTop + 3
         gr.DrawString(strLine, fntHead4, Brushes.Black, CSng(e.MarginBounds.Left), CSng(intTop))
