@@ -174,6 +174,10 @@ Partial Public Class clsPrintPOS
         '--- Get Font
         nPointInc = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("OrderListFontPoint", "0"))
         szFontName = mdRegistry.mdRegGetLocalMachineString("OrderListFontName", Me._szFontRptName)
+        fntHD3.Dispose()
+        fntHD2.Dispose()
+        fntHD1.Dispose()
+        fntTitle.Dispose()
         fntHD3 = New Font(szFontName, 6 + nPointInc)
         fntHD2 = New Font(szFontName, 10 + nPointInc)
         fntHD1 = New Font(szFontName, 11 + nPointInc)
@@ -235,11 +239,11 @@ Partial Public Class clsPrintPOS
 
         y += 10
         szTmp = "-"
-        ' Dashes are added until the measured width reaches the right margin coordinate.
+        ' Dashes are added until the measured width reaches the margin width.
         Do While True
             szTmp = szTmp & "-"
             sf = e.Graphics.MeasureString(szTmp, fntHD2)
-            If e.MarginBounds.Right <= sf.Width Then
+            If e.MarginBounds.Width <= sf.Width Then
                 Exit Do
             End If
         Loop
