@@ -182,6 +182,7 @@ Partial Public Class clsPrintPOS
         fntHD2 = New Font(szFontName, 10 + nPointInc)
         fntHD1 = New Font(szFontName, 11 + nPointInc)
         fntTitle = New Font(szFontName, 16 + nPointInc)
+        sf = e.Graphics.MeasureString(szTmp, fntHD2)
 
         Dim nLeftMarUsed As Integer = 30
 
@@ -226,7 +227,7 @@ Partial Public Class clsPrintPOS
                 End If
 
                 If szTmp <> "" Then
-                    ' Line spacing uses the heading-font height of "[  ]", not the body font.
+                    ' Line spacing uses the height of "[  ]" in the item font.
                     y += sf.Height + 1
                     szTmp = clsCommon.PropCodeToView(szTmp, Me._nPropListType)
                     DrawOut(szTmp, fntHD2, e.MarginBounds.Left + nTmpWidth1, y, e.MarginBounds.Right - nLeftMarUsed, e.Graphics, e, , True)

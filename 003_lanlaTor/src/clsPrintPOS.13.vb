@@ -154,11 +154,16 @@ Partial Public Class clsPrintPOS
 
         ' Item rows use the font name from the KitchenListFontName registry value, defaulting to
         ' the report font.
-        fontName = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("KitchenListFontName", Me._szFontRptName))
+        fontName = mdRegistry.mdRegGetLocalMachineString("KitchenListFontName", Me._szFontRptName)
+        fontLarge.Dispose()
+        fontPnt.Dispose()
+        fontHead.Dispose()
+        fontTitle.Dispose()
         fontLarge = New System.Drawing.Font(fontName, 6 + nFontIncr)
         fontPnt = New System.Drawing.Font(fontName, 10 + nFontIncr)
         fontHead = New System.Drawing.Font(fontName, 11 + nFontIncr)
         fontTitle = New System.Drawing.Font(fontName, 16 + nFontIncr)
+        szSize = e.Graphics.MeasureString("[  ]", fontPnt)
 
 
         nRightOffset = 0
@@ -210,7 +215,7 @@ Partial Public Class clsPrintPOS
 
                 If sz <> "" Then
                     ' szSize is not measured again in the loop, so rows advance by the "[  ]"
-                    ' height in the base font.
+                    ' height in the item font.
                     yPos = yPos + (szSize.Height + 1)
                     sz = clsCommon.PropCodeToView(sz, _nPropListType)
                     DrawOut(sz, fontPnt, e.MarginBounds.Left + intQtyWidth, yPos, e.MarginBounds.Right - nRightOffset, e.Graphics, e, "", True)
@@ -226,11 +231,11 @@ Partial Public Class clsPrintPOS
         ' Draw last line
         sz = "-"
 
-        ' Dashes are added until the text width reaches MarginBounds.Right.
+        ' Dashes are added until the text width reaches MarginBounds.Width.
         Do
             sz = sz & "-"
             szSize = e.Graphics.MeasureString(sz, fontPnt)
-            If e.MarginBounds.Right <= szSize.Width Then Exit Do
+            If e.MarginBounds.Width <= szSize.Width Then Exit Do
         Loop
 
         e.Graphics.DrawString(sz, fontPnt, System.Drawing.Brushes.Black, e.MarginBounds.Left, yPos)
