@@ -261,6 +261,8 @@ Partial Public Class clsPrintPOS
                 End If
 
                 j = j + Logo.Height + 10
+                Logo.Dispose()
+                logoMs.Dispose()
             End If
 
             ''##############################################################################
@@ -437,7 +439,7 @@ Partial Public Class clsPrintPOS
                     ' finished line ends with "," and the last one with ".". There can be at
                     ' most 7 lines, which fits arAddr(0..7).
                     For i = 2 To 7
-                        szSign = rsFull.Rows(0).Item("compcstAddr" & i)
+                        szSign = rsFull.Rows(0).Item("compcstAddr" & i).ToString
                         If szSign.Trim <> "" Then
                             sz = e.Graphics.MeasureString(szAddr & ", " & szSign, ftC2)
 
@@ -997,7 +999,7 @@ Partial Public Class clsPrintPOS
 
                 ' The label shows trnhdrDiscountAmtAfterTax as a percentage. The amount
                 ' printed is trnhdrMinusAmtAfterTax.
-                If CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")) <> 0 Then
+                If CDec(rsFull.Rows(0).Item("trnhdrMinusAmtAfterTax")) <> 0 Then
                     bSubTotal = True
                     If CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")) <> 0 Then
                         sz1 = "Discount  " + CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")).ToString("##0.####") + "% :"
@@ -1555,6 +1557,8 @@ Partial Public Class clsPrintPOS
                     End If
 
                     j = j + footerimg.Height + 10
+                    footerimg.Dispose()
+                    FooterImagemS.Dispose()
                     If DoPage(j, _bDraw, e) Then Exit Try
                 End If
             End If
@@ -1587,6 +1591,7 @@ Partial Public Class clsPrintPOS
             ' before the failure.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             clsCommon.LogException("PrintDoc_Rcp", ex)
+            DisposePrintFonts(ftC1, ftC2, ftC3, ftC4, ftC5, ftC6, ftC7)
             Exit Sub
         End Try
 
@@ -1596,6 +1601,13 @@ Partial Public Class clsPrintPOS
         ftC5.Dispose()
         ftC3.Dispose()
         ftC6.Dispose()
+        If ftC7 IsNot ftC2 AndAlso ftC7 IsNot ftC5 Then ftC7.Dispose()
+    End Sub
+
+    Private Shared Sub DisposePrintFonts(ByVal ParamArray arFonts() As Font)
+        For Each ft As Font In arFonts
+            If ft IsNot Nothing Then ft.Dispose()
+        Next
     End Sub
 
 #End Region
