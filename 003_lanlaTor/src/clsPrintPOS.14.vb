@@ -435,7 +435,7 @@ Partial Public Class clsPrintPOS
                     szAddr = rsFull.Rows(0).Item("compcstAddr" & 1)
                     ' The address parts compcstAddr2 to compcstAddr7 are joined with ", ".
                     ' Blank parts are skipped. A new line starts when the joined text would be
-                    ' wider than MarginBounds.Right or longer than 100 characters. Each
+                    ' wider than MarginBounds.Width or longer than 100 characters. Each
                     ' finished line ends with "," and the last one with ".". There can be at
                     ' most 7 lines, which fits arAddr(0..7).
                     For i = 2 To 7
@@ -443,7 +443,7 @@ Partial Public Class clsPrintPOS
                         If szSign.Trim <> "" Then
                             sz = e.Graphics.MeasureString(szAddr & ", " & szSign, ftC2)
 
-                            If sz.Width > e.MarginBounds.Right Or (szAddr & ", " & szSign).Length > 100 Then
+                            If sz.Width > e.MarginBounds.Width Or (szAddr & ", " & szSign).Length > 100 Then
                                 arAddr(nAddrCount) = szAddr & ","
                                 nAddrCount = nAddrCount + 1
                                 szAddr = szSign

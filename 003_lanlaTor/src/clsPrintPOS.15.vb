@@ -41,19 +41,20 @@ Partial Public Class clsPrintPOS
 
 
         cmpNameReg = _dtCompInfo.Rows(0)("cmpName")
+        estimateSizeText = e.Graphics.MeasureString(cmpNameReg, fontL)
         DrawCentre(cmpNameReg, fontL, e.MarginBounds.Left, nPrntTop, e.MarginBounds.Right, e.Graphics, e, "")
         nPrntTop += estimateSizeText.Height + 10
 
         cmpNameReg = "Sales Item List"
         estimateSizeText = e.Graphics.MeasureString(cmpNameReg, fontB)
-        ' X is half of (right margin minus text width). For example, Right = 750 and a width of
-        ' 200 give x = 275.
-        e.Graphics.DrawString(cmpNameReg, fontB, Brushes.Black, (e.MarginBounds.Right - estimateSizeText.Width) / 2, nPrntTop)
+        ' X is the left margin plus half of (margin width minus text width). For example, Left = 50,
+        ' Width = 700 and a text width of 200 give x = 300.
+        e.Graphics.DrawString(cmpNameReg, fontB, Brushes.Black, e.MarginBounds.Left + (e.MarginBounds.Width - estimateSizeText.Width) / 2, nPrntTop)
         nPrntTop += estimateSizeText.Height + 10
 
         cmpNameReg = _szPrintTitle
         estimateSizeText = e.Graphics.MeasureString(cmpNameReg, fontL)
-        e.Graphics.DrawString(cmpNameReg, fontL, Brushes.Black, (e.MarginBounds.Right - estimateSizeText.Width) / 2, nPrntTop)
+        e.Graphics.DrawString(cmpNameReg, fontL, Brushes.Black, e.MarginBounds.Left + (e.MarginBounds.Width - estimateSizeText.Width) / 2, nPrntTop)
         nPrntTop += estimateSizeText.Height + 2
 
         'Draw Line
@@ -61,9 +62,9 @@ Partial Public Class clsPrintPOS
         Do
             cmpNameReg = cmpNameReg & "-"
             estimateSizeText = e.Graphics.MeasureString(cmpNameReg, font)
-            ' The rule keeps growing one dash at a time until its measured width reaches the right
-            ' margin coordinate.
-            If e.MarginBounds.Right <= estimateSizeText.Width Then
+            ' The rule keeps growing one dash at a time until its measured width reaches the
+            ' width between the margins.
+            If e.MarginBounds.Width <= estimateSizeText.Width Then
                 Exit Do
             End If
         Loop
@@ -255,7 +256,7 @@ Partial Public Class clsPrintPOS
 
         'Invoice
         Dim rowsPay() As DataRow
-        rowsPay = dtTran.Select("trnhdrType IN (" & mdConst.enumTrnHdrLineType.HdrLineInvoice & "," & mdConst.enumTrnHdrLineType.HdrLineInvoice & ")")
+        rowsPay = dtTran.Select("trnhdrType IN (" & mdConst.enumTrnHdrLineType.HdrLineInvoice & "," & mdConst.enumTrnHdrLineType.HdrLineCreditNote & ")")
 
         If rowsPay.Length > 0 Then
             ' The total and the last receipt number are reset so the invoice subtotal and

@@ -57,12 +57,12 @@ Partial Public Class clsPrintPOS
         nPntTop = nPntTop + sizStr.Height + 2
 
         szPrintStr = "-"
-        ' Grows the rule one dash at a time until its measured width reaches MarginBounds.Right.
+        ' Grows the rule one dash at a time until its measured width reaches MarginBounds.Width.
         ' The loop body runs at least once, so the rule has at least two dashes.
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Left, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 2
 
@@ -107,7 +107,7 @@ Partial Public Class clsPrintPOS
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Left, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 2
 
@@ -216,7 +216,7 @@ Partial Public Class clsPrintPOS
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontFooter)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         e.Graphics.DrawString(szPrintStr, fontFooter, Brushes.Black, e.MarginBounds.Left, nPntTop)
 
         ' The line breaks place the dot three lines below the last rule.
@@ -364,7 +364,7 @@ Partial Public Class clsPrintPOS
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontStd)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         If _bDraw Then e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, e.MarginBounds.Left, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 2
 
@@ -385,7 +385,7 @@ Partial Public Class clsPrintPOS
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontStd)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         If _bDraw Then e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, e.MarginBounds.Left, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 2
 
@@ -411,7 +411,7 @@ Partial Public Class clsPrintPOS
         Do
             szPrintStr = szPrintStr & "-"
             sizStr = e.Graphics.MeasureString(szPrintStr, fontStd)
-        Loop While e.MarginBounds.Right > sizStr.Width
+        Loop While e.MarginBounds.Width > sizStr.Width
         If _bDraw Then e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, e.MarginBounds.Left, nPntTop)
 
         szPrintStr = " " & vbCrLf & vbCrLf & vbCrLf & "."
