@@ -128,7 +128,7 @@ Partial Public Class clsPrintPOS
                             ' This filter must match the collection pass above. It also checks
                             ' catType 2 rows under category 0, and draws only rows whose ktnName
                             ' equals the current kitchen.
-                            If (nCat = dt.Rows(i).Item("catType")) OrElse (nCat = 0 AndAlso dt.Rows(i).Item("catType") = 2) Then
+                            If (nCat = dt.Rows(i).Item("catType")) OrElse (nCat = 0 AndAlso dt.Rows(i).Item("catType") = 2 AndAlso dt.Rows(i).Item("ktnName") <> "") Then
                                 If sKtnName <> dt.Rows(i).Item("ktnName") Then Continue For
 
                                 ' Running totals for the current kitchen block, printed on its
@@ -420,7 +420,7 @@ Partial Public Class clsPrintPOS
             Next
 
             ' Draw Sum of TotalQty
-            s = Convert.ToInt32(tQty).ToString("##0.####")
+            s = tQty.ToString("##0.####")
             mSize = e.Graphics.MeasureString(s, fontS)
             If DrawOut(s, fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, e, "fontS c1", True) Then Exit Function
             ' Text
