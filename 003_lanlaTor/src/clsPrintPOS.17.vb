@@ -268,6 +268,19 @@ Partial Public Class clsPrintPOS
 
             Me.DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
             If DoPage(nPntTop, _bDraw, e) Then Exit Function
+            sTmp = nSumSubQty.ToString("##0.#")
+            ns = e.Graphics.MeasureString(sTmp, fontS)
+            If _bDraw Then e.Graphics.DrawString(sTmp, fontS, Brushes.Black, e.MarginBounds.Left, nPntTop)
+            sTmp = "-- Total -- "
+            ns = e.Graphics.MeasureString(sTmp, fontS)
+            If DrawOut(sTmp, fontS, e.MarginBounds.Left + nbrQty + 9, nPntTop, e.MarginBounds.Right - nbrAmount, e.Graphics, e, "", True) Then Exit Function
+            sTmp = nSumSubAmt.ToString("#,##0.00;-#,##0.00")
+            ns = e.Graphics.MeasureString(sTmp, fontS)
+            If _bDraw Then e.Graphics.DrawString(sTmp, fontS, Brushes.Black, e.MarginBounds.Right - ns.Width, nPntTop)
+            nPntTop = nPntTop + ns.Height + 2
+            If DoPage(nPntTop, _bDraw, e) Then Exit Function
+            Me.DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
+            If DoPage(nPntTop, _bDraw, e) Then Exit Function
         End If
 
         Return True
