@@ -31,11 +31,11 @@ Partial Public Class clsPrintPOS
             nWidth_SdBL = szPnt.Width + 5
         End If
 
-        ' The BL column reserves the width of six digits without the 5-pixel gap that the SdBL
+        ' The BL column reserves the width of six digits plus the same 5-pixel gap that the SdBL
         ' column adds.
         sTxtM = "000000"
         szPnt = e.Graphics.MeasureString(sTxtM, fontS)
-        nWidth_BL = szPnt.Width
+        nWidth_BL = szPnt.Width + 5
 
         dt = _dsPnt.Tables("StockPhyWorksheet")
 
@@ -349,18 +349,12 @@ PageOut:
         sAns += "Total Sales: " & nTotalSales.ToString(gszCurrencyFormat)
         sAns += vbCrLf
 
-        If nRounding <> 0 Then
-            sAns += "+ Rounding: " & nRounding.ToString(gszCurrencyFormat)
-            sAns += vbCrLf
-            dTotalSalesinclTax += nRounding
-        End If
-
         dt = dsPnt.Tables("VTrnPymGroup")
         If dt.Rows.Count > 0 Then
 
             For k = 0 To dt.Rows.Count - 1
 
-                If (CBool(dt.Rows(k).Item("pymtypeExpenses")) = True) Then
+                If (dt.Rows(k).Item("pymtypeExpenses") IsNot DBNull.Value AndAlso CBool(dt.Rows(k).Item("pymtypeExpenses")) = True) Then
                 Else
 
                     ' Every non-expense payment type except "Cash" is subtracted, so what remains
