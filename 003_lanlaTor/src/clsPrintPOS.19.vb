@@ -68,6 +68,7 @@ Partial Public Class clsPrintPOS
             GoTo lblEnd
         End If
         Dim szValue As String = _dtCompInfo.Rows(0)("cmpName") ' print company name 
+        SizeF = e.Graphics.MeasureString(szValue, fntData)
         If _bDraw Then Me.DrawCentre(szValue, fntData, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, e, "")
         nPosY += (SizeF.Height + 5)
         If DoPage(nPosY, _bDraw, e) Then
