@@ -252,12 +252,12 @@ Partial Public Class clsPrintPOS
             If Not (IsDBNull(_dtCompInfo.Rows(0).Item("cmpLogoPOS"))) Then
                 Dim logoMs As New MemoryStream
                 logoMs.Write(CType(_dtCompInfo.Rows(0).Item("cmpLogoPOS"), Byte()), 0, CType(_dtCompInfo.Rows(0).Item("cmpLogoPOS"), Byte()).Length)
-                ' The x position centres the image against MarginBounds.Right. For example,
-                ' with Right 280 and width 200, x is 40. j advances by the image height even
+                ' The x position centres the image between the margins. For example, with
+                ' Left 5, Right 280 and width 200, x is 42. j advances by the image height even
                 ' when nothing is drawn, so measuring and drawing reach the same positions.
                 Dim Logo As Image = Image.FromStream(logoMs, False, False)
                 If Me._bDraw Then
-                    e.Graphics.DrawImage(Logo, New Point((e.MarginBounds.Right - Logo.Width) / 2, j))
+                    e.Graphics.DrawImage(Logo, New Point((e.MarginBounds.Left + e.MarginBounds.Right - Logo.Width) / 2, j))
                 End If
 
                 j = j + Logo.Height + 10
@@ -1553,7 +1553,7 @@ Partial Public Class clsPrintPOS
                     FooterImagemS.Write(CType(_dtCompInfo.Rows(0).Item("cmpFooterImg"), Byte()), 0, CType(_dtCompInfo.Rows(0).Item("cmpFooterImg"), Byte()).Length)
                     Dim footerimg As Image = Image.FromStream(FooterImagemS)
                     If Me._bDraw Then
-                        e.Graphics.DrawImage(footerimg, New Point((e.MarginBounds.Right - footerimg.Width) / 2, j))
+                        e.Graphics.DrawImage(footerimg, New Point((e.MarginBounds.Left + e.MarginBounds.Right - footerimg.Width) / 2, j))
                     End If
 
                     j = j + footerimg.Height + 10

@@ -149,9 +149,8 @@ Partial Public Class clsPrintPOS
         If tbl.Rows.Count > 0 Then
             sTmp = "Sales by Bill User"
             ns = e.Graphics.MeasureString(sTmp, fontM)
-            ' The heading's x is half of the space left between 0 and the right margin after the
-            ' text width.
-            If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Right - ns.Width) / 2, nPntTop)
+            ' The heading is centred between the left and right margins.
+            If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - ns.Width) / 2, nPntTop)
             nPntTop = nPntTop + ns.Height + 2
             If DoPage(nPntTop, _bDraw, e) Then Exit Function
             Me.DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
@@ -189,7 +188,7 @@ Partial Public Class clsPrintPOS
             sOld = ""
             sTmp = "Sales by Bill User Detail"
             ns = e.Graphics.MeasureString(sTmp, fontM)
-            If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Right - ns.Width) / 2, nPntTop)
+            If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - ns.Width) / 2, nPntTop)
             nPntTop = nPntTop + ns.Height + 2
             If DoPage(nPntTop, _bDraw, e) Then Exit Function
             Me.DrawLine(fontS, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, False)
@@ -231,7 +230,7 @@ Partial Public Class clsPrintPOS
                     ' An empty user name is printed as "Non Bill User Name".
                     sTmp = "-- " & If(sTmp2 = "", "Non Bill User Name", sTmp2) & " --"
                     ns = e.Graphics.MeasureString(sTmp, fontM)
-                    If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Right - ns.Width) / 2, nPntTop)
+                    If _bDraw Then e.Graphics.DrawString(sTmp, fontM, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - ns.Width) / 2, nPntTop)
                     ' Clearing sOld forces the category heading to print again for the new user,
                     ' even if the category name matches the previous user's last one.
                     sOld = ""

@@ -78,7 +78,7 @@ Partial Public Class clsPrintPOS
         If Not _dtCompInfo.Rows(0)("cmpBchName") Is DBNull.Value AndAlso _dtCompInfo.Rows(0)("cmpBchName") <> "" Then
             szValue = _dtCompInfo.Rows(0)("cmpBchName") ' print branch name 
             SizeF = e.Graphics.MeasureString(szValue, fntData)
-            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
+            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
             nPosY += (SizeF.Height + 5)
             If DoPage(nPosY, _bDraw, e) Then
                 GoTo lblEnd
@@ -88,7 +88,7 @@ Partial Public Class clsPrintPOS
         ' Title of Report 
         szValue = _szPrintTitle
         SizeF = e.Graphics.MeasureString(szValue, fntData)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
         nPosY += SizeF.Height + 1
         If DoPage(nPosY, _bDraw, e) Then
             GoTo lblEnd
@@ -98,7 +98,7 @@ Partial Public Class clsPrintPOS
 
         szValue = "Sales"
         SizeF = e.Graphics.MeasureString(szValue, fntData)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
         nPosY += SizeF.Height + 1
         If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd
 
@@ -212,7 +212,7 @@ Partial Public Class clsPrintPOS
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
             szValue = "Cashier"
             SizeF = e.Graphics.MeasureString(szValue, fntData)
-            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
             nPosY += SizeF.Height + 1
             If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -220,7 +220,7 @@ Partial Public Class clsPrintPOS
                 If sMach <> drW.Rows(nPosI)("MachineName") Then
                     szValue = "--- Cashier: " & drW.Rows(nPosI)("MachineName") & " ---"
                     SizeF = e.Graphics.MeasureString(szValue, fntData)
-                    If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+                    If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
                     nPosY += SizeF.Height + 1
                     If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
                     sMach = drW.Rows(nPosI)("MachineName")
@@ -251,7 +251,7 @@ Partial Public Class clsPrintPOS
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
             szValue = "Transaction Create By"
             SizeF = e.Graphics.MeasureString(szValue, fntData)
-            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
             nPosY += SizeF.Height + 1
             If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -287,7 +287,7 @@ Partial Public Class clsPrintPOS
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
             szValue = "Media"
             SizeF = e.Graphics.MeasureString(szValue, fntData)
-            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
             nPosY += SizeF.Height + 1
             If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -343,7 +343,7 @@ Partial Public Class clsPrintPOS
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
             szValue = "Cash Media"
             SizeF = e.Graphics.MeasureString(szValue, fntData)
-            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+            If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
             nPosY += SizeF.Height + 1
             If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
             Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -364,7 +364,7 @@ Partial Public Class clsPrintPOS
         Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
         szValue = "Tax"
         SizeF = e.Graphics.MeasureString(szValue, fntData)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
         nPosY += SizeF.Height + 1
         If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
         Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -476,7 +476,7 @@ Partial Public Class clsPrintPOS
         Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
         szValue = "Discount"
         SizeF = e.Graphics.MeasureString(szValue, fntData)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
         nPosY += SizeF.Height + 1
         If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
         Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -559,7 +559,7 @@ Partial Public Class clsPrintPOS
         drW = _dsPnt.Tables("StatisticPax")
         szValue = "Statistics"
         SizeF = e.Graphics.MeasureString(szValue, fntData)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntData, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
         nPosY += SizeF.Height + 1
         If DoPage(nPosY, _bDraw, e) Then GoTo lblEnd ' print header title
         Me.DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
@@ -779,7 +779,7 @@ Partial Public Class clsPrintPOS
         DrawLine(fntSub, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, False)
         szValue = "--End--"
         SizeF = e.Graphics.MeasureString(szValue, fntSub)
-        If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, ((e.MarginBounds.Right - e.MarginBounds.Left) - SizeF.Width) / 2, nPosY)
+        If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, nPosY)
 
         ' This is reached only when the whole report fits before a page break. Clearing _nPrevTop
         ' here makes the next print job read the TCommon labels again.

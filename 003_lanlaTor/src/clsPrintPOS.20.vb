@@ -38,17 +38,18 @@ Partial Public Class clsPrintPOS
 
         ' Rows(0) requires _dtCompInfo to hold at least one row.
         szPrintStr = _dtCompInfo.Rows(0).Item("cmpName")
+        sizStr = e.Graphics.MeasureString(szPrintStr, fontCompName)
         DrawCentre(szPrintStr, fontCompName, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, e, "")
         nPntTop = nPntTop + sizStr.Height + 10
 
         szPrintStr = "Stock Transaction"
         sizStr = e.Graphics.MeasureString(szPrintStr, fontCompTitle)
-        e.Graphics.DrawString(szPrintStr, fontCompTitle, Brushes.Black, (e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
+        e.Graphics.DrawString(szPrintStr, fontCompTitle, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 10
 
         szPrintStr = "Printing Date: " & Now.ToString(gszDateTimeShortFormat)
         sizStr = e.Graphics.MeasureString(szPrintStr, fontStd)
-        e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, (e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
+        e.Graphics.DrawString(szPrintStr, fontStd, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
         nPntTop = nPntTop + sizStr.Height + 10
 
         szPrintStr = _szPrintTitle  'note: title has been trim and limit
@@ -241,15 +242,15 @@ Partial Public Class clsPrintPOS
     Private Function DoPage(ByRef nPntTop As Integer, ByRef bDraw As Boolean, ByRef e As System.Drawing.Printing.PrintPageEventArgs) As Boolean
         Dim nPnlTopLimit As Integer
 
-        ' Page-break threshold. For example, a 1000-unit margin height gives 980. A page that
-        ' breaks adds 980 to _nPrevTop, so the next page starts drawing once its layout reaches
+        ' Page-break threshold. For example, a 1000-unit margin height gives 980. The first page
+        ' break adds 980 to _nPrevTop, so the next page starts drawing once its layout reaches
         ' 980.
         nPnlTopLimit = e.MarginBounds.Height - 20
         Dim font As Font
         ' Compares the total length across all pages, not just this page, with _nMaxPaperHeight.
-        If nPntTop + _nPrevTop > _nMaxPaperHeight Then 'if nPntTop > _nMaxPaperHeight = stop
-            ' With PaperLengthNotControl set to "1" this returns False at once, and the page-break
-            ' branches below are not evaluated on that call.
+        If nPntTop + _nPrevTop > _nMaxPaperHeight AndAlso mdRegistry.mdRegGetLocalMachineString("PaperLengthNotControl", "0") <> "1" Then 'if nPntTop > _nMaxPaperHeight = stop
+            ' With PaperLengthNotControl set to "1" this branch is not entered, and the page-break
+            ' branches below are still evaluated.
             If mdRegistry.mdRegGetLocalMachineString("PaperLengthNotControl", "0") = "1" Then
                 Return False
             Else
@@ -267,7 +268,7 @@ Partial Public Class clsPrintPOS
                 Return True
             End If
         ElseIf _nPrevTop > 0 And bDraw And nPntTop >= nPnlTopLimit Then
-            _nPrevTop = _nPrevTop + nPnlTopLimit
+            _nPrevTop = _nPrevTop + nPnlTopLimit - e.MarginBounds.Top
             e.HasMorePages = True
             Return True
         ElseIf _nPrevTop <= nPntTop And bDraw = False Then
@@ -473,11 +474,11 @@ PrintExit:
 
         szPrintStr = _dtCompInfo.Rows(0).Item("cmpName")
         DrawCentre(szPrintStr, fontCompName, e.MarginBounds.Left, nPntTop, e.MarginBounds.Right, e.Graphics, e, "")
-        nPntTop = nPntTop + 10
+        nPntTop = nPntTop + e.Graphics.MeasureString(szPrintStr, fontCompName).Height + 10
         For Each szPrintStr In New String() {"Stock Transaction", "Printing Date: " & Now.ToString(gszDateTimeShortFormat), _szPrintTitle}
             Dim fontLine As Font = If(szPrintStr = "Stock Transaction", fontCompTitle, fontStd)
             sizStr = e.Graphics.MeasureString(szPrintStr, fontLine)
-            e.Graphics.DrawString(szPrintStr, fontLine, Brushes.Black, (e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
+            e.Graphics.DrawString(szPrintStr, fontLine, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sizStr.Width) / 2, nPntTop)
             nPntTop = nPntTop + sizStr.Height + 10
         Next
         _bDraw = True

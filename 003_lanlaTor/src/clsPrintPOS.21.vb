@@ -188,7 +188,7 @@ L_endsub:
 
         sText = _dtCompInfo.Rows(0)("cmpName")
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 5
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
@@ -198,7 +198,7 @@ L_endsub:
         If _dtCompInfo.Rows(0)("cmpBchName") IsNot DBNull.Value AndAlso _dtCompInfo.Rows(0)("cmpBchName") <> "" Then
             sText = _dtCompInfo.Rows(0)("cmpBchName")
             sz = e.Graphics.MeasureString(sText, fT10)
-            If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, nRowTop)
+            If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
             nRowTop += sz.Height + 5
             If DoPage(nRowTop, _bDraw, e) Then
                 GoTo L_endsub
@@ -209,7 +209,7 @@ L_endsub:
 
         sText = _szPrintTitle
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 5
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
@@ -217,7 +217,7 @@ L_endsub:
 
         sText = "Commission Detail"
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 1
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
@@ -261,7 +261,7 @@ L_endsub:
                 ' Reset per group so each subtotal covers only that user's rows.
                 nStaffCommision = 0
                 sz = e.Graphics.MeasureString(sText, fT10)
-                If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, nRowTop)
+                If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
                 nRowTop += sz.Height + 1
             End If
             sText = dtCommissionByCapturn.Rows(i).Item("Qty")
@@ -344,7 +344,7 @@ L_endsub:
 
         sText = _dtCompInfo.Rows(0)("cmpName")
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 5
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
@@ -352,7 +352,7 @@ L_endsub:
         If _dtCompInfo.Rows(0)("cmpBchName") IsNot DBNull.Value AndAlso _dtCompInfo.Rows(0)("cmpBchName") <> "" Then
             sText = _dtCompInfo.Rows(0)("cmpBchName")
             sz = e.Graphics.MeasureString(sText, fT10)
-            If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, nRowTop)
+            If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
             nRowTop += sz.Height + 5
             If DoPage(nRowTop, _bDraw, e) Then
                 GoTo L_endsub
@@ -368,7 +368,7 @@ L_endsub:
 
         sText = _szPrintTitle
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 10
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
@@ -376,7 +376,7 @@ L_endsub:
 
         sText = "Commission Summary"
         sz = e.Graphics.MeasureString(sText, fT10)
-        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - sz.Width) / 2, nRowTop)
+        If _bDraw Then e.Graphics.DrawString(sText, fT10, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, nRowTop)
         nRowTop += sz.Height + 1
         If DoPage(nRowTop, _bDraw, e) Then
             GoTo L_endsub
