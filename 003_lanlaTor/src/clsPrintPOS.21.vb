@@ -385,7 +385,7 @@ L_endsub:
 
         dtCommissionByCapturn = _dsPnt.Tables("CommissionByCapturnSum")
 
-        Dim szQty As SizeF
+        Dim szQty As SizeF = e.Graphics.MeasureString("00000", fT8)
         Dim sUserName As String = ""
         Dim nStaffCommision As Decimal = 0
         For i = 0 To dtCommissionByCapturn.Rows.Count - 1
@@ -400,7 +400,7 @@ L_endsub:
             ln = sz.Width + 8
             sText = dtCommissionByCapturn.Rows(i).Item("OrderByUser")
             sz = e.Graphics.MeasureString(sText, fT8)
-            If _bDraw Then e.Graphics.DrawString(sText, fT8, Brushes.Black, e.MarginBounds.Left + ln, nRowTop)
+            If _bDraw Then e.Graphics.DrawString(sText, fT8, Brushes.Black, e.MarginBounds.Left + If(szQty.Width > ln, szQty.Width, ln), nRowTop)
             sText = CDec(dtCommissionByCapturn.Rows(i).Item("Commission")).ToString("#,##0.00;-#,##0.00")
             sz = e.Graphics.MeasureString(sText, fT8)
             If _bDraw Then e.Graphics.DrawString(sText, fT8, Brushes.Black, e.MarginBounds.Right - sz.Width, nRowTop)

@@ -120,6 +120,16 @@ Partial Public Class clsPrintPOS
             Dim aryWord() As String
             Dim strWord As String = ""
 
+            ' widest quantity text, so every name starts in the same column
+            xQty2 = 0
+            For x = 0 To dt.Rows.Count - 1
+                str = dt.Rows(x).Item("Qty")
+                sz = .Graphics.MeasureString(str, fntDtl)
+                If sz.Width > xQty2 Then
+                    xQty2 = Math.Ceiling(sz.Width)
+                End If
+            Next
+
             For x = 0 To dt.Rows.Count - 1
 
                 'qty
@@ -128,10 +138,9 @@ Partial Public Class clsPrintPOS
                 If _bDraw Then
                     .Graphics.DrawString(str, fntDtl, Brushes.Black, .MarginBounds.Left, y)
                 End If
-                ' The name column starts 8 past the width of this row's own quantity text. Names
-                ' only line up when the quantities are the same width: a 10-wide "12" puts the
-                ' name at Left + 18.
-                xQty1 = sz.Width + 8
+                ' The name column starts 8 past the width of the widest quantity text, so names
+                ' line up whatever the width of each row's quantity.
+                xQty1 = xQty2 + 8
 
                 'description
                 str = dt.Rows(x).Item("BillUserName")
