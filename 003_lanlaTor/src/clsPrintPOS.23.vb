@@ -152,7 +152,7 @@ Partial Public Class clsPrintPOS
             Dim aryNil() As String = {"100.00", "50.00", "20.00", "10.00", "5.00", "2.00", "1.00", "0.50", "0.20", "0.10", "0.05", "0.01"}
             ' The count block prints only when the first denomination column is not null. The
             ' other columns go straight into an Integer with no null test of their own.
-            If Not drx(0).Item(ary100(0)) Is System.DBNull.Value Then
+            If Not drx.Rows(0).Item(ary100(0)) Is System.DBNull.Value Then
 
                 For iy = 0 To ary100.Length - 1
                     'nominal
@@ -164,7 +164,7 @@ Partial Public Class clsPrintPOS
                         .Graphics.DrawString(sz, fona, Brushes.Black, .MarginBounds.Right - szr.Width - iPtrMargin, iPage)
                     End If
 
-                    ii = drx(0).Item(ary100(iy))
+                    ii = drx.Rows(0).Item(ary100(iy))
                     sz = "x " & ii
                     szr = .Graphics.MeasureString(sz, fona)
                     If _bDraw Then
