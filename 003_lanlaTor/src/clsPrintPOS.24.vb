@@ -171,10 +171,10 @@ Partial Public Class clsPrintPOS
 
         szTxt = "Total Amount:"
         oSize = e.Graphics.MeasureString(szTxt, fontBold)
-        e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, e.MarginBounds.Right - oSize.Width - nColQty, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, e.MarginBounds.Right - oSize.Width - nColQty, nTopDetl)
         szTxt = nAmount.ToString("#,##0.00;-#,##0.00")
         oSize = e.Graphics.MeasureString(szTxt, fontBold)
-        e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, e.MarginBounds.Right - oSize.Width, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, e.MarginBounds.Right - oSize.Width, nTopDetl)
         nTopDetl += oSize.Height + 1
         nTopDetl += oSize.Height + 1
 
