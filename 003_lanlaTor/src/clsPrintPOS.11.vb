@@ -429,9 +429,7 @@ Partial Public Class clsPrintPOS
                         szDraw = szRef.Substring(j, k - 1 - j)
                         szMeasureSize = grp.MeasureString(szDraw, fFont)
                         If _bDraw Then
-                            ' This centres within the width nRight - nLeft, measured from zero.
-                            ' For example, nRight 280, nLeft 10 and a width of 100 give x = 85.
-                            grp.DrawString(szDraw, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                            grp.DrawString(szDraw, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                         End If
                         nTop = CInt(nTop + szMeasureSize.Height)
 
@@ -444,11 +442,11 @@ Partial Public Class clsPrintPOS
                 szDraw = szRef.Substring(j, szRef.Length - j)
                 szMeasureSize = grp.MeasureString(szDraw, fFont)
                 If _bDraw Then
-                    grp.DrawString(szDraw, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                    grp.DrawString(szDraw, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                 End If
             Else
                 If _bDraw Then
-                    grp.DrawString(szRef, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                    grp.DrawString(szRef, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                 End If
             End If
         Next

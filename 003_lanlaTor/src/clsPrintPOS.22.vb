@@ -52,7 +52,7 @@ Partial Public Class clsPrintPOS
             str = _dtCompInfo.Rows(0).Item("cmpName")
             sz = .Graphics.MeasureString(str, fntBold)
             If _bDraw Then
-                .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Right - sz.Width) / 2, y)
+                .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - sz.Width) / 2, y)
             End If
             ' y is Integer and Height is Single, so the sum is rounded to the nearest whole, ties
             ' to even: 12.5 + 2 = 14.5 gives 14.
@@ -70,7 +70,7 @@ Partial Public Class clsPrintPOS
                     str = _dtCompInfo.Rows(0).Item("cmpBchName")
                     sz = .Graphics.MeasureString(str, fntBold)
                     If _bDraw Then
-                        .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Right - sz.Width) / 2, y)
+                        .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - sz.Width) / 2, y)
                     End If
 
                     y += sz.Height + 5
@@ -91,7 +91,7 @@ Partial Public Class clsPrintPOS
             str = "Bill By User"
             sz = .Graphics.MeasureString(str, fntBold)
             If _bDraw Then
-                .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - sz.Width) / 2, y)
+                .Graphics.DrawString(str, fntBold, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - sz.Width) / 2, y)
             End If
 
             y += sz.Height + 1
@@ -242,7 +242,7 @@ x9999:
             str1 = _szPrintTitle
             sz = .Graphics.MeasureString(str1, fntBold)
             If _bDraw Then
-                .Graphics.DrawString(str1, fntBold, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - sz.Width) / 2, y)
+                .Graphics.DrawString(str1, fntBold, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - sz.Width) / 2, y)
             End If
 
             y += sz.Height + 1
@@ -347,7 +347,7 @@ x9999:
             str = "--End--"
             sz = .Graphics.MeasureString(str, fntDtl)
             If _bDraw Then
-                .Graphics.DrawString(str, fntDtl, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - sz.Width) / 2, y)
+                .Graphics.DrawString(str, fntDtl, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - sz.Width) / 2, y)
             End If
 
 x9999:
@@ -442,7 +442,7 @@ x9999:
             str = _dtCompInfo.Rows(0).Item("cmpName")
             sz = e.Graphics.MeasureString(str, fntBold)
             If _bDraw Then
-                e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, y)
+                e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, y)
             End If
             y += sz.Height + 5
 
@@ -456,7 +456,7 @@ x9999:
                     str = _dtCompInfo.Rows(0).Item("cmpBchName")
                     sz = e.Graphics.MeasureString(str, fntBold)
                     If _bDraw Then
-                        e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Right - sz.Width) / 2, y)
+                        e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, y)
                     End If
                     y += sz.Height + 5
                     ' set up dopage
@@ -476,7 +476,7 @@ x9999:
             str = "Opening Cash"
             sz = e.Graphics.MeasureString(str, fntBold)
             If _bDraw Then
-                e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - sz.Width) / 2, y)
+                e.Graphics.DrawString(str, fntBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - sz.Width) / 2, y)
             End If
             y += sz.Height + 1
 

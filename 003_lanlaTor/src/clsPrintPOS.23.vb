@@ -51,8 +51,8 @@ Partial Public Class clsPrintPOS
             sz = _dtCompInfo.Rows(0).Item("cmpName")
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                ' x = (Right - width) / 2. For example, Right 300 and width 100 gives 100.
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                ' x = (Left + Right - width) / 2. For example, Left 10, Right 300 and width 100 gives 105.
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 5
 
@@ -68,7 +68,7 @@ Partial Public Class clsPrintPOS
                     sz = _dtCompInfo.Rows(0).Item("cmpBchName")
                     szr = .Graphics.MeasureString(sz, fon1)
                     If _bDraw Then
-                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
                     End If
                     iPage += szr.Height + 5
 
@@ -89,9 +89,8 @@ Partial Public Class clsPrintPOS
             sz = "Additional Cash"
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                ' Unlike the header, this title subtracts the left margin: (Right - Left - width)
-                ' / 2.
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - szr.Width) / 2, iPage)
+                ' Centred between the margins, as the header is.
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 1
 
@@ -289,7 +288,7 @@ get_out:
             sz = _dtCompInfo.Rows(0).Item("cmpName")
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 5
 
@@ -305,7 +304,7 @@ get_out:
                     sz = _dtCompInfo.Rows(0).Item("cmpBchName")
                     szr = .Graphics.MeasureString(sz, fon1)
                     If _bDraw Then
-                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
                     End If
                     iPage += szr.Height + 5
 
@@ -326,7 +325,7 @@ get_out:
             sz = "Cash Expenses"
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - szr.Width) / 2, iPage)
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 1
 
@@ -491,7 +490,7 @@ get_out:
             sz = _dtCompInfo.Rows(0).Item("cmpName")
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 5
 
@@ -507,7 +506,7 @@ get_out:
                     sz = _dtCompInfo.Rows(0).Item("cmpBchName")
                     szr = .Graphics.MeasureString(sz, fon1)
                     If _bDraw Then
-                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - szr.Width) / 2, iPage)
+                        .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
                     End If
                     iPage += szr.Height + 5
 
@@ -529,7 +528,7 @@ get_out:
             sz = "Cash Skim"
             szr = .Graphics.MeasureString(sz, fon1)
             If _bDraw Then
-                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Right - .MarginBounds.Left - szr.Width) / 2, iPage)
+                .Graphics.DrawString(sz, fon1, Brushes.Black, (.MarginBounds.Left + .MarginBounds.Right - szr.Width) / 2, iPage)
             End If
             iPage += szr.Height + 1
 

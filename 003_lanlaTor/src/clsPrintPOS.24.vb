@@ -60,7 +60,7 @@ Partial Public Class clsPrintPOS
         ' The company name comes from row 0. The branch name is read only from a second row.
         szTxt = _dtCompInfo.Rows(0).Item("cmpName")
         oSize = e.Graphics.MeasureString(szTxt, fontBold)
-        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
         nTopDetl += oSize.Height + 5
         If DoPage(nTopDetl, _bDraw, e) Then GoTo PrintExit
 
@@ -71,14 +71,14 @@ Partial Public Class clsPrintPOS
            _dtCompInfo.Rows(1).Item("cmpBchName") <> "" Then
             szTxt = _dtCompInfo.Rows(1).Item("cmpBchName")
             oSize = e.Graphics.MeasureString(szTxt, fontBold)
-            If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
+            If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
             nTopDetl += oSize.Height + 5
             If DoPage(nTopDetl, _bDraw, e) Then GoTo PrintExit
         End If
 
         szTxt = _szPrintTitle
         oSize = e.Graphics.MeasureString(szTxt, fontBold)
-        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - oSize.Width) / 2, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
         nTopDetl += oSize.Height + 1
         If DoPage(nTopDetl, _bDraw, e) Then GoTo PrintExit
 
@@ -94,7 +94,7 @@ Partial Public Class clsPrintPOS
             szTxt = "Good Return"
         End If
         oSize = e.Graphics.MeasureString(szTxt, fontBold)
-        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - oSize.Width) / 2, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
         nTopDetl += oSize.Height + 1
         If DoPage(nTopDetl, _bDraw, e) Then GoTo PrintExit
 
@@ -184,7 +184,7 @@ Partial Public Class clsPrintPOS
 
         szTxt = "--End--"
         oSize = e.Graphics.MeasureString(szTxt, fontNormal)
-        If _bDraw Then e.Graphics.DrawString(szTxt, fontNormal, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - oSize.Width) / 2, nTopDetl)
+        If _bDraw Then e.Graphics.DrawString(szTxt, fontNormal, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - oSize.Width) / 2, nTopDetl)
 
 PrintExit:
         fontNormal.Dispose()

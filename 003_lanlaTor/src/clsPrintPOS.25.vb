@@ -61,8 +61,8 @@ Partial Public Class clsPrintPOS
 
         ' Each TCommon query must return at least one row, because Tables(n)(0) throws on an empty
         ' result. A null or empty comString falls back to the fixed label.
-        VTotalSvc = If(dsData.Tables(0)(0)("comString") IsNot DBNull.Value AndAlso dsData.Tables(0)(0)("comString") <> "", dsData.Tables(0)(0)("comString"), "Svc Chg")
-        VTotalGov = If(dsData.Tables(1)(0)("comString") IsNot DBNull.Value AndAlso dsData.Tables(1)(0)("comString") <> "", dsData.Tables(1)(0)("comString"), "Gov Tax")
+        VTotalSvc = If(dsData.Tables(0).Rows(0)("comString") IsNot DBNull.Value AndAlso dsData.Tables(0).Rows(0)("comString") <> "", dsData.Tables(0).Rows(0)("comString"), "Svc Chg")
+        VTotalGov = If(dsData.Tables(1).Rows(0)("comString") IsNot DBNull.Value AndAlso dsData.Tables(1).Rows(0)("comString") <> "", dsData.Tables(1).Rows(0)("comString"), "Gov Tax")
 
         ' The fonts are created after the paper-size exit and after the database read. The early
         ' exit therefore has nothing to dispose, and an exception in the read happens before any
@@ -87,13 +87,13 @@ Partial Public Class clsPrintPOS
         End If
 
         vName = CStr(_dtCompInfo.Rows(0).Item("cmpName"))
-        ' The company name is centred against the right margin alone, at (Right - width) / 2. With
-        ' Right at 290 and a width of 100, it starts at x 95.
+        ' The company name is centred between the margins, at (Left + Right - width) / 2. With
+        ' Left at 10, Right at 290 and a width of 100, it starts at x 100.
         sizeName = e.Graphics.MeasureString(vName, fuHead)
 
         If _bDraw Then
             e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                       (rectPrintingArea.Right - sizeName.Width) / 2, _
+                                       (rectPrintingArea.Left + rectPrintingArea.Right - sizeName.Width) / 2, _
                                       drawHeight)
         End If
         ' The company and branch lines get 5 extra units below them. Every other line gets 1.
@@ -112,7 +112,7 @@ Partial Public Class clsPrintPOS
 
             If _bDraw Then
                 e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                           (rectPrintingArea.Right - sizeName.Width) / 2, _
+                                           (rectPrintingArea.Left + rectPrintingArea.Right - sizeName.Width) / 2, _
                                           drawHeight)
             End If
             drawHeight = drawHeight + sizeName.Height + 5
@@ -126,11 +126,11 @@ Partial Public Class clsPrintPOS
         sizeName = e.Graphics.MeasureString(vName, fuHead)
 
         If _bDraw Then
-            ' The title and all section headings use (Right - Left - width) / 2 instead. With Left
-            ' at 10, Right at 290 and a width of 100, this gives x 90, which is 5 units left of
+            ' The title and all section headings use the same (Left + Right - width) / 2. With Left
+            ' at 10, Right at 290 and a width of 100, this gives x 100, level with
             ' the company name.
             e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                  (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                  (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                                   drawHeight)
         End If
         drawHeight = drawHeight + sizeName.Height + 1
@@ -149,7 +149,7 @@ Partial Public Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                  (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                  (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                                   drawHeight)
         End If
         drawHeight = drawHeight + sizeName.Height + 1
@@ -450,7 +450,7 @@ Partial Public Class clsPrintPOS
 
             If _bDraw Then
                 e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                      (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                      (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                                       drawHeight)
             End If
             drawHeight = drawHeight + sizeName.Height + 1
@@ -470,7 +470,7 @@ Partial Public Class clsPrintPOS
                     sizeName = e.Graphics.MeasureString(vName, fuHead)
                     If _bDraw Then
                         e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                               (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                               (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                                                drawHeight)
                     End If
                     drawHeight = drawHeight + sizeName.Height + 1
@@ -528,7 +528,7 @@ Partial Public Class clsPrintPOS
 
             If _bDraw Then
                 e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                      (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                      (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                     drawHeight)
             End If
             drawHeight = drawHeight + sizeName.Height + 1
@@ -613,7 +613,7 @@ Partial Public Class clsPrintPOS
 
                 If _bDraw Then
                     e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                          (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                          (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                                         drawHeight)
                 End If
                 drawHeight = drawHeight + sizeName.Height + 1
@@ -695,7 +695,7 @@ Partial Public Class clsPrintPOS
 
             If _bDraw Then
                 e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                      (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                      (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                     drawHeight)
             End If
             drawHeight = drawHeight + sizeName.Height + 1
@@ -815,7 +815,7 @@ Partial Public Class clsPrintPOS
 
             If _bDraw Then
                 e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                      (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                      (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                     drawHeight)
             End If
             drawHeight = drawHeight + sizeName.Height + 1
@@ -872,7 +872,7 @@ Partial Public Class clsPrintPOS
 
                 If _bDraw Then
                     e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                          (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                          (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                         drawHeight)
                 End If
                 drawHeight = drawHeight + sizeName.Height + 1
@@ -984,7 +984,7 @@ Partial Public Class clsPrintPOS
 
                 If _bDraw Then
                     e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                          (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                          (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                         drawHeight)
                 End If
                 drawHeight = drawHeight + sizeName.Height + 1
@@ -1086,7 +1086,7 @@ Partial Public Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                  (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                  (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                 drawHeight)
         End If
         drawHeight = drawHeight + sizeName.Height + 1
@@ -1305,7 +1305,7 @@ Partial Public Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(vName, fuHead, Brushes.Black, _
-                                  (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                  (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                 drawHeight)
         End If
         drawHeight = drawHeight + sizeName.Height + 1
@@ -1813,7 +1813,7 @@ Partial Public Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(vName, fubody, Brushes.Black, _
-                                  (e.MarginBounds.Right - e.MarginBounds.Left - sizeName.Width) / 2, _
+                                  (e.MarginBounds.Left + e.MarginBounds.Right - sizeName.Width) / 2, _
                     drawHeight)
         End If
 

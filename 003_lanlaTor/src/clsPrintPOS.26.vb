@@ -88,7 +88,7 @@ Partial Public Class clsPrintPOS
         szStr = _dtCompInfo.Rows(0)("cmpName")
         szs = e.Graphics.MeasureString(szStr, fntLgo)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
         nY = nY + szs.Height + 5
 
@@ -103,7 +103,7 @@ Partial Public Class clsPrintPOS
             szStr = _dtCompInfo.Rows(0)("cmpBchName")
             szs = e.Graphics.MeasureString(szStr, fntLgo)
             If _bDraw Then
-                e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - szs.Width) / 2, nY)
+                e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
             End If
             nY = nY + szs.Height + 5
 
@@ -117,7 +117,7 @@ Partial Public Class clsPrintPOS
             szStr = _szPrintTitle
             szs = e.Graphics.MeasureString(szStr, fntLgo)
             If _bDraw Then
-                e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+                e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
             End If
 
         End If
@@ -132,7 +132,7 @@ Partial Public Class clsPrintPOS
         szStr = "Captain Order List"
         szs = e.Graphics.MeasureString(szStr, fntLgo)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
         nY = nY + szs.Height + 1
 
@@ -184,7 +184,7 @@ Partial Public Class clsPrintPOS
                 szStr = dtDtl.Rows(i)("Captain")
                 szs = e.Graphics.MeasureString(szStr, fntLgo)
                 If _bDraw Then
-                    e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+                    e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
                 End If
                 nY = nY + szs.Height + 1
 
@@ -279,7 +279,7 @@ Partial Public Class clsPrintPOS
         szStr = "--End--"
         szs = e.Graphics.MeasureString(szStr, fntRpt)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntRpt, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntRpt, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
 
 
@@ -390,7 +390,7 @@ EndPrint:
         szStr = _szPrintTitle
         szs = e.Graphics.MeasureString(szStr, fntLgo)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
 
         nY = nY + szs.Height + 1
@@ -404,7 +404,7 @@ EndPrint:
         szStr = "Log Summery"
         szs = e.Graphics.MeasureString(szStr, fntLgo)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
         nY = nY + szs.Height + 1
 
@@ -609,7 +609,7 @@ EndPrint:
         szStr = "Log List"
         szs = e.Graphics.MeasureString(szStr, fntLgo)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntLgo, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
         nY = nY + szs.Height + 1
 
@@ -681,7 +681,7 @@ EndPrint:
         szStr = "--End--"
         szs = e.Graphics.MeasureString(szStr, fntRpt)
         If _bDraw Then
-            e.Graphics.DrawString(szStr, fntRpt, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - szs.Width) / 2, nY)
+            e.Graphics.DrawString(szStr, fntRpt, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - szs.Width) / 2, nY)
         End If
 
 

@@ -54,7 +54,7 @@ Partial Public Class clsPrintPOS
         strPrint = _dtCompInfo.Rows(0)("cmpName")
         SizeF = e.Graphics.MeasureString(strPrint, rptFontBold)
         If _bDraw Then
-            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Right - SizeF.Width) / 2, Y)
+            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
         End If
         Y += SizeF.Height + 5
         If Me.DoPage(Y, _bDraw, e) Then
@@ -66,7 +66,7 @@ Partial Public Class clsPrintPOS
             strPrint = _dtCompInfo.Rows(0)("cmpBchName")
             SizeF = e.Graphics.MeasureString(strPrint, rptFontBold)
             If _bDraw Then
-                e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Right - SizeF.Width) / 2, Y)
+                e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
             End If
             Y += SizeF.Height + 5
             If Me.DoPage(Y, _bDraw, e) Then
@@ -77,7 +77,7 @@ Partial Public Class clsPrintPOS
         strPrint = _szPrintTitle
         SizeF = e.Graphics.MeasureString(strPrint, rptFontBold)
         If _bDraw Then
-            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - SizeF.Width) / 2, Y)
+            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
         End If
         Y += SizeF.Height + 1
         If Me.DoPage(Y, _bDraw, e) Then
@@ -88,7 +88,7 @@ Partial Public Class clsPrintPOS
         strPrint = "Captain Order List"
         SizeF = e.Graphics.MeasureString(strPrint, rptFontBold)
         If _bDraw Then
-            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - SizeF.Width) / 2, Y)
+            e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
         End If
         Y += SizeF.Height + 1
         If Me.DoPage(Y, _bDraw, e) Then
@@ -109,7 +109,7 @@ Partial Public Class clsPrintPOS
                 strPrint = tDt.Rows(X)("Captain")
                 SizeF = e.Graphics.MeasureString(strPrint, rptFontBold)
                 If _bDraw Then
-                    e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - SizeF.Width) / 2, Y)
+                    e.Graphics.DrawString(strPrint, rptFontBold, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
                 End If
                 Y += SizeF.Height + 1
                 If Me.DoPage(Y, _bDraw, e) Then
@@ -170,7 +170,7 @@ Partial Public Class clsPrintPOS
         strPrint = "--End--"
         SizeF = e.Graphics.MeasureString(strPrint, rptFont)
         If _bDraw Then
-            e.Graphics.DrawString(strPrint, rptFont, Brushes.Black, (e.MarginBounds.Right - e.MarginBounds.Left - SizeF.Width) / 2, Y)
+            e.Graphics.DrawString(strPrint, rptFont, Brushes.Black, (e.MarginBounds.Left + e.MarginBounds.Right - SizeF.Width) / 2, Y)
         End If
 
 DONE:
