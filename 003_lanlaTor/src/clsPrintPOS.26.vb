@@ -365,6 +365,7 @@ EndPrint:
         End If
 
         szStr = _dtCompInfo.Rows(0)("cmpName")
+        szs = e.Graphics.MeasureString(szStr, fntLgo)
         DrawCentre(szStr, fntLgo, e.MarginBounds.Left, nY, e.MarginBounds.Right, e.Graphics, e, "")
 
         nY = nY + szs.Height + 5
@@ -377,6 +378,7 @@ EndPrint:
             AndAlso _dtCompInfo.Rows(0)("cmpBchName") <> "" Then
 
             szStr = _dtCompInfo.Rows(0)("cmpBchName")
+            szs = e.Graphics.MeasureString(szStr, fntLgo)
             DrawCentre(szStr, fntLgo, e.MarginBounds.Left, nY, e.MarginBounds.Right, e.Graphics, e, "")
 
             nY = nY + szs.Height + 5

@@ -91,6 +91,7 @@ Partial Public Class clsPrintPOS
         If DoPage(nPosY, _bDraw, e) Then GoTo isDONE
 
         sPrintString = _dtCompInfo.Rows(0)("cmpActComName")
+        SizeF = e.Graphics.MeasureString(sPrintString, fntSmallBold)
         DrawCentre(sPrintString, fntSmallBold, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, e, "fontM")
         nPosY += SizeF.Height + 5
         If DoPage(nPosY, _bDraw, e) Then GoTo isDONE
@@ -114,6 +115,7 @@ Partial Public Class clsPrintPOS
         ' The branch name prints only when it is non-null and non-empty.
         If (_dtCompInfo.Rows(0)("cmpBchName") IsNot DBNull.Value AndAlso _dtCompInfo.Rows(0)("cmpBchName") <> "") Then
             sPrintString = CStr(_dtCompInfo.Rows(0)("cmpBchName"))
+            SizeF = e.Graphics.MeasureString(sPrintString, fntSmallBold)
             DrawCentre(sPrintString, fntSmallBold, e.MarginBounds.Left, nPosY, e.MarginBounds.Right, e.Graphics, e, "fontM")
             nPosY += SizeF.Height + 5
             If DoPage(nPosY, _bDraw, e) Then GoTo isDONE
