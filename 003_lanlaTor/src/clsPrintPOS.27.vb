@@ -439,6 +439,7 @@ isDONE:
         fntSmall.Dispose()
         fntSmallBold.Dispose()
         fntLarge.Dispose()
+        fntAddr.Dispose()
 
     End Sub
 
