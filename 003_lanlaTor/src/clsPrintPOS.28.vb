@@ -68,9 +68,9 @@ Public Partial Class clsPrintPOS
         szPrint = _dtCompInfo.Rows(0).Item("cmpName")
         szPrintSize = e.Graphics.MeasureString(szPrint, fontRptTitle)
         If _bDraw Then
-            ' Centred against the right margin. Example: right 300 and width 100 give x = 100.
+            ' Centred between the margins. Example: left 10, right 300 and width 100 give x = 105.
             e.Graphics.DrawString(szPrint, fontRptTitle, Brushes.Black,
-                                       (e.MarginBounds.Right - szPrintSize.Width) / 2, nTop)
+                                       (e.MarginBounds.Left + e.MarginBounds.Right - szPrintSize.Width) / 2, nTop)
         End If
         nTop = nTop + szPrintSize.Height + 5
 
@@ -84,7 +84,7 @@ Public Partial Class clsPrintPOS
                 szPrintSize = e.Graphics.MeasureString(szPrint, fontRptTitle)
                 If _bDraw Then
                     e.Graphics.DrawString(szPrint, fontRptTitle, Brushes.Black,
-                                               (e.MarginBounds.Right - szPrintSize.Width) / 2, nTop)
+                                               (e.MarginBounds.Left + e.MarginBounds.Right - szPrintSize.Width) / 2, nTop)
                 End If
                 nTop = nTop + szPrintSize.Height + 5
                 If DoPage(nTop, _bDraw, e) Then GoTo PrintEnd
@@ -97,7 +97,7 @@ Public Partial Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(szPrint, fontRptTitle, Brushes.Black,
-                                         (e.MarginBounds.Right - e.MarginBounds.Left - szPrintSize.Width) / 2, nTop)
+                                         e.MarginBounds.Left + (e.MarginBounds.Right - e.MarginBounds.Left - szPrintSize.Width) / 2, nTop)
         End If
 
         dtable = _dsPnt.Tables("VTrnFull")
