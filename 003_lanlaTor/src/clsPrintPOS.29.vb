@@ -133,6 +133,10 @@ Partial Public Class clsPrintPOS
         ' report font and an offset of 0, so a value of 2 gives sizes 8, 12, 13 and 18.
         _newFontSize = mdVal(mdRegGetLocalMachineString("NewOrderListFontPoint", "0"))
         sFontName = mdRegGetLocalMachineString("NewOrderListFontName", _szFontRptName)
+        fixFontS8.Dispose()
+        fixFont.Dispose()
+        fixFontBie.Dispose()
+        FB.Dispose()
         fixFontS8 = New Font(sFontName, 6 + _newFontSize)
         fixFont = New Font(sFontName, 10 + _newFontSize)
         fixFontBie = New Font(sFontName, 11 + _newFontSize)
