@@ -246,6 +246,8 @@ Partial Public Class clsPrintPOS
 
         g = Graphics.FromImage(white)
         g.DrawImage(bmpResult, 0, 0, white.Width + 1, white.Height + 1) '+1 to compansate division
+        g.Dispose()
+        bmpResult.Dispose()
 
         Dim rcRcrd As RectangleF
         Dim bmpRcrd As Bitmap
@@ -298,6 +300,7 @@ Partial Public Class clsPrintPOS
                 newImagePart.Save(fs, System.Drawing.Imaging.ImageFormat.Bmp)
             End Using
             newImagePart.Dispose()
+            bmpRcrd.Dispose()
 
             If bIsLastPage Then Exit Do
             nLoop = nLoop + 1
