@@ -146,6 +146,8 @@ Partial Public Class clsPrintPOS
             ' The renaming below expects every result set, so the fill must have succeeded.
             If cSB.IsConnOK(False) Then
                 cSB.FillData(szSQL, ds)
+            Else
+                Return Nothing
             End If
         End Using
 
@@ -281,6 +283,7 @@ Partial Public Class clsPrintPOS
 
             ' The print code reads the report type from here.
             _nStyle1 = nType
+            _szPrintTitle = szPrintTitle
 
             _enumPntType = enumPntDrw.CashClose
             _bEOD = bEOD
