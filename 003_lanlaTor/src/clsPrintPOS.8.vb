@@ -70,7 +70,7 @@ Partial Public Class clsPrintPOS
         CharSize = gr.MeasureString(strLine, fntBig)
         ' The order number is right-aligned in the 42pt font on the same line as the sequence.
         gr.DrawString(strLine, fntBig, Brushes.Black, e.MarginBounds.Right - CharSize.Width, intTop)
-        intTop = CInt(CharSize.Height + 2)
+        intTop = CInt(intTop + CharSize.Height + 2)
 
         If _bShowKtnName Then
             strLine = "³厨房: " + dt.Rows(0)("pnthdrKtnName")
