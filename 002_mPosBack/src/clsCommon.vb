@@ -1704,7 +1704,7 @@ end;
         Dim pColCriAdd As String
 
         If dtFrom.Minute = 59 Then
-            dtFrom = New Date(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, dtFrom.Minute, 59, 999)
+            dtFrom = New Date(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, dtFrom.Minute, 0, 0)
         End If
         If dtTo.Minute = 59 Then
             dtTo = New Date(dtTo.Year, dtTo.Month, dtTo.Day, dtTo.Hour, dtTo.Minute, 59, 999)

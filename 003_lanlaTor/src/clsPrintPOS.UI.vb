@@ -15,9 +15,10 @@ Partial Public Class clsPrintPOS
                                              ByVal bSchTime As Boolean) As String
 
         ' A "to" time at minute 59 is stretched to the end of that minute, so 23:59 becomes
-        ' 23:59:59.999 and the whole minute is counted. The same rule is applied to dtFrom.
+        ' 23:59:59.999 and the whole minute is counted. A "from" time at minute 59 is moved to the
+        ' start of that minute, so the whole minute is counted there too.
         If (dtFrom.Minute = 59) Then
-            dtFrom = New DateTime(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, dtFrom.Minute, 59, 999)
+            dtFrom = New DateTime(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, dtFrom.Minute, 0, 0)
         End If
         If (dtTo.Minute = 59) Then
             dtTo = New DateTime(dtTo.Year, dtTo.Month, dtTo.Day, dtTo.Hour, dtTo.Minute, 59, 999)
