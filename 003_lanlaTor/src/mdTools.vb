@@ -136,6 +136,7 @@ Module mdTools
                            ByVal szRefCol As String, ByVal bAdd As Boolean, _
                            Optional ByVal bAllTbl As Boolean = False)
         Dim bFindID As Boolean
+        Dim bAnyFound As Boolean
         Dim nI As Integer
         Dim nJ As Integer
 
@@ -151,6 +152,7 @@ Module mdTools
                         Call mdDataTableRefreshRow(dtRef.Rows(nI), _
                                                    dtTarget.Rows(nJ))
                         bFindID = True
+                        bAnyFound = True
                         Exit For
                     End If
                 End If
@@ -158,9 +160,8 @@ Module mdTools
 
             '-- All Tbl, search reset
             If bAllTbl Then
-                ' With bAllTbl, bFindID is cleared after every reference row, so it is always
-                ' False after the loop. With bAdd, every dtRef row is then appended, including
-                ' rows already refreshed.
+                ' With bAllTbl, bFindID is cleared after every reference row, so bAnyFound
+                ' records whether any reference row matched.
                 bFindID = False
             Else
                 'Found Already
@@ -172,7 +173,7 @@ Module mdTools
 
         ' Without bAllTbl, the scan stops at the first reference row that matches. Only when none
         ' matched, and bAdd is set, are all dtRef rows appended.
-        If bFindID = False Then
+        If bFindID = False And bAnyFound = False Then
 
             If bAdd Then
                 Call mdDataTableAddRow(dtRef, _
@@ -442,6 +443,7 @@ Module mdTools
                                 ByVal szDefaultFileName As String, ByVal szFileExt As String, ByVal bSave As Boolean) As Boolean
         Dim ofileMenu As System.Windows.Forms.FileDialog
         Dim nVal As MsgBoxResult
+        Dim dtBak As System.Data.DataTable = Nothing
 
 
         If bSave Then
@@ -483,10 +485,19 @@ Module mdTools
 
                 ' The user agreed to replace the rows, so they are cleared first. Otherwise
                 ' ReadXml would add the loaded rows to the existing ones.
+                dtBak = dt.Copy()
                 dt.Clear()
             End If
 
-            dt.ReadXml(ofileMenu.FileName)
+            Try
+                dt.ReadXml(ofileMenu.FileName)
+            Catch
+                If dtBak IsNot Nothing Then
+                    dt.Clear()
+                    dt.Merge(dtBak)
+                End If
+                Throw
+            End Try
         End If
 
 
@@ -499,7 +510,7 @@ Module mdTools
 
         dtNow = Now
         '-- get current date
-        mdDBNewWorkTable = "TTmp" & Right(mdMain.fMain.Handle.ToString, 4) & Right(Threading.Thread.CurrentThread.ManagedThreadId.ToString, 4) & dtNow.Minute & dtNow.Second & dtNow.Millisecond
+        mdDBNewWorkTable = "TTmp" & Right(mdMain.fMain.Handle.ToString, 4) & Right(Threading.Thread.CurrentThread.ManagedThreadId.ToString, 4) & dtNow.ToString("HHmmssfff")
 
         ' The table is registered in TWorkTableInfo with its creation time before it exists.
         szRes = "INSERT INTO TWorkTableInfo (WorkTableName,WorkTableCreateDate) VALUES ('" + _
@@ -520,12 +531,12 @@ Module mdTools
     Function mdDBIsTimeStampEq(ByVal byteA() As Byte, ByVal byteB() As Byte) As Boolean
         Dim nI As Integer
 
-        If byteA Is DBNull.Value And byteB Is DBNull.Value Then
+        If byteA Is Nothing And byteB Is Nothing Then
             mdDBIsTimeStampEq = True
             Exit Function
         End If
 
-        If byteA Is DBNull.Value Or byteB Is DBNull.Value Then
+        If byteA Is Nothing Or byteB Is Nothing Then
             mdDBIsTimeStampEq = False
             Exit Function
         End If
