@@ -20,10 +20,11 @@ Module mdUtil
         iMsec = Now.Millisecond
         iMin = Now.Minute
         szPath = mdGetTmpPath()
-        ' The name is "~BA" plus unpadded hex of the millisecond, minute, hour, day, month and
-        ' year, so 255 ms at minute 5 starts "~BAFF5". Two calls within the same millisecond give
-        ' the same name.
-        szTmpFolder = szPath & "~BA" & Hex(iMsec) & Hex(iMin) & Hex(Now.Hour) & Hex(Now.Day) _
+        ' The name is "~BA" plus zero-padded hex of the millisecond, minute, hour and day, then hex
+        ' of the month and year, so 255 ms at minute 5 starts "~BA0FF05". Two calls within the same
+        ' millisecond give the same name.
+        szTmpFolder = szPath & "~BA" & Hex(iMsec).PadLeft(3, "0"c) & Hex(iMin).PadLeft(2, "0"c) _
+                             & Hex(Now.Hour).PadLeft(2, "0"c) & Hex(Now.Day).PadLeft(2, "0"c) _
                              & Hex(Now.Month) & Hex(Now.Year)
         MkDir(szTmpFolder)
         ' The trailing backslash lets callers append a file name directly.
@@ -38,7 +39,8 @@ Module mdUtil
         iMsec = Now.Millisecond
         iMin = Now.Minute
         szPath = mdGetTmpPath()
-        szTmpFolder = szPath & "~t" & Hex(iMsec) & Hex(iMin) & Hex(Now.Hour) & Hex(Now.Day) _
+        szTmpFolder = szPath & "~t" & Hex(iMsec).PadLeft(3, "0"c) & Hex(iMin).PadLeft(2, "0"c) _
+                             & Hex(Now.Hour).PadLeft(2, "0"c) & Hex(Now.Day).PadLeft(2, "0"c) _
                              & Hex(Now.Month) & Hex(Now.Year)
         mdGetTmpFileName = szTmpFolder
     End Function
@@ -272,7 +274,7 @@ Module mdUtil
             Case vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
                 Return CType(Value, Long)
             Case vbDate
-                Return CType(Value, Long)
+                Return CType(CDate(Value).ToOADate(), Long)
             Case vbBoolean
                 Return CType(Value, Long)
             Case Else
@@ -301,7 +303,7 @@ Module mdUtil
             Case vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
                 Return CType(Value, Double)
             Case vbDate
-                Return CType(Value, Double)
+                Return CDate(Value).ToOADate()
             Case vbBoolean
                 Return CType(Value, Double)
             Case Else
