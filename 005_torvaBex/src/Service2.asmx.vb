@@ -20,9 +20,9 @@ Public Class Service1
                 Return False
             End If
 
-            If Session("MerchantCode") Is Nothing Then Session("MerchantCode") = szMerchantCode
-            If Session("CloudServer") Is Nothing Then Session("CloudServer") = szCloudServer
-            If Session("CloudDBName") Is Nothing Then Session("CloudDBName") = szDBName
+            Session("MerchantCode") = szMerchantCode
+            Session("CloudServer") = szCloudServer
+            Session("CloudDBName") = szDBName
             Return True
         Catch ex As Exception
             clsCommon.LogException("SetSession.Error : ", ex)
