@@ -54,7 +54,7 @@ declare @LastType int
 declare @UnfinishBill int
 declare @MachineName nvarchar(250)
 
-Set @MachineName='{0}'
+Set @MachineName=N'{0}'
 set @BatchNo=(select top 1 chrtrnBatch from VChrTrn  where  MachineName=@MachineName order by chrtrndbid desc)
 if(@BatchNo is null) begin
 	set @LastType=0 -- Not Init

@@ -21,7 +21,7 @@ declare @LastType int
 declare @UnfinishBill int
 declare @MachineName nvarchar(250)
 
-Set @MachineName='{0}'
+Set @MachineName=N'{0}'
 set @BatchNo=(select top 1 chrtrnBatch from VChrTrn  where  MachineName=@MachineName order by chrtrndbid desc)
 if(@BatchNo is null) begin
 	set @LastType=0 -- Not Init
@@ -305,7 +305,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
     ''' type-open row with decAmt in a new batch.
     ''' </summary>
     Public Function SaveOpen(ByVal _fParent As Object, ByVal decAmt As Decimal, ByVal szMemo As String, ByVal lstCashCount As List(Of Integer),
-                             ByVal nType As enumChrType, Optional ByVal szUserName As String = "", Optional ByVal szErrMsg As String = "") As Boolean
+                             ByVal nType As enumChrType, Optional ByVal szUserName As String = "", Optional ByRef szErrMsg As String = "") As Boolean
         Dim decNewTrnAmt As Decimal = decAmt
         Dim dt As DataTable
         Dim bReturn As Boolean = False
@@ -434,7 +434,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
     ''' Only TypeClose is accepted. Its amount is stored negative, like expenses.
     ''' </summary>
     Public Function SaveCloseChr(ByVal _fParent As Object, ByVal decAmt As Decimal, ByVal szMemo As String, ByVal lstCashCount As List(Of Integer),
-                                 ByVal nType As enumChrType, ByVal bEOD As Boolean, Optional ByVal szUserName As String = "", Optional ByVal szErrMsg As String = "") As Boolean
+                                 ByVal nType As enumChrType, ByVal bEOD As Boolean, Optional ByVal szUserName As String = "", Optional ByRef szErrMsg As String = "") As Boolean
         Dim decNewTrnAmt As Decimal
         Dim ds As DataSet
         Dim bReturn As Boolean = False
@@ -613,7 +613,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
     ''' Works across all machines. It proceeds only when the latest batch is fully closed and not
     ''' already EOD.
     ''' </summary>
-    Public Shared Function SaveCloseEOD(ByVal _fParent As Object, Optional ByRef nBatchNo As Integer = 0, Optional ByRef nPntRptType As Integer = 0, Optional ByVal szUserName As String = "", Optional ByVal szErrMsg As String = "") As Boolean
+    Public Shared Function SaveCloseEOD(ByVal _fParent As Object, Optional ByRef nBatchNo As Integer = 0, Optional ByRef nPntRptType As Integer = 0, Optional ByVal szUserName As String = "", Optional ByRef szErrMsg As String = "") As Boolean
         Dim ds As DataSet
         Dim bReturn As Boolean = False
         Dim bEOD As Boolean
@@ -703,6 +703,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
 
         ds = New DataSet
         Dim szErrMsg2 As String
+        Dim bEODDone As Boolean = False
         Try
             mdSqlComm.mdSQLFillData(Sqlcmd, ds, Nothing)
             If TypeOf ds.Tables(0).Rows(0)(0) Is String Then
@@ -735,6 +736,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
             ' setting whose value is passed as the report type for the chat send.
             nBatchNo = ds.Tables(0).Rows(0)(0) '-------- Previous
             nPntRptType = ds.Tables(1).Rows(0)(0)
+            bEODDone = True
 
             '------------ Print Door Char at EOD Rpt
             If ds.Tables(2).Rows.Count > 0 Then
@@ -747,6 +749,11 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
                 End If
             End If
         Catch ex As Exception
+            ' Once the EOD is recorded, a failed chat send after it still reports success.
+            If bEODDone = False Then
+                szErrMsg = "Error : " & ex.Message
+                Return bReturn
+            End If
         End Try
 
         Return True
