@@ -271,7 +271,7 @@ Module mdUtil
                     If str = "" Then str = "0"
                     Return CType(str, Long)
                 End If
-            Case vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
+            Case VariantType.Short, vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
                 Return CType(Value, Long)
             Case vbDate
                 Return CType(CDate(Value).ToOADate(), Long)
@@ -300,7 +300,7 @@ Module mdUtil
                     If str = "" Then str = "0"
                     Return CType(str, Double)
                 End If
-            Case vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
+            Case VariantType.Short, vbInteger, vbSingle, vbDouble, vbDecimal, vbByte, vbLong
                 Return CType(Value, Double)
             Case vbDate
                 Return CDate(Value).ToOADate()

@@ -98,16 +98,18 @@ Module mdDBUtil
                 End If
 
 
-            Case VariantType.Single,
+            Case VariantType.Short,
+                 VariantType.Single,
                  VariantType.Double,
                  VariantType.Integer,
                  VariantType.Decimal,
                  VariantType.Byte,
                  VariantType.Long
 
-                    sqlValue = sqlValue & Value
+                    If TypeOf Value Is [Enum] Then Value = CLng(Value)
+                    sqlValue = sqlValue & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture)
                     If sqlSet <> "|" Then
-                        sqlSet = sqlSet & "" & szField & "=" & Value
+                        sqlSet = sqlSet & "" & szField & "=" & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture)
                     End If
 
 
@@ -194,9 +196,10 @@ Module mdDBUtil
                  VariantType.Byte,
                  VariantType.Long
 
-                sqlValue = sqlValue.Append(Value)
+                If TypeOf Value Is [Enum] Then Value = CLng(Value)
+                sqlValue = sqlValue.Append(Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture))
                 If Not sqlSet Is Nothing Then
-                    sqlSet.Append(szField & "=" & Value)
+                    sqlSet.Append(szField & "=" & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture))
                 End If
 
 
@@ -373,7 +376,8 @@ Module mdDBUtil
                     Return CDbl(sz)
                 End If
 
-            Case VariantType.Single,
+            Case VariantType.Short,
+                 VariantType.Single,
                  VariantType.Double,
                  VariantType.Integer,
                  VariantType.Decimal,
@@ -382,7 +386,7 @@ Module mdDBUtil
                 Return (CDbl(Value))
 
             Case VariantType.Date       ' date
-                Return (CType(Value, Double))
+                Return (CType(Value, Date).ToOADate())
 
             Case VariantType.Boolean     ' boolean
                 Return (CType(Value, Double))
