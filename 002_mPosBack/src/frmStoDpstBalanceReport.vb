@@ -77,7 +77,7 @@ Public Class frmStoDpstBalanceReport
 
     Private Sub btReportPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btReportPrint.Click
 
-        If _dtList.Columns.Count = 0 Then
+        If _dtList.Rows.Count = 0 Then
             MsgBox(mdGetLangString("Global", "NoItemToPrint", "No Item to Print"), MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -224,9 +224,10 @@ Public Class frmStoDpstBalanceReport
 
         sSQL = sSQLcommand2.Value
 
-        ' When mdVal gives 0, no WHERE clause is added, so there is no bchid restriction and rows
-        ' from every branch are listed.
+        ' When mdVal gives 0, the WHERE clause restricts only by branch, so rows from the current
+        ' branch are listed.
         If mdVal(txtMemberID.Text) = 0 Then
+            sWhere = " WHERE TStoDpstTrn.bchid=" & gnBchid
         Else
             ' mdVal of the text goes into both LIKE patterns, so the card number and the display
             ' name are matched against the same value. Because these are TCstStoDpst columns,
