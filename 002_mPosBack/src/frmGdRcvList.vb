@@ -36,7 +36,7 @@ Public Class frmGdRcvList
         Else
             ' Adding one day lets documents timed during the To day fall inside the range, e.g. To
             ' = 5 March gives an upper bound of 6 March 00:00.
-            Sqlstr = Sqlstr & " where gdRcvhdrDocDate between " & mdSQLDateTime(dpFrom.Value, False) & " AND " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
+            Sqlstr = Sqlstr & " where gdRcvhdrDocDate >= " & mdSQLDateTime(dpFrom.Value, False) & " AND gdRcvhdrDocDate < " & mdSQLDateTime(dpTo.Value.AddDays(1), False)
             ' Zero is the "(All)" row added in InitVal, so it applies no supplier filter.
             If cbSpr.SelectedValue > 0 Then
                 Sqlstr = Sqlstr + (" AND Sprid=" & cbSpr.SelectedValue)

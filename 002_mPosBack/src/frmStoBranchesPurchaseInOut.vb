@@ -270,7 +270,7 @@ Public Class frmStoBranchesPurchaseInOut
             If sqlCondition <> "" Then sqlCondition &= " AND "
             ' The upper bound is To plus one day so entries created later on the To day are
             ' included, e.g. To 31/05/yyyy gives a bound of 01/06/yyyy.
-            sqlCondition &= " grbuffhdrDateCreated between " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
+            sqlCondition &= " grbuffhdrDateCreated >= " & mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & " AND grbuffhdrDateCreated < " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
             _szCondition = sqlCondition
         End If
         If sqlCondition <> "" Then sqlCondition = " WHERE " & sqlCondition

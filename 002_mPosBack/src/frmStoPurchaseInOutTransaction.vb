@@ -486,15 +486,15 @@ FROM    VGdRcvHdr
             If szCdn <> "" Then szCdn = szCdn & " AND "
 
             ' One day is added to the upper bound to take in the whole last day. For example,
-            ' 01/03 to 31/03 becomes BETWEEN 01/03 AND 01/04.
+            ' 01/03 to 31/03 becomes from 01/03 up to, but not including, 01/04.
             If cbSchType.EditValue = "Doc Date" Then
-                szCdn = szCdn & " gdRcvhdrDocDate between " & _
+                szCdn = szCdn & " gdRcvhdrDocDate >= " & _
                         mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & _
-                        " AND " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
+                        " AND gdRcvhdrDocDate < " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
             Else
-                szCdn = szCdn & " gdRcvhdrDateCreated between " & _
+                szCdn = szCdn & " gdRcvhdrDateCreated >= " & _
                         mdDBUtil.mdSQLDateTime(dpFrom.Value, False) & _
-                        " AND " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
+                        " AND gdRcvhdrDateCreated < " & mdDBUtil.mdSQLDateTime(dpTo.Value.AddDays(1), False)
             End If
 
             ' The same text is matched against the reference, receipt and invoice numbers. The
