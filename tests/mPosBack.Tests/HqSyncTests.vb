@@ -314,6 +314,26 @@ Public Class HqSyncTests
     End Sub
 
     <Fact>
+    Public Sub BranchDeleteKeyLeavesTheStockItemHQGaveIt()
+        UseShop(HQDB, 9999)
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.True(dlg.btDownload.Enabled))
+        UseShop(HQDB, 9999)
+        Dim nItem As Integer = NewHQItem("Cincau HQ")
+        UseShop(BranchDB, BranchId)
+        ShowAndAnswer(New dlgDBDataSync, Sub(dlg) Assert.StartsWith("Completed", RunSync(dlg, dlg.btDownload)))
+        ' The branch's Stock Items has no Delete button; its Delete key, answered Yes, deletes nothing either.
+        Using frm As New frmStoItmList
+            frm.Show()
+            frm.txtSearch.Text = "Cincau HQ"
+            frm.btSearch.PerformClick()
+            SetupListTests.ClickCell(frm.dgLV, 0, "stoitmName")
+            AnswerMessages(Sub() SetupListTests.PressKey(frm.dgLV, Keys.Delete), DialogResult.Yes)
+        End Using
+        Assert.Equal(1, CInt(Query("SELECT COUNT(*) FROM TStoItmAcc WHERE stoitmid=@p0 AND bchid=@p1", nItem, BranchId).Rows(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub HQListsEachStockItemOnceWithAGSTCodeKeptForItsBranches()
         UseHQWithTwoBranches()
         ' Account > GST Code Listing > Add at HQ: the code is kept for HQ and each branch.

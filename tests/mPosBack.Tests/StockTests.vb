@@ -328,6 +328,26 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub GoodsReceivedDatedTomorrowIsNotListedUpToToday()
+        Dim nId As Integer = NewStockItem("Susu Pekat", 0D)
+        Dim nSprId As Integer = Supplier()
+        Using frm As New frmStoPurchaseInOutTransaction
+            frm.Show()
+            WhenShown(Of dlgGdRcvInfo)(Sub(dlg)
+                                           dlg.sluSpr.EditValue = nSprId
+                                           dlg.txtInvNo.Text = "INV-T"
+                                           dlg.dpInvDate.Value = Today.AddDays(1)
+                                           PickItem(dlg.btItmAdd, "Susu Pekat", nId)
+                                           EditCell(dlg.dgLV, 0, "gdRcvdtlQty", "3")
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAddRecv.PerformClick())
+            frm.dpTo.Value = Today
+            frm.btSch.PerformClick()
+            Assert.Empty(CType(frm.gcList.DataSource, DataTable).Select("gdRcvhdrInvNo='INV-T'"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StockItemsAndIssueToABranchTakeTheMovingAverageOfTheGoodsReceived()
         MenuJobTests.AsRetailShop(Sub()
                                       Dim nId As Integer = NewStockItem("Horlicks", 5D)
