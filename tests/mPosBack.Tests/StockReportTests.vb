@@ -58,6 +58,35 @@ Public Class StockReportTests
     End Sub
 
     <Fact>
+    Public Sub StockItemReportListsTheCategoriesOfTheDepartmentPicked()
+        ' A second department, listed after Kitchen, with a category of its own, each through its
+        ' setup list.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        SetupListTests.ClickCell(dlg.dgLV, dlg.dgLV.NewRowIndex, "ktnName")
+                                                                                                        SetupListTests.TypeInto(dlg.dgLV, dlg.dgLV.CurrentCell.RowIndex, "ktnName", "Pastry")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeStoItmCat}, Sub(dlg)
+                                                                                                          dlg.cbKitchen.SelectedItem = "Pastry"
+                                                                                                          dlg.dgLV.CurrentCell = dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("stoitmCatName")
+                                                                                                          WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                                                                                                       dlgCat.txtName.Text = "Buns"
+                                                                                                                                       dlgCat.OK_Button.PerformClick()
+                                                                                                                                   End Sub, Sub() dlg.btEdit.PerformClick())
+                                                                                                          dlg.OK_Button.PerformClick()
+                                                                                                      End Sub)
+        Dim frm As New frmStockItemsReport
+        Dim szCats() As String = Nothing
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    frm.cbKtn.SelectedItem = "Pastry"
+                                    szCats = CType(frm.cbCat.Properties.DataSource, DataTable).AsEnumerable().Select(Function(r) CStr(r("stoitmCatName"))).ToArray()
+                                    frm.Close()
+                                End Sub))
+        Assert.Equal({"Buns"}, szCats)
+    End Sub
+
+    <Fact>
     Public Sub StockItemWithQuantityShowsWhatIsLeft()
         Dim frm As New frmStockItemsQtyReport With {._bWithQty = True}
         Dim dt As DataTable = Search(frm, frm.btSch, frm.gvList)
@@ -99,6 +128,22 @@ Public Class StockReportTests
         Dim r As DataRow = StockCards().Select("stoitmid=1")(0)
         Assert.Equal(10D, CDec(r("TransRecvQty")))
         Assert.Equal(8D, CDec(r("BL")))
+    End Sub
+
+    <Fact>
+    Public Sub StockCardsHideTheRefundCostWithTheOtherCosts()
+        Dim frm As New frmStockTransList
+        Dim bShown As Boolean = True
+        Dim szHeader() As String = Nothing
+        Assert.Empty(MessagesOf(Sub()
+                                    frm.Show()
+                                    bShown = frm.dgLV.Columns("TransRefundCost").Visible
+                                    szHeader = {frm.dgLV.Columns("TransVoidQty").HeaderText, frm.dgLV.Columns("TransRefundQty").HeaderText}
+                                    frm.Close()
+                                End Sub))
+        Assert.False(bShown)
+        ' Refunds are headed as refunds, not as voids.
+        Assert.NotEqual(szHeader(0), szHeader(1))
     End Sub
 
     ''' <summary>
