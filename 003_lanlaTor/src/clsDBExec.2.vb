@@ -544,9 +544,9 @@ ENDD:
         mdSqlComm.mdSQLFillData(sqlCommand, dsResult, Nothing)
 
         ' The batch can end early after the version check or one of the in-transaction checks.
-        ' Those paths return a single message string, so column 1 is not an Integer and the call
-        ' is treated as a failure. Only the final Select puts 1 in column 0.
-        If TypeOf (dsResult(0)(1)) Is Integer AndAlso dsResult(0)(0) = 1 Then
+        ' Those paths return a single message column, which becomes szErr, and the call is
+        ' treated as a failure. Only the final Select puts 1 in column 0.
+        If dsResult.Columns.Count > 1 AndAlso TypeOf (dsResult(0)(1)) Is Integer AndAlso dsResult(0)(0) = 1 Then
             Dim Description As String = mdTools.mdGetLangString("Global", "Reason", "") & mdDBUtil.mdSQLMkStr(szVoidReason) & ""
             ' The log amount is the negative of the original total.
             DoDBLog(enumDBLog.LogTrnVoid, szDevName, szUserName, Description, -CDec(dsResult(0)(2)))
@@ -554,7 +554,7 @@ ENDD:
             szDepositReverseNo = dsResult(0)(3)
             rtn = True
         Else
-            szErr = dsStore.Tables(0).Rows(0)(0)
+            szErr = dsResult.Rows(0)(0)
             rtn = False
         End If
 
