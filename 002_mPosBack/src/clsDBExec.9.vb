@@ -1172,8 +1172,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                     dtOdrHdr.WriteXml(sWriter, System.Data.XmlWriteMode.IgnoreSchema)
                     szStr = szStr & "dtOdrHdr : " & sWriter.ToString & vbCrLf & vbCrLf
                     szStr = szStr & "------------------------------------------------" & vbCrLf & vbCrLf
-                    ' sWriter is not cleared between the two writes, so the detail section also
-                    ' repeats the header XML.
+                    sWriter = New StringWriter
                     dtOdrDtl.WriteXml(sWriter, System.Data.XmlWriteMode.IgnoreSchema)
                     szStr = szStr & "dtOdrDtl : " & sWriter.ToString & vbCrLf & vbCrLf
                     szStr = szStr & "------------------------------------------------" & vbCrLf & vbCrLf

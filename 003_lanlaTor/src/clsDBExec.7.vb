@@ -684,6 +684,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                     sb.AppendLine(" if @Count=0 BEGIN ROLLBACK TRANSACTION select N'" & mdSQLMkStr(String.Format(mdGetLangString("Global", "ItemNotActive", ""), drDtl.Item("odrdtlDesp1"))) & "' RETURN END ")
                 End If
 
+                HasPosProcWebSvcID = False
                 If drDtl.Item("odrdtlid") = 0 AndAlso drDtl.Item("odrdtlPKWeb") IsNot DBNull.Value AndAlso drDtl.Item("odrdtlPKWeb") <> 0 Then
                     HasPosProcWebSvcID = True
                     sb.AppendLine(" select @Count=(Select count(*) From VOdrFull Where odrhdrFinish=0 and odrdtlPKWeb=" & drDtl.Item("odrdtlPKWeb") & ") ")
@@ -1072,6 +1073,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
                     logText2 = logText2 & "dtOdrHdr : " & sw2.ToString & vbNewLine & vbNewLine
                     logText2 = logText2 & "------------------------------------------------" & vbNewLine & vbNewLine
 
+                    sw2 = New System.IO.StringWriter
                     dtOdrDtl.WriteXml(sw2, XmlWriteMode.IgnoreSchema)
                     logText2 = logText2 & "dtOdrDtl : " & sw2.ToString & vbNewLine & vbNewLine
                     logText2 = logText2 & "------------------------------------------------" & vbNewLine & vbNewLine
