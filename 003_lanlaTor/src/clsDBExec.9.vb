@@ -1104,7 +1104,7 @@ Partial Public Class clsDBExec
 
                 strSQL.AppendLine(" SET @odrhdrPax=" & CInt(dtOdrHdr.Rows(0).Item("odrhdrPax")).ToString())
 
-                strSQL.AppendLine(String.Format(szPntSql, szOdrBil.Replace("#", ""), If(bKtnDtlJump, 6, 1))) 'Check and save pnt 
+                strSQL.AppendLine(String.Format(szPntSql, mdSQLMkStr(szOdrBil.Replace("#", "")), If(bKtnDtlJump, 6, 1))) 'Check and save pnt 
             End If
 
             strSQL.AppendLine(" COMMIT TRANSACTION ")
