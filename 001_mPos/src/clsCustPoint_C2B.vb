@@ -170,7 +170,8 @@ Public Class clsCustPoint_C2B
         ' The exclusive application lock is held until COMMIT or ROLLBACK, so concurrent postings
         ' wait here up to 10 seconds. It keeps the MAX(cstpointid)+1 numbering and the redeem
         ' balance check from racing another posting.
-        sbSqlInsert.AppendLine(" EXEC sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+        sbSqlInsert.AppendLine(" DECLARE @lockRc int EXEC @lockRc = sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+        sbSqlInsert.AppendLine(" IF @lockRc < 0 BEGIN ROLLBACK TRANSACTION SELECT 'Database busy. Please try again.' RETURN END ")
         ' Ids are assigned by hand, one per row. Every insert is followed by SET @id=@id+1, so the
         ' final SELECT @id returns one above the last id written.
         sbSqlInsert.AppendLine(" SET @id=(ISNULL((SELECT MAX(cstpointid) FROM TCstPoint),0))+1 ")
@@ -411,7 +412,8 @@ Public Class clsCustPoint_C2B
         sbSqlInsert.AppendLine(" DECLARE @Count int ")
         sbSqlInsert.AppendLine(" BEGIN TRANSACTION ")
         If nType = enumIBPayType.Redeem Then
-            sbSqlInsert.AppendLine(" EXEC sp_getapplock @Resource = 'mutexIBPay',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+            sbSqlInsert.AppendLine(" DECLARE @lockRc int EXEC @lockRc = sp_getapplock @Resource = 'mutexIBPay',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 ")
+        sbSqlInsert.AppendLine(" IF @lockRc < 0 BEGIN ROLLBACK TRANSACTION SELECT 'Database busy. Please try again.' RETURN END ")
             sbSqlInsert.AppendLine(" SET @TotalAmt=(" & decAmt & ") ")
             sbSqlInsert.AppendLine(" SET @balance=ISNULL((SELECT SUM(ibtrnDebit)-SUM(ibtrnCredit) FROM TIbTrn WHERE cstid=" & nCstid & "),0) ")
             sbSqlInsert.AppendLine(" IF (@TotalAmt>@balance) BEGIN ROLLBACK TRANSACTION SELECT 'Balance not enough.' RETURN END ")

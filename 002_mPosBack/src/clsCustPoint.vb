@@ -166,7 +166,8 @@ Exit_Function:
         ' The exclusive lock belongs to the transaction, so other callers wait here up to 10
         ' seconds until COMMIT or ROLLBACK; this keeps MAX(cstpointid)+1 below from giving the
         ' same id to two writers.
-        szSQL &= " EXEC sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSQL &= " DECLARE @lockRc int EXEC @lockRc = sp_getapplock @Resource = 'mutexCusPnt',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbNewLine
+        szSQL &= " IF @lockRc < 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END;" & vbNewLine
         szSQL &= " SET @id=(ISNULL((SELECT MAX(cstpointid) FROM TCstPoint),0))+1 " & vbNewLine
 
         If nType = enumCustomerPointType.Redeem OrElse nType = enumCustomerPointType.RedeemVoid OrElse nType = enumCustomerPointType.RedeemAdj Then

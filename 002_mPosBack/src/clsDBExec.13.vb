@@ -42,7 +42,7 @@ Partial Public Class clsDBExec
         strCommonSetting &= " select comInt32 from TCommon where comid=122; "
         strCommonSetting &= " select pymtypeid from TPymType where pymtypeName='CC MC' ; "
         strCommonSetting &= " select pymtypeid from TPymType where pymtypeName='QR MC' ; "
-        If mdConst.gbAlternateRcp AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = mdConst.enumPymType.Cash Then
+        If mdConst.gbAlternateRcp AndAlso dtTrnHdr.Rows.Count > 0 AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = mdConst.enumPymType.Cash Then
             Dim lnTopRowsCount As Integer = mdConst.gnAlternateRcpCount + mdConst.gnAlternateRcpSkip
             ' TOP cannot take a negative count. Example: count -1 with skip 0 gives -1, which is
             ' turned into 1.
@@ -76,7 +76,7 @@ Partial Public Class clsDBExec
         ' Example: count 3, skip 1 gives N N N A N N N A. If fewer rows exist than the run needs,
         ' the result stays False. Table 8 only exists when the same condition held when the query
         ' was built.
-        If mdConst.gbAlternateRcp AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = mdConst.enumPymType.Cash AndAlso dsCommonSetting.Tables(8).Rows.Count > 0 Then
+        If mdConst.gbAlternateRcp AndAlso dtTrnHdr.Rows.Count > 0 AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = mdConst.enumPymType.Cash AndAlso dsCommonSetting.Tables(8).Rows.Count > 0 Then
             If mdConst.gnAlternateRcpCount = -1 Then
                 blnShowAlternateRcp = True
             ElseIf mdConst.gnAlternateRcpCount = 0 Then

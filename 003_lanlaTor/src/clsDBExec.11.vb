@@ -54,7 +54,7 @@ Partial Public Class clsDBExec
         szCmdType += " select pymtypeid from TPymType where pymtypeName='CC MC' ; "
         szCmdType += " select pymtypeid from TPymType where pymtypeName='QR MC' ; "
 
-        If gbAlternateRcp AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = enumPymType.Cash Then
+        If gbAlternateRcp AndAlso dtTrnHdr.Rows.Count > 0 AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = enumPymType.Cash Then
             Dim nAlternateRcpCount = gnAlternateRcpCount + gnAlternateRcpSkip
             If nAlternateRcpCount < 0 Then nAlternateRcpCount = -1 * nAlternateRcpCount
             ' TOP takes count plus skip, made positive. With count 3 and skip 1 it reads 4
@@ -99,7 +99,7 @@ Partial Public Class clsDBExec
         ' gnAlternateRcpCount normal receipts followed by gnAlternateRcpSkip alternate ones.
         ' Example with count 3 and skip 1: after three normal receipts the next cash sale gets
         ' gszRcpPrefix, and the sale after that is normal again.
-        If gbAlternateRcp AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = enumPymType.Cash AndAlso dsCmdTypeData.Tables(8).Rows.Count > 0 Then
+        If gbAlternateRcp AndAlso dtTrnHdr.Rows.Count > 0 AndAlso dtTrnHdr.Rows(0)("trnhdrPymType") = enumPymType.Cash AndAlso dsCmdTypeData.Tables(8).Rows.Count > 0 Then
             If gnAlternateRcpCount = -1 Then
                 bAlternateRcp = True
             ElseIf gnAlternateRcpCount = 0 Then
