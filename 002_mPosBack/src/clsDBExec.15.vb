@@ -309,11 +309,11 @@ Partial Public Class clsDBExec
                     mdDBInstString(szInstHdr, szInstHdrVal, "odrdtlSvcChgAmt", dtDtlModify.Rows(i)("odrdtlSvcChgAmt"), szInstHdrAssgn, False)
                     mdDBInstString(szInstHdr, szInstHdrVal, "odrdtlSSTAmt", dtDtlModify.Rows(i)("odrdtlSSTAmt"), szInstHdrAssgn, False)
                     mdSQLTransSet(szInstHdrPay, "TOdrDtl", szInstHdrAssgn, "odrdtlid=" & dtOdrDtl.Rows(j)("odrdtlid"))
-                    ' Lines with a negative original amount are not logged. mdAmt is overwritten
-                    ' per line, so only the last logged line's old-minus-new difference is passed
-                    ' on. Example: 12.00 to 9.50 gives 2.50, logged as -2.50.
+                    ' Lines with a negative original amount are not logged. mdAmt sums the
+                    ' logged lines' old-minus-new differences. Example: 12.00 to 9.50 gives 2.50,
+                    ' logged as -2.50.
                     If CDec(dtOdrDtl.Rows(j)("odrdtlLineAmt")) >= 0 Then
-                        mdAmt = CDec(dtOdrDtl.Rows(j)("odrdtlLineAmt")) - CDec(dtDtlModify.Rows(i)("odrdtlLineAmt"))
+                        mdAmt += CDec(dtOdrDtl.Rows(j)("odrdtlLineAmt")) - CDec(dtDtlModify.Rows(i)("odrdtlLineAmt"))
                         logTxt = logTxt & mdGetLangString("Global", "No.", "") & dtOdrHdr.Rows(0)("odrhdrOrderNo") & ": " & dtDtlModify.Rows(i)("odrdtlDesp1") & _
                                         mdGetLangString("Global", "From", "") & CDec(dtOdrDtl.Rows(j)("odrdtlLineAmt")).ToString("#,##0.00;-#,##0.00") & mdGetLangString("Global", "To", "") & _
                                         CDec(dtDtlModify.Rows(i)("odrdtlLineAmt")).ToString("#,##0.00;-#,##0.00")

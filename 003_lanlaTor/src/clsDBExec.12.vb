@@ -346,10 +346,10 @@ Partial Public Class clsDBExec
                 mdSQLTransSet(szMainSQL, "TOdrDtl", sbInsertUnique, "odrdtlid=" & dtOdrDtl.Rows(i2)("odrdtlid"))
 
                 ' Only lines with a non-negative original amount are logged. dcKtnTotal is
-                ' overwritten per line, so the log amount reflects only the last one. Example:
+                ' summed over the logged lines. Example:
                 ' 12.00 to 15.00 gives -3.00, logged as 3.00.
                 If CDec(dtOdrDtl.Rows(i2)("odrdtlLineAmt")) >= 0 Then
-                    dcKtnTotal = CDec(dtOdrDtl.Rows(i2)("odrdtlLineAmt")) - CDec(dtDtlModify.Rows(i)("odrdtlLineAmt"))
+                    dcKtnTotal += CDec(dtOdrDtl.Rows(i2)("odrdtlLineAmt")) - CDec(dtDtlModify.Rows(i)("odrdtlLineAmt"))
                     szDBLogMsg &= mdTools.mdGetLangString("Global", "No.", "") & dtOdrHdr.Rows(0)("odrhdrOrderNo") & ": " & dtDtlModify.Rows(i)("odrdtlDesp1") & mdTools.mdGetLangString("Global", "From", "") & CDec(dtOdrDtl.Rows(i2)("odrdtlLineAmt")).ToString("#,##0.00;-#,##0.00") & mdTools.mdGetLangString("Global", "To", "") & CDec(dtDtlModify.Rows(i)("odrdtlLineAmt")).ToString("#,##0.00;-#,##0.00")
                 End If
             Next
