@@ -761,7 +761,7 @@ select * from @HdridTbl
             ' nReceiptType is passed by reference, so a UseDefault value comes back as the
             ' configured paper type and the branches below see the resolved type. An empty printer
             ' name prints nothing.
-            Dim ds As DataSet = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, "")
+            Dim ds As DataSet = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, szMerchantCode)
             If Not String.Compare(szPrinterName, "") = 0 Then
                 If clsKeyCode.GetKeyCode() = "pKhG54" Then
 

@@ -796,7 +796,7 @@ select * from @HdridTbl
 
             ' nReceiptType is passed ByRef, so UseDefault comes back as the configured paper type
             ' before the checks below.
-            dsResult = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, "")
+            dsResult = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, szMerchantCode)
 
             If szPrinterName <> "" Then
 
