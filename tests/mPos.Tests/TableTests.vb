@@ -70,4 +70,25 @@ Public Class TableTests
         Assert.Equal("13.00", szTotal)
     End Sub
 
+    ' Table 5 with two Nasi Lemak and two Roti, billed; one Roti is split to table 8. The Roti
+    ' left on table 5 keeps its own line index, apart from the Nasi Lemak's.
+    <Fact>
+    Public Sub SplitTableLeavesTheRestOfTheLineWithItsOwnIndex()
+        Dim f As frmOrder_Main_1 = TableWithTwoItems("mPosSplitIndexTest", "5")
+        AddStockItem("9555005", "Roti", 2D)
+        f.txtBarcode.Text = "9555005+2"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
+        Dim acts As New List(Of [Delegate])(FaultPosFnbTests.OpenTable("8"))
+        acts.Add(Answer(Sub(d As dlgSplitBillList)
+                            d.dgLV.CurrentCell = d.dgLV.Rows(1).Cells("odrdtlDesp1")
+                            d.btQtyPlus.PerformClick()
+                            d.OK_Button.PerformClick()
+                        End Sub))
+        Assert.Empty(RunJob(Sub() f.DoSplitTable(), acts.ToArray()))
+        Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT d.odrdtlIndex, d.odrdtlQty FROM TOdrDtl d JOIN TOdrHdr h ON h.odrhdrid=d.odrhdrid WHERE h.odrhdrOrderNo=@p0 ", "5").Tables(0)
+        Assert.Equal({2.0, 1.0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("odrdtlQty"))).OrderByDescending(Function(q) q).ToArray())
+        Assert.Equal(2, dt.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("odrdtlIndex"))).Distinct().Count())
+    End Sub
+
 End Class
