@@ -458,7 +458,7 @@ select Count(*) as 'TotalCount', IsNull(SUM(LogAmount),0)  as 'TotalReprintDepar
 
 -- Tbl 56, Discount Transaction
 SELECT trnhdrCreateDate, trnhdrRcpStr as RcpNum, trndtlRcpLineAmt, case when trnhdrVoidDate is null then '' else 'void' end as 'void' FROM VTrnFull WHERE {4} AND stoitmid=@DiscountID
-UNION
+UNION ALL
 SELECT trnhdrCreateDate, trnhdrRcpStr as RcpNum, -((([trndtlPrice]+[trndtlPropAddAmt])*[trndtlQty])-[trndtlRcpLineAmt]) as 'trndtlRcpLineAmt', case when trnhdrVoidDate is null then '' else 'void' end as 'void' FROM VTrnFull WHERE ([trndtlPropMinusPercent] <> 0 OR [trndtlPropMinusAmt] <> 0) AND {4} 
 
 -- Tbl 57, Extra Charges Transaction
