@@ -85,14 +85,14 @@ Partial Public Class clsPrintPOS
             If ds.Tables(2).Rows.Count > 0 Then
                 ' A null or empty stored value becomes "|", so the split yields two empty parts
                 ' and both receipt tokens end up "".
-                Dim szVal As String = If(ds.Tables(2).Rows(0)(0) Is DBNull.Value Or ds.Tables(2).Rows(0)(0) = "", "|", ds.Tables(2).Rows(0)(0)).ToString
+                Dim szVal As String = If(ds.Tables(2).Rows(0)(0) Is DBNull.Value OrElse ds.Tables(2).Rows(0)(0) = "", "|", ds.Tables(2).Rows(0)(0)).ToString
                 Dim chrArr() As Char = New Char() {"|"c}
                 ' The receipt setting holds both tokens in one string, account token first and
                 ' sender token second, separated by "|"; for example "abc | xyz" gives "abc" and
                 ' "xyz" after trimming.
                 Dim strArr() As String = szVal.Split(chrArr)
                 _szChatAccTokenForRcp = strArr(0).Trim
-                _szSenderTokenForRcp = strArr(1).Trim
+                _szSenderTokenForRcp = If(strArr.Length > 1, strArr(1).Trim, "")
             End If
             ' If all four tokens are empty, sending is switched off. Otherwise both builders are
             ' created, which SendToPostchat relies on before it appends any CSS.
