@@ -172,6 +172,35 @@ Public Class PrintingTests
         ' The back office, on the shop's database, logged in as its log-in does.
         Global.mPosBack.mdConst.gszDBName = mdConst.gszDBName
         Assert.True(Global.mPosBack.mdLogon.DoLogon("1234"))
+        Dim szSlip As String = CreditNoteThenEndOfDay(f, nTeh)
+        Assert.Contains("= Cash Sales: 61.20", szSlip)
+    End Sub
+
+    ' End Of Day after an invoice of 10.30 and a credit note of 4.40 on it (the back office's Credit Note
+    ' List → New), their prefixes set in Advance Setting: the slip's Transaction Listing lists the credit
+    ' note with the invoices and nets it in their total.
+    <Fact>
+    Public Sub EndOfDaySlipListsACreditNoteWithTheInvoices()
+        Dim f As frmMainRetail = RetailShop("mPosPrintEodCnTest", "9555019", "Kuih", 5.9D)
+        Dim nTeh As Integer = AddStockItem("9555020", "Teh", 4.4D)
+        SaveAdvSetting(Sub(d)
+                           d.txtDocPrefixInvoice.Text = "IV"
+                           d.txtDocPrefixCN.Text = "CN"
+                       End Sub)
+        TillTests.OpenChr(enumChrType.TypeOpen, "100", "")
+        For Each szCode As String In {"9555019", "9555020"}
+            f.txtBarcode.Text = szCode
+            f.btFormReturn.PerformClick()
+        Next
+        Assert.Empty(Invoice(f))
+        Dim szSlip As String = CreditNoteThenEndOfDay(f, nTeh)
+        Assert.Contains("CN00000001 -4.40", szSlip)
+        Assert.Contains("Total Invoice: 5.90", szSlip)
+    End Sub
+
+    ' The back office's Credit Note List → New refunds the item nTeh of customer 1's invoice in cash, then
+    ' End Of Day: the Closing End Of Day slip.
+    Private Shared Function CreditNoteThenEndOfDay(f As frmMainRetail, nTeh As Integer) As String
         Using frm As New Global.mPosBack.frmSalesTransactionReport With {._nViewType = Global.mPosBack.frmSalesTransactionReport.enumViewType.CN}
             frm.Show()
             Assert.Empty(RunJob(Sub() frm.btNewCn.PerformClick(),
@@ -191,9 +220,8 @@ Public Class PrintingTests
         RunJob(Sub() dlgPopupMain.DoEOD(f),
                Answer(Sub(d As dlgOrder_CashCount) d.btOK.PerformClick()),
                Answer(Sub(d As dlgChrSumClose) d.Close()))
-        Dim szSlip As String = PrintedTexts(dtFrom, 1, "Closing End Of Day").DefaultIfEmpty("").First()
-        Assert.Contains("= Cash Sales: 61.20", szSlip)
-    End Sub
+        Return PrintedTexts(dtFrom, 1, "Closing End Of Day").DefaultIfEmpty("").First()
+    End Function
 
     ' The F&B screen (start-up type POS_Barcode) on a take-away order, whose department prints its
     ' tickets on the PDF queue.
