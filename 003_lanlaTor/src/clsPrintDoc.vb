@@ -56,7 +56,7 @@ Public Class clsPrintDoc
             End If
             'send the file to the POS printer through the shell
             'in POS printer name can check at control panel-> device and printer
-            Cmd = "print /d:" & PrinterName & " """ & filename & """"
+            Cmd = "print /d:""" & PrinterName & """ """ & filename & """"
 
             ' The constructor starts the print command and arms its own timeout.
             Dim obj As New clsCashDrw(Cmd)
@@ -167,7 +167,12 @@ Public Class clsPrintDoc
         Private m_DrwProcess As Process
         Sub New(ByVal szCmd As String)
             Dim procid As Integer = Shell(szCmd, AppWinStyle.Hide)
-            m_DrwProcess = Process.GetProcessById(procid)
+            Try
+                m_DrwProcess = Process.GetProcessById(procid)
+            Catch ex As ArgumentException
+                ' The print command has already finished, so there is nothing to time out.
+                Exit Sub
+            End Try
             'Timer run worker on other thread
             tmPntRcp = New System.Timers.Timer(2200)
             AddHandler tmPntRcp.Elapsed, New System.Timers.ElapsedEventHandler(AddressOf tmTask_Elapsed)
