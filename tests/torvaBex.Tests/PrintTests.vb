@@ -33,4 +33,18 @@ Public Class PrintTests
         Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM TLog WHERE LogTypeid=@p0", mdConst.enumDBLog.LogOpenDrawer)))
     End Sub
 
+    ' A table paid with its receipt printed: each line of a text with a line break is a ticket line of its
+    ' own, so no line carries a line feed the printer would feed again (the receipt ends " " & vbCrLf & ".").
+    <Fact>
+    Public Sub PaidTableReceiptLinesCarryNoLineFeed()
+        AddMenuItem(2, "Iced Tea", 2.5D)
+        Dim svc As New Service1()
+        Dim szKeyCode As String = clsKeyCode.GetKeyCode()
+        Dim szTable As String = svc.SendItem(szKeyCode, "", NewOrderXml("6", 2, "Iced Tea", 2.5D, 1D), "Send", "admin", "Tab1")
+        Dim drDtl As DataRow = ReadAnswer(szTable).Tables("OdrDtlTable").Rows(0)
+        Dim szAnswer As String = svc.SplitBill(szKeyCode, NetworkPrinterMerchant(), TableXml(szTable), PaymentXml(2.5D, 2.5D, mdConst.enumPymType.TypeCash), CStr(drDtl("odrdtlid")), CStr(drDtl("odrdtlQty")), "admin", "1")
+        Assert.Contains("Iced Tea", TicketText(szAnswer))
+        Assert.DoesNotContain(ReadAnswer(szAnswer).Tables("ESCPOS").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("msg"))), Function(s) s.Contains(vbLf))
+    End Sub
+
 End Class
