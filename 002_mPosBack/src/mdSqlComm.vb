@@ -189,6 +189,8 @@ Module mdSqlComm
                 Dim sqlConnectString As String = mdConst.mdGetSQLConnectString
                 Conn = New SqlConnection(sqlConnectString)
             Catch ex As Exception
+                mdExceptionHandler.mdLogException(ex, , , "SQL: " & SQL)
+                Throw New System.Exception("mdSQLGetSQLCmd", ex)
             End Try
         End If
 
@@ -204,12 +206,13 @@ Module mdSqlComm
         Return Cmd
     End Function
     Public Sub mdSQLExecSQLCmd(ByRef SQLCmd As SqlClient.SqlCommand)
-        Conn.Open()
+        Try
+            Conn.Open()
 
-        Cmd.ExecuteNonQuery()
-
-        Conn.Close()
-        Conn = Nothing
+            Cmd.ExecuteNonQuery()
+        Finally
+            mdSQLCloseConnection()
+        End Try
     End Sub
 #End Region
 
@@ -236,7 +239,10 @@ Module mdSqlComm
             nWaitSecond -= 5
         End While
 
-        If resBool = False Then GoTo GiveUp
+        If resBool = False Then
+            conTest.Dispose()
+            GoTo GiveUp
+        End If
 
 
         Dim cmdTest As SqlCommand
@@ -247,6 +253,8 @@ Module mdSqlComm
 
         Catch ex As Exception
             conTest.Close()
+            cmdTest.Dispose()
+            conTest.Dispose()
             GoTo GiveUp
         End Try
 
