@@ -126,4 +126,28 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ScheduleDayMovedToAnotherDateIsListedThereWhenReopened()
+        ExecSQL(" DELETE FROM TTmAttSchd ")
+        Using frm As New frmTmtSchd
+            frm.Show()
+            ' Delete with no dated day listed does nothing.
+            frm.btDelete.PerformClick()
+            WhenShown(Of dlgTmAttDefSchd)(Sub(dlg)
+                                              dlg.dpDate.Value = Today.AddDays(1)
+                                              dlg.btOK.PerformClick()
+                                          End Sub, Sub() frm.btAdd.PerformClick())
+            ' The day is opened with a double-click and moved two days on.
+            SetupListTests.ClickCell(frm.dgLVSchd, 0, "tmattschdDate")
+            WhenShown(Of dlgTmAttDefSchd)(Sub(dlg)
+                                              dlg.dpDate.Value = Today.AddDays(3)
+                                              dlg.btOK.PerformClick()
+                                          End Sub, Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgLVSchd, {New DataGridViewCellEventArgs(frm.dgLVSchd.Columns("tmattschdDate").Index, 0)}))
+        End Using
+        Using frm As New frmTmtSchd
+            frm.Show()
+            Assert.Equal({Today.AddDays(3)}, frm.dgLVSchd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CDate(r.Cells("tmattschdDate").Value)))
+        End Using
+    End Sub
+
 End Class
