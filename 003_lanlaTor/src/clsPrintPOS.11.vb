@@ -127,12 +127,14 @@ Partial Public Class clsPrintPOS
         Dim szMeasureSize As SizeF
 
         szLine = "-"
-        ' CInt rounds to the nearest even integer, so an odd nRight gives a half width rounded to
+        ' From here nRight holds the width between nLeft and nRight, the line being drawn from nLeft.
+        nRight = nRight - nLeft
+        ' CInt rounds to the nearest even integer, so an odd width gives a half width rounded to
         ' even.
         If bHalf Then nRight = CInt(nRight / 2)
 
-        ' The string starts at two dashes and grows until it is at least nRight wide, measured
-        ' from zero rather than from nLeft. With bHalf and nRight = 300, the target width is 150.
+        ' The string starts at two dashes and grows until it is at least nRight wide. With bHalf
+        ' and a width of 300, the target width is 150.
         Do
             szLine += "-"
             szMeasureSize = grp.MeasureString(szLine, fFont)
@@ -427,9 +429,7 @@ Partial Public Class clsPrintPOS
                         szDraw = szRef.Substring(j, k - 1 - j)
                         szMeasureSize = grp.MeasureString(szDraw, fFont)
                         If _bDraw Then
-                            ' This centres within the width nRight - nLeft, measured from zero.
-                            ' For example, nRight 280, nLeft 10 and a width of 100 give x = 85.
-                            grp.DrawString(szDraw, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                            grp.DrawString(szDraw, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                         End If
                         nTop = CInt(nTop + szMeasureSize.Height)
 
@@ -442,11 +442,11 @@ Partial Public Class clsPrintPOS
                 szDraw = szRef.Substring(j, szRef.Length - j)
                 szMeasureSize = grp.MeasureString(szDraw, fFont)
                 If _bDraw Then
-                    grp.DrawString(szDraw, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                    grp.DrawString(szDraw, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                 End If
             Else
                 If _bDraw Then
-                    grp.DrawString(szRef, fFont, Brushes.Black, (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
+                    grp.DrawString(szRef, fFont, Brushes.Black, nLeft + (nRight - nLeft - szMeasureSize.Width) / 2, nTop)
                 End If
             End If
         Next

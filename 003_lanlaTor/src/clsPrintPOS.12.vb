@@ -174,10 +174,15 @@ Partial Public Class clsPrintPOS
         '--- Get Font
         nPointInc = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("OrderListFontPoint", "0"))
         szFontName = mdRegistry.mdRegGetLocalMachineString("OrderListFontName", Me._szFontRptName)
+        fntHD3.Dispose()
+        fntHD2.Dispose()
+        fntHD1.Dispose()
+        fntTitle.Dispose()
         fntHD3 = New Font(szFontName, 6 + nPointInc)
         fntHD2 = New Font(szFontName, 10 + nPointInc)
         fntHD1 = New Font(szFontName, 11 + nPointInc)
         fntTitle = New Font(szFontName, 16 + nPointInc)
+        sf = e.Graphics.MeasureString(szTmp, fntHD2)
 
         Dim nLeftMarUsed As Integer = 30
 
@@ -222,7 +227,7 @@ Partial Public Class clsPrintPOS
                 End If
 
                 If szTmp <> "" Then
-                    ' Line spacing uses the heading-font height of "[  ]", not the body font.
+                    ' Line spacing uses the height of "[  ]" in the item font.
                     y += sf.Height + 1
                     szTmp = clsCommon.PropCodeToView(szTmp, Me._nPropListType)
                     DrawOut(szTmp, fntHD2, e.MarginBounds.Left + nTmpWidth1, y, e.MarginBounds.Right - nLeftMarUsed, e.Graphics, e, , True)
@@ -235,11 +240,11 @@ Partial Public Class clsPrintPOS
 
         y += 10
         szTmp = "-"
-        ' Dashes are added until the measured width reaches the right margin coordinate.
+        ' Dashes are added until the measured width reaches the margin width.
         Do While True
             szTmp = szTmp & "-"
             sf = e.Graphics.MeasureString(szTmp, fntHD2)
-            If e.MarginBounds.Right <= sf.Width Then
+            If e.MarginBounds.Width <= sf.Width Then
                 Exit Do
             End If
         Loop

@@ -252,15 +252,17 @@ Partial Public Class clsPrintPOS
             If Not (IsDBNull(_dtCompInfo.Rows(0).Item("cmpLogoPOS"))) Then
                 Dim logoMs As New MemoryStream
                 logoMs.Write(CType(_dtCompInfo.Rows(0).Item("cmpLogoPOS"), Byte()), 0, CType(_dtCompInfo.Rows(0).Item("cmpLogoPOS"), Byte()).Length)
-                ' The x position centres the image against MarginBounds.Right. For example,
-                ' with Right 280 and width 200, x is 40. j advances by the image height even
+                ' The x position centres the image between the margins. For example, with
+                ' Left 5, Right 280 and width 200, x is 42. j advances by the image height even
                 ' when nothing is drawn, so measuring and drawing reach the same positions.
                 Dim Logo As Image = Image.FromStream(logoMs, False, False)
                 If Me._bDraw Then
-                    e.Graphics.DrawImage(Logo, New Point((e.MarginBounds.Right - Logo.Width) / 2, j))
+                    e.Graphics.DrawImage(Logo, New Point((e.MarginBounds.Left + e.MarginBounds.Right - Logo.Width) / 2, j))
                 End If
 
                 j = j + Logo.Height + 10
+                Logo.Dispose()
+                logoMs.Dispose()
             End If
 
             ''##############################################################################
@@ -433,15 +435,15 @@ Partial Public Class clsPrintPOS
                     szAddr = rsFull.Rows(0).Item("compcstAddr" & 1)
                     ' The address parts compcstAddr2 to compcstAddr7 are joined with ", ".
                     ' Blank parts are skipped. A new line starts when the joined text would be
-                    ' wider than MarginBounds.Right or longer than 100 characters. Each
+                    ' wider than MarginBounds.Width or longer than 100 characters. Each
                     ' finished line ends with "," and the last one with ".". There can be at
                     ' most 7 lines, which fits arAddr(0..7).
                     For i = 2 To 7
-                        szSign = rsFull.Rows(0).Item("compcstAddr" & i)
+                        szSign = rsFull.Rows(0).Item("compcstAddr" & i).ToString
                         If szSign.Trim <> "" Then
                             sz = e.Graphics.MeasureString(szAddr & ", " & szSign, ftC2)
 
-                            If sz.Width > e.MarginBounds.Right Or (szAddr & ", " & szSign).Length > 100 Then
+                            If sz.Width > e.MarginBounds.Width Or (szAddr & ", " & szSign).Length > 100 Then
                                 arAddr(nAddrCount) = szAddr & ","
                                 nAddrCount = nAddrCount + 1
                                 szAddr = szSign
@@ -997,7 +999,7 @@ Partial Public Class clsPrintPOS
 
                 ' The label shows trnhdrDiscountAmtAfterTax as a percentage. The amount
                 ' printed is trnhdrMinusAmtAfterTax.
-                If CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")) <> 0 Then
+                If CDec(rsFull.Rows(0).Item("trnhdrMinusAmtAfterTax")) <> 0 Then
                     bSubTotal = True
                     If CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")) <> 0 Then
                         sz1 = "Discount  " + CDec(rsFull.Rows(0).Item("trnhdrDiscountAmtAfterTax")).ToString("##0.####") + "% :"
@@ -1551,10 +1553,12 @@ Partial Public Class clsPrintPOS
                     FooterImagemS.Write(CType(_dtCompInfo.Rows(0).Item("cmpFooterImg"), Byte()), 0, CType(_dtCompInfo.Rows(0).Item("cmpFooterImg"), Byte()).Length)
                     Dim footerimg As Image = Image.FromStream(FooterImagemS)
                     If Me._bDraw Then
-                        e.Graphics.DrawImage(footerimg, New Point((e.MarginBounds.Right - footerimg.Width) / 2, j))
+                        e.Graphics.DrawImage(footerimg, New Point((e.MarginBounds.Left + e.MarginBounds.Right - footerimg.Width) / 2, j))
                     End If
 
                     j = j + footerimg.Height + 10
+                    footerimg.Dispose()
+                    FooterImagemS.Dispose()
                     If DoPage(j, _bDraw, e) Then Exit Try
                 End If
             End If
@@ -1587,6 +1591,7 @@ Partial Public Class clsPrintPOS
             ' before the failure.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             clsCommon.LogException("PrintDoc_Rcp", ex)
+            DisposePrintFonts(ftC1, ftC2, ftC3, ftC4, ftC5, ftC6, ftC7)
             Exit Sub
         End Try
 
@@ -1596,6 +1601,13 @@ Partial Public Class clsPrintPOS
         ftC5.Dispose()
         ftC3.Dispose()
         ftC6.Dispose()
+        If ftC7 IsNot ftC2 AndAlso ftC7 IsNot ftC5 Then ftC7.Dispose()
+    End Sub
+
+    Private Shared Sub DisposePrintFonts(ByVal ParamArray arFonts() As Font)
+        For Each ft As Font In arFonts
+            If ft IsNot Nothing Then ft.Dispose()
+        Next
     End Sub
 
 #End Region

@@ -796,7 +796,7 @@ select * from @HdridTbl
 
             ' nReceiptType is passed ByRef, so UseDefault comes back as the configured paper type
             ' before the checks below.
-            dsResult = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, "")
+            dsResult = subPrintRcp(TrnHdrid, szPrinterName, szUsrName, szLocalPath, bPntDuplicate, nReceiptType, nBchid, bShowDuplicateCopy, szMerchantCode)
 
             If szPrinterName <> "" Then
 
@@ -2033,7 +2033,7 @@ skip:
                 If szValueVatName <> "" Then
                     szValueVatName &= ", " 'sqlin values(start from second)
                 End If
-                szValueVatName &= "N'" & mdDBUtil.mdSQLMkStr(val) & "'"
+                szValueVatName &= "N'" & mdDBUtil.mdSQLMkStr(val.Trim) & "'"
             Next
 
             If szValueVatName <> "" Then
