@@ -37,16 +37,21 @@ Public Class TableTests
     ' Table 5 with two Nasi Lemak, billed; Table control > Split moves one to the empty table 8.
     Private Shared Function SplitOneToTable8(ByVal szDBName As String) As frmOrder_Main_1
         Dim f As frmOrder_Main_1 = TableWithTwoItems(szDBName, "5")
+        SplitToTable8(f, 0)
+        Return f
+    End Function
+
+    ' The order billed; Table control > Split moves one of line nRow's items to the empty table 8.
+    Private Shared Sub SplitToTable8(ByVal f As frmOrder_Main_1, ByVal nRow As Integer)
         Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
         Dim acts As New List(Of [Delegate])(FaultPosFnbTests.OpenTable("8"))
         acts.Add(Answer(Sub(d As dlgSplitBillList)
-                            d.dgLV.CurrentCell = d.dgLV.Rows(0).Cells("odrdtlDesp1")
+                            d.dgLV.CurrentCell = d.dgLV.Rows(nRow).Cells("odrdtlDesp1")
                             d.btQtyPlus.PerformClick()
                             d.OK_Button.PerformClick()
                         End Sub))
         Assert.Empty(RunJob(Sub() f.DoSplitTable(), acts.ToArray()))
-        Return f
-    End Function
+    End Sub
 
     ' The split moves the picked quantity; the screen stays on the order's own table.
     <Fact>
@@ -78,14 +83,7 @@ Public Class TableTests
         AddStockItem("9555005", "Roti", 2D)
         f.txtBarcode.Text = "9555005+2"
         f.btFormReturn.PerformClick()
-        Assert.Empty(RunJob(Sub() f.btBill.PerformClick()))
-        Dim acts As New List(Of [Delegate])(FaultPosFnbTests.OpenTable("8"))
-        acts.Add(Answer(Sub(d As dlgSplitBillList)
-                            d.dgLV.CurrentCell = d.dgLV.Rows(1).Cells("odrdtlDesp1")
-                            d.btQtyPlus.PerformClick()
-                            d.OK_Button.PerformClick()
-                        End Sub))
-        Assert.Empty(RunJob(Sub() f.DoSplitTable(), acts.ToArray()))
+        SplitToTable8(f, 1)
         Dim dt As DataTable = mdSqlComm.mdSQLFillParam(" SELECT d.odrdtlIndex, d.odrdtlQty FROM TOdrDtl d JOIN TOdrHdr h ON h.odrhdrid=d.odrhdrid WHERE h.odrhdrOrderNo=@p0 ", "5").Tables(0)
         Assert.Equal({2.0, 1.0}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("odrdtlQty"))).OrderByDescending(Function(q) q).ToArray())
         Assert.Equal(2, dt.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("odrdtlIndex"))).Distinct().Count())
