@@ -1591,17 +1591,11 @@ Partial Public Class clsPrintPOS
             ' before the failure.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             clsCommon.LogException("PrintDoc_Rcp", ex)
-            DisposePrintFonts(ftC1, ftC2, ftC3, ftC4, ftC5, ftC6, ftC7)
             Exit Sub
+        Finally
+            ' ftC7 is ftC2 or ftC5 in some layouts: it is disposed here only when it is a font of its own.
+            DisposePrintFonts(ftC1, ftC2, ftC3, ftC4, ftC5, ftC6, If(ftC7 Is ftC2 OrElse ftC7 Is ftC5, Nothing, ftC7))
         End Try
-
-        ftC2.Dispose()
-        ftC1.Dispose()
-        ftC4.Dispose()
-        ftC5.Dispose()
-        ftC3.Dispose()
-        ftC6.Dispose()
-        If ftC7 IsNot ftC2 AndAlso ftC7 IsNot ftC5 Then ftC7.Dispose()
     End Sub
 
     Private Shared Sub DisposePrintFonts(ByVal ParamArray arFonts() As Font)

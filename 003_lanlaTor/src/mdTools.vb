@@ -136,7 +136,6 @@ Module mdTools
                            ByVal szRefCol As String, ByVal bAdd As Boolean, _
                            Optional ByVal bAllTbl As Boolean = False)
         Dim bFindID As Boolean
-        Dim bAnyFound As Boolean
         Dim nI As Integer
         Dim nJ As Integer
 
@@ -152,17 +151,14 @@ Module mdTools
                         Call mdDataTableRefreshRow(dtRef.Rows(nI), _
                                                    dtTarget.Rows(nJ))
                         bFindID = True
-                        bAnyFound = True
                         Exit For
                     End If
                 End If
             Next nJ
 
-            '-- All Tbl, search reset
+            '-- All Tbl, search every row
             If bAllTbl Then
-                ' With bAllTbl, bFindID is cleared after every reference row, so bAnyFound
-                ' records whether any reference row matched.
-                bFindID = False
+                ' With bAllTbl every reference row is refreshed; bFindID stays set once any matched.
             Else
                 'Found Already
                 If bFindID = True Then
@@ -173,7 +169,7 @@ Module mdTools
 
         ' Without bAllTbl, the scan stops at the first reference row that matches. Only when none
         ' matched, and bAdd is set, are all dtRef rows appended.
-        If bFindID = False And bAnyFound = False Then
+        If bFindID = False Then
 
             If bAdd Then
                 Call mdDataTableAddRow(dtRef, _

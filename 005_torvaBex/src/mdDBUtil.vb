@@ -106,10 +106,11 @@ Module mdDBUtil
                  VariantType.Byte,
                  VariantType.Long
 
-                    If TypeOf Value Is [Enum] Then Value = CLng(Value)
-                    sqlValue = sqlValue & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture)
+                    ' An enum goes in as its number; other numbers with the invariant decimal point.
+                    Dim szNum As String = Convert.ToString(If(TypeOf Value Is [Enum], CLng(Value), Value), System.Globalization.CultureInfo.InvariantCulture)
+                    sqlValue = sqlValue & szNum
                     If sqlSet <> "|" Then
-                        sqlSet = sqlSet & "" & szField & "=" & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture)
+                        sqlSet = sqlSet & "" & szField & "=" & szNum
                     End If
 
 
@@ -196,10 +197,10 @@ Module mdDBUtil
                  VariantType.Byte,
                  VariantType.Long
 
-                If TypeOf Value Is [Enum] Then Value = CLng(Value)
-                sqlValue = sqlValue.Append(Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture))
+                Dim szNum As String = Convert.ToString(If(TypeOf Value Is [Enum], CLng(Value), Value), System.Globalization.CultureInfo.InvariantCulture)
+                sqlValue = sqlValue.Append(szNum)
                 If Not sqlSet Is Nothing Then
-                    sqlSet.Append(szField & "=" & Convert.ToString(Value, System.Globalization.CultureInfo.InvariantCulture))
+                    sqlSet.Append(szField & "=" & szNum)
                 End If
 
 
