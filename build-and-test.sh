@@ -15,10 +15,12 @@ failed=0
 for t in tests/*/bin/Debug/*.Tests.dll; do
     # Forms need a display, of a number of its own: an X server of another job on the host can answer the
     # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run. A run
-    # whose forms could not open their display (now and then seen in torvaBex.Tests, cause not found) runs once more.
+    # whose forms could not open their display (now and then seen in torvaBex.Tests, cause not found) runs once more,
+    # as does one that Mono ended in a native crash (now and then in libgdiplus' text layout). A crashed Mono can
+    # hang in its crash report and outlive the timeout's TERM: KILL follows.
     for try in 1 2; do
-        rc=0; timeout 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee /tmp/mpos-test-run.log || rc=1
-        [ $rc = 0 ] || ! grep -q "Could not open display" /tmp/mpos-test-run.log && break
+        rc=0; timeout -k 30 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee /tmp/mpos-test-run.log || rc=1
+        [ $rc = 0 ] || ! grep -qE "Could not open display|Native Crash Reporting" /tmp/mpos-test-run.log && break
     done
     [ $rc = 0 ] || failed=1
 done
