@@ -361,7 +361,6 @@ Partial Public Class clsDBExec
                     If bHasRow Then szSQL &= vbCrLf & " update TOdrDtl set pnthdrid=@pnthdrid,pntdtlIndex=@pntdtlIndex where odrdtlid=@dtlid " & vbCrLf
                     mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlQty", "@Qty-" & lstOdrQty(nIdxZ), szSQL_Index, True)
                     mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlLineAmt", "odrdtlLineAmt-odrdtlLineAmt/odrdtlQty*" & lstOdrQty(nIdxZ), szSQL_Index, True)
-                    mdDBUtil.mdDBInstString(szSQLInsCol, szSQLInsVal, "odrdtlIndex", " odrdtlIndex", szSQL_Index, True)
                     mdSqlTSql.mdSQLTransSet(szSQL, "TOdrDtl", szSQL_Index, "odrdtlid=" & CLng(dtOdrDtl.Rows(nDtlIdx).Item("odrdtlid")))
                     szSQL &= " END " & vbCrLf
 

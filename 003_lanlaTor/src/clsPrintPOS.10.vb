@@ -368,7 +368,7 @@ Partial Public Class clsPrintPOS
         While True
             szMsg += "-"
             sz = g.MeasureString(szMsg, ft1)
-            If e.MarginBounds.Right - e.MarginBounds.Left <= sz.Width Then
+            If e.MarginBounds.Width <= sz.Width Then
                 Exit While
             End If
         End While
@@ -390,7 +390,7 @@ Partial Public Class clsPrintPOS
             While True
                 szMsg += "-"
                 sz = g.MeasureString(szMsg, ft1)
-                If e.MarginBounds.Right - e.MarginBounds.Left <= sz.Width Then
+                If e.MarginBounds.Width <= sz.Width Then
                     Exit While
                 End If
             End While
@@ -425,7 +425,7 @@ Partial Public Class clsPrintPOS
                     While True
                         szMsg += "-"
                         sz = g.MeasureString(szMsg, ft1)
-                        If e.MarginBounds.Right - e.MarginBounds.Left - 25 <= sz.Width Then
+                        If e.MarginBounds.Width - 25 <= sz.Width Then
                             Exit While
                         End If
                     End While

@@ -97,7 +97,7 @@ Public Partial Class clsPrintPOS
 
         If _bDraw Then
             e.Graphics.DrawString(szPrint, fontRptTitle, Brushes.Black,
-                                         e.MarginBounds.Left + (e.MarginBounds.Right - e.MarginBounds.Left - szPrintSize.Width) / 2, nTop)
+                                         (e.MarginBounds.Left + e.MarginBounds.Right - szPrintSize.Width) / 2, nTop)
         End If
 
         dtable = _dsPnt.Tables("VTrnFull")
