@@ -210,7 +210,7 @@ Public Class frmTimeAttList
     Private Sub btReportDesign_Click(sender As System.Object, e As System.EventArgs) Handles btReportDesign.Click
         Dim rpt As clsRptDesigner
 
-        If _dtDtlFull.Rows.Count = 0 Then
+        If _dtDtlFull.Columns.Count = 0 Then
             MsgBox(mdTools.mdGetLangString(Me.Name, "NoItemTodesign", "No Item to design"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
             Return
         End If
