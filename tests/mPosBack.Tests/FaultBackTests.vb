@@ -3,7 +3,7 @@ Imports System.IO.Compression
 Imports Xunit
 Imports mPosBack
 
-' Back-office jobs that failed on a new database (issue 20 items 6, 9, 12, 13, 14), each through the
+' Back-office jobs that failed on a new database, each through the
 ' screen or class its menu item opens, then read back.
 Public Class FaultBackTests
 

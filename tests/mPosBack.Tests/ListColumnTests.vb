@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The back-office lists of issue 40 item 3, opened from frmMain's menu in a retail shop.
+' The back-office lists opened from frmMain's menu in a retail shop.
 Public Class ListColumnTests
 
     Public Sub New()

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' The frmMain menu items joined for issue 9: each clicked on the main window, as the admin uses it,
+' The frmMain menu items: each clicked on the main window, as the admin uses it,
 ' and its form driven through its own buttons.
 Public Class MenuJobTests
 
@@ -276,7 +276,7 @@ Public Class MenuJobTests
 
 End Class
 
-' Account > Export To Auto Count (issue 8): a day's cash sale, between the cashier's opening and closing,
+' Account > Export To Auto Count: a day's cash sale, between the cashier's opening and closing,
 ' exported to the AutoCount file through the data file dsAutoCount.xsd the program ships.
 Public Class AutoCountExportTests
 

@@ -1,7 +1,7 @@
 Imports Xunit
 Imports torvaBex
 
-' Faults of the waiter app's service seen on new databases (issue 20.11): an order without a table
+' Faults of the waiter app's service seen on new databases: an order without a table
 ' number is refused with its error text, and an end of day that is refused keeps the tables' open orders.
 Public Class FaultBackTests
 

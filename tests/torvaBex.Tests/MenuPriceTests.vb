@@ -1,7 +1,7 @@
 Imports Xunit
 Imports torvaBex
 
-' The waiter app's menu of items with two price options (issue 31 item 1), made in the back office
+' The waiter app's menu of items with two price options, made in the back office
 ' (mPosBack) on the service's database as a shop does: Department Setup opens the kitchen to the app,
 ' Catering > Item Price Properties, Menu Categories and Menu Items add the price options, the categories and
 ' the item.
