@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J8: a customer for the sale, picked from the customer list of the retail screen, where a new one
+' A customer for the sale, picked from the customer list of the retail screen, where a new one
 ' can be added (dlgCstListSel, dlgCstInfo).
 Public Class CustomerTests
 

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J3: the retail screen's discount button. With preset discounts (TDscntRef) it asks for a preset
+' The retail screen's discount button. With preset discounts (TDscntRef) it asks for a preset
 ' discount (dlgOrder_DiscountSelect) or a price override (dlgOrder_Discount).
 Public Class DiscountTests
 

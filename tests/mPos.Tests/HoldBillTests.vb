@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J7: holding a bill under a name from the retail screen's Other menu and recalling it.
+' Holding a bill under a name from the retail screen's Other menu and recalling it.
 Public Class HoldBillTests
 
     <Fact>

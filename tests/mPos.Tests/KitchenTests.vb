@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J4: sending an F&B order to the kitchen and printing its bill, on a take-away order of the table
+' Sending an F&B order to the kitchen and printing its bill, on a take-away order of the table
 ' plan (start-up type POS_Barcode: the F&B screen with tables and a barcode box).
 Public Class KitchenTests
 

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J1: logging in at frmOrder_Login, leaving the POS screen, the back office hand-over and the
+' Logging in at frmOrder_Login, leaving the POS screen, the back office hand-over and the
 ' automatic log-out.
 Public Class LoginTests
 

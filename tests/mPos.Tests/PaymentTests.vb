@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J5: payment at dlgOrder_CashRecv from the POS screens; the sale is saved and the change shown.
+' Payment at dlgOrder_CashRecv from the POS screens; the sale is saved and the change shown.
 Public Class PaymentTests
 
     Private Shared _bStarted As Boolean = False

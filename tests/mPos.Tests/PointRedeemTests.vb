@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-' J8 mPoint at the F&B screen, on the member web service stand-in (stubs/MemberWebSvc): a member's
+' mPoint at the F&B screen, on the member web service stand-in (stubs/MemberWebSvc): a member's
 ' reserved points item redeemed into the order (More..., Redeem: dlgMbRdmPsvSel), the last redemptions
 ' and their reset (More..., Last Redeem: frmMbRdmPsvLastTns), and the receipt upload queue
 ' (clsMbUploadRcpTrn). The item is put up on the service as the back office's Upload Redeem Item sends

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' Helpers of the POS job tests (J1-J8): a database of the test class's own with the shop's start-up
+' Helpers of the POS job tests: a database of the test class's own with the shop's start-up
 ' type, the start that mdMain makes before its log-in form, stock items made with parameterised SQL
 ' (the new database has none), and a watcher that drives the dialogs the POS screens open with
 ' ShowDialog and answers their message boxes, so a job runs as the cashier's clicks run it.

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J2: building a sale on the retail screen: scanned barcodes, a promotion of the shop's schedule, an open item, deleting a line.
+' Building a sale on the retail screen: scanned barcodes, a promotion of the shop's schedule, an open item, deleting a line.
 Public Class SaleTests
 
     Private Shared _bStarted As Boolean = False
@@ -131,7 +131,7 @@ Public Class SaleTests
 
 End Class
 
-' J2 on the F&B screen: menu buttons, and a promotion of the shop's schedule pricing a scanned item.
+' A sale on the F&B screen: menu buttons, and a promotion of the shop's schedule pricing a scanned item.
 Public Class FnbSaleTests
 
     Private Shared _bStarted As Boolean = False
@@ -262,7 +262,7 @@ Public Class FnbSaleTests
 
 End Class
 
-' J2 and J5 on the touch retail screen: an item button puts the item on the sale, which is paid.
+' A sale and its payment on the touch retail screen: an item button puts the item on the sale, which is paid.
 Public Class TouchSaleTests
 
     <Fact>
@@ -325,7 +325,7 @@ Public Class TouchSaleTests
 
 End Class
 
-' J2 at a branch: a shop made a branch of its company in the back office's Company Information (README,
+' A sale at a branch: a shop made a branch of its company in the back office's Company Information (README,
 ' HQ section) sells at its POS after the start.
 Public Class BranchSaleTests
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports Xunit
 
-' J6: voiding and refunding a paid sale from the transaction list (dlgOrder_RptTransList) that the
+' Voiding and refunding a paid sale from the transaction list (dlgOrder_RptTransList) that the
 ' retail screen's report button opens.
 Public Class VoidTests
 
