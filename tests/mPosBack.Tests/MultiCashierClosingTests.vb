@@ -5,7 +5,7 @@ Imports Xunit
 ' whose sales they sum by that machine.
 Public Class MultiCashierClosingTests
 
-    Private Const DBName As String = "mPosBackMember2Cashier"
+    Private Const DBName As String = "mPosBackMultiCashierTest"
 
     Public Sub New()
         UseDatabase(DBName)

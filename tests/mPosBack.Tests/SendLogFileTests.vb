@@ -8,7 +8,7 @@ Imports Xunit
 ' test runner is the runner: the backup itself is tried in HqSyncTests' -schedulebackup.)
 Public Class SendLogFileTests
 
-    Private Const DBName As String = "mPosBackMember2Log"
+    Private Const DBName As String = "mPosBackSendLogTest"
 
     ' The HQ stand-in's upload folder, as its start.sh chooses its data folder.
     Private Shared Function UploadFolder() As String
