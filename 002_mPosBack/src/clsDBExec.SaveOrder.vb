@@ -464,7 +464,7 @@ update @PntIndex set mnitmKtnName=mnitmOdrName where mnitmOdrName<>mnitmName;
             End If
             ' Each collected prop loses its first szMultiTableName.Length characters. For example,
             ' a prefix "T:" turns "T:5" into "5". An entry shorter than the prefix throws here.
-            szPropAddImage = szPropAddImage & TblProp(i).Substring(CStr(szMultiTableName).Length, TblProp(i).Length - CStr(szMultiTableName).Length)
+            szPropAddImage = szPropAddImage & TblProp(i).Substring(szMultiTableName.Length, TblProp(i).Length - szMultiTableName.Length)
         Next
 
         ' A fresh DataSet is required here. mdSQLFillData at 1025 must not land next to the three

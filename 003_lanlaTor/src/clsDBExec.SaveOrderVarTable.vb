@@ -11,11 +11,10 @@ Imports System.Security.Cryptography
 Partial Public Class clsDBExec
 
     Private Shared Function VarTableSendSaveOrder() As String
-        Dim varReturn As String
         ' The CDATA literal keeps the brackets and line breaks verbatim. Inserts must omit
         ' odrdtlRowVer, since SQL Server fills timestamp columns itself, and must supply every NOT
         ' NULL column, as none has a default.
-        varReturn = <a><![CDATA[
+        Return <a><![CDATA[
  DECLARE @NumberRecords int
  DECLARE @RowCount int
  DECLARE @tblDtl TABLE (
@@ -30,7 +29,6 @@ Partial Public Class clsDBExec
 )
      ]]></a>.Value
 
-        Return varReturn
     End Function
 
 End Class
