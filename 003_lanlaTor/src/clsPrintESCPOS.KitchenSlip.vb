@@ -185,8 +185,7 @@ Partial Public Class clsPrintESCPOS
             End If
         End If
 
-        Dim rowCount As Integer = headerRow.Rows.Count - 1
-        For index = 0 To rowCount
+        For index = 0 To headerRow.Rows.Count - 1
 
             Dim bPrint As Boolean
 
@@ -324,10 +323,9 @@ Partial Public Class clsPrintESCPOS
         ' print ticket no.
         DrawLine(szDevIP)
         Dim nTicketNo As Integer
-        Dim strTicketNo As String = "Ticket no: "
         ' The ticket number is pnthdrIndex from the header row, so every item row shares it.
         nTicketNo = headerRow.Rows(0)("pnthdrIndex")
-        szString = strTicketNo + nTicketNo.ToString
+        szString = "Ticket no: " + nTicketNo.ToString
         DrawRight(szString, szDevIP, enumFontSize.Normal, enumNextLine.Yes)
 
         DrawEnd(szDevIP)

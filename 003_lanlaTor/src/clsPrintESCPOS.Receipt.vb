@@ -868,9 +868,9 @@ PrintDeposit:
                             ' With inclusive pricing the base is shown net of tax. For example, a
                             ' line amount of 106.00 with tax of 6.00 prints 100.00.
                             If bGSTInclusive Then
-                                szTitle = CDec(rptGSTCode.decLineAmt - rptGSTCode.decGSTAmt).ToString("#,##0.00;-#,##0.00")
+                                szTitle = (rptGSTCode.decLineAmt - rptGSTCode.decGSTAmt).ToString("#,##0.00;-#,##0.00")
                             Else
-                                szTitle = CDec(rptGSTCode.decLineAmt).ToString("#,##0.00;-#,##0.00")
+                                szTitle = rptGSTCode.decLineAmt.ToString("#,##0.00;-#,##0.00")
                             End If
                             DrawOut(szTitle, szDevIP, 32, enumFontSize.Normal, enumFontType.Normal, enumNextLine.No)
 

@@ -330,7 +330,7 @@ Partial Public Class clsPrintPOS
             szValue = nQty.ToString("##0.####")
             SizeF = e.Graphics.MeasureString(szValue, fntSub)
             If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Right - SizeF.Width - nPrintW, nPosY)
-            szValue = CDec(nTotAmt).ToString("#,##0.00;-#,##0.00")
+            szValue = nTotAmt.ToString("#,##0.00;-#,##0.00")
             SizeF = e.Graphics.MeasureString(szValue, fntSub)
             If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Right - SizeF.Width, nPosY)
             nPosY += (SizeF.Height + 1)
@@ -466,7 +466,7 @@ Partial Public Class clsPrintPOS
         SizeF = e.Graphics.MeasureString(szValue, fntSub)
         If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Left, nPosY)
 
-        szValue = CDec(nTotAmt).ToString("#,##0.00;-#,##0.00")
+        szValue = nTotAmt.ToString("#,##0.00;-#,##0.00")
         SizeF = e.Graphics.MeasureString(szValue, fntSub)
         If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Right - SizeF.Width, nPosY)
 
@@ -546,7 +546,7 @@ Partial Public Class clsPrintPOS
         szValue = nQty.ToString("##0.####")
         SizeF = e.Graphics.MeasureString(szValue, fntSub)
         If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Right - SizeF.Width - nPrintW, nPosY)
-        szValue = CDec(nTotAmt).ToString("#,##0.00;-#,##0.00")
+        szValue = nTotAmt.ToString("#,##0.00;-#,##0.00")
         SizeF = e.Graphics.MeasureString(szValue, fntSub)
         If _bDraw Then e.Graphics.DrawString(szValue, fntSub, Brushes.Black, e.MarginBounds.Right - SizeF.Width, nPosY)
         nPosY += SizeF.Height + 1

@@ -790,7 +790,7 @@ Partial Public Class clsPrintPOS
                                       drawHeight)
             End If
 
-            vName = CDec(fTotalAmt).ToString("#,##0.00;-#,##0.00")
+            vName = fTotalAmt.ToString("#,##0.00;-#,##0.00")
             sizeName = e.Graphics.MeasureString(vName, fubody)
 
             If _bDraw Then
@@ -950,7 +950,7 @@ Partial Public Class clsPrintPOS
                 End If
 
 
-                vName = CDec(fTotalAmt).ToString("#,##0.00;-#,##0.00")
+                vName = fTotalAmt.ToString("#,##0.00;-#,##0.00")
                 sizeName = e.Graphics.MeasureString(vName, fubody)
 
                 If _bDraw Then
@@ -1061,7 +1061,7 @@ Partial Public Class clsPrintPOS
                 End If
 
 
-                vName = CDec(fTotalAmt).ToString("#,##0.00;-#,##0.00")
+                vName = fTotalAmt.ToString("#,##0.00;-#,##0.00")
                 sizeName = e.Graphics.MeasureString(vName, fubody)
 
                 If _bDraw Then
@@ -1274,7 +1274,7 @@ Partial Public Class clsPrintPOS
                                     drawHeight)
         End If
 
-        vName = CDec(fTotalAmt).ToString("#,##0.00;-#,##0.00")
+        vName = fTotalAmt.ToString("#,##0.00;-#,##0.00")
         sizeName = e.Graphics.MeasureString(vName, fubody)
 
         If _bDraw Then

@@ -613,7 +613,7 @@ x9999:
             ' The total shown is the stored chrtrnAmount. It is not added up from the counts
             ' above, so the two can differ.
             dShiftCashierPayment = CDec(dt.Rows(0).Item("chrtrnAmount"))
-            str = CDec(dShiftCashierPayment).ToString("#,##0.00;-#,##0.00")
+            str = dShiftCashierPayment.ToString("#,##0.00;-#,##0.00")
             sz = e.Graphics.MeasureString(str, fntBold)
             If _bDraw Then
                 e.Graphics.DrawString(str, fntBold, Brushes.Black, e.MarginBounds.Right - sz.Width, y)
