@@ -105,7 +105,7 @@ Partial Public Class clsPrintPOS
                 Try
                     Dim pp As New PrintPreviewDialog
                     pp.Document = Prndoc
-                    pp.ClientSize = New Size(CInt(640), CInt(480))
+                    pp.ClientSize = New Size(640, 480)
                     If _Parent IsNot Nothing Then pp.Show(_Parent) Else pp.Show()
                 Catch ex As Exception
                     MsgBox(ex.Message)
