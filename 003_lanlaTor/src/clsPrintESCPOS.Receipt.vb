@@ -62,9 +62,9 @@ Partial Public Class clsPrintESCPOS
             sSql += " Select comString from TCommon where comid=" & 65 & " "
 
             sSql += " Select comInt32  from TCommon where comid=" & 21 & "; "
-            sSql += " Select comFloat,comString  from TCommon where comid=" & 3 & "; " '--servi
+            sSql += " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBSvcName & "; " '--servi
             sSql += " Select comInt32  from TCommon where comid=" & 19 & "; "
-            sSql += " Select comFloat,comString  from TCommon where comid=" & 2 & "; " '--tax
+            sSql += " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBGovName & "; " '--tax
             sSql += " Select comInt32  from TCommon where comid=" & 85 & "; "
             sSql += " Select comInt32  from TCommon where comid=" & 100 & "; "
 
@@ -78,11 +78,11 @@ Partial Public Class clsPrintESCPOS
             sSql += " Select comInt32  from TCommon where comid=" & 148 & "; "
             sSql += " Select comInt32  from TCommon where comid=" & 53 & "; "
             sSql += " Select comInt32  from TCommon where comid=" & 155 & "; "
-            sSql += " Select comInt32  from TCommon where comid=" & 158 & "; "
+            sSql += " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.com_nQueueNoType & "; "
 
             sSql += " Select comInt32  from TSyncCommon where comid=" & 11 & "; "
             sSql += " Select * from TSSTAcc WHERE sstaccPercent=6 ; "
-            sSql += " Select comInt32  from TCommon where comid=" & 43 & "; "
+            sSql += " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.comStartUpType & "; "
 
             mdSqlComm.mdSQLFillData(sSql, dsTmp, Nothing)
 

@@ -59,8 +59,8 @@ Partial Public Class clsPrintPOS
         ' Both queries run in one batch, so the order matters: Tables(0) is comid 3 (service
         ' charge label) and Tables(1) is comid 2 (government tax label). Each query must return at
         ' least one row, or the (0) index below throws.
-        sPrintString = " Select comFloat,comString  from TCommon where comid=" & 3 & "; "
-        sPrintString = sPrintString & " Select comFloat,comString  from TCommon where comid=" & 2 & "; "
+        sPrintString = " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBSvcName & "; "
+        sPrintString = sPrintString & " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBGovName & "; "
         mdSqlComm.mdSQLFillData(sPrintString, ds, Nothing)
 
         ' If the stored label is null or empty, the default text is used. OrElse ensures a DBNull

@@ -47,8 +47,8 @@ Partial Public Class clsPrintPOS
             Dim dsCmn As New DataSet
             ' comid 3 supplies the service charge label and comid 2 the tax label, in that order.
             ' Tables(0) and Tables(1) below depend on this order.
-            Dim sSql As String = " Select comFloat,comString  from TCommon where comid=" & 3 & "; "
-            sSql &= " Select comFloat,comString  from TCommon where comid=" & 2 & "; "
+            Dim sSql As String = " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBSvcName & "; "
+            sSql &= " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBGovName & "; "
             mdSqlComm.mdSQLFillData(sSql, dsCmn, Nothing)
             ' OrElse stops before the string comparison when the value is DBNull, so a null label
             ' falls back to the default. Each query must return at least one row, because Rows(0)

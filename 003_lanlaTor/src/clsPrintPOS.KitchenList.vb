@@ -39,7 +39,7 @@ Partial Public Class clsPrintPOS
         Dim bCDesp As Boolean
 
 
-        szSQL = " Select comInt32 from TCommon where comid=" & 132 & " " & vbCrLf
+        szSQL = " Select comInt32 from TCommon where comid=" & mdConst.enumCommon.comPrintPropListByType & " " & vbCrLf
         mdSqlComm.mdSQLFillData(szSQL, dsPara, Nothing)
 
         ' Show Kitchen List Proppty from PropList  - ProjP  

@@ -85,9 +85,9 @@ Partial Public Class clsPrintPOS
             szSQL = szSQL & " Select comString from TCommon where comid=" & 64 & " "
             szSQL = szSQL & " Select comString from TCommon where comid=" & 65 & " "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 21 & "; "
-            szSQL = szSQL & " Select comFloat,comString  from TCommon where comid=" & 3 & "; "
+            szSQL = szSQL & " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBSvcName & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 19 & "; "
-            szSQL = szSQL & " Select comFloat,comString  from TCommon where comid=" & 2 & "; "
+            szSQL = szSQL & " Select comFloat,comString  from TCommon where comid=" & mdConst.enumCommon.FNBGovName & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 85 & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 100 & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 125 & "; "
@@ -98,10 +98,10 @@ Partial Public Class clsPrintPOS
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 148 & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 53 & "; "
             szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 155 & "; "
-            szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 158 & "; "
+            szSQL = szSQL & " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.com_nQueueNoType & "; "
             szSQL = szSQL & " Select comInt32  from TSyncCommon where comid=" & 11 & "; "
             szSQL = szSQL & " Select * from TSSTAcc WHERE sstaccPercent=6 ; "
-            szSQL = szSQL & " Select comInt32  from TCommon where comid=" & 43 & "; "
+            szSQL = szSQL & " Select comInt32  from TCommon where comid=" & mdConst.enumCommon.comStartUpType & "; "
 
             mdSqlComm.mdSQLFillData(szSQL, dsW, Nothing)
 
