@@ -53,8 +53,7 @@ Public Class clsCommon
             client.Headers("content-type") = "application/json"
             Dim buf = System.Text.Encoding.UTF8.GetBytes(Newtonsoft.Json.JsonConvert.SerializeObject(objBody, Newtonsoft.Json.Formatting.Indented))
             Dim _responsebytes = client.UploadData(Url, "post", buf)
-            Dim _responsebody = System.Text.Encoding.UTF8.GetString(_responsebytes)
-            Return _responsebody
+            Return System.Text.Encoding.UTF8.GetString(_responsebytes)
         Catch ex As Exception
             clsCommon.LogException("clsCommon.PostRequest.Error URL=" & Url & ", Body=" & Newtonsoft.Json.JsonConvert.SerializeObject(objBody, Newtonsoft.Json.Formatting.Indented) & " : ", ex)
             Throw ex
@@ -1042,8 +1041,7 @@ end;
         Dim pMinNum As Integer = Now.Minute
         Dim pszFolder As String = GetTmpFolder()
 
-        Dim pszFileName As String = pszFolder & "~t" & Hex(pMSecNum) & Hex(pMinNum) & ".tmp"
-        Return pszFileName
+        Return pszFolder & "~t" & Hex(pMSecNum) & Hex(pMinNum) & ".tmp"
     End Function
 
     ''' <summary>
@@ -2061,8 +2059,7 @@ end;
 
         ' Convert byte[] to Image
         ms.Write(imageBytes, 0, imageBytes.Length)
-        Dim image As Image = Image.FromStream(ms, True)
-        Return image
+        Return Image.FromStream(ms, True)
     End Function
 
     ''' <summary>

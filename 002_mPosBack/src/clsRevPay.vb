@@ -340,8 +340,7 @@ Public Class clsRevPay : Implements IDisposable
             lrc = lrc Xor byteArray(i)
         Next
         Dim bytes = {lrc}
-        Dim theStr = BitConverter.ToString(bytes)
-        Return theStr
+        Return BitConverter.ToString(bytes)
     End Function
 
     Private Function HexToBytes(ByVal hex As String) As Byte()

@@ -26,8 +26,7 @@ Public Class clsUtil
         Dim nRepeat As Integer = (((((iPid And &H7FF) * &H100000) + (s_num * &H1000)) + ((Now.Millisecond And &HFF) * &H10)))
         Dim nRandomSeed As Integer = (nRepeat + (Now.Hour And &HF))
         Dim rd As Random = New Random(nRandomSeed)
-        Dim value As Integer = rd.Next(nMin, nMax)
-        Return value
+        Return rd.Next(nMin, nMax)
     End Function
 
     Public Shared Function GetDataTableXML(ByVal dt As DataTable) As String

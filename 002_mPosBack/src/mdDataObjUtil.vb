@@ -12,8 +12,7 @@ Module mdDataObjUtil
          ' DataSource must be a DataView. CurrentRowIndex indexes the view, so a sorted view still
          ' maps to the right DataRow.
          Dim dv As DataView = dgList.DataSource
-         Dim objVal As Object = dv(dgList.CurrentRowIndex).Row(szColName)
-         Return objVal
+         Return dv(dgList.CurrentRowIndex).Row(szColName)
       End Get
       Set(ByVal Value As Object)
          Dim dv As DataView = dgList.DataSource
@@ -23,8 +22,7 @@ Module mdDataObjUtil
    Property mdGetSelDataViewValue(ByVal dgList As DataGrid, ByVal nIndex As Integer) As Object
       Get
          Dim dv As DataView = dgList.DataSource
-         Dim objVal As Object = dv(dgList.CurrentRowIndex).Row(nIndex)
-         Return objVal
+         Return dv(dgList.CurrentRowIndex).Row(nIndex)
       End Get
       Set(ByVal Value As Object)
          Dim dv As DataView = dgList.DataSource
