@@ -272,7 +272,7 @@ select * from @HdridTbl
             mdConst.gbUseSST = ds.Tables(14)(0).Item(0)
             mdConst.gdecTaxFee = ds.Tables(3)(0).Item(0)
             ' NULL or 0 means off; anything else means on.
-            bShowZeroAmtPropOnRcp = If(ds.Tables(15)(0)("comInt32") Is DBNull.Value OrElse ds.Tables(15)(0)("comInt32") = CInt(0), 0, 1)
+            bShowZeroAmtPropOnRcp = If(ds.Tables(15)(0)("comInt32") Is DBNull.Value OrElse ds.Tables(15)(0)("comInt32") = 0, 0, 1)
             '-----------------------------------------------------------------------------------
 
             Dim decSubTotal As Decimal = 0
@@ -943,8 +943,8 @@ select * from @HdridTbl
 
             bIsAccountExportLicFound = If(ds.Tables(8)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(8)(0).Item("comInt32") = CInt(0), 0, 1)
 
-            bAccpac_Sales = If(ds.Tables(9)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(9)(0).Item("comInt32") = CInt(0), 0, 1)
-            bAccpac_Void = If(ds.Tables(10)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(10)(0).Item("comInt32") = CInt(0), 0, 1)
+            bAccpac_Sales = If(ds.Tables(9)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(9)(0).Item("comInt32") = 0, 0, 1)
+            bAccpac_Void = If(ds.Tables(10)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(10)(0).Item("comInt32") = 0, 0, 1)
             ' The tax label defaults to "Tax" when comid 2 is NULL or empty.
             szGstNo = CStr(If(ds.Tables(11)(0).Item("comString") Is DBNull.Value OrElse ds.Tables(11)(0).Item("comString") = "", "Tax", ds.Tables(11)(0).Item("comString")))
             For i As Integer = 0 To dtFullTrn.Rows.Count - 1

@@ -86,7 +86,7 @@ Public Class frmMemberBalance
 
         szSQL = ""
         ' Single quotes in the user name are doubled so the name stays a SQL string literal.
-        szSQL = szSQL & " Select *, GETDATE() as Now, '" & Replace(CStr(glUsrName), "'", "''") & "' as UserLogon from TCompany ; " & vbCrLf
+        szSQL = szSQL & " Select *, GETDATE() as Now, '" & Replace(glUsrName, "'", "''") & "' as UserLogon from TCompany ; " & vbCrLf
         mdSQLFillData(szSQL, dsCompany, Nothing)
         dsCompany.Tables(0).TableName = "TCompany"
 
