@@ -173,13 +173,13 @@ Public Class frmMbInfoList
             Exit Sub
         End If
 
-        Dim szList As New List(Of Integer)
+        Dim lstMbInfID As New List(Of Integer)
         Dim szMbInfID = ""
         For ii = 0 To dgLV.SelectedRows.Count - 1
             ' Rows with the same mbinfid are sent once; three selected rows with ids 12, 57, 12
             ' give "12,57".
-            If Not szList.Contains(CInt(dgLV.SelectedRows(ii).Cells("mbinfid").Value)) Then
-                szList.Add(CInt(dgLV.SelectedRows(ii).Cells("mbinfid").Value))
+            If Not lstMbInfID.Contains(CInt(dgLV.SelectedRows(ii).Cells("mbinfid").Value)) Then
+                lstMbInfID.Add(CInt(dgLV.SelectedRows(ii).Cells("mbinfid").Value))
                 If szMbInfID <> "" Then
                     szMbInfID += ","
                 End If

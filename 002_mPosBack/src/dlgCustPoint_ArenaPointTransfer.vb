@@ -45,7 +45,7 @@ Public Class dlgCustPoint_ArenaPointTransfer
         szSQL = ""
 
         ' The promotional source account is found by this cstTel at bchid 9999.
-        Dim nArenaPointCardNo As String = "0100000001"
+        Dim szArenaPointCardNo As String = "0100000001"
 
         szAllSQL = ""
         szAllSQL = szAllSQL & " declare @dbid int " & vbCrLf
@@ -65,8 +65,8 @@ Public Class dlgCustPoint_ArenaPointTransfer
         szAllSQL = szAllSQL & " SET @time=GETDATE() " & vbCrLf
         ' The source row's remark records the recipient's phone and name.
         szAllSQL = szAllSQL & " SET @toCstRemarks=(SELECT cstTel + ' ' + cstName FROM TCst where cstid=" & _nCstid & " AND bchid=9999)" & vbCrLf
-        szAllSQL = szAllSQL & " SET @fromCstid=(SELECT cstid FROM TCst where cstTel='" & nArenaPointCardNo & "' AND bchid=9999)" & vbCrLf
-        szAllSQL = szAllSQL & " SET @fromCstName=(SELECT cstName FROM TCst where cstTel='" & nArenaPointCardNo & "' AND bchid=9999)" & vbCrLf
+        szAllSQL = szAllSQL & " SET @fromCstid=(SELECT cstid FROM TCst where cstTel='" & szArenaPointCardNo & "' AND bchid=9999)" & vbCrLf
+        szAllSQL = szAllSQL & " SET @fromCstName=(SELECT cstName FROM TCst where cstTel='" & szArenaPointCardNo & "' AND bchid=9999)" & vbCrLf
 
 
         szSQLVriable = ""

@@ -1838,8 +1838,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), 0)
-                Dim nSub0 As String = rowlst.GetValFromCol("category_sub")
-                If nSub0 = "" Then
+                Dim szSub As String = rowlst.GetValFromCol("category_sub")
+                If szSub = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1869,8 +1869,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub1")
-                If nSub1 = "" Then
+                Dim szSub1 As String = rowlst.GetValFromCol("category_sub1")
+                If szSub1 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1899,8 +1899,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub1")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub2")
-                If nSub1 = "" Then
+                Dim szSub2 As String = rowlst.GetValFromCol("category_sub2")
+                If szSub2 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1928,8 +1928,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub2")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub3")
-                If nSub1 = "" Then
+                Dim szSub3 As String = rowlst.GetValFromCol("category_sub3")
+                If szSub3 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)

@@ -466,7 +466,7 @@ Public Class frmTimeAttList
     ''' Writes one punch time into the first day row matching the user and the day number of
     ''' dtShiftTime.
     ''' </summary>
-    Private Sub AddDate(ByVal dtRef As DataTable, ByVal dtShiftTime As Date, ByVal tmAtt As Date, ByVal nField As String, ByVal szUserName As String, _
+    Private Sub AddDate(ByVal dtRef As DataTable, ByVal dtShiftTime As Date, ByVal tmAtt As Date, ByVal szField As String, ByVal szUserName As String, _
                         ByVal PunchType As enumTmAttLogPunchType)
         Dim i As Integer
         For i = 0 To dtRef.Rows.Count - 1
@@ -476,23 +476,23 @@ Public Class frmTimeAttList
             ' Only the first row matching this user and day number is written. A later punch
             ' mapped to the same field overwrites an earlier one.
             If dtRef.Rows(i).Item("Day") = dtShiftTime.Day AndAlso dtRef.Rows(i).Item("UserName") = szUserName Then
-                dtRef.Rows(i).Item(nField) = tmAtt
+                dtRef.Rows(i).Item(szField) = tmAtt
                 ' The text goes into the matching "Str" column, so every time column needs a
                 ' same-named column with the "Str" suffix.
-                dtRef.Rows(i).Item(nField & "Str") = tmAtt.ToString("hh:mm tt")
+                dtRef.Rows(i).Item(szField & "Str") = tmAtt.ToString("hh:mm tt")
                 ' Password punches get " *" and customised punches " **". Any other punch type,
                 ' including fingerprint, is shown unmarked.
                 If PunchType = enumTmAttLogPunchType.TypePassword Then
-                    dtRef.Rows(i).Item(nField & "Str") += " *"
+                    dtRef.Rows(i).Item(szField & "Str") += " *"
                 ElseIf PunchType = enumTmAttLogPunchType.TypeCustomize Then
-                    dtRef.Rows(i).Item(nField & "Str") += " **"
+                    dtRef.Rows(i).Item(szField & "Str") += " **"
                 End If
                 Exit For
             End If
         Next
     End Sub
 
-    Private Sub AddReason(ByVal dtRef As DataTable, ByVal dtShiftTime As Date, ByVal tmAtt As Date, ByVal nField As String, ByVal szUserName As String, _
+    Private Sub AddReason(ByVal dtRef As DataTable, ByVal dtShiftTime As Date, ByVal tmAtt As Date, ByVal szField As String, ByVal szUserName As String, _
                         ByVal szReason As String)
         Dim i As Integer
         For i = 0 To dtRef.Rows.Count - 1
@@ -500,7 +500,7 @@ Public Class frmTimeAttList
                 Continue For
             End If
             If dtRef.Rows(i).Item("Day") = dtShiftTime.Day AndAlso dtRef.Rows(i).Item("UserName") = szUserName Then
-                dtRef.Rows(i).Item(nField) = szReason
+                dtRef.Rows(i).Item(szField) = szReason
                 Exit For
             End If
         Next
