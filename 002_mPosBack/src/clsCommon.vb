@@ -2882,9 +2882,9 @@ ret:
     ''' Midpoints round away from zero (2.00005 gives 2.0001 at 4 places), unlike Math.Round's
     ''' default banker's rounding.
     ''' </summary>
-    Public Shared Function Round(ByVal szValue As Decimal,
+    Public Shared Function Round(ByVal decValue As Decimal,
                                  Optional ByVal RoundDigit As Integer = 4) As Decimal
-        Return Math.Round(szValue, RoundDigit, MidpointRounding.AwayFromZero)
+        Return Math.Round(decValue, RoundDigit, MidpointRounding.AwayFromZero)
     End Function
 
     ''' <summary>

@@ -187,9 +187,9 @@ Public Class clsSQLConn : Implements IDisposable
                 _Cmd.CommandTimeout = _nCmdTimeOut
             End If
 
-            Dim nRetval As Boolean = subFillData(DataFill, srcTable)
+            Dim bRetval As Boolean = subFillData(DataFill, srcTable)
             CloseConnection()
-            Return nRetval
+            Return bRetval
         Catch ex As Exception
             If _Cmd IsNot Nothing Then
                 clsCommon.LogException("SQL: " & _Cmd.CommandText, ex)
@@ -200,7 +200,7 @@ Public Class clsSQLConn : Implements IDisposable
     End Function
     Private Function subFillData(ByRef DataFill As Object, ByVal srcTable As String) As Boolean
 
-        Dim nRetval As Boolean = True
+        Dim bRetval As Boolean = True
 
         Try
             If srcTable Is Nothing Then
@@ -213,7 +213,7 @@ Public Class clsSQLConn : Implements IDisposable
             Throw New Exception("FillData", ex)
         End Try
 
-        Return nRetval
+        Return bRetval
     End Function
 
     Public Function ExecuteScalar(ByVal SQL As String) As Object

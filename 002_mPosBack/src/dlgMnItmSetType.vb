@@ -2,10 +2,10 @@ Imports mPosBack.mdTools
 
 Public Class dlgMnItmSetType
     ''' <summary>
-    ''' Read _bType only when the result is OK; Cancel, Escape or closing the window leave it
+    ''' Read _nType only when the result is OK; Cancel, Escape or closing the window leave it
     ''' unchanged, which is 0 on a fresh dialog.
     ''' </summary>
-    Public _bType As Integer = 0 ' 0=normal, 1=sel
+    Public _nType As Integer = 0 ' 0=normal, 1=sel
     Private Sub dlgMnItmSetType_Load(sender As Object, e As EventArgs) Handles Me.Load
         Call mdChgCulture(Me, GetType(dlgMnItmSetType))
     End Sub
@@ -16,13 +16,13 @@ Public Class dlgMnItmSetType
     End Sub
 
     Private Sub btNormal_Click(sender As Object, e As EventArgs) Handles btNormal.Click
-        _bType = 0
+        _nType = 0
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
     Private Sub btSel_Click(sender As Object, e As EventArgs) Handles btSel.Click
-        _bType = 1
+        _nType = 1
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

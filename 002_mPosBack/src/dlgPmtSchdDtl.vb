@@ -210,7 +210,7 @@ Public Class dlgPmtSchdDtl
     ''' added to the table only on the success path.
     ''' </summary>
     Private Function Save() As Boolean
-        Dim nFun As Boolean = False
+        Dim bRet As Boolean = False
         If _bNew Then
             _dr = _dtPmtSchdDtl.NewTPmtSchdDtlRow
         Else
@@ -231,7 +231,7 @@ Public Class dlgPmtSchdDtl
                     _dr.pmtschdItmSinglePriceUseDiscount = False
                 End If
             Else
-                Return nFun
+                Return bRet
             End If
         ElseIf cbPricingType.Text = "Price Book" Then
             _dr.pmtschdItmPricingType = 2
@@ -252,7 +252,7 @@ Public Class dlgPmtSchdDtl
                 _dr.pmtschdItmPriceBookQty3 = mdUtil.mdVal(txtPriceBookQty3.Text)
                 _dr.pmtschdItmPriceBookQty4 = mdUtil.mdVal(txtPriceBookQty4.Text)
             Else
-                Return nFun
+                Return bRet
             End If
         End If
 
@@ -267,32 +267,32 @@ Public Class dlgPmtSchdDtl
             _dr.pmtschdItmType = 7
         ElseIf cbItemType.Text = "Stock Item" Then
             ' A Nothing EditValue means nothing was picked in the lookup.
-            If sluStoitm.EditValue Is Nothing Then Return nFun
+            If sluStoitm.EditValue Is Nothing Then Return bRet
             _dr.stoitmid = sluStoitm.EditValue
             _dr.DispName = sluStoitm.Text
             _dr.pmtschdItmType = 1
         ElseIf cbItemType.Text = "Stock Category" Then
-            If sluStoCat.EditValue Is Nothing Then Return nFun
+            If sluStoCat.EditValue Is Nothing Then Return bRet
             _dr.stoitmCatid = sluStoCat.EditValue
             _dr.DispName = sluStoCat.Text
             _dr.pmtschdItmType = 2
         ElseIf cbItemType.Text = "Stock Type" Then
-            If sluStoType.EditValue Is Nothing Then Return nFun
+            If sluStoType.EditValue Is Nothing Then Return bRet
             _dr.itmtypeid = sluStoType.EditValue
             _dr.DispName = sluStoType.Text
             _dr.pmtschdItmType = 3
         ElseIf cbItemType.Text = "Stock Group" Then
-            If sluStoGroup.EditValue Is Nothing Then Return nFun
+            If sluStoGroup.EditValue Is Nothing Then Return bRet
             _dr.itmgrpid = sluStoGroup.EditValue
             _dr.DispName = sluStoGroup.Text
             _dr.pmtschdItmType = 4
         ElseIf cbItemType.Text = "Catering Item" Then
-            If sluMnItem.EditValue Is Nothing Then Return nFun
+            If sluMnItem.EditValue Is Nothing Then Return bRet
             _dr.mnitmid = sluMnItem.EditValue
             _dr.DispName = sluMnItem.Text
             _dr.pmtschdItmType = 5
         ElseIf cbItemType.Text = "Catering Category" Then
-            If sluMnCat.EditValue Is Nothing Then Return nFun
+            If sluMnCat.EditValue Is Nothing Then Return bRet
             _dr.mncatid = sluMnCat.EditValue
             _dr.DispName = sluMnCat.Text
             _dr.pmtschdItmType = 6

@@ -369,25 +369,25 @@ Public Class dlgStoAdjInfo
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlQty" Then
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A value that mdVal reads as zero becomes 1, so an edited adjustment is never left at
             ' zero.
-            If szValue = 0 Then
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "1"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlUnitAmt" Then
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A cleared cell would commit an empty value, which Save rejects. Writing "0" keeps
             ' the unit amount filled.
-            If szValue = 0 Then
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "0"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlEstQty" Then
             _bEstRow = True
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
-            If szValue = 0 Then
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "0"
             End If
         End If

@@ -212,9 +212,9 @@ Public Class frmEOrder_OrderListing
 
         ' Defaults to the whole current month: the first day, and one month on less one day, e.g.
         ' the 30th in a 30-day month.
-        Dim szDate As DateTime = DateSerial(Now.Year, Now.Month, 1)
-        dpFrom.Value = szDate
-        dpTo.Value = szDate.AddMonths(1).AddDays(-1)
+        Dim dtDate As DateTime = DateSerial(Now.Year, Now.Month, 1)
+        dpFrom.Value = dtDate
+        dpTo.Value = dtDate.AddMonths(1).AddDays(-1)
 
 
         cbSchdType.Properties.DataSource = InitSchdType()

@@ -633,7 +633,7 @@ Public Class frmMnItmComList
                 If dlgMnItmSetType.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                     Exit Sub
                 End If
-                If dlgMnItmSetType._bType = 1 Then
+                If dlgMnItmSetType._nType = 1 Then
                     bSetType = True
                 End If
             End If
