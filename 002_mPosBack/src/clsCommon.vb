@@ -132,8 +132,7 @@ Public Class clsCommon
     ''' Uppercase with no separators, so bytes 0A FF give "0AFF", the same as ArrayToHex.
     ''' </summary>
     Public Shared Function ByteArrayToHexString(buffer As Byte()) As String
-        Dim StrBuf As String = BitConverter.ToString(buffer)
-        Return StrBuf.Replace("-", "")
+        Return BitConverter.ToString(buffer).Replace("-", "")
     End Function
 
     Public Shared Function GetProjTitle() As String
@@ -3126,14 +3125,11 @@ ret:
     ''' Any failure returns "".
     ''' </summary>
     Public Shared Function TriggerSendSMS() As String
-        Dim result As String
-
         Try
             Using client = New Net.WebClient()
                 Using stream = client.OpenRead(String.Format("https://tasksvc.posvendor.example/api/SmsHub/{0}?code={1}", "Enqueue", gszSMSKeyCode))
                     Using sr = New IO.StreamReader(stream)
-                        result = sr.ReadToEnd()
-                        Return result
+                        Return sr.ReadToEnd()
                     End Using
                 End Using
             End Using

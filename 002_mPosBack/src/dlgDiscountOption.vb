@@ -188,8 +188,7 @@ Public Class dlgDiscountOption
         ' Same 9999 condition that shows the Branch column.
         If gnBchid = 9999 Then
             sTable = "TDscntOption"
-            Dim sFilter As String = ""
-            Call mdDBUtil.mdDBUpdateChangeTable(sSQL, sTable, sFilter)
+            Call mdDBUtil.mdDBUpdateChangeTable(sSQL, sTable, "")
         End If
 
         sSQL += " COMMIT TRANSACTION " + vbCrLf

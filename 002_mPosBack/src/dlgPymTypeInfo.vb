@@ -152,8 +152,7 @@ Public Class dlgPymTypeInfo
             If _nBchid = 9999 Then
                 Dim i As Integer
                 For i = 0 To _dtGrpEdit.Rows.Count - 1
-                    Dim sWhere As String = sVal2
-                    mdSQLTransSet(sSQL, "TPymType", sWhere, "pymtypeid=@pymtypeid AND bchid=" & _dtGrpEdit.Rows(i).Item("bchid"))
+                    mdSQLTransSet(sSQL, "TPymType", sVal2, "pymtypeid=@pymtypeid AND bchid=" & _dtGrpEdit.Rows(i).Item("bchid"))
                     mdDBUpdateChangeTable(sSQL, "TPymType", _dtGrpEdit.Rows(i).Item("bchid"))
                 Next
             Else
