@@ -853,11 +853,11 @@ select * from @HdridTbl
                 szSQL = szSQL & " Select * from VTrnFull where trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where trnhdrid=" & TrnHdrid & "" & vbCrLf
                 szSQL = szSQL & " Select usrPrinterName from TUser where usrName=N'" & mdDBUtil.mdSQLMkStr(szUsrName) & "'" & vbCrLf
-                szSQL = szSQL & " Select comString from TCommon where comid=" & 48 & "" & vbCrLf
+                szSQL = szSQL & " Select comString from TCommon where comid=" & enumTCommon.ReceiptEndOfReceipt & "" & vbCrLf
                 szSQL = szSQL & " Select * from TBchInfo where bchinfoid in (Select trnhdrFranchiseId From TTrnHdr where trnhdrid=" & TrnHdrid & ")" & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 146 & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.PrintDuplicateReceipt & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 85 & "; " & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 156 & "; " & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.ShowZeroAmtPropOnReceipt & "; " & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 155 & "; " & vbCrLf
                 szSQL = szSQL & " Select comString from TCommon where comid=" & 2 & "; " & vbCrLf
 
@@ -867,11 +867,11 @@ select * from @HdridTbl
                 szSQL = szSQL & " Select * from VTrnFull where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & "" & vbCrLf
                 szSQL = szSQL & " Select usrPrinterName from TUser where bchid=" & mdConst.gnBchid & " and usrName=N'" & mdDBUtil.mdSQLMkStr(szUsrName) & "'" & vbCrLf
-                szSQL = szSQL & " Select comString from TCommon where comid=" & 48 & "" & vbCrLf
+                szSQL = szSQL & " Select comString from TCommon where comid=" & enumTCommon.ReceiptEndOfReceipt & "" & vbCrLf
                 szSQL = szSQL & " Select * from TBchInfo where bchid=" & mdConst.gnBchid & " and bchinfoid in (Select trnhdrFranchiseId From TTrnHdr where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & ")" & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 146 & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.PrintDuplicateReceipt & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 85 & "; " & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 156 & "; " & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.ShowZeroAmtPropOnReceipt & "; " & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 155 & "; " & vbCrLf
                 szSQL = szSQL & " Select comString from TCommon where comid=" & 2 & "; " & vbCrLf
             End If

@@ -275,7 +275,7 @@ Public Class clsSQLBackupRestore
 		End If
 
 		Using conn As New clsSQLConn(mdConst.mdGetSQLConnectString)
-			conn.ExecString("UPDATE TCommon SET comDateTime=GETDATE() WHERE comid=" & 194)
+			conn.ExecString("UPDATE TCommon SET comDateTime=GETDATE() WHERE comid=" & enumTCommon.ScheduleBackup)
 		End Using
 
 		' Written last, so "complete" means the archive is in place and the timestamp row is

@@ -18,7 +18,7 @@ Public Class clsToWhatsApp
         ' company row, so statement order matters.
         Dim szSQL As String = " Select " _
                             & " comInt32,comString" _
-                            & " From TCommon Where comid=" & 77 & " "
+                            & " From TCommon Where comid=" & enumTCommon.WhatsApp & " "
         szSQL &= " Select cmpMchtId " _
                & " from TCompany; "
 

@@ -146,9 +146,9 @@ Public Class dlgAxisStoLenGen
             Next
         End If
 
-        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
-        sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        sSQL = sSQL & " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
     End Sub
 
     Private Function Save() As Boolean

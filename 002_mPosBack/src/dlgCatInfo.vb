@@ -228,9 +228,9 @@ Public Class dlgCatInfo
             mdSqlTSql.mdSQLTransDelete(tSql, "TMnStoImg", "mncatid=@id")
         End If
 
-        tSql &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        tSql &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
-        tSql &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        tSql &= " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
         tSql &= " COMMIT TRANSACTION " & vbCrLf
         tSql &= " select @id " & vbCrLf
@@ -355,9 +355,9 @@ EndSave:
             mdSqlTSql.mdSQLTransDelete(tSql, "TMnStoImg", "stoitmCatid=@id")
         End If
 
-        tSql &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        tSql &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
-        tSql &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        tSql &= " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
         tSql &= " COMMIT TRANSACTION " & vbCrLf
         tSql &= " select @id " & vbCrLf

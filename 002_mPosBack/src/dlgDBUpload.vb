@@ -491,8 +491,8 @@ ErrTag:
                         End If
 
                     Next
-                    data += " Update " & szSqlDBName & "..TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-                    data += " Update " & szSqlDBName & "..TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+                    data += " Update " & szSqlDBName & "..TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+                    data += " Update " & szSqlDBName & "..TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
 
                     data += " COMMIT TRANSACTION" + vbCrLf

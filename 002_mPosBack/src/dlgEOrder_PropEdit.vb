@@ -136,8 +136,8 @@ Public Class dlgEOrder_PropEdit
 
         ' These updates run inside the same transaction, so the menu-changed flag is raised only
         ' when the inserts commit.
-        szSql = szSql & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        szSql = szSql & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        szSql = szSql & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        szSql = szSql & " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
         szSql = szSql & " COMMIT TRANSACTION " & vbCrLf
         szSql = szSql & " select @id " & vbCrLf

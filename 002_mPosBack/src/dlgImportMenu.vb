@@ -1341,7 +1341,7 @@ Public Class dlgImportMenu
             mdSQLTransInsert(mySQLTran, "TStoItmUom", mySQL_1, mySQL_2)
         End If
 
-        mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
         mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
         mySQLTran &= " Select @stoitmuomid " & vbCrLf
@@ -1637,7 +1637,7 @@ Public Class dlgImportMenu
                     mySQLTran &= " VALUES (@StoTransid," & mdVal(szVal) & ", " & dCost & " ,@stoitmid,0, 0, 0," & 16 & ",0,GetDate()," & ktnid & ",@docUserNameid,0," & _bchid & " ) " & vbCrLf
                 End If
             End If
-            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
             mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
             mySQLTran &= " Select @stoitmid " & vbCrLf
 
@@ -2152,7 +2152,7 @@ Public Class dlgImportMenu
                 End If
 
             Next
-            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
             mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
             mySQLTran &= " Select @mnitmid " & vbCrLf
             myObj = mdSQLTransEndRet(mySQLTran)

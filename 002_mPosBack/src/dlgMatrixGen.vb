@@ -45,8 +45,8 @@ Public Class dlgMatrixGen
             Next
         End If
 
-        strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        strSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        strSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
     End Sub
 
     Private Function Save() As Boolean

@@ -65,9 +65,9 @@ Public Class dlgMnItmMapPnt
         Dim szSqlCheck As String = ""
         ' Three statements in one batch return three result tables. If any of the three settings
         ' equals 1, an item may map to only one department.
-        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & 143
-        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & 144
-        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & 145
+        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.DeptPrintModifyItem
+        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.DeptPrintDeleteItem
+        szSqlCheck &= " SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.DeptPrintMoveTable
         Call mdSQLFillData(szSqlCheck, dsCheck)
 
         For i As Integer = 0 To dsCheck.Tables.Count - 1

@@ -129,8 +129,8 @@ Public Class dlgMnPriceEdit
         End If
 
         '
-        szSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        szSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf  '用于通知iPad更新数据
+        szSQL &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        szSQL &= " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf  '用于通知iPad更新数据
         szSQL &= " COMMIT TRANSACTION " & vbCrLf
         szSQL &= " select @id " & vbCrLf
 

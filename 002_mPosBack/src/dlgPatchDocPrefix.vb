@@ -28,11 +28,11 @@ Public Class dlgPatchDocPrefix
             ' Branch 9999 reads TCommon ids 88 and 96, other branches read 87 and 95. Save writes
             ' back to the same ids.
             If gnBchid = 9999 Then
-                SQL += " SELECT comString FROM TCommon where comid=" & 88 & vbCrLf
-                SQL += " SELECT comString FROM TCommon where comid=" & 96 & vbCrLf
+                SQL += " SELECT comString FROM TCommon where comid=" & enumTCommon.DocPrefixStockHQIssue & vbCrLf
+                SQL += " SELECT comString FROM TCommon where comid=" & enumTCommon.DocPrefixStockHQRecv & vbCrLf
             Else
-                SQL += " SELECT comString FROM TCommon where comid=" & 87 & vbCrLf
-                SQL += " SELECT comString FROM TCommon where comid=" & 95 & vbCrLf
+                SQL += " SELECT comString FROM TCommon where comid=" & enumTCommon.DocPrefixStockBchIssue & vbCrLf
+                SQL += " SELECT comString FROM TCommon where comid=" & enumTCommon.DocPrefixStockBchRecv & vbCrLf
             End If
 
             Dim ds As DataSet = New DataSet
@@ -92,9 +92,9 @@ Public Class dlgPatchDocPrefix
             End If
 
             If gnBchid = 9999 Then
-                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & 88 & vbCrLf
+                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & enumTCommon.DocPrefixStockHQIssue & vbCrLf
             Else
-                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & 87 & vbCrLf
+                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & enumTCommon.DocPrefixStockBchIssue & vbCrLf
             End If
         End If
 
@@ -122,9 +122,9 @@ Public Class dlgPatchDocPrefix
             End If
 
             If gnBchid = 9999 Then
-                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & 96 & vbCrLf
+                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & enumTCommon.DocPrefixStockHQRecv & vbCrLf
             Else
-                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & 95 & vbCrLf
+                sCommand += " UPDATE TCommon SET comString='" & sNewDP & "' where comid=" & enumTCommon.DocPrefixStockBchRecv & vbCrLf
             End If
         End If
 

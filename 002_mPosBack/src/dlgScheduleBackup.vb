@@ -15,7 +15,7 @@ Public Class dlgScheduleBackup
         Try
             Dim SQLStr As String
             Dim tb As DataTable
-            SQLStr = " SELECT * FROM TCommon WHERE comid=" & 194
+            SQLStr = " SELECT * FROM TCommon WHERE comid=" & enumTCommon.ScheduleBackup
             tb = New DataTable
             Using cSQLConn As New clsSQLConn(mdGetSQLConnectString)
                 cSQLConn.FillData(SQLStr, tb, Nothing)
@@ -55,10 +55,10 @@ FormCancel:
             SQLStr = ""
             If Me.ckUseSchBackup.Checked Then
                 SQLStr = " UPDATE TCommon SET comString=" & mdSQLDateTime(Me.tpSchdBackup.Time, True) & _
-                        " WHERE comid=" & 194
+                        " WHERE comid=" & enumTCommon.ScheduleBackup
             Else
                 SQLStr = " UPDATE TCommon SET comString=NULL" & _
-                        " WHERE comid=" & 194
+                        " WHERE comid=" & enumTCommon.ScheduleBackup
             End If
             Using cSQLConn As New clsSQLConn(mdGetSQLConnectString)
                 cSQLConn.ExecString(SQLStr)

@@ -56,7 +56,7 @@ Public Class dlgStoAdjInfo
         mdTools.mdChgCulture(Me, GetType(dlgStoAdjInfo))
         If gCalCostType = enumCalCostType.LastCost Then
             Dim dt As New DataTable
-            Dim szSQL As String = " Select comInt32 from TCommon where comid=" & 126
+            Dim szSQL As String = " Select comInt32 from TCommon where comid=" & enumTCommon.CalculateCostOnStockAdjustment
             mdSqlComm.mdSQLFillData(szSQL, dt)
             If dt.Rows.Count = 0 Then
                 _bCalCost = False
@@ -479,8 +479,8 @@ Public Class dlgStoAdjInfo
         szSQL &= " Set @stoadthdrid=(ISNULL((select MAX(stoadthdrid) from TStoAdtHdr where bchid=" & gnBchid & "),0)+1); " & vbCrLf
         szSQL &= " Set @stoadtdtlid=(ISNULL((select MAX(stoadtdtlid) from TStoAdtDtl where bchid=" & gnBchid & "),0)+1); " & vbCrLf
 
-        szSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 92 & "),0)+1); " & vbCrLf
-        szSQL &= " Set @DocPrefix=(ISNULL((Select comString from TCommon where  comid=" & 92 & "),'')); " & vbCrLf
+        szSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "),0)+1); " & vbCrLf
+        szSQL &= " Set @DocPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "),'')); " & vbCrLf
         ' The document number is the prefix stored under comid 92, then the stored counter plus
         ' one, padded to six digits. For example, prefix AD and counter 41 give AD000042. The
         ' counter is advanced inside the same transaction after the inserts.
@@ -548,7 +548,7 @@ Public Class dlgStoAdjInfo
 
         mdSqlTSql.mdSQLTransInsert(szSQL, "TStoAdtHdr", szSQLField, szSQLValue)
 
-        szSQL &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 92 & "; " & vbCrLf
+        szSQL &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "; " & vbCrLf
 
         szSQL &= " COMMIT TRANSACTION " & vbCrLf
         szSQL &= " Select @stoadthdrRefDocNo " & vbCrLf

@@ -305,7 +305,7 @@ Public Class dlgStoBchStockTrans
             Return True
         End If
         szSQL = " Select * from VStoIssDtl where stoisshdrRefDocNo='" & _stoisshdrRefDocNo.Replace("'", "''") & "' AND bchid=" & _nRefBchid & " order by stoissdtlIndex; " & ControlChars.NewLine
-        szSQL &= " Select comString from TCommon where comid=" & 95 & "; " & ControlChars.NewLine
+        szSQL &= " Select comString from TCommon where comid=" & enumTCommon.DocPrefixStockBchRecv & "; " & ControlChars.NewLine
         mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
         _dtList.Merge(ds.Tables(0), False, MissingSchemaAction.Ignore)
 
@@ -660,7 +660,7 @@ Public Class dlgStoBchStockTrans
         Dim objChk As Object
 
         Dim nStoQtyThresHold As Object
-        Dim szStoQtyThresHoldSQL As String = "SELECT comInt32 FROM TCommon WHERE comid=" & 157
+        Dim szStoQtyThresHoldSQL As String = "SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.AllowStockOutWhenNegativeBalance
         nStoQtyThresHold = mdSqlComm.mdSQLTransEndRet(szStoQtyThresHoldSQL)
 
         Dim szErrList As New List(Of String)
@@ -839,19 +839,19 @@ Public Class dlgStoBchStockTrans
 
         If _bRcv Then
             If mdConst.gnBchid = 9999 Then
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 96 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 96 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "),0)+1); " & vbNewLine
             Else
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 95 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 95 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "),0)+1); " & vbNewLine
             End If
         Else
             If mdConst.gnBchid = 9999 Then
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 88 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 88 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "),0)+1); " & vbNewLine
             Else
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 87 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 87 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "),0)+1); " & vbNewLine
             End If
         End If
         ' The number is the prefix plus the counter padded to six digits: @ntmp = 42 gives '
@@ -1003,15 +1003,15 @@ Public Class dlgStoBchStockTrans
         ' above. If they differ, the next document repeats a number.
         If _bRcv Then
             If mdConst.gnBchid = 9999 Then
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 96 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "; " & vbNewLine
             Else
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 95 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "; " & vbNewLine
             End If
         Else
             If mdConst.gnBchid = 9999 Then
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 88 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "; " & vbNewLine
             Else
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 87 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "; " & vbNewLine
             End If
         End If
 
@@ -1125,19 +1125,19 @@ Public Class dlgStoBchStockTrans
 
         If _bRcv Then
             If mdConst.gnBchid = 9999 Then
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 96 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 96 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "),0)+1); " & vbNewLine
             Else
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 95 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 95 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "),0)+1); " & vbNewLine
             End If
         Else
             If mdConst.gnBchid = 9999 Then
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 88 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 88 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "),0)+1); " & vbNewLine
             Else
-                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & 87 & "),'')); " & vbNewLine
-                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 87 & "),0)+1); " & vbNewLine
+                szSql &= " Set @docPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "),'')); " & vbNewLine
+                szSql &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "),0)+1); " & vbNewLine
             End If
         End If
         szSql &= " Set @stoisshdrRefDocNo= @docPrefix + REPLACE(STR(@ntmp, 6), SPACE(1), '0'); " & vbNewLine
@@ -1296,15 +1296,15 @@ Public Class dlgStoBchStockTrans
 
         If _bRcv Then
             If mdConst.gnBchid = 9999 Then
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 96 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQRecv & "; " & vbNewLine
             Else
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 95 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchRecv & "; " & vbNewLine
             End If
         Else
             If mdConst.gnBchid = 9999 Then
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 88 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockHQIssue & "; " & vbNewLine
             Else
-                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 87 & "; " & vbNewLine
+                szSql &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockBchIssue & "; " & vbNewLine
             End If
         End If
 

@@ -120,7 +120,7 @@ Public Class dlgStoDepositInfo
 
         szSQLCmd = " Select cstid,cstDispName,cstIC,cstTel from TCstStoDpst where cstActive=1 ; " & vbCrLf
         szSQLCmd &= " Select usrName from TUser where usrActive=1 and usrName<>'Admin' order by usrName ; " & vbCrLf
-        szSQLCmd &= " Select comInt32 from TCommon where comid=" & 186 & " ; " & vbCrLf
+        szSQLCmd &= " Select comInt32 from TCommon where comid=" & enumTCommon.StockDepositDefaultDayOfExpired & " ; " & vbCrLf
 
         mdSQLComm.mdSQLFillData(szSQLCmd, ds, Nothing)
 

@@ -300,7 +300,7 @@ Public Class dlgStoRequestIssue
 
         ' When this value is 1, a shortage is only a warning the user may override. Any other
         ' value blocks the save.
-        sSQL = "SELECT comInt32 FROM TCommon WHERE comid=" & 157
+        sSQL = "SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.AllowStockOutWhenNegativeBalance
         nResult = mdSqlComm.mdSQLTransEndRet(sSQL)
 
         For i = 0 To _dtList.Rows.Count - 1
@@ -449,11 +449,11 @@ Public Class dlgStoRequestIssue
         ' The prefix and the counter come from one TCommon row chosen by gnBchid. The same row is
         ' incremented before COMMIT, so both choices must stay matched.
         If (gnBchid = 9999) Then
-            sSQL &= " Set @docPrefix=(ISNULL((Select comString from TCommon where comid=" & 88 & "),'')); " & vbCrLf
-            sSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where comid=" & 88 & "),0)+1); " & vbCrLf
+            sSQL &= " Set @docPrefix=(ISNULL((Select comString from TCommon where comid=" & enumTCommon.DocPrefixStockHQIssue & "),'')); " & vbCrLf
+            sSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where comid=" & enumTCommon.DocPrefixStockHQIssue & "),0)+1); " & vbCrLf
         Else
-            sSQL &= " Set @docPrefix=(ISNULL((Select comString from TCommon where comid=" & 87 & "),'')); " & vbCrLf
-            sSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where comid=" & 87 & "),0)+1); " & vbCrLf
+            sSQL &= " Set @docPrefix=(ISNULL((Select comString from TCommon where comid=" & enumTCommon.DocPrefixStockBchIssue & "),'')); " & vbCrLf
+            sSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where comid=" & enumTCommon.DocPrefixStockBchIssue & "),0)+1); " & vbCrLf
         End If
 
         ' STR pads the counter to 6 characters and the spaces become zeros: prefix P and counter
@@ -621,9 +621,9 @@ Public Class dlgStoRequestIssue
         End If
 
         If (gnBchid = 9999) Then
-            sSQL &= " update TCommon set comInt32=comInt32+1 where  comid=" & 88 & "; " & vbCrLf
+            sSQL &= " update TCommon set comInt32=comInt32+1 where  comid=" & enumTCommon.DocPrefixStockHQIssue & "; " & vbCrLf
         Else
-            sSQL &= " update TCommon set comInt32=comInt32+1 where  comid=" & 87 & "; " & vbCrLf
+            sSQL &= " update TCommon set comInt32=comInt32+1 where  comid=" & enumTCommon.DocPrefixStockBchIssue & "; " & vbCrLf
         End If
 
         sSQL &= " COMMIT TRANSACTION " & vbCrLf
@@ -817,13 +817,13 @@ Public Class dlgStoRequestIssue
         sSQL &= " SET @bchid=(Select bchid from TCompany); "
         sSQL &= " SET @bGSTInclusive=(Select comInt32 from TCommon where  comid=" & 100 & "); "
         sSQL &= " SET @bUseGST=(Select comInt32 from TCommon where  comid=" & 85 & "); "
-        sSQL &= " SET @docPrefix=(SELECT comString from TCommon where comid=" & 80 & ")" & vbCrLf
-        sSQL &= " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=" & 4 & "); " & vbCrLf
+        sSQL &= " SET @docPrefix=(SELECT comString from TCommon where comid=" & enumTCommon.DocPrefixReceipt & ")" & vbCrLf
+        sSQL &= " Set @TimeShiftHour=(SELECT DATEPART(hh, comDateTime) FROM TCommon  where comid=" & enumComID.comidDayShift & "); " & vbCrLf
         ' If counter row 188 is missing or NULL, NULL+1 is NULL, so the id falls back to
         ' MAX(trnhdrid)+1. The same applies to @trndtlid with row 189.
-        sSQL &= " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & 188 & ")+1) " & vbCrLf
+        sSQL &= " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommColumn.commSVRLastTrnHdrid & ")+1) " & vbCrLf
         sSQL &= " if @trnhdrid is null BEGIN  SET @trnhdrid=(ISNULL((select MAX(trnhdrid) from TTrnHdr),0)+1) END " & vbCrLf
-        sSQL &= " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & 189 & ")+1) " & vbCrLf
+        sSQL &= " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & ")+1) " & vbCrLf
         sSQL &= " if @trndtlid is null BEGIN  SET @trndtlid=(ISNULL((Select MAX(trndtlid) from TTrnDtl),0)+1) END " & vbCrLf
         ' The receipt number is counted separately for each bchid, prefix and header type 1.
         sSQL &= " Set @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where bchid=@bchid AND trnhdrRcpPrfx=@docPrefix and trnhdrType=" & 1 & "),0)+1); " & vbCrLf
@@ -1147,8 +1147,8 @@ Public Class dlgStoRequestIssue
         ' detail id used, because @trndtlid was advanced one past it after the final line.
         ' Example: counter 500 and three lines use 501 to 503; @trndtlid ends at 504 and 503 is
         ' stored.
-        sSQL &= " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & 188 & vbCrLf
-        sSQL &= " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & 189 & vbCrLf
+        sSQL &= " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & enumCommColumn.commSVRLastTrnHdrid & vbCrLf
+        sSQL &= " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & vbCrLf
 
         sSQL &= " COMMIT TRANSACTION " & vbCrLf
         sSQL &= " Select @trnhdrid " & vbCrLf

@@ -866,7 +866,7 @@ Public Class frmMnItmComList
 
         Next
         ' Row comid 6 of TCommon is stamped inside the same transaction as the sort updates.
-        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
         sSQL = sSQL & " COMMIT TRANSACTION " & vbCrLf
 
         mdWait(True)

@@ -464,9 +464,9 @@ Public Class frmMnItmPriceAdj
 
             ' The two TCommon updates run inside the same transaction on every save that writes
             ' rows. Row 6 gets the server time, and row 45 is incremented by one.
-            sSQLTSql = sSQLTSql & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            sSQLTSql = sSQLTSql & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
-            sSQLTSql = sSQLTSql & " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+            sSQLTSql = sSQLTSql & " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
             sSQLTSql = sSQLTSql & " COMMIT TRANSACTION " & vbCrLf
             ' The trailing Select 1 is the success marker. An Integer result means the batch

@@ -679,7 +679,7 @@ Public Class frmSortOrder
         Next
 
         ' Written inside the same transaction, so it is committed together with the index updates.
-        scond1 = scond1 & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        scond1 = scond1 & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
         scond1 = scond1 & " COMMIT TRANSACTION " & vbCrLf
 
@@ -716,7 +716,7 @@ Public Class frmSortOrder
             mdDBUpdateChangeTable(scond1, "TMnCat", "")
         End If
 
-        scond1 = scond1 & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        scond1 = scond1 & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
         scond1 = scond1 & " COMMIT TRANSACTION " & vbCrLf
 

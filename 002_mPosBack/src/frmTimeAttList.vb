@@ -156,9 +156,9 @@ Public Class frmTimeAttList
         Dim bFingerPrint As Boolean
         szSQL = ""
         szSQL += " Select *, GETDATE() as Now, '" & mdSQLMkStr(glUsrName) & "' as UserLogon from TCompany ; " & vbCrLf
-        szSQL += " SELECT comDateTime FROM TCommon where comid=" & 90 & vbCrLf
-        szSQL += " SELECT comDateTime FROM TCommon where comid=" & 91 & vbCrLf
-        szSQL += " SELECT comInt32 FROM TCommon where comid=" & 151 & vbCrLf
+        szSQL += " SELECT comDateTime FROM TCommon where comid=" & enumTCommon.AttendanceTimeIn & vbCrLf
+        szSQL += " SELECT comDateTime FROM TCommon where comid=" & enumTCommon.AttendanceTimeOut & vbCrLf
+        szSQL += " SELECT comInt32 FROM TCommon where comid=" & enumTCommon.TimeAttReportShowAllDate & vbCrLf
         mdSQLFillData(szSQL, ds, Nothing)
         bFingerPrint = False
         ' The fourth query result stays in the DataSet unnamed at index 3. That is why the copied

@@ -547,7 +547,7 @@ EndFunc:
         Else
             szSQL &= " UPDATE TSyncCtrl SET syncType=0 WHERE syncType=1 AND syncTblName IN ('TCst','TCstmg')" & vbNewLine
         End If
-        szSQL &= " IF ((SELECT comInt32 FROM TCommon WHERE comid=" & 103 & ")=" & 1 & ") BEGIN " & vbNewLine
+        szSQL &= " IF ((SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.CalculateCostType & ")=" & 1 & ") BEGIN " & vbNewLine
         szSQL &= "   UPDATE TSyncCtrl SET syncType=1 WHERE syncType=0 AND syncTblName='TStoItmMvg'" & vbNewLine
         szSQL &= " END ELSE BEGIN " & vbNewLine
         szSQL &= "   UPDATE TSyncCtrl SET syncType=0 WHERE syncType=1 AND syncTblName='TStoItmMvg'" & vbNewLine
