@@ -848,7 +848,7 @@ select * from @HdridTbl
                 ' Result sets by index: 0 PC printer, 1 company, 2 lines, 3 payments, 4 user
                 ' printer, 5 comid 48, 6 branch info, 7 comid 146, 8 comid 85, 9 comid 156, 10
                 ' comid 155, 11 comid 2. Both branches must keep this order.
-                szSQL = " Select piDevName from TPntInfo where piType=" & 1 & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
+                szSQL = " Select piDevName from TPntInfo where piType=" & enumPntInfoType.Receipt & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
                 szSQL = szSQL & " Select * from TCompany" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnFull where trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where trnhdrid=" & TrnHdrid & "" & vbCrLf
@@ -862,7 +862,7 @@ select * from @HdridTbl
                 szSQL = szSQL & " Select comString from TCommon where comid=" & 2 & "; " & vbCrLf
 
             Else
-                szSQL = " Select piDevName from TPntInfo where piType=" & 1 & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
+                szSQL = " Select piDevName from TPntInfo where piType=" & enumPntInfoType.Receipt & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
                 szSQL = szSQL & " Select * from TCompany" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnFull where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & "" & vbCrLf

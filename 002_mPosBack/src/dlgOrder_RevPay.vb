@@ -83,7 +83,7 @@ Public Class dlgOrder_RevPay
                 Dim szSQL As String = ""
                 Dim DS As New DataSet
                 szSQL = szSQL & " SELECT * FROM TPntInfo" & _
-                        " WHERE piType=" & 1 & _
+                        " WHERE piType=" & enumPntInfoType.Receipt & _
                         " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "' ; "
 
                 mdSqlComm.mdSQLFillData(szSQL, DS, Nothing)

@@ -104,9 +104,9 @@ Public Class dlgRptChrBackSel
 
         If _bEOD Then
             ' Newest first comes from ordering by chrtrndbid, not by chrtrnCreateTime.
-            lstrSql = "select chrtrnCreateTime,chrtrnBatch,chrtrndbid,MachineName,bchid,bchinfoCode from VChrTrn where chrtrnType=" & 6 & " order by chrtrndbid desc"
+            lstrSql = "select chrtrnCreateTime,chrtrnBatch,chrtrndbid,MachineName,bchid,bchinfoCode from VChrTrn where chrtrnType=" & enumChrType.TypeEOD & " order by chrtrndbid desc"
         Else
-            lstrSql = "select chrtrnCreateTime,chrtrnBatch,chrtrndbid,MachineName,bchid,bchinfoCode from VChrTrn where chrtrnType=" & 2 & " order by chrtrndbid desc"
+            lstrSql = "select chrtrnCreateTime,chrtrnBatch,chrtrndbid,MachineName,bchid,bchinfoCode from VChrTrn where chrtrnType=" & enumChrType.TypeClose & " order by chrtrndbid desc"
         End If
         mdSQLFillData(lstrSql, lcdtList, Nothing)
         LVAutoColumn(dgLV)

@@ -368,7 +368,7 @@ Public Class dlgStoItmHistoryInfo
         If _nStoitmid = 0 Then Exit Sub
 
         szSql = szSql & " Select gdRcvhdrDocDate,gdRcvhdrRcpStr,gdRcvhdrInvNo,cstsprName,gdRcvdtlQty,unitName,gdRcvdtlUnitAmt  from VGdRcvFull " & _
-        " where gdRcvhdrVoidDate is null and gdRcvhdrLineType=" & 1 & " and bchid=" & gnBchid & _
+        " where gdRcvhdrVoidDate is null and gdRcvhdrLineType=" & enumRcvhdrLineType.RcvhdrLineRecv & " and bchid=" & gnBchid & _
         " and stoitmid=" & _nStoitmid & " order by gdRcvhdrDocDate desc " & vbCrLf
 
         szSql = szSql & " Select stoitmName from TStoItmAcc where bchid=" & gnBchid & " and stoitmid=" & _nStoitmid & vbCrLf

@@ -213,7 +213,7 @@ DROP TABLE #tSalesTrn;
 
         ' chrtrnFlag is added as 0 so processed rows can be marked. The upper bound is midnight
         ' after the To date, so the whole To day is included.
-        sSQL = sSQL & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & 2 & _
+        sSQL = sSQL & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & enumChrType.TypeClose & _
                 " and chrtrnCreateTime between " & mdDBUtil.mdSQLDateTime(dtFrom, False) & " and " & mdDBUtil.mdSQLDateTime(dtTo.AddDays(1), False) & _
                 " order by chrtrnCreateTime"
         mdSqlComm.mdSQLFillData(sSQL, dtBatch, Nothing)
@@ -720,7 +720,7 @@ ExitGenerate:
         Dim szDocNo As String = ""
         Dim dtCreate As Date
 
-        szSQL = szSQL & " SELECT TOP 1 chrtrnCreateTime from TChrTrn where chrtrnType=" & 2 & _
+        szSQL = szSQL & " SELECT TOP 1 chrtrnCreateTime from TChrTrn where chrtrnType=" & enumChrType.TypeClose & _
         " and bchid=" & Bchid & _
         " and chrtrnLasttrnhdrid>=" & Trnhdrid & _
         " order by chrtrndbid "

@@ -263,22 +263,22 @@ select * From VChrTrn {0}
         If cbType.EditValue = "-" Then
         ElseIf cbType.EditValue = "Open" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 1
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeOpen
         ElseIf cbType.EditValue = "Close" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 2
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeClose
         ElseIf cbType.EditValue = "Expenses" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 3
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeExpenses
         ElseIf cbType.EditValue = "Additional Cash" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 5
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeAdditionalCash
         ElseIf cbType.EditValue = "Skim" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 4
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeBankIn
         ElseIf cbType.EditValue = "End of day" Then
             If sCri <> "" Then sCri = sCri & " AND "
-            sCri = sCri + "  chrtrnType=" & 6
+            sCri = sCri + "  chrtrnType=" & enumChrType.TypeEOD
         End If
 
         ' Example: branch 3 and type Open give "where bchid=3 AND   chrtrnType=1". With no filters
