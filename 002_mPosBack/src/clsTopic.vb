@@ -251,7 +251,7 @@ Public Class clsTopic
         Query &= " SET @ActualAmt=(" & ActualAmount & ") " & vbCrLf
         Query &= " SET @DepositAmt=(" & GivenAmount & ") " & vbCrLf
         Query &= " INSERT INTO TCstPym(cstpymid,cstid,cstpymPay,cstpymDeposit,cstpymDepositActual,cstpymCreateDate,cstpymType,cstpymDocStr,cstpymCreateuser,bchid) VALUES(@id," & _
-                cstid & ",0,@DepositAmt,@ActualAmt,GETDATE()," & 2 & ",N'" & _
+                cstid & ",0,@DepositAmt,@ActualAmt,GETDATE()," & enumCstPymType.Deposit & ",N'" & _
                 mdSQLMkStr(szRcpStr) & "',N'" & mdSQLMkStr(glUsrName) & "'," & gnBchid & ");" & vbCrLf
         Query &= " IF @@error <> 0 BEGIN ROLLBACK TRANSACTION SELECT (-1) RETURN END; " & vbCrLf
         Query &= " COMMIT TRANSACTION " & vbCrLf

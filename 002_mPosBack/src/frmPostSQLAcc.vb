@@ -524,7 +524,7 @@ ExitGenerate:
                 Dim dCNPayment As Decimal = 0
                 Dim dSalesPayment As Decimal = 0
                 'Cash Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & 1))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & enumPymType.Cash))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsCash(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
@@ -536,7 +536,7 @@ ExitGenerate:
                 End If
 
                 'Card Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid<>" & 1 & " And pymtypeid<>" & 18))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid<>" & enumPymType.Cash & " And pymtypeid<>" & enumPymType.Deposit))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsCard(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
@@ -548,7 +548,7 @@ ExitGenerate:
                 End If
 
                 'Deposit Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & 18))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & enumPymType.Deposit))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsDepo(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
