@@ -53,8 +53,7 @@ Public Class clsCommon
             client.Headers("content-type") = "application/json"
             Dim buf = System.Text.Encoding.UTF8.GetBytes(Newtonsoft.Json.JsonConvert.SerializeObject(objBody, Newtonsoft.Json.Formatting.Indented))
             Dim _responsebytes = client.UploadData(Url, "post", buf)
-            Dim _responsebody = System.Text.Encoding.UTF8.GetString(_responsebytes)
-            Return _responsebody
+            Return System.Text.Encoding.UTF8.GetString(_responsebytes)
         Catch ex As Exception
             clsCommon.LogException("clsCommon.PostRequest.Error URL=" & Url & ", Body=" & Newtonsoft.Json.JsonConvert.SerializeObject(objBody, Newtonsoft.Json.Formatting.Indented) & " : ", ex)
             Throw ex
@@ -133,8 +132,7 @@ Public Class clsCommon
     ''' Uppercase with no separators, so bytes 0A FF give "0AFF", the same as ArrayToHex.
     ''' </summary>
     Public Shared Function ByteArrayToHexString(buffer As Byte()) As String
-        Dim StrBuf As String = BitConverter.ToString(buffer)
-        Return StrBuf.Replace("-", "")
+        Return BitConverter.ToString(buffer).Replace("-", "")
     End Function
 
     Public Shared Function GetProjTitle() As String
@@ -1042,8 +1040,7 @@ end;
         Dim pMinNum As Integer = Now.Minute
         Dim pszFolder As String = GetTmpFolder()
 
-        Dim pszFileName As String = pszFolder & "~t" & Hex(pMSecNum) & Hex(pMinNum) & ".tmp"
-        Return pszFileName
+        Return pszFolder & "~t" & Hex(pMSecNum) & Hex(pMinNum) & ".tmp"
     End Function
 
     ''' <summary>
@@ -2061,8 +2058,7 @@ end;
 
         ' Convert byte[] to Image
         ms.Write(imageBytes, 0, imageBytes.Length)
-        Dim image As Image = Image.FromStream(ms, True)
-        Return image
+        Return Image.FromStream(ms, True)
     End Function
 
     ''' <summary>
@@ -2885,9 +2881,9 @@ ret:
     ''' Midpoints round away from zero (2.00005 gives 2.0001 at 4 places), unlike Math.Round's
     ''' default banker's rounding.
     ''' </summary>
-    Public Shared Function Round(ByVal szValue As Decimal,
+    Public Shared Function Round(ByVal decValue As Decimal,
                                  Optional ByVal RoundDigit As Integer = 4) As Decimal
-        Return Math.Round(szValue, RoundDigit, MidpointRounding.AwayFromZero)
+        Return Math.Round(decValue, RoundDigit, MidpointRounding.AwayFromZero)
     End Function
 
     ''' <summary>
@@ -3129,14 +3125,11 @@ ret:
     ''' Any failure returns "".
     ''' </summary>
     Public Shared Function TriggerSendSMS() As String
-        Dim result As String
-
         Try
             Using client = New Net.WebClient()
                 Using stream = client.OpenRead(String.Format("https://tasksvc.posvendor.example/api/SmsHub/{0}?code={1}", "Enqueue", gszSMSKeyCode))
                     Using sr = New IO.StreamReader(stream)
-                        result = sr.ReadToEnd()
-                        Return result
+                        Return sr.ReadToEnd()
                     End Using
                 End Using
             End Using

@@ -272,7 +272,7 @@ select * from @HdridTbl
             mdConst.gbUseSST = ds.Tables(14)(0).Item(0)
             mdConst.gdecTaxFee = ds.Tables(3)(0).Item(0)
             ' NULL or 0 means off; anything else means on.
-            bShowZeroAmtPropOnRcp = If(ds.Tables(15)(0)("comInt32") Is DBNull.Value OrElse ds.Tables(15)(0)("comInt32") = CInt(0), 0, 1)
+            bShowZeroAmtPropOnRcp = If(ds.Tables(15)(0)("comInt32") Is DBNull.Value OrElse ds.Tables(15)(0)("comInt32") = 0, 0, 1)
             '-----------------------------------------------------------------------------------
 
             Dim decSubTotal As Decimal = 0
@@ -848,30 +848,30 @@ select * from @HdridTbl
                 ' Result sets by index: 0 PC printer, 1 company, 2 lines, 3 payments, 4 user
                 ' printer, 5 comid 48, 6 branch info, 7 comid 146, 8 comid 85, 9 comid 156, 10
                 ' comid 155, 11 comid 2. Both branches must keep this order.
-                szSQL = " Select piDevName from TPntInfo where piType=" & 1 & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
+                szSQL = " Select piDevName from TPntInfo where piType=" & enumPntInfoType.Receipt & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
                 szSQL = szSQL & " Select * from TCompany" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnFull where trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where trnhdrid=" & TrnHdrid & "" & vbCrLf
                 szSQL = szSQL & " Select usrPrinterName from TUser where usrName=N'" & mdDBUtil.mdSQLMkStr(szUsrName) & "'" & vbCrLf
-                szSQL = szSQL & " Select comString from TCommon where comid=" & 48 & "" & vbCrLf
+                szSQL = szSQL & " Select comString from TCommon where comid=" & enumTCommon.ReceiptEndOfReceipt & "" & vbCrLf
                 szSQL = szSQL & " Select * from TBchInfo where bchinfoid in (Select trnhdrFranchiseId From TTrnHdr where trnhdrid=" & TrnHdrid & ")" & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 146 & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.PrintDuplicateReceipt & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 85 & "; " & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 156 & "; " & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.ShowZeroAmtPropOnReceipt & "; " & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 155 & "; " & vbCrLf
                 szSQL = szSQL & " Select comString from TCommon where comid=" & 2 & "; " & vbCrLf
 
             Else
-                szSQL = " Select piDevName from TPntInfo where piType=" & 1 & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
+                szSQL = " Select piDevName from TPntInfo where piType=" & enumPntInfoType.Receipt & " AND piPCName=N'" & mdDBUtil.mdSQLMkStr(Environment.MachineName) & "'" & vbCrLf
                 szSQL = szSQL & " Select * from TCompany" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnFull where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & " order by trndtlid" & vbCrLf
                 szSQL = szSQL & " Select * from VTrnPym where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & "" & vbCrLf
                 szSQL = szSQL & " Select usrPrinterName from TUser where bchid=" & mdConst.gnBchid & " and usrName=N'" & mdDBUtil.mdSQLMkStr(szUsrName) & "'" & vbCrLf
-                szSQL = szSQL & " Select comString from TCommon where comid=" & 48 & "" & vbCrLf
+                szSQL = szSQL & " Select comString from TCommon where comid=" & enumTCommon.ReceiptEndOfReceipt & "" & vbCrLf
                 szSQL = szSQL & " Select * from TBchInfo where bchid=" & mdConst.gnBchid & " and bchinfoid in (Select trnhdrFranchiseId From TTrnHdr where bchid=" & nBchid & " and trnhdrid=" & TrnHdrid & ")" & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 146 & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.PrintDuplicateReceipt & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 85 & "; " & vbCrLf
-                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 156 & "; " & vbCrLf
+                szSQL = szSQL & " Select comInt32 from TCommon where comid=" & enumTCommon.ShowZeroAmtPropOnReceipt & "; " & vbCrLf
                 szSQL = szSQL & " Select comInt32 from TCommon where comid=" & 155 & "; " & vbCrLf
                 szSQL = szSQL & " Select comString from TCommon where comid=" & 2 & "; " & vbCrLf
             End If
@@ -943,8 +943,8 @@ select * from @HdridTbl
 
             bIsAccountExportLicFound = If(ds.Tables(8)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(8)(0).Item("comInt32") = CInt(0), 0, 1)
 
-            bAccpac_Sales = If(ds.Tables(9)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(9)(0).Item("comInt32") = CInt(0), 0, 1)
-            bAccpac_Void = If(ds.Tables(10)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(10)(0).Item("comInt32") = CInt(0), 0, 1)
+            bAccpac_Sales = If(ds.Tables(9)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(9)(0).Item("comInt32") = 0, 0, 1)
+            bAccpac_Void = If(ds.Tables(10)(0).Item("comInt32") Is DBNull.Value OrElse ds.Tables(10)(0).Item("comInt32") = 0, 0, 1)
             ' The tax label defaults to "Tax" when comid 2 is NULL or empty.
             szGstNo = CStr(If(ds.Tables(11)(0).Item("comString") Is DBNull.Value OrElse ds.Tables(11)(0).Item("comString") = "", "Tax", ds.Tables(11)(0).Item("comString")))
             For i As Integer = 0 To dtFullTrn.Rows.Count - 1

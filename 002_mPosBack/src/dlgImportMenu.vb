@@ -1341,7 +1341,7 @@ Public Class dlgImportMenu
             mdSQLTransInsert(mySQLTran, "TStoItmUom", mySQL_1, mySQL_2)
         End If
 
-        mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
 
         mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
         mySQLTran &= " Select @stoitmuomid " & vbCrLf
@@ -1637,7 +1637,7 @@ Public Class dlgImportMenu
                     mySQLTran &= " VALUES (@StoTransid," & mdVal(szVal) & ", " & dCost & " ,@stoitmid,0, 0, 0," & 16 & ",0,GetDate()," & ktnid & ",@docUserNameid,0," & _bchid & " ) " & vbCrLf
                 End If
             End If
-            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
             mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
             mySQLTran &= " Select @stoitmid " & vbCrLf
 
@@ -1838,8 +1838,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), 0)
-                Dim nSub0 As String = rowlst.GetValFromCol("category_sub")
-                If nSub0 = "" Then
+                Dim szSub As String = rowlst.GetValFromCol("category_sub")
+                If szSub = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1869,8 +1869,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub1")
-                If nSub1 = "" Then
+                Dim szSub1 As String = rowlst.GetValFromCol("category_sub1")
+                If szSub1 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1899,8 +1899,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub1")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub2")
-                If nSub1 = "" Then
+                Dim szSub2 As String = rowlst.GetValFromCol("category_sub2")
+                If szSub2 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -1928,8 +1928,8 @@ Public Class dlgImportMenu
             szVal = rowlst.GetValFromCol("category_sub2")
             If szVal <> "" Then
                 catid = GetCatID(szVal, ktnid, rowlst.GetValFromCol("catcolor"), catid)
-                Dim nSub1 As String = rowlst.GetValFromCol("category_sub3")
-                If nSub1 = "" Then
+                Dim szSub3 As String = rowlst.GetValFromCol("category_sub3")
+                If szSub3 = "" Then
                     mySQL_1 = "" : mySQL_2 = ""
                     mdDBInstString(mySQL_1, mySQL_2, "mnitmid", "@mnitmid", "|", True)
                     mdDBInstString(mySQL_1, mySQL_2, "mncatid", catid, "|", False)
@@ -2152,7 +2152,7 @@ Public Class dlgImportMenu
                 End If
 
             Next
-            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+            mySQLTran &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
             mySQLTran &= " COMMIT TRANSACTION " & vbCrLf
             mySQLTran &= " Select @mnitmid " & vbCrLf
             myObj = mdSQLTransEndRet(mySQLTran)

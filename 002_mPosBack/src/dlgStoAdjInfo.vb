@@ -56,7 +56,7 @@ Public Class dlgStoAdjInfo
         mdTools.mdChgCulture(Me, GetType(dlgStoAdjInfo))
         If gCalCostType = enumCalCostType.LastCost Then
             Dim dt As New DataTable
-            Dim szSQL As String = " Select comInt32 from TCommon where comid=" & 126
+            Dim szSQL As String = " Select comInt32 from TCommon where comid=" & enumTCommon.CalculateCostOnStockAdjustment
             mdSqlComm.mdSQLFillData(szSQL, dt)
             If dt.Rows.Count = 0 Then
                 _bCalCost = False
@@ -369,25 +369,25 @@ Public Class dlgStoAdjInfo
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlQty" Then
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A value that mdVal reads as zero becomes 1, so an edited adjustment is never left at
             ' zero.
-            If szValue = 0 Then
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "1"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlUnitAmt" Then
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A cleared cell would commit an empty value, which Save rejects. Writing "0" keeps
             ' the unit amount filled.
-            If szValue = 0 Then
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "0"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlEstQty" Then
             _bEstRow = True
             _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
-            Dim szValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
-            If szValue = 0 Then
+            Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
+            If decValue = 0 Then
                 dgLV.EditingControl.Text = "0"
             End If
         End If
@@ -479,8 +479,8 @@ Public Class dlgStoAdjInfo
         szSQL &= " Set @stoadthdrid=(ISNULL((select MAX(stoadthdrid) from TStoAdtHdr where bchid=" & gnBchid & "),0)+1); " & vbCrLf
         szSQL &= " Set @stoadtdtlid=(ISNULL((select MAX(stoadtdtlid) from TStoAdtDtl where bchid=" & gnBchid & "),0)+1); " & vbCrLf
 
-        szSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & 92 & "),0)+1); " & vbCrLf
-        szSQL &= " Set @DocPrefix=(ISNULL((Select comString from TCommon where  comid=" & 92 & "),'')); " & vbCrLf
+        szSQL &= " Set @ntmp=(ISNULL((Select comInt32 from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "),0)+1); " & vbCrLf
+        szSQL &= " Set @DocPrefix=(ISNULL((Select comString from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "),'')); " & vbCrLf
         ' The document number is the prefix stored under comid 92, then the stored counter plus
         ' one, padded to six digits. For example, prefix AD and counter 41 give AD000042. The
         ' counter is advanced inside the same transaction after the inserts.
@@ -548,7 +548,7 @@ Public Class dlgStoAdjInfo
 
         mdSqlTSql.mdSQLTransInsert(szSQL, "TStoAdtHdr", szSQLField, szSQLValue)
 
-        szSQL &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & 92 & "; " & vbCrLf
+        szSQL &= " update TCommon set comInt32=comInt32+1 from TCommon where  comid=" & enumTCommon.DocPrefixStockAdjustment & "; " & vbCrLf
 
         szSQL &= " COMMIT TRANSACTION " & vbCrLf
         szSQL &= " Select @stoadthdrRefDocNo " & vbCrLf

@@ -633,7 +633,7 @@ Public Class frmMnItmComList
                 If dlgMnItmSetType.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                     Exit Sub
                 End If
-                If dlgMnItmSetType._bType = 1 Then
+                If dlgMnItmSetType._nType = 1 Then
                     bSetType = True
                 End If
             End If
@@ -866,7 +866,7 @@ Public Class frmMnItmComList
 
         Next
         ' Row comid 6 of TCommon is stamped inside the same transaction as the sort updates.
-        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
+        sSQL = sSQL & " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
         sSQL = sSQL & " COMMIT TRANSACTION " & vbCrLf
 
         mdWait(True)

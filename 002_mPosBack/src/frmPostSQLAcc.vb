@@ -213,7 +213,7 @@ DROP TABLE #tSalesTrn;
 
         ' chrtrnFlag is added as 0 so processed rows can be marked. The upper bound is midnight
         ' after the To date, so the whole To day is included.
-        sSQL = sSQL & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & 2 & _
+        sSQL = sSQL & " SELECT *,0 as chrtrnFlag from TChrTrn where chrtrnType=" & enumChrType.TypeClose & _
                 " and chrtrnCreateTime between " & mdDBUtil.mdSQLDateTime(dtFrom, False) & " and " & mdDBUtil.mdSQLDateTime(dtTo.AddDays(1), False) & _
                 " order by chrtrnCreateTime"
         mdSqlComm.mdSQLFillData(sSQL, dtBatch, Nothing)
@@ -524,7 +524,7 @@ ExitGenerate:
                 Dim dCNPayment As Decimal = 0
                 Dim dSalesPayment As Decimal = 0
                 'Cash Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & 1))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & enumPymType.Cash))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsCash(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
@@ -536,7 +536,7 @@ ExitGenerate:
                 End If
 
                 'Card Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid<>" & 1 & " And pymtypeid<>" & 18))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid<>" & enumPymType.Cash & " And pymtypeid<>" & enumPymType.Deposit))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsCard(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
@@ -548,7 +548,7 @@ ExitGenerate:
                 End If
 
                 'Deposit Sales Payment
-                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & 18))
+                dCNPayment = mdVal(ds.Tables(enumDsAC.CNPayment).Compute("SUM(trnpymAmt)", "pymtypeid=" & enumPymType.Deposit))
                 If dCNPayment <> 0 Then
                     dSalesPayment = mdVal(_dsAC.Tables("ARPaymentDetail").Compute("SUM(PaymentAmt)", "ARPayment_Id=" & nPaymentHdrid & " And PaymentMethod='" & drsDepo(0)("PymMth") & "'"))
                     If dSalesPayment + dCNPayment < 0 Then  'Over Refund
@@ -720,7 +720,7 @@ ExitGenerate:
         Dim szDocNo As String = ""
         Dim dtCreate As Date
 
-        szSQL = szSQL & " SELECT TOP 1 chrtrnCreateTime from TChrTrn where chrtrnType=" & 2 & _
+        szSQL = szSQL & " SELECT TOP 1 chrtrnCreateTime from TChrTrn where chrtrnType=" & enumChrType.TypeClose & _
         " and bchid=" & Bchid & _
         " and chrtrnLasttrnhdrid>=" & Trnhdrid & _
         " order by chrtrndbid "
