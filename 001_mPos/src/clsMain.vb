@@ -407,10 +407,10 @@ NoSvcCharge2:
             ' only when it is not zero. For example, 10.02 rounded to 10.00 shows -0.02.
             fParent._decRoundAmount = clsCommon.GetRoundAmt(nGrossAmt)
             lbTotalPrice.Text = Format(fParent._decRoundAmount, "#,##0.00;-#,##0.00")
-            If mdVal(fParent._decRoundAmount - CDec(nGrossAmt)) = 0 Then
+            If mdVal(fParent._decRoundAmount - nGrossAmt) = 0 Then
             Else
                 If lbHdrTaxFee.Text <> "" Then lbHdrTaxFee.Text &= vbNewLine
-                lbHdrTaxFee.Text &= mdGetLangString(fParent.Name, "Rounding", "Rounding") & " " & CDec(fParent._decRoundAmount - CDec(nGrossAmt)).ToString(gszCurrencyFormat)
+                lbHdrTaxFee.Text &= mdGetLangString(fParent.Name, "Rounding", "Rounding") & " " & CDec(fParent._decRoundAmount - nGrossAmt).ToString(gszCurrencyFormat)
             End If
 
             Select Case CStr(fParent.Name)

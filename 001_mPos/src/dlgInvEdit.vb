@@ -871,7 +871,7 @@ errMark:
 
         Dim qty As Decimal = CDec(dgLV.Rows(nRow).Cells("trndtlQty").Value)
         Dim price As Decimal = CDec(dgLV.Rows(nRow).Cells("trndtlPrice").Value)
-        Dim amount As Decimal = CDec(qty) * CDec(price)
+        Dim amount As Decimal = qty * price
         ' Tax is computed on qty * price, using the same inclusive setting that Save uses.
         Dim dTaxAmt As Decimal = clsCommon.CalGSTAmt(amount, CDec(dgLV.Rows(nRow).Cells("trndtlGSTPercent").Value), gbTaxInclusive)
 

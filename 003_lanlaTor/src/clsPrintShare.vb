@@ -1275,10 +1275,10 @@ EndLabel:
         ' If nothing was named but the properties carry a price, this prints e.g. "Add on 1.50"
         ' using gszCurrencyFormat.
         If szRetKtnName = "" And decPropPrice <> 0 Then
-            szRetKtnName = "Add on " & CDec(decPropPrice).ToString(mdConst.gszCurrencyFormat)
+            szRetKtnName = "Add on " & decPropPrice.ToString(mdConst.gszCurrencyFormat)
         End If
         If szRetRcpName = "" And decPropPrice <> 0 Then
-            szRetRcpName = "Add on " & CDec(decPropPrice).ToString(mdConst.gszCurrencyFormat)
+            szRetRcpName = "Add on " & decPropPrice.ToString(mdConst.gszCurrencyFormat)
         End If
 
     End Sub

@@ -1952,7 +1952,7 @@ quitSub:
                 odrdtlSvcChgAmt = 0
                 odrdtlSSTAmt = 0
                 If (mdConst.gbTaxInclusive = True) Then
-                    odrdtlSvcChgAmt = CDec((CDec(totalGST) * 100) / (100 + mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
+                    odrdtlSvcChgAmt = CDec((totalGST * 100) / (100 + mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
                     odrdtlSSTAmt = CDec(((mdUtil.mdVal(rowOdDtl("odrdtlLineAmt")) + totalGST) * mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))) / (100 + mdUtil.mdVal(rowOdDtl("odrdtlSvcChgPercent"))))
                 Else
                     odrdtlSvcChgAmt = totalGST
