@@ -815,9 +815,9 @@ NoSvcCharge2:
     ''' </summary>
     Public Shared Sub DoLVWidth(ByRef dgOrder As DataGridView)
         If dgOrder.Columns.Contains("odrdtlDisp") Then
-            Dim ncsbw As Integer = clsLV.VScrollBarWidth(dgOrder)
+            Dim nScrollBarWidth As Integer = clsLV.VScrollBarWidth(dgOrder)
             ' A negative scroll bar width is treated as no scroll bar.
-            If ncsbw < 0 Then ncsbw = 0
+            If nScrollBarWidth < 0 Then nScrollBarWidth = 0
             If gStartUpType = enumStartUpType.POS_RetailBarcode OrElse
                 gStartUpType = enumStartUpType.POS_RetailNoInventory Then
                 clsLV.LVAutoColumn(dgOrder)
@@ -825,7 +825,7 @@ NoSvcCharge2:
             gStartUpType = enumStartUpType.POS_RetailTouchScreenNoInventory Then
                 clsLV.LVAutoColumn(dgOrder)
             Else
-                dgOrder.Columns("odrdtlDisp").Width = dgOrder.Width - dgOrder.Columns("odrdtlLineAmt").Width - dgOrder.Columns("odrdtlQty").Width - 4 - ncsbw
+                dgOrder.Columns("odrdtlDisp").Width = dgOrder.Width - dgOrder.Columns("odrdtlLineAmt").Width - dgOrder.Columns("odrdtlQty").Width - 4 - nScrollBarWidth
             End If
         End If
     End Sub

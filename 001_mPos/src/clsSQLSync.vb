@@ -427,8 +427,7 @@ cleanup:
 
             ElseIf resultDataSetStr = "uptodate" Then
                 ScaleWeight("Data Up To Date .....", 100, "0")
-                Dim bres1 As Boolean = True
-                Return bres1
+                Return True
             End If
 
 #End Region
@@ -925,8 +924,8 @@ cleanup:
 
                     If System.IO.File.Exists(szFile) Then
 
-                        Dim fiPrinterle As New IO.FileInfo(szFile)
-                        If fiPrinterle.Length > 50000000 Then
+                        Dim fInf As New IO.FileInfo(szFile)
+                        If fInf.Length > 50000000 Then
                             System.IO.File.Delete(szFile)
                         End If
                     End If

@@ -961,9 +961,7 @@ select * from @TransDtlTbl order by ItmIndex,Desp1
                 pntHdrid = New List(Of Integer)
 
                 If odrHdrDtlDs.Tables(0).Rows(0)("odrhdrOrderNo") = "" Then
-                    Dim der As String = "-----Error, SplitBill no detail---"
-
-                    clsCommon.LogException(der & Now.ToString("dd-MM HH:mm:ss:fff") & " " & vbCrLf & xmlTrnHdr, Nothing)
+                    clsCommon.LogException("-----Error, SplitBill no detail---" & Now.ToString("dd-MM HH:mm:ss:fff") & " " & vbCrLf & xmlTrnHdr, Nothing)
                     Return "Error: No Detail"
                 End If
 
