@@ -240,8 +240,8 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
 
         ' There are three result sets: table 0 is the status row, table 1 the close-cash report
         ' type (comid 44), and table 2 the EOD report type (comid 127).
-        szSQL &= " Select comInt32  from TCommon where comid=" & 44 & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & 127 & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.CloseCashPntRptType & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptType & "; "
 
         mdSqlComm.mdSQLFillData(szSQL, odstChr)
         _trnhdrid = odstChr.Tables(0)(0)("trnhdrid")
@@ -290,7 +290,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " SET @trhhdridStart = (select chrtrnLasttrnhdrid from VChrTrn where MachineName=N'" & szMachineName & "' and chrtrnType=1 and chrtrnBatch=" & _nBatchNo & ") " & vbCrLf
         szSQL &= " SET @trhhdridEnd = (" & _trnhdrid & ") " & vbCrLf
         ' This comid 97 result is table 0; the total is in table 1.
-        szSQL &= " select comInt32 from TCommon where comid=" & 97 & vbCrLf
+        szSQL &= " select comInt32 from TCommon where comid=" & mdConst.enumTCommon.DisplayTotalCashSalesInClosingCash & vbCrLf
         ' Only trnpymType 1 payments count, and transaction types 4 and 8 are left out. With no
         ' open row for the batch, the start is NULL and sales come out 0.
         szSQL &= " SET @TotalSales = IsNull((select SUM(trnpymAmt) from VTrnPym where MachineName=N'" & szMachineName & "' and trnpymType=" & 1 & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd and trnhdrType<>4 and trnhdrType<>8),0) " & vbCrLf
@@ -583,7 +583,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         ' open and top-up amounts plus expenses and bank-ins, which SaveOpen stores as negatives.
         szSQL &= " select IsNull(SUM(chrtrnAmount),0) from VChrTrn where  MachineName=@MachineName and (chrtrnType<>2 and chrtrnType<>7)  and chrtrnBatch=@BatchNo " & vbCrLf
         szSQL &= " select @trhhdridStart,@trhhdridEnd " & vbCrLf
-        szSQL &= " SELECT comInt32 FROM TCommon WHERE comid=" & 179
+        szSQL &= " SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumTCommon.CloseCashPntRptTypeForPostchat
 
         dsData = New DataSet
 
@@ -717,8 +717,8 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " delete from TOdrDtl " & vbCrLf
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
 
-        szSQL &= " Select comInt32  from TCommon where comid=" & 127 & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & 178 & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptType & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptTypeForPostchat & "; "
 
         dsData = New DataSet
         Dim bEODDone As Boolean = False

@@ -291,7 +291,7 @@ Public Class clsUpdateSQL
         szSQL += " FETCH NEXT FROM TrnDtlCursor INTO @tblname END" & vbCrLf
         szSQL += " CLOSE TrnDtlCursor DEALLOCATE TrnDtlCursor " & vbCrLf
 
-        szSQL += " SET @docPrefix=(SELECT comString from TCommon where comid=" & 80 & ")" & vbCrLf
+        szSQL += " SET @docPrefix=(SELECT comString from TCommon where comid=" & enumTCommon.DocPrefixReceipt & ")" & vbCrLf
         ' Pads the receipt number to 8 digits after the prefix: prefix A with id 42 gives
         ' A00000042. RIGHT keeps only the last 8 digits of longer ids. Only rows where
         ' trnhdrRcpStr is null are filled.
@@ -426,9 +426,9 @@ Public Class clsUpdateSQL
             szSQL += "   UPDATE TCst SET cstid=@count, cstDebtorCode='300-' + RIGHT('00000'+CAST(@count as nvarchar(5)),5) where cstid=1 AND (cstName<>'cash' AND cstName<>'CASH') AND bchid=" & gnBchid & vbCrLf
             szSQL += " END " & vbCrLf
         End If
-        szSQL += " UPDATE TCommon SET comString='Tax' WHERE comid=" & 2 & " AND comString='GST'" & vbCrLf
-        szSQL += " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        szSQL += " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        szSQL += " UPDATE TCommon SET comString='Tax' WHERE comid=" & enumComID.comID_Tax_Caption & " AND comString='GST'" & vbCrLf
+        szSQL += " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        szSQL += " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
         szSQL += " UPDATE TTrnHdr SET trnhdrEodrRefNo='' WHERE trnhdrEodrRefNo is null " & vbCrLf
         szSQL += " UPDATE TTrnHdr SET trnhdrDevNameDocid=ISNULL((SELECT TOP 1 docnameid FROM TDocName WHERE docName=''''),0) WHERE trnhdrDevNameDocid is null " & vbCrLf
         szSQL += " UPDATE TTrnHdr SET trnhdrTaxType=0 WHERE trnhdrTaxType is null " & vbCrLf
@@ -478,25 +478,25 @@ Public Class clsUpdateSQL
         End If
         szFile = mdRegistry.mdRegGetLocalMachineString("KitchenListPrinter", "")
         If szFile <> "" Then
-            szSQL += " UPDATE TCommon SET comString=N'" & mdSQLMkStr(szFile) & "', comDateTime=GETDATE() WHERE comid=" & 180 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comString=N'" & mdSQLMkStr(szFile) & "', comDateTime=GETDATE() WHERE comid=" & enumTCommon.KitchenListPrinterName & " AND comDateTime IS NULL " & vbCrLf
         End If
         szFile = mdRegistry.mdRegGetLocalMachineString("KitchenListDepartment", "")
         If szFile <> "" Then
-            szSQL += " UPDATE TCommon SET comString=N'" & mdSQLMkStr(szFile) & "', comDateTime=GETDATE() WHERE comid=" & 181 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comString=N'" & mdSQLMkStr(szFile) & "', comDateTime=GETDATE() WHERE comid=" & enumTCommon.KitchenListDeptName & " AND comDateTime IS NULL " & vbCrLf
         End If
         If mdRegistry.mdRegGetLocalMachineString("KitchenListShowProp", "1") = "0" Then
-            szSQL += " UPDATE TCommon SET comInt32=0, comDateTime=GETDATE() WHERE comid=" & 183 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comInt32=0, comDateTime=GETDATE() WHERE comid=" & enumTCommon.KitchenListShowProp & " AND comDateTime IS NULL " & vbCrLf
         End If
         If mdRegistry.mdRegGetLocalMachineString("KitchenListFontPoint", "0") <> "0" Then
-            szSQL += " UPDATE TCommon SET comInt32=" & mdVal(mdRegistry.mdRegGetLocalMachineString("KitchenListFontPoint", "0")) & ", comDateTime=GETDATE() WHERE comid=" & 184 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comInt32=" & mdVal(mdRegistry.mdRegGetLocalMachineString("KitchenListFontPoint", "0")) & ", comDateTime=GETDATE() WHERE comid=" & enumTCommon.KitchenListFontSizePoint & " AND comDateTime IS NULL " & vbCrLf
         End If
 
         If mdRegistry.mdRegGetLocalMachineString("StockDepositDefaultDayOfExpired", "0") <> "0" Then
-            szSQL += " UPDATE TCommon SET comInt32=" & mdVal(mdRegistry.mdRegGetLocalMachineString("StockDepositDefaultDayOfExpired", "0")) & ", comDateTime=GETDATE() WHERE comid=" & 186 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comInt32=" & mdVal(mdRegistry.mdRegGetLocalMachineString("StockDepositDefaultDayOfExpired", "0")) & ", comDateTime=GETDATE() WHERE comid=" & enumTCommon.StockDepositDefaultDayOfExpired & " AND comDateTime IS NULL " & vbCrLf
         End If
 
         If mdRegistry.mdRegGetLocalMachineString("TableShowTotal", "0") <> "0" Then
-            szSQL += " UPDATE TCommon SET comInt32=1, comDateTime=GETDATE() WHERE comid=" & 187 & " AND comDateTime IS NULL " & vbCrLf
+            szSQL += " UPDATE TCommon SET comInt32=1, comDateTime=GETDATE() WHERE comid=" & enumTCommon.TableButtonDisplayInfo & " AND comDateTime IS NULL " & vbCrLf
         End If
 
         szSQL += " DELETE TMnCat WHERE ktnid=0 " & vbCrLf
@@ -1027,8 +1027,8 @@ Public Class clsUpdateSQL
         mdDBInstString(szSet, szValue, "bchid", gnBchid, Where, False)
         mdSQLTransInsert(szSQL, "TStoItmMvg", szSet, szValue)
 
-        szSQL += " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        szSQL += " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        szSQL += " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        szSQL += " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
         szSQL += " COMMIT TRANSACTION " & vbCrLf
         szSQL += " Select @stoitmid " & vbCrLf

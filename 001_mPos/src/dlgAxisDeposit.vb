@@ -351,7 +351,7 @@ Partial Public Class dlgAxisDeposit
         Dim strSQL = " Select cstid,cstDispName,cstIC,cstTel,cstSMS from TCst where cstActive=1 and bchid=" & If(_nBchid = 0, gnBchid, _nBchid) & "; "
         strSQL &= " Select gstaccPercent from TGSTAcc where  gstaccCode='SR' ; "
         strSQL &= " Select comString from TSyncCommon where comid=" & 5 & " and bchid=" & gnBchid & " ; "
-        strSQL &= " Select comInt32 from TCommon where comid=" & 133 & " ; "
+        strSQL &= " Select comInt32 from TCommon where comid=" & enumTCommon.ReceiptRefundPaymentType & " ; "
         mdSQLFillData(strSQL, ds, Nothing)
 
         sluCst.Properties.DataSource = ds.Tables(0)

@@ -51,7 +51,7 @@ Public Class dlgCstDpstInfo
 
 		mdTools.mdChgCulture(Me, GetType(dlgCstDpstInfo))
 
-		szSQL = " SELECT * FROM TCommon WHERE comid=" & 34
+		szSQL = " SELECT * FROM TCommon WHERE comid=" & enumTCommon.DepositTopUpFreePercent
 
 		dt = New DataTable
 		mdSqlComm.mdSQLFillData(szSQL, dt, Nothing)
@@ -429,13 +429,13 @@ Public Class dlgCstDpstInfo
 				' The TCommon row with comid 188 acts as the counter for header ids and is written
 				' back at the end of the batch. If it yields null, the next id falls back to
 				' MAX(trnhdrid)+1.
-				szSQL += " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & 188 & ")+1) " + vbCrLf
+				szSQL += " SET @trnhdrid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommColumn.commSVRLastTrnHdrid & ")+1) " + vbCrLf
 				szSQL += " if @trnhdrid is null BEGIN  SET @trnhdrid=(ISNULL((select MAX(trnhdrid) from TTrnHdr),0)+1) END " + vbCrLf
 
-				szSQL += " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & 189 & ")+1) " + vbCrLf
+				szSQL += " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & ")+1) " + vbCrLf
 				szSQL += " if @trndtlid is null BEGIN  SET @trndtlid=(ISNULL((Select MAX(trndtlid) from TTrnDtl),0)+1) END " + vbCrLf
 
-				szSQL += " SET @docPrefix=(SELECT comString from TCommon where comid=" & 84 & ")" + vbCrLf
+				szSQL += " SET @docPrefix=(SELECT comString from TCommon where comid=" & enumTCommon.DocPrefixDeposit & ")" + vbCrLf
 				' Receipt numbers are counted per prefix, so changing the prefix in comid 84
 				' starts a new sequence at 1.
 				szSQL += " Set @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where trnhdrType=" & 2 & " AND trnhdrRcpPrfx=@docPrefix),0)+1); " + vbCrLf
@@ -731,8 +731,8 @@ Public Class dlgCstDpstInfo
 
 				' The id counters are written back inside the same transaction as the inserts. If
 				' the batch fails before COMMIT, the counters do not advance.
-				szSQL += " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & 188 & "" & vbCrLf
-				szSQL += " UPDATE TCommon SET comInt32=@trndtlid WHERE comid=" & 189 & "" & vbCrLf
+				szSQL += " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & enumCommColumn.commSVRLastTrnHdrid & "" & vbCrLf
+				szSQL += " UPDATE TCommon SET comInt32=@trndtlid WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & "" & vbCrLf
 
 				szSQL += " COMMIT TRANSACTION " + vbCrLf
 				szSQL += " Select 1,@trnhdrid,@trnhdrRcpStr " + vbCrLf

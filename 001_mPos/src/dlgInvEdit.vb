@@ -429,7 +429,7 @@ Public Class dlgInvEdit
             cmds &= " EXEC @getLockRes = sp_getapplock @Resource = 'mutexSQL',@LockMode = 'Exclusive',@LockOwner = 'Transaction',@LockTimeout = 10000 " & vbCrLf
             cmds &= " IF @getLockRes<0 BEGIN ROLLBACK TRANSACTION select N'" & mdDBUtil.mdSQLMkStr(mdTools.mdGetLangString("resLang", "FailNeedRefresh", "Fail, Need to Refresh")) & "' RETURN END " & vbCrLf
 
-            cmds &= " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & 189 & ")+1) " & vbCrLf
+            cmds &= " Set @trndtlid=((SELECT comInt32 FROM TCommon WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & ")+1) " & vbCrLf
             ' StoTransid continues from the highest id in this branch, starting at 1 when the
             ' branch has none. It is read inside the lock so two saves cannot take the same value.
             cmds &= " SET @StoTransid=(ISNULL((select MAX(StoTransid) from TStoTrans WHERE bchid=" & gnBchid & "),0)); " & vbCrLf
@@ -745,7 +745,7 @@ Public Class dlgInvEdit
             mdSqlTSql.mdSQLTransSet(cmds, "TTrnHdr", sqlCondition, "trnhdrid=@trnhdrid")
             ' This must run after the loop, because it stores the last id actually used by this
             ' batch.
-            cmds &= " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & 189 & vbCrLf
+            cmds &= " UPDATE TCommon SET comInt32=@trndtlid-1 WHERE comid=" & enumCommColumn.commSVRLastTrndtlid & vbCrLf
 
             ' The result is selected after COMMIT, so an integer result means the whole invoice
             ' was written.

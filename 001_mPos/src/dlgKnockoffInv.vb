@@ -309,7 +309,7 @@ DROP TABLE #temptable;
         ' one. comid 108 holds the document number prefix. The third query fills the payment
         ' methods in pymtypeIndex order.
         sqlstr = " SELECT ISNULL(MAX(trnknkoffRefid),0)+1 from TTrnKnkOff where trnknkoffType=" & 0 & " AND bchid=" & gnBchid & vbCrLf
-        sqlstr = sqlstr & " SELECT comString from TCommon where comid=" & 108 & vbCrLf
+        sqlstr = sqlstr & " SELECT comString from TCommon where comid=" & enumTCommon.DocPrefixKnockOffInv & vbCrLf
         sqlstr = sqlstr & " SELECT pymtypeid, pymtypeName from TPymType where pymtypeActive=1 AND pymtypeInternalUse=0 and bchid=" & gnBchid & " ORDER BY pymtypeIndex " & vbCrLf
 
         mdSqlComm.mdSQLFillData(sqlstr, ds, Nothing)

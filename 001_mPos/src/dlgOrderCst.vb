@@ -194,7 +194,7 @@ Public Class dlgOrderCst
     Private Sub dlgOrderCst_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         mdTools.mdChgCulture(Me, GetType(dlgOrderCst))
         Dim szSQL As String
-        szSQL = " SELECT comInt32 FROM TCommon WHERE comid=" & 152
+        szSQL = " SELECT comInt32 FROM TCommon WHERE comid=" & enumTCommon.CustomerDialogSearchType
         Dim retobject As Object = mdSQLTransEndRet(szSQL)
         _nCustDlgSchType = CInt(mdVal(retobject))
 

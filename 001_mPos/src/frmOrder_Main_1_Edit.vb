@@ -458,7 +458,7 @@ Partial Public Class frmOrder_Main_1
             SqlH += " begin transaction " & vbNewLine
             ' The tax is stored in the TCommon row with comid 2 and in gdecTaxFee. It applies to
             ' all orders, not only this one.
-            mdSQLTransSet(SqlH, "TCommon", "comFloat=" & dlg._decNum, "comid=" & 2)
+            mdSQLTransSet(SqlH, "TCommon", "comFloat=" & dlg._decNum, "comid=" & enumComID.GSTTax)
             SqlH += " COMMIT TRANSACTION " & vbNewLine
             mdSQLTransEndRet(SqlH)
             gdecTaxFee = dlg._decNum
@@ -482,7 +482,7 @@ Partial Public Class frmOrder_Main_1
             SqlH += " begin transaction " & vbNewLine
             ' The service fee goes to the TCommon row with comid 3 and also to this order's
             ' header.
-            mdSQLTransSet(SqlH, "TCommon", "comFloat=" & dlg._decNum, "comid=" & 3)
+            mdSQLTransSet(SqlH, "TCommon", "comFloat=" & dlg._decNum, "comid=" & enumComID.SvcChgFee)
             SqlH += " COMMIT TRANSACTION " & vbNewLine
             mdSQLTransEndRet(SqlH)
             _dtOdrHdr.Rows(0)("odrhdrSvcPercent") = dlg._decNum

@@ -444,8 +444,8 @@ Public Class frmOrder_TableCreate
             mdDBUtil.mdDBInstString(sql, szFld, "comImg", clsCommon.ImageToBase64(_Picture, System.Drawing.Imaging.ImageFormat.Jpeg), szVal, False)
         End If
         mdSqlTSql.mdSQLTransSet(sqlCmd, "TCommon", szVal, "comid=" & 187)
-        sqlCmd &= " Update TCommon set comDateTime=GetDate() where comid=" & 6 & vbCrLf
-        sqlCmd += " Update TCommon set comInt32=comInt32+1 where comid=" & 45 & vbCrLf
+        sqlCmd &= " Update TCommon set comDateTime=GetDate() where comid=" & enumComID.MasterDBRefreshDateTime & vbCrLf
+        sqlCmd += " Update TCommon set comInt32=comInt32+1 where comid=" & enumComID.MasterDBRevision & vbCrLf
 
         sqlCmd += " COMMIT TRANSACTION " & vbCrLf
         sqlCmd += " Select 1 " & vbCrLf
