@@ -880,7 +880,7 @@ WHERE trnhdrType=2 and trnhdrDpstRefid is null
             ' Newest first: row 0 is the end of the latest type-6 record at or before BatchNo, and
             ' row 1 is the one before it. That earlier end becomes the exclusive start. For
             ' example, 1200 and 1450 cover trnhdrid 1201 to 1450.
-            szSQL = " SELECT TOP 2 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch<=" & BatchNo & " and chrtrnType=" & 6 & " and bchid=" & bchid & " order by chrtrndbid desc"
+            szSQL = " SELECT TOP 2 chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch<=" & BatchNo & " and chrtrnType=" & mdConst.enumChrType.TypeEOD & " and bchid=" & bchid & " order by chrtrndbid desc"
             mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
             ' A single row means no earlier EOD exists, so the range starts at 0. With no rows
             ' there is nothing to print.
@@ -898,8 +898,8 @@ WHERE trnhdrType=2 and trnhdrDpstRefid is null
             szTitle = "Closing Report(" & CStr(bchid) & ")"
             ' Both SELECTs go in one batch, which gives table 0 for the opening record (type 1)
             ' and table 1 for the closing record (type 2). Each must return exactly one row.
-            szSQL = " SELECT chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & BatchNo & " and chrtrnType=" & 1 & " and bchid=" & bchid
-            szSQL = szSQL & " SELECT chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & BatchNo & " and chrtrnType=" & 2 & " and bchid=" & bchid
+            szSQL = " SELECT chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & BatchNo & " and chrtrnType=" & mdConst.enumChrType.TypeOpen & " and bchid=" & bchid
+            szSQL = szSQL & " SELECT chrtrnLasttrnhdrid FROM TChrTrn WHERE chrtrnBatch=" & BatchNo & " and chrtrnType=" & mdConst.enumChrType.TypeClose & " and bchid=" & bchid
             mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
             If ds.Tables(0).Rows.Count = 1 Then
                 nStartID = CInt(mdUtil.mdVal(ds.Tables(0).AsEnumerable().ElementAtOrDefault(0)(0)))

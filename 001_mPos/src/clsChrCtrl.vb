@@ -293,7 +293,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " select comInt32 from TCommon where comid=" & mdConst.enumTCommon.DisplayTotalCashSalesInClosingCash & vbCrLf
         ' Only trnpymType 1 payments count, and transaction types 4 and 8 are left out. With no
         ' open row for the batch, the start is NULL and sales come out 0.
-        szSQL &= " SET @TotalSales = IsNull((select SUM(trnpymAmt) from VTrnPym where MachineName=N'" & szMachineName & "' and trnpymType=" & 1 & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd and trnhdrType<>4 and trnhdrType<>8),0) " & vbCrLf
+        szSQL &= " SET @TotalSales = IsNull((select SUM(trnpymAmt) from VTrnPym where MachineName=N'" & szMachineName & "' and trnpymType=" & mdConst.enumPymType.Cash & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd and trnhdrType<>4 and trnhdrType<>8),0) " & vbCrLf
         szSQL &= " SET @TotalOpenCash = IsNull((select SUM(chrtrnAmount) from VChrTrn where MachineName=N'" & szMachineName & "' and (chrtrnType=" & mdConst.enumChrType.TypeOpen & " Or chrtrnType=" & mdConst.enumChrType.TypeAdditionalCash & ") and chrtrnBatch=" & _nBatchNo & "),0)" & vbCrLf
         szSQL &= " SET @TotalExpenses = IsNull((select SUM(chrtrnAmount) from VChrTrn where MachineName=N'" & szMachineName & "' and (chrtrnType=" & mdConst.enumChrType.TypeExpenses & " Or chrtrnType=" & mdConst.enumChrType.TypeBankIn & ") and chrtrnBatch=" & _nBatchNo & "),0)" & vbCrLf
         szSQL &= " select @TotalSales + @TotalOpenCash + @TotalExpenses" & vbCrLf
@@ -576,7 +576,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         ' Types 2 and 7 are both accepted because the close may have come from a pending row.
         ' After the update above, that row is type 2.
         szSQL &= " SET @trhhdridEnd=(select MAX(chrtrnLasttrnhdrid) from VChrTrn where MachineName=@MachineName and (chrtrnType=2 or chrtrnType=7) and chrtrnBatch=@BatchNo) " & vbCrLf
-        szSQL &= " SET @decSalesAmt=(select IsNull(SUM(trnpymAmt),0) from VTrnPym where MachineName=@MachineName  and trnpymType=" & 1 & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd  and trnhdrType<>4 and trnhdrType<>8 ) " & vbCrLf
+        szSQL &= " SET @decSalesAmt=(select IsNull(SUM(trnpymAmt),0) from VTrnPym where MachineName=@MachineName  and trnpymType=" & mdConst.enumPymType.Cash & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd  and trnhdrType<>4 and trnhdrType<>8 ) " & vbCrLf
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
         szSQL &= " select @decSalesAmt " & vbCrLf
         ' This sums the drawer rows in the batch other than closes and pending closes. That is

@@ -712,7 +712,7 @@ Public Class clsUpdateSQL
     End Sub
 
     Public Sub CheckDepositBill()
-        Dim szSQL As String = " SELECT * FROM TTrnHdr WHERE trnhdrType=" & 2
+        Dim szSQL As String = " SELECT * FROM TTrnHdr WHERE trnhdrType=" & enumTrnType.Deposit
         Dim dtblHdr As New DataTable
         Using sqlConn As New clsSQLConn(mdGetSQLConnectString)
             sqlConn._nCmdTimeOut = 3000

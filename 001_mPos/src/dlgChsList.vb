@@ -117,10 +117,10 @@ Public Class dlgChsList
 
         ' All three selects are sent together, and the result tables come back in statement order:
         ' 0 holds types 1 and 5, 1 holds type 3, and 2 holds type 4.
-        sSQL = " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and (chrtrnType=" & 1 & " or chrtrnType=" & 5 & ") Order by chrtrndbid"
+        sSQL = " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and (chrtrnType=" & enumChrType.TypeOpen & " or chrtrnType=" & enumChrType.TypeAdditionalCash & ") Order by chrtrndbid"
 
-        sSQL = sSQL & " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and chrtrnType=" & 3 & " Order by chrtrndbid"
-        sSQL = sSQL & " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and chrtrnType=" & 4 & " Order by chrtrndbid"
+        sSQL = sSQL & " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and chrtrnType=" & enumChrType.TypeExpenses & " Order by chrtrndbid"
+        sSQL = sSQL & " Select * from VChrTrn where chrtrnBatch=" & lcOBN & " and chrtrnType=" & enumChrType.TypeBankIn & " Order by chrtrndbid"
 
         mdSQLFillData(sSQL, dsx, Nothing)
 

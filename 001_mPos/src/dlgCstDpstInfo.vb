@@ -179,22 +179,22 @@ Public Class dlgCstDpstInfo
 
 		szFilterHdr = ""
 
-		szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 2 & " OR trnhdrType=" & 5 & ")"
-		szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 6 & " OR trnhdrType=" & 4 & ")"
-		szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & 1 & " AND trnpymType=" & 18
+		szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.Deposit & " OR trnhdrType=" & enumTrnType.DepositTxn & ")"
+		szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.TakeBackDeposit & " OR trnhdrType=" & enumTrnType.TakeBackDepositTxn & ")"
+		szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & enumTrnType.TypeSales & " AND trnpymType=" & enumPymType.Deposit
 
 		' With both dates set, six more sums are added, first for before dateFrom and then for
 		' between the two dates. With only dateTo set, no query runs and the ByRef values are left
 		' unchanged. With only dateFrom set, the undated branch below runs.
 		If dateFrom <> Nothing And dateTo <> Nothing Then
 			szFilterHdr = " AND trnhdrDate<" & mdDBUtil.mdSQLDateTime(dateFrom, False)
-			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 2 & " OR trnhdrType=" & 5 & ")"
-			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 6 & " OR trnhdrType=" & 4 & ")"
-			szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & 1 & " AND trnpymType=" & 18
+			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.Deposit & " OR trnhdrType=" & enumTrnType.DepositTxn & ")"
+			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.TakeBackDeposit & " OR trnhdrType=" & enumTrnType.TakeBackDepositTxn & ")"
+			szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & enumTrnType.TypeSales & " AND trnpymType=" & enumPymType.Deposit
 			szFilterHdr = " AND trnhdrDate between " & mdDBUtil.mdSQLDateTime(dateFrom, False) & " AND " & mdDBUtil.mdSQLDateTime(dateTo, False)
-			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 2 & " OR trnhdrType=" & 5 & ")"
-			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & 6 & " OR trnhdrType=" & 4 & ")"
-			szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & 1 & " AND trnpymType=" & 18
+			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.Deposit & " OR trnhdrType=" & enumTrnType.DepositTxn & ")"
+			szSQL = szSQL + " Select ISNull(SUM(trnhdrTotalAmt),0) from VTrnHdr where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND (trnhdrType=" & enumTrnType.TakeBackDeposit & " OR trnhdrType=" & enumTrnType.TakeBackDepositTxn & ")"
+			szSQL = szSQL + " Select ISNull(SUM(trnpymAmt),0) from VTrnPym where  trnhdrVoidDate is null and cstid=" & cstid & szFilterHdr + " AND trnhdrType=" & enumTrnType.TypeSales & " AND trnpymType=" & enumPymType.Deposit
 			mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
 			' The last balance is the first sum minus the other two. For example, 500.00 - 120.00
 			' - 80.00 gives 300.00.
@@ -438,7 +438,7 @@ Public Class dlgCstDpstInfo
 				szSQL += " SET @docPrefix=(SELECT comString from TCommon where comid=" & enumTCommon.DocPrefixDeposit & ")" + vbCrLf
 				' Receipt numbers are counted per prefix, so changing the prefix in comid 84
 				' starts a new sequence at 1.
-				szSQL += " Set @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where trnhdrType=" & 2 & " AND trnhdrRcpPrfx=@docPrefix),0)+1); " + vbCrLf
+				szSQL += " Set @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where trnhdrType=" & enumTrnType.Deposit & " AND trnhdrRcpPrfx=@docPrefix),0)+1); " + vbCrLf
 				' The receipt text is the prefix plus an 8-digit zero-padded number. For example,
 				' receipt number 57 gives the prefix followed by 00000057.
 				szSQL += " SET @trnhdrRcpStr=(@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8))" + vbCrLf

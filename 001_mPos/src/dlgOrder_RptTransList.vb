@@ -1091,7 +1091,7 @@ Public Class dlgOrder_RptTransList
         ' The next number is the highest trnhdrRcpid among type 1 rows that already carry the shop
         ' prefix, plus one, or 1 if there are none. For example, if the highest is 41, the new
         ' number is 42.
-        szSQL = szSQL & " SET @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where trnhdrType=" & 1 & " AND trnhdrRcpPrfx=@docPrefix),0)+1); " & vbNewLine
+        szSQL = szSQL & " SET @trnhdrRcpid=(ISNULL((select MAX(trnhdrRcpid) from TTrnHdr where trnhdrType=" & enumTrnType.TypeSales & " AND trnhdrRcpPrfx=@docPrefix),0)+1); " & vbNewLine
 
         Call mdDBUtil.mdDBInstString(szIns, szVal, "trnhdrRcpid", "@trnhdrRcpid", szUpd, True)
         ' The number is zero-padded to 8 digits after the prefix, so 42 becomes prefix +
