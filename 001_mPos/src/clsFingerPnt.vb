@@ -71,7 +71,7 @@ Public Class clsFingerPnt
         Else
             ' The reference is dropped whether or not CloseDevice succeeds.
             [error] = m_FPM.CloseDevice()
-            If ([error] = 0) Then
+            If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 m_FPM = Nothing
             Else
                 m_FPM = Nothing
@@ -91,7 +91,7 @@ Public Class clsFingerPnt
 
         [error] = m_FPM.Init(devname)
 
-        If ([error] <> 0) Then
+        If ([error] <> SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
             Return False
         End If
 
@@ -101,13 +101,13 @@ Public Class clsFingerPnt
         ' below.
         For nCnt = 0 To 2
             [error] = m_FPM.OpenDevice(portAddr)
-            If ([error] = 59) Then
+            If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_DEV_ALREADY_OPEN) Then
                 [error] = m_FPM.CloseDevice()
-                If ([error] <> 0) Then
+                If ([error] <> SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                     Return False
                 End If
-                [error] = 59
-            ElseIf ([error] = 0) Then
+                [error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_DEV_ALREADY_OPEN
+            ElseIf ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 Exit For
             Else
                 clsCommon.LogException("FinglePrint - Opened error: " & [error], Nothing)
@@ -115,7 +115,7 @@ Public Class clsFingerPnt
             End If
         Next
 
-        If ([error] <> 0) Then
+        If ([error] <> SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
             Return False
         End If
 
@@ -128,7 +128,7 @@ Public Class clsFingerPnt
         Dim [error] As Integer
         Dim info As New SecuGen.FDxSDKPro.Windows.SGFPMDeviceInfoParam
         [error] = m_FPM.GetDeviceInfo(info)
-        If ([error] = 0) Then
+        If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
             m_ImageWidth = info.ImageWidth
             m_ImageHeight = info.ImageHeight
             Return True
@@ -141,12 +141,12 @@ Public Class clsFingerPnt
     Private Function GetPortAddr() As Integer
         GetPortAddr = 0
         If m_DeviceType = 0 Then
-            GetPortAddr = 597
+            GetPortAddr = SecuGen.FDxSDKPro.Windows.SGFPMPortAddr.USB_AUTO_DETECT
         End If
     End Function
 
     Private Function GetDeviceName() As Integer
-        GetDeviceName = 255
+        GetDeviceName = SecuGen.FDxSDKPro.Windows.SGFPMDeviceName.DEV_AUTO
         m_DeviceType = 0
     End Function
 
@@ -225,7 +225,7 @@ Public Class clsFingerPnt
                 If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_DLLLOAD_FAILED_ALGO) Then
                     MsgBox("DLL load fail", MsgBoxStyle.Exclamation)
                     Return False
-                ElseIf ([error] <> 0) Then
+                ElseIf ([error] <> SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                     Return False
                 Else
                     Return True
@@ -251,7 +251,7 @@ Public Class clsFingerPnt
 
             If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 [error] = m_FPM.CreateTemplate(fp_image, m_RegMin2)
-                Return ([error] = 0)
+                Return ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE)
             ElseIf ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_TIME_OUT) Then
                 Return False
             Else
@@ -273,7 +273,7 @@ Public Class clsFingerPnt
 
             If ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE) Then
                 [error] = m_FPM.CreateTemplate(fp_image, m_RegMin3)
-                Return ([error] = 0)
+                Return ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_NONE)
             ElseIf ([error] = SecuGen.FDxSDKPro.Windows.SGFPMError.ERROR_TIME_OUT) Then
                 Return False
             Else

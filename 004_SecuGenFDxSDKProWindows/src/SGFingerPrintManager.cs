@@ -5,7 +5,7 @@
 namespace SecuGen.FDxSDKPro.Windows
 {
     /// <summary>
-    /// DEV_AUTO lets the SDK find the device; 001 passes its number, 255, directly.
+    /// DEV_AUTO lets the SDK find the device.
     /// </summary>
     public enum SGFPMDeviceName
     {
