@@ -318,7 +318,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         Dim szUpdItem As String = ""
         Dim szValues As String = ""
         Dim szSQL As String = ""
-        Dim dsData As DataTable
+        Dim dtData As DataTable
 
         szSQL &= " declare @docUserNameid int " & vbCrLf
         szSQL &= " declare @dbid int " & vbCrLf
@@ -414,19 +414,19 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
 
         Call mdUtil.mdWait(True)
-        dsData = New DataTable
+        dtData = New DataTable
         Try
-            mdSqlComm.mdSQLFillData(szSQL, dsData)
+            mdSqlComm.mdSQLFillData(szSQL, dtData)
             ' An integer in the first column means the insert committed. A string is a message
             ' returned by the script.
-            If TypeOf dsData.Rows(0)(0) Is Integer Then
+            If TypeOf dtData.Rows(0)(0) Is Integer Then
 
-                _nBatchNo = dsData.Rows(0)(0)
-                _nChrtrndbid = dsData.Rows(0)(1)
+                _nBatchNo = dtData.Rows(0)(0)
+                _nChrtrndbid = dtData.Rows(0)(1)
 
                 bSaveSuccess = True
             Else
-                szErrMsg = dsData.Rows(0)(0)
+                szErrMsg = dtData.Rows(0)(0)
             End If
 
         Catch ex As Exception

@@ -25,13 +25,13 @@ Public Class dlgCustPoint_ChkBal_C2B
         ' Customer ids 0 and 1 skip the lookup and blank all three fields; 0 is also the starting
         ' value before a customer is picked.
         If _nCstid > 1 Then
-            Dim nSQL As String = ""
+            Dim szSQL As String = ""
             ' Both queries run as one batch, so Tables(0) holds the redemption rate and Tables(1)
             ' the name; reordering the statements swaps the tables.
-            nSQL &= " SELECT comMoney FROM TSyncCommon WHERE comid=" & 6 & " AND bchid=" & mdConst.gnBchid & ";"
-            nSQL &= " SELECT cstName FROM TCst WHERE cstid=" & _nCstid & ";"
+            szSQL &= " SELECT comMoney FROM TSyncCommon WHERE comid=" & 6 & " AND bchid=" & mdConst.gnBchid & ";"
+            szSQL &= " SELECT cstName FROM TCst WHERE cstid=" & _nCstid & ";"
             Dim ds As New DataSet
-            mdSqlComm.mdSQLFillData(nSQL, ds, Nothing)
+            mdSqlComm.mdSQLFillData(szSQL, ds, Nothing)
 
             Call clsCustPoint_C2B.CheckBalancePoint(_nCstid, _nBalancePoint, _nFloatPoint)
             ' If no rate row matches this branch, the rate keeps its default of zero. The name

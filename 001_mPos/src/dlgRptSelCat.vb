@@ -32,20 +32,20 @@ Public Class dlgRptSelCat
     Private Sub dlgRptSelCat_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim sSql As String
         mdTools.mdChgCulture(Me, GetType(dlgRptSelCat))
-        Dim dt As New DataSet
+        Dim ds As New DataSet
 
         lbxList.Items.Add("ALL")
         If (_nViewType = enumViewType.Kitchen) Then
             sSql = " Select * from TKitchen where ktnActive=1 and bchid=" & gnBchid & " ORDER BY ktnName "
-            mdSQLFillData(sSql, dt, Nothing)
-            For i As Integer = 0 To dt.Tables(0).Rows.Count - 1
-                lbxList.Items.Add(dt.Tables(0)(i)("ktnName"))
+            mdSQLFillData(sSql, ds, Nothing)
+            For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
+                lbxList.Items.Add(ds.Tables(0)(i)("ktnName"))
             Next
         ElseIf (_nViewType = enumViewType.User) Then
             sSql = " Select * from TUser where usrActive=1 and bchid=" & gnBchid & " AND usrName<>'Admin' ORDER BY usrName "
-            mdSQLFillData(sSql, dt, Nothing)
-            For i As Integer = 0 To dt.Tables(0).Rows.Count - 1
-                lbxList.Items.Add(dt.Tables(0)(i)("usrName"))
+            mdSQLFillData(sSql, ds, Nothing)
+            For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
+                lbxList.Items.Add(ds.Tables(0)(i)("usrName"))
             Next
         End If
         ' ALL sits at index 0, so selecting it means OK starts with a selection.

@@ -2,7 +2,7 @@ Imports lanlaTor.mdConst
 Imports System.Data.SqlClient
 Public Class clsPrintDoc
     Public Shared Sub PrintEmpty()
-        Dim dtbl As DataSet = New DataSet
+        Dim ds As DataSet = New DataSet
         Dim szSQL As String
         Dim PrinterName As String = ""
         Dim Cmd As String = ""
@@ -12,22 +12,22 @@ Public Class clsPrintDoc
         ' The piType=2 row for this PC holds the drawer printer, its codes and the OPOS flag. Only
         ' the first row is used.
         szSQL = " Select piDevName,piCmd,piOPOS from TPntInfo where piType=2 AND piPCName=N'" & mdSQLMkStr(System.Environment.MachineName) & "'"
-        mdSQLFillData(szSQL, dtbl, Nothing)
-        If dtbl.Tables(0).Rows.Count = 0 Then
+        mdSQLFillData(szSQL, ds, Nothing)
+        If ds.Tables(0).Rows.Count = 0 Then
             Exit Sub
         End If
-        If dtbl.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
-            dtbl.Tables(0).Rows(0)(0) = "" Then
+        If ds.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
+            ds.Tables(0).Rows(0)(0) = "" Then
             Exit Sub
-        ElseIf dtbl.Tables(0).Rows(0)(1) Is DBNull.Value OrElse _
-         dtbl.Tables(0).Rows(0)(1) = "" Then
+        ElseIf ds.Tables(0).Rows(0)(1) Is DBNull.Value OrElse _
+         ds.Tables(0).Rows(0)(1) = "" Then
             Exit Sub
         End If
-        PrinterName = dtbl.Tables(0).Rows(0)(0)
-        Cmd = dtbl.Tables(0).Rows(0)(1)
+        PrinterName = ds.Tables(0).Rows(0)(0)
+        Cmd = ds.Tables(0).Rows(0)(1)
 
         ' A null flag selects the raw print path.
-        Dim bIsOPOS As Boolean = If(IsDBNull(dtbl.Tables(0).Rows(0)(2)), False, dtbl.Tables(0).Rows(0)(2))
+        Dim bIsOPOS As Boolean = If(IsDBNull(ds.Tables(0).Rows(0)(2)), False, ds.Tables(0).Rows(0)(2))
 
         ' piCmd is a comma-separated list of numeric codes. For example, "7,8" gives two
         ' characters for the raw path and the bytes {7, 8} for the file path.
@@ -87,25 +87,25 @@ Public Class clsPrintDoc
         clsPrintShare.PrintKtn(nPntHdrID, NumCopies, szPrinterName, PaperType, LOG, PaySourceCode, SummTotalCopy, "")
     End Sub
     Public Shared Sub TrnHdrSalesItemPrint(ByVal fParent As Form, ByVal dtTbl As DataTable, ByVal szPrintTitle As String, ByVal PntDrw As enumPntDrw)
-        Dim dtbl As DataSet = New DataSet
+        Dim ds As DataSet = New DataSet
         Dim szSQL As String
         ' Two queries run as one batch: table 0 is the piType=1 printer for this PC, and table 1
         ' is the company data passed to the report.
         szSQL = " Select piDevName from TPntInfo where piType=1 AND piPCName=N'" & mdSQLMkStr(System.Environment.MachineName) & "'"
         szSQL &= " Select * from TCompany"
-        mdSQLFillData(szSQL, dtbl, Nothing)
-        If dtbl.Tables(0).Rows.Count = 0 Then
+        mdSQLFillData(szSQL, ds, Nothing)
+        If ds.Tables(0).Rows.Count = 0 Then
             Exit Sub
         End If
         ' A missing, empty or uninstalled printer ends the call silently without printing.
-        If dtbl.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
-            dtbl.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(dtbl.Tables(0).Rows(0)(0)) Then
+        If ds.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
+            ds.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(ds.Tables(0).Rows(0)(0)) Then
             Exit Sub
         End If
 
         Try
             Dim prtDoc As New clsPrintPOS(enumSendPostchatType.NoSendPostchat)
-            prtDoc.TrnHdrSalesItemPrint(dtTbl, dtbl.Tables(1), dtbl.Tables(0).Rows(0)(0), szPrintTitle, PntDrw)
+            prtDoc.TrnHdrSalesItemPrint(dtTbl, ds.Tables(1), ds.Tables(0).Rows(0)(0), szPrintTitle, PntDrw)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -113,22 +113,22 @@ Public Class clsPrintDoc
 
     End Sub
     Public Shared Sub TrnWorkerPrint(ByVal fParent As Form, ByVal dtTbl As DataTable, ByVal szPrintTitle As String)
-        Dim dtbl As DataSet = New DataSet
+        Dim ds As DataSet = New DataSet
         Dim szSQL As String
         szSQL = " Select piDevName from TPntInfo where piType=1 AND piPCName=N'" & mdSQLMkStr(System.Environment.MachineName) & "'"
         szSQL &= " Select * from TCompany"
-        mdSQLFillData(szSQL, dtbl, Nothing)
-        If dtbl.Tables(0).Rows.Count = 0 Then
+        mdSQLFillData(szSQL, ds, Nothing)
+        If ds.Tables(0).Rows.Count = 0 Then
             Exit Sub
         End If
-        If dtbl.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
-            dtbl.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(dtbl.Tables(0).Rows(0)(0)) Then
+        If ds.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
+            ds.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(ds.Tables(0).Rows(0)(0)) Then
             Exit Sub
         End If
 
         Try
             Dim prtDoc As New clsPrintPOS(enumSendPostchatType.NoSendPostchat)
-            prtDoc.TrnWorkerPrint(dtTbl, dtbl.Tables(1), dtbl.Tables(0).Rows(0)(0), szPrintTitle)
+            prtDoc.TrnWorkerPrint(dtTbl, ds.Tables(1), ds.Tables(0).Rows(0)(0), szPrintTitle)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -137,22 +137,22 @@ Public Class clsPrintDoc
     End Sub
 
     Public Shared Sub StockTransaction(ByVal fParent As Form, ByVal dtTbl As DataTable, ByVal szPrintTitle As String, ByVal PntDrw As enumPntDrw)
-        Dim dtbl As DataSet = New DataSet
+        Dim ds As DataSet = New DataSet
         Dim szSQL As String
         szSQL = " Select piDevName from TPntInfo where piType=1 AND piPCName=N'" & mdSQLMkStr(System.Environment.MachineName) & "'"
         szSQL &= " Select * from TCompany"
-        mdSQLFillData(szSQL, dtbl, Nothing)
-        If dtbl.Tables(0).Rows.Count = 0 Then
+        mdSQLFillData(szSQL, ds, Nothing)
+        If ds.Tables(0).Rows.Count = 0 Then
             Exit Sub
         End If
-        If dtbl.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
-            dtbl.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(dtbl.Tables(0).Rows(0)(0)) Then
+        If ds.Tables(0).Rows(0)(0) Is DBNull.Value OrElse _
+            ds.Tables(0).Rows(0)(0) = "" OrElse Not clsPrintShare.PrinterIsExist(ds.Tables(0).Rows(0)(0)) Then
             Exit Sub
         End If
 
         Try
             Dim prtDoc As New clsPrintPOS(enumSendPostchatType.NoSendPostchat)
-            prtDoc.StockTransaction(dtTbl, dtbl.Tables(1), dtbl.Tables(0).Rows(0)(0), szPrintTitle, PntDrw)
+            prtDoc.StockTransaction(dtTbl, ds.Tables(1), ds.Tables(0).Rows(0)(0), szPrintTitle, PntDrw)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try

@@ -179,19 +179,19 @@ Partial Public Class clsPrintESCPOS
     End Function
     'Chk Its Assigned Receipt Printer
     Public Function GetRcpPrinterName() As String
-        Dim ds As New DataTable
+        Dim dt As New DataTable
         ' Printer rows of type 1 registered under this machine's name; if several match, the first
         ' returned row wins.
         Dim sSql As String = " Select piDevName from TPntInfo where piType=" & CStr(1) & _
                                   " AND piPCName=N'" & mdSQLMkStr(Environment.MachineName) & "'"
         Try
-            mdSQLFillData(sSql, ds)
+            mdSQLFillData(sSql, dt)
         Catch ex As Exception
             clsCommon.LogException("PrintBill-SQL$", ex)
         End Try
-        If ds.Rows.Count = 0 Then Return ""
+        If dt.Rows.Count = 0 Then Return ""
 
-        Return ds.Rows(0)(0)
+        Return dt.Rows(0)(0)
 
 
     End Function

@@ -25,7 +25,7 @@ Public Class clsTorvaBex
         Dim sbTime As Boolean
         Dim sSQL As String
         Dim sErr As String = ""
-        Dim decTotalAmount As String = ""
+        Dim szTotalAmt As String = ""
 
         Dim dsShowTakeAwayTbl As New DataSet
         Dim dirtyTableSQL As String = ""
@@ -56,12 +56,12 @@ Select odrhdrStr1, odrhdrid, odrhdrOrderNo,CreateUserName,(CONVERT(VARCHAR, odrh
         bShowTakeAway = CInt(dsShowTakeAwayTbl.Tables(0).Rows(0)(0))
         sbTime = CBool(dsShowTakeAwayTbl.Tables(1).Rows(0)(0))
         If (sbTime = True) Then
-            decTotalAmount = "Convert(varchar,Convert(money,(select SUM(odrdtlLineAmt)+round(SUM(odrdtlSvcChgAmt),2) from TOdrDtl where (odrdtlSpCat=0 or odrdtlSpCat=2) and odrhdrid=voh.odrhdrid)),1) as TotalAmt"
+            szTotalAmt = "Convert(varchar,Convert(money,(select SUM(odrdtlLineAmt)+round(SUM(odrdtlSvcChgAmt),2) from TOdrDtl where (odrdtlSpCat=0 or odrdtlSpCat=2) and odrhdrid=voh.odrhdrid)),1) as TotalAmt"
         Else
-            decTotalAmount = "Convert(varchar,Convert(money,(select SUM(odrdtlLineAmt)+round(SUM(odrdtlSvcChgAmt),2)+(round(SUM(odrdtlSSTAmt),2)) from TOdrDtl where (odrdtlSpCat=0 or odrdtlSpCat=2) and odrhdrid=voh.odrhdrid)),1) as TotalAmt"
+            szTotalAmt = "Convert(varchar,Convert(money,(select SUM(odrdtlLineAmt)+round(SUM(odrdtlSvcChgAmt),2)+(round(SUM(odrdtlSSTAmt),2)) from TOdrDtl where (odrdtlSpCat=0 or odrdtlSpCat=2) and odrhdrid=voh.odrhdrid)),1) as TotalAmt"
         End If
 
-        sqlCondition = String.Format(sSQL, decTotalAmount)
+        sqlCondition = String.Format(sSQL, szTotalAmt)
         If (bShowTakeAway = 0) Then
             sqlCondition = sqlCondition + "  order by odrhdrTime"
         ElseIf (bShowTakeAway = 1) Then
@@ -1130,11 +1130,11 @@ PrintEnd:
 
 
         Dim re As Boolean
-        Dim decFromTblNo As String = ""
+        Dim szFromTblNo As String = ""
         Dim sErr As String = ""
 
         Try
-            re = clsDBExec.CopyTable(CInt(mdUtil.mdVal(szOdrHdrid)), CStr(mdUtil.mdVal(decDestTblNo)), szUsrName, decFromTblNo)
+            re = clsDBExec.CopyTable(CInt(mdUtil.mdVal(szOdrHdrid)), CStr(mdUtil.mdVal(decDestTblNo)), szUsrName, szFromTblNo)
             If (re = False) Then
                 clsCommon.LogException("CopyTblItem--CopyTable---Fail-", Nothing)
 
