@@ -332,7 +332,7 @@ NoSvcCharge2:
                     If fParent._nUIShowTotalItem = 1 Then
                         lbQty.Text = "Item: " & CStr(dgOrder.Rows.Count)
                     ElseIf fParent._nUIShowTotalItem = 2 Then
-                        lbQty.Text = "Item: " & CStr(dblTotalQty.ToString("##0.####"))
+                        lbQty.Text = "Item: " & dblTotalQty.ToString("##0.####")
                     Else
                         lbQty.Visible = False
                     End If

@@ -15,10 +15,10 @@ Partial Public Class frmOrder_Main_1
             Return
         End If
         Dim dr As DataRow
-        Dim ink As Integer
+        Dim nSelRow As Integer
         dr = Nothing
         Dim dtCopy As DataTable
-        ink = dgOrder.SelectedRows(0).Index
+        nSelRow = dgOrder.SelectedRows(0).Index
         ' drRef is only passed in the recursive call for combo children. Those calls skip the
         ' selection and permission checks.
         If drRef Is Nothing Then
@@ -63,7 +63,7 @@ Partial Public Class frmOrder_Main_1
         ' Combo children are edited before the parent's own quantity changes, so each child
         ' receives the parent's old quantity and keeps its ratio to it.
         If drRef Is Nothing AndAlso dr("odrdtlLineType") = enumTrnDtlLineType.LineCmbParent Then
-            For ii = ink + 1 To dgOrder.RowCount - 1
+            For ii = nSelRow + 1 To dgOrder.RowCount - 1
                 drTmp = CType(dgOrder.Rows(ii).DataBoundItem, System.Data.DataRowView).Row
                 If Not (drTmp("odrdtlLineType") = enumTrnDtlLineType.LineCmbChild) Then
                     Exit For
@@ -118,7 +118,7 @@ Partial Public Class frmOrder_Main_1
         End If
         LVRefresh()
         ' The row is reselected by its old index because LVRefresh rebuilds the grid.
-        dgOrder.Rows(ink).Selected = True
+        dgOrder.Rows(nSelRow).Selected = True
 
     End Sub
 
