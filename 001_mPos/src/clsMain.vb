@@ -73,7 +73,7 @@ Public Class clsMain
                     Case frmMainRetail.Name,
                          frmMainRetailTouch.Name
                         If dr.Cells("odrdtlPropMinusAmt").Value <> 0 Then
-                            dr.Cells("odrdtlDiscount").Value = CDbl(mdVal(dr.Cells("odrdtlPropMinusAmt").Value)).ToString("#,##0.00;-#,##0.00")
+                            dr.Cells("odrdtlDiscount").Value = mdVal(dr.Cells("odrdtlPropMinusAmt").Value).ToString("#,##0.00;-#,##0.00")
                         End If
                 End Select
                 ' A positive percent raises the price and a negative one lowers it. The percent
