@@ -240,8 +240,8 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
 
         ' There are three result sets: table 0 is the status row, table 1 the close-cash report
         ' type (comid 44), and table 2 the EOD report type (comid 127).
-        szSQL &= " Select comInt32  from TCommon where comid=" & 44 & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & 127 & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.CloseCashPntRptType & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptType & "; "
 
         mdSqlComm.mdSQLFillData(szSQL, odstChr)
         _trnhdrid = odstChr.Tables(0)(0)("trnhdrid")
@@ -290,10 +290,10 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " SET @trhhdridStart = (select chrtrnLasttrnhdrid from VChrTrn where MachineName=N'" & szMachineName & "' and chrtrnType=1 and chrtrnBatch=" & _nBatchNo & ") " & vbCrLf
         szSQL &= " SET @trhhdridEnd = (" & _trnhdrid & ") " & vbCrLf
         ' This comid 97 result is table 0; the total is in table 1.
-        szSQL &= " select comInt32 from TCommon where comid=" & 97 & vbCrLf
+        szSQL &= " select comInt32 from TCommon where comid=" & mdConst.enumTCommon.DisplayTotalCashSalesInClosingCash & vbCrLf
         ' Only trnpymType 1 payments count, and transaction types 4 and 8 are left out. With no
         ' open row for the batch, the start is NULL and sales come out 0.
-        szSQL &= " SET @TotalSales = IsNull((select SUM(trnpymAmt) from VTrnPym where MachineName=N'" & szMachineName & "' and trnpymType=" & 1 & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd and trnhdrType<>4 and trnhdrType<>8),0) " & vbCrLf
+        szSQL &= " SET @TotalSales = IsNull((select SUM(trnpymAmt) from VTrnPym where MachineName=N'" & szMachineName & "' and trnpymType=" & mdConst.enumPymType.Cash & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd and trnhdrType<>4 and trnhdrType<>8),0) " & vbCrLf
         szSQL &= " SET @TotalOpenCash = IsNull((select SUM(chrtrnAmount) from VChrTrn where MachineName=N'" & szMachineName & "' and (chrtrnType=" & mdConst.enumChrType.TypeOpen & " Or chrtrnType=" & mdConst.enumChrType.TypeAdditionalCash & ") and chrtrnBatch=" & _nBatchNo & "),0)" & vbCrLf
         szSQL &= " SET @TotalExpenses = IsNull((select SUM(chrtrnAmount) from VChrTrn where MachineName=N'" & szMachineName & "' and (chrtrnType=" & mdConst.enumChrType.TypeExpenses & " Or chrtrnType=" & mdConst.enumChrType.TypeBankIn & ") and chrtrnBatch=" & _nBatchNo & "),0)" & vbCrLf
         szSQL &= " select @TotalSales + @TotalOpenCash + @TotalExpenses" & vbCrLf
@@ -318,7 +318,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         Dim szUpdItem As String = ""
         Dim szValues As String = ""
         Dim szSQL As String = ""
-        Dim dsData As DataTable
+        Dim dtData As DataTable
 
         szSQL &= " declare @docUserNameid int " & vbCrLf
         szSQL &= " declare @dbid int " & vbCrLf
@@ -414,19 +414,19 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
 
         Call mdUtil.mdWait(True)
-        dsData = New DataTable
+        dtData = New DataTable
         Try
-            mdSqlComm.mdSQLFillData(szSQL, dsData)
+            mdSqlComm.mdSQLFillData(szSQL, dtData)
             ' An integer in the first column means the insert committed. A string is a message
             ' returned by the script.
-            If TypeOf dsData.Rows(0)(0) Is Integer Then
+            If TypeOf dtData.Rows(0)(0) Is Integer Then
 
-                _nBatchNo = dsData.Rows(0)(0)
-                _nChrtrndbid = dsData.Rows(0)(1)
+                _nBatchNo = dtData.Rows(0)(0)
+                _nChrtrndbid = dtData.Rows(0)(1)
 
                 bSaveSuccess = True
             Else
-                szErrMsg = dsData.Rows(0)(0)
+                szErrMsg = dtData.Rows(0)(0)
             End If
 
         Catch ex As Exception
@@ -576,14 +576,14 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         ' Types 2 and 7 are both accepted because the close may have come from a pending row.
         ' After the update above, that row is type 2.
         szSQL &= " SET @trhhdridEnd=(select MAX(chrtrnLasttrnhdrid) from VChrTrn where MachineName=@MachineName and (chrtrnType=2 or chrtrnType=7) and chrtrnBatch=@BatchNo) " & vbCrLf
-        szSQL &= " SET @decSalesAmt=(select IsNull(SUM(trnpymAmt),0) from VTrnPym where MachineName=@MachineName  and trnpymType=" & 1 & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd  and trnhdrType<>4 and trnhdrType<>8 ) " & vbCrLf
+        szSQL &= " SET @decSalesAmt=(select IsNull(SUM(trnpymAmt),0) from VTrnPym where MachineName=@MachineName  and trnpymType=" & mdConst.enumPymType.Cash & " and trnhdrid > @trhhdridStart and trnhdrid <= @trhhdridEnd  and trnhdrType<>4 and trnhdrType<>8 ) " & vbCrLf
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
         szSQL &= " select @decSalesAmt " & vbCrLf
         ' This sums the drawer rows in the batch other than closes and pending closes. That is
         ' open and top-up amounts plus expenses and bank-ins, which SaveOpen stores as negatives.
         szSQL &= " select IsNull(SUM(chrtrnAmount),0) from VChrTrn where  MachineName=@MachineName and (chrtrnType<>2 and chrtrnType<>7)  and chrtrnBatch=@BatchNo " & vbCrLf
         szSQL &= " select @trhhdridStart,@trhhdridEnd " & vbCrLf
-        szSQL &= " SELECT comInt32 FROM TCommon WHERE comid=" & 179
+        szSQL &= " SELECT comInt32 FROM TCommon WHERE comid=" & mdConst.enumTCommon.CloseCashPntRptTypeForPostchat
 
         dsData = New DataSet
 
@@ -717,8 +717,8 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
         szSQL &= " delete from TOdrDtl " & vbCrLf
         szSQL &= " select @BatchNo,@dbid " & vbCrLf
 
-        szSQL &= " Select comInt32  from TCommon where comid=" & 127 & "; "
-        szSQL &= " Select comInt32  from TCommon where comid=" & 178 & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptType & "; "
+        szSQL &= " Select comInt32  from TCommon where comid=" & mdConst.enumTCommon.EODPntRptTypeForPostchat & "; "
 
         dsData = New DataSet
         Dim bEODDone As Boolean = False

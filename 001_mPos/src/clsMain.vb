@@ -73,7 +73,7 @@ Public Class clsMain
                     Case frmMainRetail.Name,
                          frmMainRetailTouch.Name
                         If dr.Cells("odrdtlPropMinusAmt").Value <> 0 Then
-                            dr.Cells("odrdtlDiscount").Value = CDbl(mdVal(dr.Cells("odrdtlPropMinusAmt").Value)).ToString("#,##0.00;-#,##0.00")
+                            dr.Cells("odrdtlDiscount").Value = mdVal(dr.Cells("odrdtlPropMinusAmt").Value).ToString("#,##0.00;-#,##0.00")
                         End If
                 End Select
                 ' A positive percent raises the price and a negative one lowers it. The percent
@@ -332,7 +332,7 @@ NoSvcCharge2:
                     If fParent._nUIShowTotalItem = 1 Then
                         lbQty.Text = "Item: " & CStr(dgOrder.Rows.Count)
                     ElseIf fParent._nUIShowTotalItem = 2 Then
-                        lbQty.Text = "Item: " & CStr(dblTotalQty.ToString("##0.####"))
+                        lbQty.Text = "Item: " & dblTotalQty.ToString("##0.####")
                     Else
                         lbQty.Visible = False
                     End If
@@ -407,10 +407,10 @@ NoSvcCharge2:
             ' only when it is not zero. For example, 10.02 rounded to 10.00 shows -0.02.
             fParent._decRoundAmount = clsCommon.GetRoundAmt(nGrossAmt)
             lbTotalPrice.Text = Format(fParent._decRoundAmount, "#,##0.00;-#,##0.00")
-            If mdVal(fParent._decRoundAmount - CDec(nGrossAmt)) = 0 Then
+            If mdVal(fParent._decRoundAmount - nGrossAmt) = 0 Then
             Else
                 If lbHdrTaxFee.Text <> "" Then lbHdrTaxFee.Text &= vbNewLine
-                lbHdrTaxFee.Text &= mdGetLangString(fParent.Name, "Rounding", "Rounding") & " " & CDec(fParent._decRoundAmount - CDec(nGrossAmt)).ToString(gszCurrencyFormat)
+                lbHdrTaxFee.Text &= mdGetLangString(fParent.Name, "Rounding", "Rounding") & " " & CDec(fParent._decRoundAmount - nGrossAmt).ToString(gszCurrencyFormat)
             End If
 
             Select Case CStr(fParent.Name)
@@ -815,9 +815,9 @@ NoSvcCharge2:
     ''' </summary>
     Public Shared Sub DoLVWidth(ByRef dgOrder As DataGridView)
         If dgOrder.Columns.Contains("odrdtlDisp") Then
-            Dim ncsbw As Integer = clsLV.VScrollBarWidth(dgOrder)
+            Dim nScrollBarWidth As Integer = clsLV.VScrollBarWidth(dgOrder)
             ' A negative scroll bar width is treated as no scroll bar.
-            If ncsbw < 0 Then ncsbw = 0
+            If nScrollBarWidth < 0 Then nScrollBarWidth = 0
             If gStartUpType = enumStartUpType.POS_RetailBarcode OrElse
                 gStartUpType = enumStartUpType.POS_RetailNoInventory Then
                 clsLV.LVAutoColumn(dgOrder)
@@ -825,7 +825,7 @@ NoSvcCharge2:
             gStartUpType = enumStartUpType.POS_RetailTouchScreenNoInventory Then
                 clsLV.LVAutoColumn(dgOrder)
             Else
-                dgOrder.Columns("odrdtlDisp").Width = dgOrder.Width - dgOrder.Columns("odrdtlLineAmt").Width - dgOrder.Columns("odrdtlQty").Width - 4 - ncsbw
+                dgOrder.Columns("odrdtlDisp").Width = dgOrder.Width - dgOrder.Columns("odrdtlLineAmt").Width - dgOrder.Columns("odrdtlQty").Width - 4 - nScrollBarWidth
             End If
         End If
     End Sub
