@@ -786,7 +786,7 @@ select @trnStartid as trnStartid,@trnLastid as trnLastid, @isEOD as IsEOD
 
 
     ''' <summary>
-    ''' The POS program shows messages and runs the EOD export, print and backup (clsChrCtrl.2.vb); the web
+    ''' The POS program shows messages and runs the EOD export, print and backup (clsChrCtrl.DialogsAndEOD.vb); the web
     ''' service builds this class without them and returns the message in szErrMsg.
     ''' </summary>
     Partial Private Shared Sub ShowMsg(ByVal fParent As Object, ByVal szMsg As String)
