@@ -194,7 +194,7 @@ DROP TABLE #temptable;
 
         ' Both file names carry the current date, so a second run on the same day replaces the
         ' text file.
-        Dim szHours As String = "C:\Paradigmsales\1A0101_" & Now.ToString("ddMMyyyy") & "_ZRPT.pdf"
+        Dim szPdfName As String = "C:\Paradigmsales\1A0101_" & Now.ToString("ddMMyyyy") & "_ZRPT.pdf"
         Dim szTextName As String = "C:\Paradigmsales\1A0101_" & Now.ToString("ddMMyyyy") & "_A.txt"
 
         Dim decNetSales As Decimal
@@ -205,7 +205,7 @@ DROP TABLE #temptable;
             If mdRegistry.mdRegGetLocalMachineString("xmlDesign", "0") = "1" Then
                 Call fPrint.DevReportDesign(Nothing, dsDailySale, clsXmlSto.enumXmlStoType.TypeRptDailySalesForParadigmMall)
             End If
-            Call fPrint.DevReportPrintToPdf(Nothing, szHours, dsDailySale, clsXmlSto.enumXmlStoType.TypeRptDailySalesForParadigmMall)
+            Call fPrint.DevReportPrintToPdf(Nothing, szPdfName, dsDailySale, clsXmlSto.enumXmlStoType.TypeRptDailySalesForParadigmMall)
 
             ' Only the first grouped row is used. Rows are ordered by sales date, so a window
             ' covering two sales dates writes the earlier one. No rows writes 0.00.
