@@ -551,16 +551,16 @@ Partial Public Class frmOrder_Main_1
             End If
 
         ElseIf stoitmid > 0 Then
-            Dim dig As New dlgOdrStoItm
-            dig._szItmName = x(0)("stoitmName")
-            dig._nItmId = x(0)("stoitmid")
+            Dim dlgStoItm As New dlgOdrStoItm
+            dlgStoItm._szItmName = x(0)("stoitmName")
+            dlgStoItm._nItmId = x(0)("stoitmid")
 
             ' Without a property search the stock dialog is not shown. DispDetail fills its text
             ' boxes so quantity and price can be read below.
-            If bSearchProp Then dlg = dig.ShowDialog(Me) Else dlg = DialogResult.OK : dig.DispDetail()
+            If bSearchProp Then dlg = dlgStoItm.ShowDialog(Me) Else dlg = DialogResult.OK : dlgStoItm.DispDetail()
 
             If dlg = DialogResult.OK Then
-                Dim decQty As Decimal = mdVal(dig.txtQty.Text)
+                Dim decQty As Decimal = mdVal(dlgStoItm.txtQty.Text)
                 ' Merging only touches unsaved lines (odrdtlid 0) with the same stock item. The
                 ' first match is updated and the scan stops. With no match, a new row is added
                 ' below.
@@ -586,7 +586,7 @@ Partial Public Class frmOrder_Main_1
                                 odrdtl.Rows(nSelRow)("odrdtlQty") += 1
                                 odrdtl.Rows(nSelRow)("odrdtlPrice") = decRefPrice
                             ElseIf decRefQty <> 0 Then
-                                odrdtl.Rows(nSelRow)("odrdtlPrice") = mdVal(dig.txtPrice.Text)
+                                odrdtl.Rows(nSelRow)("odrdtlPrice") = mdVal(dlgStoItm.txtPrice.Text)
                             Else
                                 odrdtl.Rows(nSelRow)("odrdtlQty") += 1
                             End If
@@ -600,7 +600,7 @@ Partial Public Class frmOrder_Main_1
                 If odrdtlrow Is Nothing Then
                     Dim drow As DataRow
                     drow = odrdtl.NewRow()
-                    drow("odrdtlDesp1") = dig.txtName.Text
+                    drow("odrdtlDesp1") = dlgStoItm.txtName.Text
                     drow("odrdtlDesp2") = ""
                     drow("odrdtlDesp3") = ""
                     drow("odrdtlDisp") = GenDisp(drow("odrdtlDesp1"), drow("odrdtlDesp2"), drow("odrdtlDesp3"))
@@ -611,7 +611,7 @@ Partial Public Class frmOrder_Main_1
                     If decRefPrice <> 0 Then
                         drow("odrdtlPrice") = decRefPrice
                     Else
-                        drow("odrdtlPrice") = mdVal(dig.txtPrice.Text)
+                        drow("odrdtlPrice") = mdVal(dlgStoItm.txtPrice.Text)
                     End If
 
                     If decRefQty <> 0 Then
@@ -619,7 +619,7 @@ Partial Public Class frmOrder_Main_1
                         drow("odrdtlQty") = decRefQty.ToString("##0.####")
                         If decRefPrice <> 0 Then drow("odrdtlPrice") = drow("odrdtlPrice") / decRefQty
                     Else
-                        drow("odrdtlQty") = mdVal(dig.txtQty.Text)
+                        drow("odrdtlQty") = mdVal(dlgStoItm.txtQty.Text)
                     End If
 
                     drow("odrdtlTakeAway") = 0

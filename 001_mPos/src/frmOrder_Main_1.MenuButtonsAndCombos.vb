@@ -11,11 +11,11 @@ Partial Public Class frmOrder_Main_1
         'LVRefresh()                            : subs
 
         'check item changed or not
-        Dim dt101 As DataTable
+        Dim dtCmbItem As DataTable
         ' False is returned only when idParent has no combo items. Cancel and the refresh warnings
         ' still return True.
-        dt101 = GetCmbItem(idParent)
-        If dt101.Rows.Count = 0 Then
+        dtCmbItem = GetCmbItem(idParent)
+        If dtCmbItem.Rows.Count = 0 Then
             Return False
         End If
 
@@ -125,7 +125,7 @@ Partial Public Class frmOrder_Main_1
         dtodrdtlTemp.Rows.Add(drTmp)
 
 
-        Dim ds102 As DataSet
+        Dim dsMnItm As DataSet
         For n As Integer = 0 To f._lstCmbGrp.Count - 1
             For i As Integer = 0 To f._lstCmbGrp(n)._cBtItm.Count - 1
                 ' Items the user left at quantity zero produce no order line at all.
@@ -133,17 +133,17 @@ Partial Public Class frmOrder_Main_1
                     Continue For
                 End If
 
-                ds102 = New DataSet
+                dsMnItm = New DataSet
 
                 sz = " Select * from VMnItem " & _
                      " where ktnOpen=1 and mnitmid=" & f._lstCmbGrp(n)._cBtItm(i)._nID & "; "
                 sz += " Select * from VMapItmCat " & _
                       " where mnitmid=" & f._lstCmbGrp(n)._cBtItm(i)._nID & "; "
-                mdSqlComm.mdSQLFillData(sz, ds102, Nothing)
+                mdSqlComm.mdSQLFillData(sz, dsMnItm, Nothing)
 
                 ' If the item is no longer open in the kitchen, no line from this combo is added.
                 ' The temp table is dropped without merging.
-                If ds102.Tables(0).Rows.Count = 0 Then
+                If dsMnItm.Tables(0).Rows.Count = 0 Then
                     dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString("resLang", "ItemUpdatedNeedRefresh", ""), MsgBoxStyle.OkOnly)
                     Return True
                 End If
@@ -170,7 +170,7 @@ Partial Public Class frmOrder_Main_1
                     drTmp("TakeAway") = If(f._bTakeAway, "P", "")
                     drTmp("odrdtlcatMaxPrice") = 0
                     drTmp("stoitmid") = 0
-                    drTmp("catitmid") = If(ds102.Tables(1).Rows.Count = 0, 0, ds102.Tables(1).Rows(0)("mncatid"))        'HIDDEN 
+                    drTmp("catitmid") = If(dsMnItm.Tables(1).Rows.Count = 0, 0, dsMnItm.Tables(1).Rows(0)("mncatid"))        'HIDDEN 
                     drTmp("odrdtlBillNo") = 0
                     drTmp("odrdtlSpCat") = 0
                     drTmp("odrdtlid") = 0
@@ -198,12 +198,12 @@ Partial Public Class frmOrder_Main_1
                     drTmp("odrdtlRdmMbinfid") = 0
                     drTmp("odrdtlRdmPsvid") = 0
 
-                    drTmp("odrdtlIsSvcChg") = ds102.Tables(0).Rows(0)("mnitmSvcChg")
-                    drTmp("odrdtlIsGovTax") = ds102.Tables(0).Rows(0)("mnitmGovTax")
+                    drTmp("odrdtlIsSvcChg") = dsMnItm.Tables(0).Rows(0)("mnitmSvcChg")
+                    drTmp("odrdtlIsGovTax") = dsMnItm.Tables(0).Rows(0)("mnitmGovTax")
                     drTmp("odrdtlSvcChgPercent") = 0
                     drTmp("odrdtlSvcChgAmt") = 0
-                    drTmp("odrdtlSSTCode") = ds102.Tables(0).Rows(0)("sstaccCode")
-                    drTmp("odrdtlSSTPercent") = ds102.Tables(0).Rows(0)("sstaccPercent")
+                    drTmp("odrdtlSSTCode") = dsMnItm.Tables(0).Rows(0)("sstaccCode")
+                    drTmp("odrdtlSSTPercent") = dsMnItm.Tables(0).Rows(0)("sstaccPercent")
                     drTmp("odrdtlSSTAmt") = 0
                     drTmp("odrdtlSvcTaxPercent") = 0
                     drTmp("odrdtlSvcTaxAmt") = 0
@@ -228,7 +228,7 @@ Partial Public Class frmOrder_Main_1
                     drTmp("TakeAway") = If(f._bTakeAway, "P", "")
                     drTmp("odrdtlcatMaxPrice") = 0
                     drTmp("stoitmid") = 0
-                    drTmp("catitmid") = If(ds102.Tables(1).Rows.Count = 0, 0, ds102.Tables(1).Rows(0)("mncatid"))        'HIDDEN 
+                    drTmp("catitmid") = If(dsMnItm.Tables(1).Rows.Count = 0, 0, dsMnItm.Tables(1).Rows(0)("mncatid"))        'HIDDEN 
                     drTmp("odrdtlBillNo") = 0
                     drTmp("odrdtlSpCat") = 0
                     drTmp("odrdtlid") = 0
@@ -256,12 +256,12 @@ Partial Public Class frmOrder_Main_1
                     drTmp("odrdtlRdmMbinfid") = 0
                     drTmp("odrdtlRdmPsvid") = 0
 
-                    drTmp("odrdtlIsSvcChg") = ds102.Tables(0).Rows(0)("mnitmSvcChg")
-                    drTmp("odrdtlIsGovTax") = ds102.Tables(0).Rows(0)("mnitmGovTax")
+                    drTmp("odrdtlIsSvcChg") = dsMnItm.Tables(0).Rows(0)("mnitmSvcChg")
+                    drTmp("odrdtlIsGovTax") = dsMnItm.Tables(0).Rows(0)("mnitmGovTax")
                     drTmp("odrdtlSvcChgPercent") = 0
                     drTmp("odrdtlSvcChgAmt") = 0
-                    drTmp("odrdtlSSTCode") = ds102.Tables(0).Rows(0)("sstaccCode")
-                    drTmp("odrdtlSSTPercent") = ds102.Tables(0).Rows(0)("sstaccPercent")
+                    drTmp("odrdtlSSTCode") = dsMnItm.Tables(0).Rows(0)("sstaccCode")
+                    drTmp("odrdtlSSTPercent") = dsMnItm.Tables(0).Rows(0)("sstaccPercent")
                     drTmp("odrdtlSSTAmt") = 0
                     drTmp("odrdtlSvcTaxPercent") = 0
                     drTmp("odrdtlSvcTaxAmt") = 0
