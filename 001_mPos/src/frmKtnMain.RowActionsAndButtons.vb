@@ -279,10 +279,10 @@ select * from VKtnDtl where odrdtlid=@odrdtlid
         dlg = New dlgOrder_PriceRate
         ' With no price yet the weight box starts empty. Otherwise it starts with the weight
         ' worked back from the current price.
-        If CDec(decPrice) = CDec(-1000) Then
+        If decPrice = CDec(-1000) Then
             dlg.txtWeight.Text = ""
         Else
-            dlg.txtWeight.Text = (CDec(decPrice) - CDec(drref.Item("ktndtlmapItmPriceBase"))).ToString("#,##0.00;-#,##0.00") / CDec(drref.Item("ktndtlmapItmPriceRate"))
+            dlg.txtWeight.Text = (decPrice - CDec(drref.Item("ktndtlmapItmPriceBase"))).ToString("#,##0.00;-#,##0.00") / CDec(drref.Item("ktndtlmapItmPriceRate"))
         End If
         dlg.lbTitle.Text = If(drref.Item("ktndtlmapItmPriceUnit") = "", "Weight", drref.Item("ktndtlmapItmPriceUnit"))
         dlg.txtRate.Text = CDec(drref.Item("ktndtlmapItmPriceRate")).ToString("##0.####")

@@ -423,7 +423,7 @@ nextOne:
                 stoitmid = CType(r("stoitmid"), Integer)
                 decPrice = CType(r("odrdtlPrice"), Decimal)
             Catch ex As Exception
-                stoitmid = CType(0, Integer)
+                stoitmid = 0
                 decPrice = 0
             End Try
             If stoitmid > 0 Then

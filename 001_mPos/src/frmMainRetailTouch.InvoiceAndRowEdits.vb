@@ -183,9 +183,9 @@ Partial Public Class frmMainRetailTouch
         If dr("stoitmid") > 0 Then
             ' Promotion is worked out again by stock item, or else by menu item. Open items have
             ' neither, so they skip it.
-            DoPromotion(CInt(dr("stoitmid")), 0, Nothing, CType(dr, DataRow), _bIsMember, False)
+            DoPromotion(CInt(dr("stoitmid")), 0, Nothing, dr, _bIsMember, False)
         ElseIf dr("mnitmid") > 0 Then
-            DoPromotion(0, CInt(dr("mnitmid")), Nothing, CType(dr, DataRow), _bIsMember, False)
+            DoPromotion(0, CInt(dr("mnitmid")), Nothing, dr, _bIsMember, False)
         End If
 
         _dtOdrDtl.AcceptChanges()
@@ -334,9 +334,9 @@ Partial Public Class frmMainRetailTouch
 CheckMinPriceOK:
         'for open item no need
         If dr("stoitmid") > 0 Then
-            DoPromotion(CInt(dr("stoitmid")), 0, Nothing, CType(dr, DataRow), _bIsMember, False)
+            DoPromotion(CInt(dr("stoitmid")), 0, Nothing, dr, _bIsMember, False)
         ElseIf dr("mnitmid") > 0 Then
-            DoPromotion(0, CInt(dr("mnitmid")), Nothing, CType(dr, DataRow), _bIsMember, False)
+            DoPromotion(0, CInt(dr("mnitmid")), Nothing, dr, _bIsMember, False)
         End If
 
 

@@ -83,7 +83,7 @@ Partial Public Class frmOrder_Main_1
                     dgOrder.FirstDisplayedScrollingRowIndex = dgOrder.Rows.Count - 1
                 Else
                     dgOrder.Rows(nSelIndex).Selected = True
-                    dgOrder.FirstDisplayedScrollingRowIndex = CInt(nSelIndex)
+                    dgOrder.FirstDisplayedScrollingRowIndex = nSelIndex
                 End If
             End If
         Else
@@ -139,7 +139,7 @@ Partial Public Class frmOrder_Main_1
                     dgOrder.FirstDisplayedScrollingRowIndex = dgOrder.Rows.Count - 1
                 Else
                     dgOrder.Rows(nSelIndex).Selected = True
-                    dgOrder.FirstDisplayedScrollingRowIndex = CInt(nSelIndex)
+                    dgOrder.FirstDisplayedScrollingRowIndex = nSelIndex
                 End If
             End If
         End If

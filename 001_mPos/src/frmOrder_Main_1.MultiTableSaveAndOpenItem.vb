@@ -367,7 +367,7 @@ Partial Public Class frmOrder_Main_1
         If (lstHdrid.Count = 0) Then Return False
         ' The deposit is the form's deposit plus odrhdrMoney2 of the order on screen only, not
         ' summed over the other tables.
-        Dim decTotalDeposit As Decimal = CDec(_decDepositAmt) + mdVal(_dtOdrHdr.Rows.Item(0).Item("odrhdrMoney2"))
+        Dim decTotalDeposit As Decimal = _decDepositAmt + mdVal(_dtOdrHdr.Rows.Item(0).Item("odrhdrMoney2"))
 
         clsPrintShare.PrintMultipleBill(lstHdrid, glUsrName, Me, Nothing, enumReceiptPaperType.UseDefault, "", "", decTotalDeposit)
 
