@@ -479,8 +479,7 @@ Partial Public Class frmMainRetailTouch
                     dlgVoid._szRevPayPort = ""
                     dlgVoid._nPayType = clsRevPay.TransCode.Void
                     dlgVoid._szInvNo = _dtTrnHdr.Rows(0)("trnpymInvNo")
-                    Dim result2 As DialogResult = dlgVoid.ShowDialog(Me)
-                    If result2 = Windows.Forms.DialogResult.Cancel Then
+                    If dlgVoid.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
                         'Void rev pay failed, do manually void; user have to refund customer to void.
                         dlgMsgBox.ShowMsg(Me, dlgVoid._szErrorMsg & " " & mdGetLangString("Global", "ManuallyVoid"), MsgBoxStyle.OkOnly)
                     End If

@@ -48,8 +48,7 @@ Partial Public Class frmOrder_Main_1
                             'ALLOW
                         Case Else
                             'ANNOUNCE NOT ALLOW
-                            Dim szMsg As String = mdTools.mdGetLangString(Me.Name, "CannotEditItemBecauseAlreadySendToKitchen")
-                            dlgMsgBox.ShowMsg(Me, szMsg)
+                            dlgMsgBox.ShowMsg(Me, mdTools.mdGetLangString(Me.Name, "CannotEditItemBecauseAlreadySendToKitchen"))
                             Exit Sub
                     End Select
                 End If

@@ -641,8 +641,7 @@ lbIgnorePrint:
                         clsPrintShare.RcpPrint(Me, lstPnt, enumReceiptPaperType.UseDefault, 0, False, enumSendPostchatType.PostchatAndPrint)
                     End If
                 End If
-                Dim tspPrint As TimeSpan = (Now - dtStartTime)
-                clsCommon.LogException("-----RcpPrint 1---TotalMilliseconds--- : " & tspPrint.TotalMilliseconds & " ", Nothing)
+                clsCommon.LogException("-----RcpPrint 1---TotalMilliseconds--- : " & (Now - dtStartTime).TotalMilliseconds & " ", Nothing)
                 dtStartTime = Now()
 
             Catch ex As Exception
