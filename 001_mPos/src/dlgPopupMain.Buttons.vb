@@ -296,7 +296,7 @@ Partial Public Class dlgPopupMain
         _fFnbParent.DoSplitTable()
     End Sub
 
-    Private Sub btDuplicateTblItem_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btCopyTblItem.ClickButtonArea
+    Private Sub btCopyTblItem_ClickButtonArea(Sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles btCopyTblItem.ClickButtonArea
         Me.Hide()
         _fFnbParent.DoCopyTableItem()
     End Sub

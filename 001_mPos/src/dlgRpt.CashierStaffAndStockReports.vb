@@ -98,7 +98,7 @@ Partial Public Class dlgRpt
         cPrint.Rpt_PntLog(Me, 11, szDate, dtFr, dtTo)
     End Sub
 
-    Private Sub btCaptainList_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btSalesItemByCaptainOrder.ClickButtonArea
+    Private Sub btSalesItemByCaptainOrder_ClickButtonArea(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btSalesItemByCaptainOrder.ClickButtonArea
         Dim bByUser As Boolean
 
         If clsPkgCtrl.ChkPkg(Me, mdConst.enumSubPkg.RptWaiterOrCashierCommisssion, True) = False Then

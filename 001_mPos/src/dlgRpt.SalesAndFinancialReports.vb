@@ -75,7 +75,7 @@ Partial Public Class dlgRpt
         ctrlPrintPreview.Document.Print()
     End Sub
 
-    Private Sub btRptZ2Chr_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btRptFinancialChr.ClickButtonArea
+    Private Sub btRptFinancialChr_ClickButtonArea(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btRptFinancialChr.ClickButtonArea
         ' Exits when the package check fails.
         If Not clsPkgCtrl.ChkPkg(Me, enumSubPkg.FnbOpenAndCloseCashAndEOD, True) Then Exit Sub
 
