@@ -36,14 +36,14 @@ Partial Public Class frmMainRetailTouch
         Me.Activate()
     End Sub
 
-    Private Sub frmOrder_Main_1_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub frmMainRetailTouch_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         ' Regaining focus hides any open popup menu.
         If _PopupMenu.Visible Then
             _PopupMenu.Hide()
         End If
     End Sub
 
-    Private Sub frmMainRetail_VisibleChanged(sender As Object, e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub frmMainRetailTouch_VisibleChanged(sender As Object, e As System.EventArgs) Handles Me.VisibleChanged
         If _bInit = False Then Exit Sub
 
         If Me.Visible = True Then
@@ -161,7 +161,7 @@ Partial Public Class frmMainRetailTouch
         LVRefresh()
     End Sub
 
-    Private Sub frmMainRetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMainRetailTouch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Culture is applied on every load, before the guard that skips the rest of setup.
         mdChgCulture(Me, GetType(frmMainRetailTouch))
 

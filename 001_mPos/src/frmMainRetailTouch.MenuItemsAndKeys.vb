@@ -213,7 +213,7 @@ Partial Public Class frmMainRetailTouch
         dgLV.Font = New System.Drawing.Font(gszFontName, gnOrderListFontSize + 5, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
         dgLV.CellBorderStyle = DataGridViewCellBorderStyle.Single
     End Sub
-    Private Sub frmMainRetail_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMainRetailTouch_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' Unless _bExit is set, closing is cancelled. The form is hidden and the login form is
         ' shown again, so the same instance is reused.
         If _bExit = 0 Then
