@@ -275,14 +275,13 @@ Partial Public Class dlgEOrder_Setting
             szPass = txtSettingPwd.Text
         End If
 
-        Dim DTalibase As String = ""
+        Dim szTSql As String = ""
 
         Call mdUtil.mdWait(True)
         Try
             Dim lSetting As Long
             Dim dtlSetting As Long
 
-            Dim jbs As JObject
             Dim szRspBuff As Object
 
             lSetting = 0
@@ -315,10 +314,10 @@ Partial Public Class dlgEOrder_Setting
             End If
             ' The local TCommon rows are written before the web call. A later service failure does
             ' not undo them.
-            Call mdSQLTransSet(DTalibase, "TCommon", "comString=N'" & mdSQLMkStr(txtOrderRcvPntName.Text.Trim) & "'", "comid=" & 176)
-            Call mdSQLTransSet(DTalibase, "TCommon", "comInt64=" & GetEorderSetting() & "", "comid=" & 26)
+            Call mdSQLTransSet(szTSql, "TCommon", "comString=N'" & mdSQLMkStr(txtOrderRcvPntName.Text.Trim) & "'", "comid=" & 176)
+            Call mdSQLTransSet(szTSql, "TCommon", "comInt64=" & GetEorderSetting() & "", "comid=" & 26)
 
-            lRetVal = mdSQLTransEndRet(DTalibase)
+            lRetVal = mdSQLTransEndRet(szTSql)
 
             Dim d1 As New JObject()
             d1.Add("av", "5000")
@@ -393,9 +392,7 @@ Partial Public Class dlgEOrder_Setting
             d1.Add("ub", updnReminder.Value)
             d1.Add("uh", dtlSetting)
 
-            jbs = d1
-
-            szRspBuff = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Back/EditMchtConfig", jbs)
+            szRspBuff = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Back/EditMchtConfig", d1)
             ' A JSON array reply counts as failure and a JSON object as success. Anything else is
             ' logged as the error text. In every failure case Finally still clears the wait
             ' cursor.
