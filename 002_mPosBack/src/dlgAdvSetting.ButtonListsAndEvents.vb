@@ -82,10 +82,7 @@ Type 9: 0.01~0.07=0 | 0.08~0.09=0.10
 Type 10: 0.01~0.08=0 | 0.09=0.10
 Type 11: 0.01~0.49=0 | 0.50~0.99=1
      ]]></a>
-        Dim szTips As String
-
-        szTips = xe.Value
-        MsgBox(szTips, vbInformation)
+        MsgBox(xe.Value, vbInformation)
     End Sub
 
 

@@ -41,8 +41,6 @@ Partial Public Class dlgAxisStoItmInfo
         Dim sqlvals As String = ""
         Dim sql As String = ""
 
-        Dim xEnabled As Boolean
-
         ' The result defaults to False, so every validation exit reports failure.
         UpdateLens = False
         nCnt = 0
@@ -65,8 +63,7 @@ Partial Public Class dlgAxisStoItmInfo
 
         ' The selling price is required only while its box is enabled, which ckCanSell
         ' controls.
-        xEnabled = txtSellPrice.Enabled
-        If xEnabled = True Then
+        If txtSellPrice.Enabled Then
             If txtSellPrice.Text.Trim = "" Then
                 MsgBox(mdTools.mdGetLangString(Me.Name, "SellingPriceCannotEmpty", "Selling Price Cannot Empty"), vbExclamation)
                 Exit Function

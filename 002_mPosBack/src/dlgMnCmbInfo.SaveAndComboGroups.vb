@@ -209,9 +209,7 @@ EndFunction:
         Dim szIds As String
         Dim szCols As String
         Dim szSQL As String
-        Dim objDelReq As Object
         Dim objDelResp As Object
-        Dim objAddReq As Object
         Dim objAddResp As Object
         Dim dtItm As DataTable
         Dim dtErr As DataTable
@@ -249,16 +247,14 @@ EndFunction:
                 jDel.Add("av", "5000")
                 jDel.Add("kp", gszEOderMchtCode)
                 jDel.Add("lu", nId)
-                objDelReq = jDel
-                objDelResp = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Order/DelMenuCmb", objDelReq)
+                objDelResp = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Order/DelMenuCmb", jDel)
             Else
                 Dim jAdd As New JObject
                 jAdd.Add("av", "5000")
                 jAdd.Add("kp", gszEOderMchtCode)
                 jAdd.Add("bo", False)
                 jAdd.Add("ListOfCmb", mdUtil.mdDataTableToJToken(dtCmb))
-                objAddReq = jAdd
-                objAddResp = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Order/AddMenuCmb", objAddReq)
+                objAddResp = clsApiSvc.GetJsonResponse(mdGetEOrderURL() & "/api/Order/AddMenuCmb", jAdd)
 
                 ' The response is treated as a JSON object only when its text is wrapped in
                 ' braces. Anything else is shown raw as a failure.

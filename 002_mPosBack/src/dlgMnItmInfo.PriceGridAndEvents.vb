@@ -122,13 +122,11 @@ Partial Public Class dlgMnItmInfo
         ds.Tables(0).Merge(_dtItmProp)
         ds.Tables(0).TableName = "ItmPropTable"
 
-        Dim xmlData As String
         Dim sWriter As New StringWriter()
         ' The schema is written with the data so column types survive when the XML is read back.
         ds.WriteXml(sWriter, XmlWriteMode.WriteSchema)
-        xmlData = sWriter.ToString()
 
-        Clipboard.SetText(xmlData)
+        Clipboard.SetText(sWriter.ToString())
     End Sub
 
     Private Sub cbPriceGrp_EditValueChanged(sender As System.Object, e As System.EventArgs) Handles cbPriceGrp.EditValueChanged
