@@ -3,7 +3,7 @@ Partial Public Class dlgAdvSetting
 
 #Region "Detail"
 
-    Private Sub dlgTaxAndServiceFee_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgAdvSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call mdChgCulture(Me, GetType(dlgAdvSetting))
 
         ' The time pickers follow the global time format. The date lock picker always uses

@@ -60,7 +60,7 @@ Partial Public Class dlgAxisStoItmInfo
         End If
     End Sub
 
-    Private Sub dlgStoItmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgAxisStoItmInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Only branch ids 9999 and 0 keep the OK button, so other branches cannot save and close
         ' from here.
         If gnBchid = 9999 Or gnBchid = 0 Then

@@ -138,7 +138,7 @@ Partial Public Class dlgSalesCreditNote
         End If
     End Sub
 
-    Private Sub dlgGdRcvInfo_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub dlgSalesCreditNote_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closes during Load happen before _bInit is set, so they skip the confirmation. OK closes
         ' are not confirmed either.
         If _bInit = True Then
@@ -150,7 +150,7 @@ Partial Public Class dlgSalesCreditNote
         End If
     End Sub
 
-    Private Sub dlgGdRcvInfo_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgSalesCreditNote_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         mdTools.mdChgCulture(Me, GetType(dlgSalesCreditNote))
 
         ' The UOM option is a bit in the module-type mask.

@@ -124,7 +124,7 @@ Partial Public Class dlgSalesInvoice
 #End Region
 
 #Region "Form Load"
-    Private Sub dlgGdRcvInfo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub dlgSalesInvoice_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' _bInit is set at the end of Load, so a close during loading skips the confirmation.
         If _bInit = False Then Exit Sub
 
@@ -138,7 +138,7 @@ Partial Public Class dlgSalesInvoice
         End If
     End Sub
 
-    Private Sub dlgGdRcvInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgSalesInvoice_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This is a bit-flag test on gModuleType.
         If (gModuleType And enumModuleType.UOM) Then
             _bUseUOM = True

@@ -566,10 +566,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The name does not match the item; the Handles clause binds this toggle of the side
-    ''' navigation bar to MnMainSubMenu.
+    ''' Shows or hides the side navigation bar.
     ''' </summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainSubMenu.Click
+    Private Sub MnMainSubMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnMainSubMenu.Click
         If NavBarCtrl.Visible Then
             NavBarCtrl.Visible = False
         Else

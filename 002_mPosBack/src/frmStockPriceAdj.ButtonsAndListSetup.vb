@@ -34,7 +34,7 @@ Partial Public Class frmStockPriceAdj
         End If
     End Sub
 
-    Private Sub btSch_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSch.Click
+    Private Sub btSch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btSch.Click
         DispDetail()
     End Sub
 

@@ -3,7 +3,7 @@ Imports DevExpress.XtraReports.UI
 Partial Public Class frmStockPriceAdj
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmSalesReport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmStockPriceAdj_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The Nothing check covers a close before _gcClass was ever created; clearing it
         ' afterwards keeps a second close from disposing it again.
         If _gcClass IsNot Nothing Then
@@ -12,7 +12,7 @@ Partial Public Class frmStockPriceAdj
         End If
     End Sub
 
-    Private Sub frmSalesReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmStockPriceAdj_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Culture texts are applied first, so the relabelling and visibility changes below are set
         ' last.
         mdTools.mdChgCulture(Me, GetType(frmStockPriceAdj))
