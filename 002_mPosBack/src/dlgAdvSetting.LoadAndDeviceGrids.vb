@@ -563,7 +563,7 @@ Partial Public Class dlgAdvSetting
         End If
     End Sub
 
-    Private Sub dgDrw_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgRcpPnt.SelectionChanged, dgDrw.SelectionChanged
+    Private Sub dgLV_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgRcpPnt.SelectionChanged, dgDrw.SelectionChanged
         ' Repaints the whole grid so the frame is wiped from the old current row and drawn on the
         ' new one. Without this the old frame stays on screen.
         sender.Invalidate()
