@@ -3,7 +3,7 @@ Partial Public Class dlgAdvSetting
 
 #Region "Detail"
 
-    Private Sub dlgTaxAndServiceFee_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub dlgAdvSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call mdChgCulture(Me, GetType(dlgAdvSetting))
 
         ' The time pickers follow the global time format. The date lock picker always uses
@@ -563,7 +563,7 @@ Partial Public Class dlgAdvSetting
         End If
     End Sub
 
-    Private Sub dgDrw_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgRcpPnt.SelectionChanged, dgDrw.SelectionChanged
+    Private Sub dgLV_SelectionChanged(sender As Object, e As System.EventArgs) Handles dgRcpPnt.SelectionChanged, dgDrw.SelectionChanged
         ' Repaints the whole grid so the frame is wiped from the old current row and drawn on the
         ' new one. Without this the old frame stays on screen.
         sender.Invalidate()
