@@ -330,7 +330,7 @@ Public Class dlgCstDpstInfo
 				_dtTrnHdr.Rows(0).Item("trnpymTerminalId") = dlgPym._szTerminalId
 				_dtTrnHdr.Rows(0).Item("trnpymApprovalCode") = dlgPym._szApprovalCode
 				_dtTrnHdr.Rows(0).Item("trnpymInvNo") = dlgPym._szInvNo
-				_dtTrnHdr.Rows(0).Item("trnpymIssuerId") = dlgPym._szIssuerId
+				_dtTrnHdr.Rows(0).Item("trnpymIssuerId") = dlgPym._nIssuerId
 				_dtTrnHdr.Rows(0).Item("trnpymIssuerName") = dlgPym._szIssuerName
 				_dtTrnHdr.Rows(0).Item("trnpymTranId") = dlgPym._szTranId
 				_dtTrnHdr.Rows(0).Item("trnpymRefNo") = dlgPym._szRefNo

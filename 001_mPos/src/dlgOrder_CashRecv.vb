@@ -41,7 +41,7 @@ Public Class dlgOrder_CashRecv
     Public _szTerminalId As String = ""
     Public _szApprovalCode As String = ""
     Public _szInvNo As String = ""
-    Public _szIssuerId As Integer
+    Public _nIssuerId As Integer
     Public _szIssuerName As String = ""
     Public _szTranId As String = ""
     Public _szRefNo As String = ""
@@ -180,7 +180,7 @@ Public Class dlgOrder_CashRecv
             _szTerminalId = dlg._szTerminalId
             _szApprovalCode = dlg._szApprovalCode
             _szInvNo = dlg._szInvNo
-            _szIssuerId = dlg._szIssuerId
+            _nIssuerId = dlg._nIssuerId
             _szIssuerName = dlg._szIssuerName
             _szTranId = dlg._szTranId
             _szRefNo = dlg._szRefNo

@@ -462,7 +462,7 @@ lbldecSvcFeeSet:
                 _fOrder._dtTrnHdr.Rows(0)("trnpymTerminalId") = dlg._szTerminalId
                 _fOrder._dtTrnHdr.Rows(0)("trnpymApprovalCode") = dlg._szApprovalCode
                 _fOrder._dtTrnHdr.Rows(0)("trnpymInvNo") = dlg._szInvNo
-                _fOrder._dtTrnHdr.Rows(0)("trnpymIssuerId") = dlg._szIssuerId
+                _fOrder._dtTrnHdr.Rows(0)("trnpymIssuerId") = dlg._nIssuerId
                 _fOrder._dtTrnHdr.Rows(0)("trnpymIssuerName") = dlg._szIssuerName
                 _fOrder._dtTrnHdr.Rows(0)("trnpymTranId") = dlg._szTranId
                 _fOrder._dtTrnHdr.Rows(0)("trnpymRefNo") = dlg._szRefNo

@@ -222,7 +222,7 @@ Partial Public Class frmMainRetail
                 dtTrnHdr.Rows(0).Item("trnpymTerminalId") = frmCashRecv._szTerminalId
                 dtTrnHdr.Rows(0).Item("trnpymApprovalCode") = frmCashRecv._szApprovalCode
                 dtTrnHdr.Rows(0).Item("trnpymInvNo") = frmCashRecv._szInvNo
-                dtTrnHdr.Rows(0).Item("trnpymIssuerId") = frmCashRecv._szIssuerId
+                dtTrnHdr.Rows(0).Item("trnpymIssuerId") = frmCashRecv._nIssuerId
                 dtTrnHdr.Rows(0).Item("trnpymIssuerName") = frmCashRecv._szIssuerName
                 dtTrnHdr.Rows(0).Item("trnpymTranId") = frmCashRecv._szTranId
                 dtTrnHdr.Rows(0).Item("trnpymRefNo") = frmCashRecv._szRefNo

@@ -184,7 +184,7 @@ Partial Public Class frmMainRetailTouch
                 dtTrnHdr.Rows(0)("trnpymTerminalId") = dlgPayment._szTerminalId
                 dtTrnHdr.Rows(0)("trnpymApprovalCode") = dlgPayment._szApprovalCode
                 dtTrnHdr.Rows(0)("trnpymInvNo") = dlgPayment._szInvNo
-                dtTrnHdr.Rows(0)("trnpymIssuerId") = dlgPayment._szIssuerId
+                dtTrnHdr.Rows(0)("trnpymIssuerId") = dlgPayment._nIssuerId
                 dtTrnHdr.Rows(0)("trnpymIssuerName") = dlgPayment._szIssuerName
                 dtTrnHdr.Rows(0)("trnpymTranId") = dlgPayment._szTranId
                 dtTrnHdr.Rows(0)("trnpymRefNo") = dlgPayment._szRefNo

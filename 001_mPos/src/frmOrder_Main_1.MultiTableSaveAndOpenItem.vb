@@ -224,7 +224,7 @@ Partial Public Class frmOrder_Main_1
                 _dtTrnHdr.Rows(0).Item("trnpymTerminalId") = dlgCashRecv._szTerminalId
                 _dtTrnHdr.Rows(0).Item("trnpymApprovalCode") = dlgCashRecv._szApprovalCode
                 _dtTrnHdr.Rows(0).Item("trnpymInvNo") = dlgCashRecv._szInvNo
-                _dtTrnHdr.Rows(0).Item("trnpymIssuerId") = dlgCashRecv._szIssuerId
+                _dtTrnHdr.Rows(0).Item("trnpymIssuerId") = dlgCashRecv._nIssuerId
                 _dtTrnHdr.Rows(0).Item("trnpymIssuerName") = dlgCashRecv._szIssuerName
                 _dtTrnHdr.Rows(0).Item("trnpymTranId") = dlgCashRecv._szTranId
                 _dtTrnHdr.Rows(0).Item("trnpymRefNo") = dlgCashRecv._szRefNo

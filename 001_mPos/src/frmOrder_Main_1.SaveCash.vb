@@ -366,7 +366,7 @@ lbSkipAddPayment1:
                 dtTrnHdr.Rows(0)("trnpymTerminalId") = dlg._szTerminalId
                 dtTrnHdr.Rows(0)("trnpymApprovalCode") = dlg._szApprovalCode
                 dtTrnHdr.Rows(0)("trnpymInvNo") = dlg._szInvNo
-                dtTrnHdr.Rows(0)("trnpymIssuerId") = dlg._szIssuerId
+                dtTrnHdr.Rows(0)("trnpymIssuerId") = dlg._nIssuerId
                 dtTrnHdr.Rows(0)("trnpymIssuerName") = dlg._szIssuerName
                 dtTrnHdr.Rows(0)("trnpymTranId") = dlg._szTranId
                 dtTrnHdr.Rows(0)("trnpymRefNo") = dlg._szRefNo

@@ -76,8 +76,8 @@ Partial Public Class dlgAxisStoItmInfo
         Call clsDevEx.SearchlookupeditAddColumn(sluSprView, "cstsprName", "Name", True, False)
         ' A supplier is preselected only when a positive id was passed in; zero or a negative id
         ' leaves the picker empty.
-        If _szSprId > 0 Then
-            sluSpr.EditValue = _szSprId
+        If _nSprId > 0 Then
+            sluSpr.EditValue = _nSprId
         End If
         sluType.Properties.DataSource = ds.Tables(4)
         sluType.Properties.ValueMember = "itmtypeid"

@@ -115,7 +115,7 @@ Partial Public Class dlgAxisStoItmInfo
     ''' <summary>
     ''' Holds an Integer, whatever its prefix suggests.
     ''' </summary>
-    Public _szSprId As Integer = 0
+    Public _nSprId As Integer = 0
     ''' <summary>
     ''' The list is created along with the form, so callers can add entries before showing it
     ''' without checking for Nothing.

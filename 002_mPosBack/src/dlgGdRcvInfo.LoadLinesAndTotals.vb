@@ -250,7 +250,7 @@ Partial Public Class dlgGdRcvInfo
         End If
 
         If sluSpr.EditValue IsNot Nothing Then
-            dlg._szSprId = CInt(sluSpr.EditValue)
+            dlg._nSprId = CInt(sluSpr.EditValue)
         End If
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Dim lrSvrRow As DataRow

@@ -16,7 +16,7 @@ Public Class dlgItmListSel
     ''' These flags are read in Load and in the button handlers. Setting them after the dialog has
     ''' loaded does not change the column layout.
     ''' </summary>
-    Public _szSprId As Integer = 0
+    Public _nSprId As Integer = 0
     Public _bUseCost As Boolean = False
     Public _bIsMultiId As Boolean = False
     Public _lstItmInfo As New List(Of clsStoItmInfo)
@@ -485,7 +485,7 @@ from VStoItmAcc sia where stoitmActive=1 and {1}
             dlgSi._nId = 0
             dlgSi._nNewKtnId = lcdsKitchen.Tables(0)(0)("ktnid")
             dlgSi._bIsSaveNew = True
-            dlgSi._szSprId = _szSprId
+            dlgSi._nSprId = _nSprId
 
             dlgSi._bIsPurchaseInOut = True
             dlgSi._bNewItem = True
@@ -520,7 +520,7 @@ from VStoItmAcc sia where stoitmActive=1 and {1}
             dlgSi._nId = 0
             dlgSi._nNewKtnId = lcdsKitchen.Tables(0)(0)("ktnid")
             dlgSi._bNewItem = True
-            dlgSi._szSprId = _szSprId
+            dlgSi._nSprId = _nSprId
 
             dlgSi._bIsPurchaseInOut = True
             If gnBchid = 9999 Then

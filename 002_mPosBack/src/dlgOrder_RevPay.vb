@@ -25,7 +25,7 @@ Public Class dlgOrder_RevPay
     Public _szTerminalId As String = "" 'Optional
     Public _szApprovalCode As String = "" 'Optional
     Public _szInvNo As String = "" 'Optional
-    Public _szIssuerId As Integer 'Optional
+    Public _nIssuerId As Integer 'Optional
     Public _szIssuerName As String = "" 'Optional
     Public _szCardNum As String = "" 'Optional
     Public _szTranId As String = "" 'Optional
@@ -167,7 +167,7 @@ Public Class dlgOrder_RevPay
                     Case "D4"
                         ' A non-numeric D4 value makes CInt throw, and the Catch below rethrows it
                         ' to the caller.
-                        _szIssuerId = CInt(szParamRight.Trim)
+                        _nIssuerId = CInt(szParamRight.Trim)
                     Case "30"
                         _szCardNum = szParamRight.Trim
                     Case "Q0"
@@ -181,7 +181,7 @@ Public Class dlgOrder_RevPay
                 clsCommon.LogToFile(_szLogLoc, "DataReceived : " & nCount & " : " & szParamLeft & " : " & szParamRight)
             Next
 
-            _szIssuerName = _cRevPay.GetIssuerName(CStr(_szIssuerId), _szIssuerName)
+            _szIssuerName = _cRevPay.GetIssuerName(CStr(_nIssuerId), _szIssuerName)
 
             If _nCount = 2 Then
                 If (_szResponse.ToLower = "success" OrElse _szResponse.ToLower = "approved") Then
@@ -248,7 +248,7 @@ Public Class dlgOrder_RevPay
         _szTerminalId = ""
         _szApprovalCode = ""
         _szInvNo = ""
-        _szIssuerId = 0
+        _nIssuerId = 0
         _szIssuerName = ""
         _szCardNum = ""
         _szTranId = ""

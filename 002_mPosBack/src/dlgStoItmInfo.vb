@@ -127,7 +127,7 @@ Partial Public Class dlgStoItmInfo
   Public _bNewItem As Boolean = False
   Public _nNewKtnId As Integer = 0
   Public _bMultiId As Boolean = False
-  Public _szSprId As Integer = 0
+  Public _nSprId As Integer = 0
   Public _bIsPurchaseInOut As Boolean = False
   ''' <summary>
   ''' This list is created when the form is constructed, so it is never Nothing at first and callers
