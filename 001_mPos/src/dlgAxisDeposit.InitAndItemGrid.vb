@@ -5,7 +5,7 @@ Partial Public Class dlgAxisDeposit
     Public _nTrnhdrid As Integer
     Public _dtTrnHdr As DataTable
     Private _nVoidtrnhdrId As Integer
-    Private _bLVDirtyRow As Integer
+    Private _nLVDirtyRow As Integer
 
     Private decActualUnitAmt As Decimal
 
@@ -270,11 +270,11 @@ Partial Public Class dlgAxisDeposit
 
         End If
 
-        ' _bLVDirtyRow holds the row index plus one, so 0 means no pending row. An edit in row 0
+        ' _nLVDirtyRow holds the row index plus one, so 0 means no pending row. An edit in row 0
         ' stores 1, and the row used here is 0. The total runs after the price checks, so it uses
         ' the price as kept or restored.
-        If _bLVDirtyRow > 0 Then
-            Dim nRow As Integer = _bLVDirtyRow - 1
+        If _nLVDirtyRow > 0 Then
+            Dim nRow As Integer = _nLVDirtyRow - 1
 
             Dim itemqty As Decimal = dgLV.Rows(nRow).Cells("trndtlQty").Value
             Dim unitprice As Decimal = dgLV.Rows(nRow).Cells("trndtlPrice").Value
@@ -283,7 +283,7 @@ Partial Public Class dlgAxisDeposit
             dgLV.Rows(nRow).Cells("trndtlRcpLineAmt").Value = itemqty * unitprice
 
             CalTotal()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
 
     End Sub
@@ -295,13 +295,13 @@ Partial Public Class dlgAxisDeposit
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trndtlQty" Then
             ' Marks the row for the total recompute in CellEndEdit. A quantity that parses to zero
             ' is replaced with 1.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim newqty As Decimal = mdVal(dgLV.EditingControl.Text)
             If newqty = 0 Then
                 dgLV.EditingControl.Text = "1"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trndtlPrice" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim newprice As Decimal = mdVal(dgLV.EditingControl.Text)
             If newprice = 0 Then
                 dgLV.EditingControl.Text = "0"

@@ -579,7 +579,7 @@ Ends:
     ''' Holds the edited row index plus one, so 0 means no pending edit. CellValidating sets it and
     ''' CellEndEdit uses it, then clears it.
     ''' </summary>
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
     Private _bGridChanged As Boolean = False
     ''' <summary>
     ''' Carries an amount typed into an unticked row to the CellValueChanged that follows when
@@ -625,11 +625,11 @@ Ends:
     End Sub
 
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        If (_bLVDirtyRow > 0) Then
+        If (_nLVDirtyRow > 0) Then
 
             Dim rowindex As Integer
 
-            rowindex = _bLVDirtyRow - 1
+            rowindex = _nLVDirtyRow - 1
 
             If (dgLV.Columns(e.ColumnIndex).Name = "trnhdrPayAmt") Then
                 ' A zero amount unticks the row. A nonzero amount on an unticked row ticks it, and
@@ -648,7 +648,7 @@ Ends:
                 KnockOffInvoice(False)
             End If
 
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
 
@@ -668,7 +668,7 @@ Ends:
         ' Limits a typed row amount: empty becomes 0, and anything above the row's balance becomes
         ' that balance.
         If (dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trnhdrPayAmt") Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             If (dgLV.EditingControl.Text.Length = 0) Then
                 dgLV.EditingControl.Text = 0
             ElseIf (mdUtil.mdVal(dgLV.EditingControl.Text) > dgLV.Rows(e.RowIndex).Cells("trnhdrBalanceAmt").Value) Then

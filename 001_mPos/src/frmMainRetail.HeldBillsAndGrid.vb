@@ -293,10 +293,10 @@ nextOne:
     End Function
 
     Private Sub dgLV_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgOrder.CellEndEdit
-        If _bLVDirtyRow > 0 Then
+        If _nLVDirtyRow > 0 Then
             Dim decNewQty As Decimal, decNewPrice As Decimal, iRow As Integer
             ' Undo the plus-one offset from CellValidating to get the grid row index.
-            iRow = _bLVDirtyRow - 1
+            iRow = _nLVDirtyRow - 1
 
             If dgOrder.Columns(e.ColumnIndex).Name = "odrdtlQty" Then
                 decNewQty = dgOrder.Rows(iRow).Cells("odrdtlQty").Value
@@ -312,7 +312,7 @@ nextOne:
 
             End If
 
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
 
         End If
 
@@ -329,7 +329,7 @@ nextOne:
         End If
 
         If dgOrder.Columns(dgOrder.CurrentCell.ColumnIndex).Name = "odrdtlQty" Then
-            _bLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
             ' Text of 12 or more characters, or text that reads as zero, is replaced with a
             ' quantity of 1. This means a quantity is never zero or oversized.
             If dgOrder.EditingControl.Text.Length >= 12 Then
@@ -339,7 +339,7 @@ nextOne:
             End If
 
         ElseIf dgOrder.Columns(dgOrder.CurrentCell.ColumnIndex).Name = "odrdtlPrice" Then
-            _bLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
             ' Prices that are too long or read as zero become 0. Unlike quantity, a zero price is
             ' allowed.
             If dgOrder.EditingControl.Text.Length >= 12 Then
@@ -348,7 +348,7 @@ nextOne:
                 dgOrder.EditingControl.Text = "0"
             End If
         ElseIf dgOrder.Columns(dgOrder.CurrentCell.ColumnIndex).Name = "odrdtlDisp" Then
-            _bLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
 
         End If
 

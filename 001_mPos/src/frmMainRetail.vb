@@ -104,7 +104,7 @@ Partial Public Class frmMainRetail
     Public _bIsAutoLogout As Boolean = False
 
     Private _bWinMsg_EnterMenuLoop As Boolean = False
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
 
 
 #End Region

@@ -269,10 +269,10 @@ Partial Public Class frmMainRetailTouch
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgOrder.CellEndEdit
         Dim val As Decimal
         Dim UnitAmt As Decimal
-        If _bLVDirtyRow > 0 Then
+        If _nLVDirtyRow > 0 Then
             ' Use the row recorded during validation, not e.RowIndex, and undo the plus-one
             ' offset.
-            Dim RowIndex As Integer = _bLVDirtyRow - 1
+            Dim RowIndex As Integer = _nLVDirtyRow - 1
 
             If dgOrder.Columns(e.ColumnIndex).Name = "odrdtlQty" Then
                 val = dgOrder.Rows(RowIndex).Cells("odrdtlQty").Value
@@ -286,7 +286,7 @@ Partial Public Class frmMainRetailTouch
             End If
 
             txtBarcode.Focus()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
 
@@ -306,7 +306,7 @@ Partial Public Class frmMainRetailTouch
             ' The row is stored as index plus one so that zero can mean no pending edit.
             ' CellEndEdit reads it back, then resets it to zero, so only a cell that passed
             ' validation here is applied.
-            _bLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgOrder.CurrentCell.RowIndex + 1
             ' Input of 12 or more characters, zero, or text that does not parse falls back to a
             ' quantity of 1, so a line never ends up with zero quantity from typing.
             If dgOrder.EditingControl.Text.Length >= 12 Then
@@ -315,7 +315,7 @@ Partial Public Class frmMainRetailTouch
                 dgOrder.EditingControl.Text = "1"
             End If
         ElseIf Me.dgOrder.Columns(dgOrder.CurrentCell.ColumnIndex).Name = "odrdtlPrice" Then
-            _bLVDirtyRow = Me.dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = Me.dgOrder.CurrentCell.RowIndex + 1
             ' Over-long price input falls back to 0, and so does any value that reads as zero.
             If dgOrder.EditingControl.Text.Length >= 12 Then
                 dgOrder.EditingControl.Text = "0"
@@ -326,7 +326,7 @@ Partial Public Class frmMainRetailTouch
                 End If
             End If
         ElseIf Me.dgOrder.Columns(dgOrder.CurrentCell.ColumnIndex).Name = "odrdtlDisp" Then
-            _bLVDirtyRow = Me.dgOrder.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = Me.dgOrder.CurrentCell.RowIndex + 1
         End If
     End Sub
 

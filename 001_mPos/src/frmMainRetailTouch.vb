@@ -115,7 +115,7 @@ Partial Public Class frmMainRetailTouch
     Public _szOpenTableName As String = ""
     Public _bIsAutoLogout As Boolean = False
     Private _bWinMsg_EnterMenuLoop As Boolean = False
-    Private _bLVDirtyRow As Int32 = 0
+    Private _nLVDirtyRow As Int32 = 0
 
     ''' <summary>
     ''' VB runs the field initializers, including the new popup and wait dialogs, before

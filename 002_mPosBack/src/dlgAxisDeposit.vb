@@ -57,7 +57,7 @@ Public Class dlgAxisDeposit
     ''' Holds row index + 1, so 0 means no row is waiting and row 0 is stored as 1. CellValidating
     ''' sets it and CellEndEdit uses it, then resets it.
     ''' </summary>
-    Dim _bLVDirtyRow As Integer = 0
+    Dim _nLVDirtyRow As Integer = 0
     Private Sub dlgBchDOInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim oDevEx As New clsDevEx
 
@@ -378,11 +378,11 @@ Public Class dlgAxisDeposit
 
         ' Recomputes the line validated just before, e.g. qty 3 x price 12.50 = 37.50. The reset
         ' below stops a later end-edit from recomputing again.
-        If _bLVDirtyRow > 0 Then
+        If _nLVDirtyRow > 0 Then
 
             Dim ndgRow As Integer
 
-            ndgRow = _bLVDirtyRow - 1
+            ndgRow = _nLVDirtyRow - 1
 
             Dim decQty As Decimal
             Dim decUnitPrice As Decimal
@@ -391,7 +391,7 @@ Public Class dlgAxisDeposit
             dgLV.Rows(ndgRow).Cells("trndtlRcpLineAmt").Value = decQty * decUnitPrice
 
             Call CalTotal()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
     Private Sub dgLV_CellValidating(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgLV.CellValidating
@@ -401,7 +401,7 @@ Public Class dlgAxisDeposit
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trndtlQty" Then
             ' The + 1 keeps row 0 apart from the 0 that means nothing is pending.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
 
             Dim decVal As Decimal
 
@@ -414,7 +414,7 @@ Public Class dlgAxisDeposit
             End If
 
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "trndtlPrice" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
 
             Dim decVal As Decimal
 

@@ -315,10 +315,10 @@ Public Class dlgStoAdjInfo
     ''' Holds the grid row index plus one; 0 means no row waits for recalculation. Both flags are
     ''' cleared at the end of DoRowCal.
     ''' </summary>
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
     Private _bEstRow As Boolean = False
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        If _bLVDirtyRow > 0 Then
+        If _nLVDirtyRow > 0 Then
             Call DoRowCal()
         End If
     End Sub
@@ -330,7 +330,7 @@ Public Class dlgStoAdjInfo
     ''' used as is, while the actual is scaled by the rate. A rate of 0 or empty counts as 1.
     ''' </summary>
     Private Sub DoRowCal()
-        Dim nRow As Integer = _bLVDirtyRow - 1
+        Dim nRow As Integer = _nLVDirtyRow - 1
         Dim rowAdj As Decimal = mdUtil.mdVal(dgLV.Rows(nRow).Cells("stoadtdtlQty").Value)
         Dim rowUnit As Decimal = dgLV.Rows(nRow).Cells("stoadtdtlUnitAmt").Value
         Dim rowRate As Decimal = mdUtil.mdVal(dgLV.Rows(nRow).Cells("stoadtdtlUomRate").Value)
@@ -350,7 +350,7 @@ Public Class dlgStoAdjInfo
 
         dgLV.Rows(nRow).Cells("stoadtdtlLineAmt").Value = rowAdj * rowUnit
         Call CalTotal()
-        _bLVDirtyRow = 0
+        _nLVDirtyRow = 0
         _bEstRow = False
     End Sub
 
@@ -368,7 +368,7 @@ Public Class dlgStoAdjInfo
         If dgLV.EditingControl Is Nothing Then Exit Sub
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlQty" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A value that mdVal reads as zero becomes 1, so an edited adjustment is never left at
             ' zero.
@@ -376,7 +376,7 @@ Public Class dlgStoAdjInfo
                 dgLV.EditingControl.Text = "1"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlUnitAmt" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A cleared cell would commit an empty value, which Save rejects. Writing "0" keeps
             ' the unit amount filled.
@@ -385,7 +385,7 @@ Public Class dlgStoAdjInfo
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoadtdtlEstQty" Then
             _bEstRow = True
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim decValue As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             If decValue = 0 Then
                 dgLV.EditingControl.Text = "0"
@@ -405,7 +405,7 @@ Public Class dlgStoAdjInfo
             dgLV.Rows(rowIndex).Cells("stoadtdtlUomRate").Value = dlg._drRet("stoitmuomRate")
             dgLV.Rows(rowIndex).Cells("stoadtdtlUnitAmt").Value = dlg._drRet("stoitmMvAvg")
             _bEstRow = True
-            _bLVDirtyRow = rowIndex + 1
+            _nLVDirtyRow = rowIndex + 1
             Call DoRowCal()
         End If
         dlg.Dispose()
@@ -896,10 +896,10 @@ Quit_Err:
 
                 _bEstRow = True
                 ' Points DoRowCal at the grid row that shows the row just added.
-                _bLVDirtyRow = dgLV.RowCount
+                _nLVDirtyRow = dgLV.RowCount
                 For Each gvRow As DataGridViewRow In dgLV.Rows
                     If CType(gvRow.DataBoundItem, DataRowView).Row Is drNew Then
-                        _bLVDirtyRow = gvRow.Index + 1
+                        _nLVDirtyRow = gvRow.Index + 1
                     End If
                 Next
                 DoRowCal()

@@ -17,7 +17,7 @@ Public Class dlgStoBchStockTrans
     ''' <summary>
     ''' Holds the edited row index + 1, and 0 means none.
     ''' </summary>
-    Private _bLVDirtyRow As Integer = 0 '6/7/2016
+    Private _nLVDirtyRow As Integer = 0 '6/7/2016
 
     ''' <summary>
     ''' The template is deleted only after a successful save, and only if it was loaded.
@@ -619,23 +619,23 @@ Public Class dlgStoBchStockTrans
     Private Sub dgLV_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
         ' Runs after the edit is committed to the row, so Qty × UnitAmt uses the new value. For
         ' example, 3 × 12.50 gives 37.50. The marker is then cleared.
-        If _bLVDirtyRow > 0 Then
-            Dim zi As Integer = _bLVDirtyRow - 1
+        If _nLVDirtyRow > 0 Then
+            Dim zi As Integer = _nLVDirtyRow - 1
             Dim a As Decimal = dgLV.Rows(zi).Cells("stoissdtlQty").Value
             Dim b As Decimal = dgLV.Rows(zi).Cells("stoissdtlUnitAmt").Value
             dgLV.Rows(zi).Cells("stoissdtlLineAmt").Value = a * b
             CalTotal()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
     Private Sub dgLV_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgLV.CellValidating
-        ' Only typed edits are checked. Moving between cells without editing leaves _bLVDirtyRow
+        ' Only typed edits are checked. Moving between cells without editing leaves _nLVDirtyRow
         ' unchanged.
         If dgLV.EditingControl Is Nothing Then Exit Sub
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoissdtlQty" Then
             ' The row is stored as index + 1 so that 0 means no pending row. Row 0 is stored as 1.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim a As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A quantity that mdVal reads as 0 is replaced with 1, so a line never keeps zero
             ' quantity from an edit.
@@ -643,7 +643,7 @@ Public Class dlgStoBchStockTrans
                 dgLV.EditingControl.Text = "1"
             End If
         ElseIf dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoissdtlUnitAmt" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim b As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A unit cost that mdVal reads as 0 is written back as "0", so the decimal column
             ' receives a number.

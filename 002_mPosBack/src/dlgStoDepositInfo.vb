@@ -35,7 +35,7 @@ Public Class dlgStoDepositInfo
     ''' <summary>
     ''' One-based grid row of a pending quantity edit; 0 when none.
     ''' </summary>
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
     Private _nPrevQty As Decimal
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
@@ -532,10 +532,10 @@ Public Class dlgStoDepositInfo
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
         Dim nRow As Integer
 
-        If _bLVDirtyRow > 0 Then
-            nRow = _bLVDirtyRow - 1
+        If _nLVDirtyRow > 0 Then
+            nRow = _nLVDirtyRow - 1
             CalTotal()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
 
     End Sub
@@ -553,7 +553,7 @@ Public Class dlgStoDepositInfo
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stodpstdtlQty" Then
             ' Stored one-based so that 0 can mean no pending quantity edit.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
 
             nVal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A quantity that mdVal reads as 0 becomes 1, so editing never leaves a zero line.

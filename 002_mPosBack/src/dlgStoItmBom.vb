@@ -3,7 +3,7 @@ Public Class dlgStoItmBom
     Public _stoitmid As Integer
     Public _nRefBchid As Integer
     Public _dtRefList As DataTable
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
 
     ''' <summary>
     ''' OK closes only when Save returns True, so a failed save keeps the dialog open with the edits

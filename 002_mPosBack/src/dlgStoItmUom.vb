@@ -316,7 +316,7 @@ Public Class dlgStoItmUom
     ''' <summary>
     ''' Holds the row index plus one, so 0 means no row is marked.
     ''' </summary>
-    Dim _bLVDirtyRow As Integer = 0
+    Dim _nLVDirtyRow As Integer = 0
 
     Private Sub dgLV_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgLV.CellValidating
         ' Runs only when an editor is open. Leaving a cell without editing it is never validated.
@@ -325,13 +325,13 @@ Public Class dlgStoItmUom
         OrElse Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomPrice" OrElse Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomPrice1" _
         OrElse Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomPrice2" OrElse Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomPrice3" _
         OrElse Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomPrice4" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             ' The price text is replaced by its mdVal value so the Decimal column receives a
             ' number.
             dgLV.EditingControl.Text = mdUtil.mdVal(dgLV.EditingControl.Text)
 
         ElseIf Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomRate" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             If mdUtil.mdVal(dgLV.EditingControl.Text) = 0 Then
                 MsgBox(mdTools.mdGetLangString("Global", "RateValueMustGreaterThanOrEqualTo1", ""), MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                 dgLV.Rows(e.RowIndex).Cells(e.ColumnIndex).Selected = True
@@ -356,7 +356,7 @@ Public Class dlgStoItmUom
                 e.Cancel = True
             Else
                 e.Cancel = False
-                _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+                _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             End If
         ElseIf Me.dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "stoitmuomBarCode" Then
             ' An empty barcode is allowed and never checked, so several rows may have no barcode.
@@ -367,7 +367,7 @@ Public Class dlgStoItmUom
                     e.Cancel = True
                 Else
                     e.Cancel = False
-                    _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+                    _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
                 End If
             End If
         End If

@@ -248,13 +248,13 @@ Public Class dlgStoRequestInfo
 
     End Sub
 
-    Private _bLVDirtyRow As Integer = 0
+    Private _nLVDirtyRow As Integer = 0
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
         ' Totals are recalculated only after an order-quantity edit that CellValidating flagged.
-        If _bLVDirtyRow > 0 Then
-            Dim nDirtyIndex As Integer = _bLVDirtyRow - 1
+        If _nLVDirtyRow > 0 Then
+            Dim nDirtyIndex As Integer = _nLVDirtyRow - 1
             Call CalTotal()
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
 
@@ -267,7 +267,7 @@ Public Class dlgStoRequestInfo
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "storeqdtlOrderQty" Then
             ' The row is stored plus one, so 0 means no quantity cell is pending a recalculation.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             dVal = mdUtil.mdVal(dgLV.EditingControl.Text)
             ' A quantity that reads as 0 becomes 1, so an accepted line never carries a zero order
             ' quantity.

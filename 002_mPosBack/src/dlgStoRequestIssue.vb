@@ -12,7 +12,7 @@ Public Class dlgStoRequestIssue
     ''' <summary>
     ''' Row index plus one, so 0 means no pending edit.
     ''' </summary>
-    Dim _bLVDirtyRow As Integer = 0
+    Dim _nLVDirtyRow As Integer = 0
     ''' <summary>
     ''' Branch whose lines are currently loaded.
     ''' </summary>
@@ -225,9 +225,9 @@ Public Class dlgStoRequestIssue
     End Function
 
     Private Sub dgLV_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLV.CellEndEdit
-        If _bLVDirtyRow > 0 Then
-            Dim nLVRow As Integer = _bLVDirtyRow - 1
-            _bLVDirtyRow = 0
+        If _nLVDirtyRow > 0 Then
+            Dim nLVRow As Integer = _nLVDirtyRow - 1
+            _nLVDirtyRow = 0
             _bDirty = True
         End If
     End Sub
@@ -242,7 +242,7 @@ Public Class dlgStoRequestIssue
         End If
 
         If dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name = "storeqdtlDvQty" Then
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
             Dim decDvQty As Decimal = mdUtil.mdVal(dgLV.EditingControl.Text)
 
             ' Blank text is kept, so the cell becomes DBNull and the line is skipped at save.

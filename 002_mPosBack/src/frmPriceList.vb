@@ -6,7 +6,7 @@ Public Class frmPriceList
     ''' Pending row kept as row index plus one so that 0 means nothing to save; row 0 is stored as
     ''' 1.
     ''' </summary>
-    Dim _bLVDirtyRow As Integer = 0
+    Dim _nLVDirtyRow As Integer = 0
 
     ''' <summary>
     ''' Order matters: the columns must exist and be bound before DispDetail fills the rows.
@@ -121,8 +121,8 @@ Public Class frmPriceList
         Dim s As String
         Dim sVal As String
 
-        If _bLVDirtyRow > 0 Then
-            row = _bLVDirtyRow - 1
+        If _nLVDirtyRow > 0 Then
+            row = _nLVDirtyRow - 1
             dr = CType(dgLV.Rows(row).DataBoundItem, DataRowView).Row
             ' Both values are declared smallmoney, so they must fit its range of about plus or
             ' minus 214,748.36 or the batch fails. Every save also stamps TCommon row 6 and
@@ -151,7 +151,7 @@ Update TCommon set comInt32=comInt32+1 where comid=45;
 
 
             ' Reset so a later edit that changes nothing does not save this row again.
-            _bLVDirtyRow = 0
+            _nLVDirtyRow = 0
         End If
     End Sub
 
@@ -168,11 +168,11 @@ Update TCommon set comInt32=comInt32+1 where comid=45;
 
             ' Set before the comparison and cleared again when the typed value equals the stored
             ' one, so an unchanged cell is not saved.
-            _bLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
+            _nLVDirtyRow = dgLV.CurrentCell.RowIndex + 1
 
             quantity = mdUtil.mdVal(dgLV.EditingControl.Text)
             If dgLV.CurrentRow.Cells(dgLV.Columns(dgLV.CurrentCell.ColumnIndex).Name).Value = quantity Then
-                _bLVDirtyRow = 0
+                _nLVDirtyRow = 0
             ElseIf quantity = 0 Then
                 dgLV.EditingControl.Text = "0"
             End If
