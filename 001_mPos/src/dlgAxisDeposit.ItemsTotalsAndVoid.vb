@@ -110,7 +110,7 @@ Partial Public Class dlgAxisDeposit
     ''' Once a deposit record exists (_nTrnhdrid not 0), the customer lookup will not open, so its
     ''' customer cannot be changed.
     ''' </summary>
-    Private Sub sluBch_QueryPopUp(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
+    Private Sub sluCst_QueryPopUp(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
         If _nTrnhdrid <> 0 Then
             e.Cancel = True
         End If

@@ -520,7 +520,7 @@ Public Class dlgAxisDeposit
 
     End Sub
 
-    Private Sub sluBch_QueryPopUp(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
+    Private Sub sluCst_QueryPopUp(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
         ' A saved deposit keeps its customer; the popup is blocked as well as the editor being
         ' read-only.
         If _nTrnhdrid <> 0 Then e.Cancel = True

@@ -1324,7 +1324,7 @@ Public Class dlgStoDepositInfo
     ''' <summary>
     ''' Blocks the customer popup on an existing document as well as making it read-only.
     ''' </summary>
-    Private Sub sluBch_QueryPopUp(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
+    Private Sub sluCst_QueryPopUp(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles sluCst.QueryPopUp
         If _stodpsthdrid <> 0 Then
             e.Cancel = True
         End If
