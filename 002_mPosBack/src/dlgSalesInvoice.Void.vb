@@ -21,7 +21,7 @@ Partial Public Class dlgSalesInvoice
         Dim ssql As String = ""
         Dim sHdr As String = ""
         Dim sItem As String = ""
-        Dim four_d_result = ""
+        Dim sSet = ""
 
         mdUtil.mdWait(True)
 
@@ -138,7 +138,7 @@ Partial Public Class dlgSalesInvoice
 
                 sHdr = ""
                 sItem = ""
-                four_d_result = ""
+                sSet = ""
                 ssql &= " SET @trndtlIndex=(@trndtlIndex+1) " & vbCrLf
 
                 ssql &= " SET @mnitmid=0 " & vbCrLf
@@ -200,46 +200,46 @@ Partial Public Class dlgSalesInvoice
                 ssql &= " END  " & vbCrLf
                 ssql &= " SET @trnhdrPointPrice=@trnhdrPointPrice+@trndtlPointPrice; " & vbCrLf
 
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp1id", "@docid1", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRcpNameid", "@trndtlRcpNameid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp2id", "@docid2", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp3id", "@docid3", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIndex", "@trndtlIndex", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlid", "@trndtlid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlQty", -cQty, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlTakeAway", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "odrdtlid", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "odrhdrid", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCost", "-@Cost", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "ktnid", "@ktnid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlKtnNameid", "@docKtnNameid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "stoitmid", "@stoitmid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "mnitmid", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "catitmid", "@catitmid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCatNameid", "@catNameid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPointPrice", "-@trndtlPointPrice", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCommission", "-@trndtlCommission", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropAddAmt", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropMinusAmt", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropMinusPercent", 0, four_d_result, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp1id", "@docid1", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRcpNameid", "@trndtlRcpNameid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp2id", "@docid2", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlDesp3id", "@docid3", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIndex", "@trndtlIndex", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlid", "@trndtlid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlQty", -cQty, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlTakeAway", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "odrdtlid", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "odrhdrid", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCost", "-@Cost", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "ktnid", "@ktnid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlKtnNameid", "@docKtnNameid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "stoitmid", "@stoitmid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "mnitmid", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "catitmid", "@catitmid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCatNameid", "@catNameid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPointPrice", "-@trndtlPointPrice", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlCommission", "-@trndtlCommission", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropAddAmt", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropMinusAmt", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPropMinusPercent", 0, sSet, False)
                 ' The unit price keeps its sign. The negative quantity and amounts carry the
                 ' reversal.
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPrice", lcdtList.Rows(a).Item("trndtlPrice"), four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSpCat", enumSpCat.NonItem, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlLineType", enumTrnDtlLineType.LineItemRefund, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlOrderTime", "GetDate()", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlOrderByUserDocid", "@docidCreateUser", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPoint", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmMbinfid", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPsvid", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPhoneNumberDocid", "@docidRdmPhoneNumber", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRcpLineAmt", -lcdtList.Rows(a).Item("trndtlLineAmt"), four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTCode", "@trndtlGSTCode", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTPercent", "@trndtlGSTPercent", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTInclusive", "@bGSTInclusive", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcAmt", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcPercent", 0, four_d_result, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlPrice", lcdtList.Rows(a).Item("trndtlPrice"), sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSpCat", enumSpCat.NonItem, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlLineType", enumTrnDtlLineType.LineItemRefund, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlOrderTime", "GetDate()", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlOrderByUserDocid", "@docidCreateUser", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPoint", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmMbinfid", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPsvid", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRdmPhoneNumberDocid", "@docidRdmPhoneNumber", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlRcpLineAmt", -lcdtList.Rows(a).Item("trndtlLineAmt"), sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTCode", "@trndtlGSTCode", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTPercent", "@trndtlGSTPercent", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTInclusive", "@bGSTInclusive", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcAmt", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcPercent", 0, sSet, False)
 
                 ssql &= " if @bGSTInclusive=1 begin " & vbCrLf
                 ssql &= " SET @trndtlGSTAmt=(@trndtlLineAmt*@trndtlGSTPercent/(100 + @trndtlGSTPercent)); " & vbCrLf
@@ -251,22 +251,22 @@ Partial Public Class dlgSalesInvoice
                 ssql &= " SET @trndtlGSTLineAmt=(@trndtlLineAmt + @trndtlGSTAmt); " & vbCrLf
                 ssql &= " END  " & vbCrLf
 
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlLineAmt", "-@trndtlLineAmt", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTLineAmt", "-@trndtlGSTLineAmt", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTAmt", "-@trndtlGSTAmt", four_d_result, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlLineAmt", "-@trndtlLineAmt", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTLineAmt", "-@trndtlGSTLineAmt", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlGSTAmt", "-@trndtlGSTAmt", sSet, True)
 
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMDocid", "@docUomid", four_d_result, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMDocid", "@docUomid", sSet, True)
                 ' A missing UOM rate defaults to 1.
                 If lcdtList.Rows(a).Item("trndtlUOMRate") Is DBNull.Value Then
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMRate", 1, four_d_result, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMRate", 1, sSet, False)
                 Else
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMRate", lcdtList.Rows(a).Item("trndtlUOMRate"), four_d_result, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlUOMRate", lcdtList.Rows(a).Item("trndtlUOMRate"), sSet, False)
                 End If
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIsGovTax", 1, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIsSvcChg", 1, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcTaxAmt", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcTaxPercent", 0, four_d_result, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIsGovTax", 1, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlIsSvcChg", 1, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcTaxAmt", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trndtlSvcTaxPercent", 0, sSet, False)
                 mdSqlTSql.mdSQLTransInsert(ssql, "TTrnDtl", sHdr, sItem)
 
 
@@ -285,41 +285,41 @@ Partial Public Class dlgSalesInvoice
 
                     sHdr = ""
                     sItem = ""
-                    four_d_result = ""
+                    sSet = ""
                     ' @trndtlQty is the divisor for dotrndtlUnitAmt. For example, a GSTLineAmt of
                     ' 106 over 2 gives 53, a positive unit amount.
                     ssql &= " SET @trndtlQty=(" & cQty & ") " & vbCrLf
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlid", "@trndtlid", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "stoitmid", "@stoitmid", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "StoTransid", "@StoTransid", four_d_result, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlid", "@trndtlid", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "stoitmid", "@stoitmid", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "StoTransid", "@StoTransid", sSet, True)
                     ' a + 1 equals @trndtlIndex, since both start at 1 and rise by one per row.
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlIndex", a + 1, four_d_result, False)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlQty", -cQty, four_d_result, False)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlLineAmt", -lcdtList.Rows(a).Item("trndtlLineAmt"), four_d_result, False)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitAmt", "@trndtlGSTLineAmt/@trndtlQty", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlItemName", lcdtList.Rows(a).Item("trndtlDesp1"), four_d_result, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlIndex", a + 1, sSet, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlQty", -cQty, sSet, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlLineAmt", -lcdtList.Rows(a).Item("trndtlLineAmt"), sSet, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitAmt", "@trndtlGSTLineAmt/@trndtlQty", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlItemName", lcdtList.Rows(a).Item("trndtlDesp1"), sSet, False)
                     ' The transfer line always carries the code TX, whatever trndtlGSTCode the row
                     ' has.
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTCode", "TX", four_d_result, False)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTPercent", "@trndtlGSTPercent", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlOrgLineAmt", "-@trndtlLineAmt", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTLineAmt", "-@trndtlGSTLineAmt", four_d_result, True)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTAmt", "-@trndtlGSTAmt", four_d_result, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTCode", "TX", sSet, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTPercent", "@trndtlGSTPercent", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlOrgLineAmt", "-@trndtlLineAmt", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTLineAmt", "-@trndtlGSTLineAmt", sSet, True)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlGSTAmt", "-@trndtlGSTAmt", sSet, True)
                     ' Transfer rows carry the franchise chosen in sluCst, not @bchid.
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", sluCst.EditValue, four_d_result, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", sluCst.EditValue, sSet, False)
                     If lcdtList.Rows(a).Item("trndtlUOM") Is DBNull.Value Then
-                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitName", "", four_d_result, False)
+                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitName", "", sSet, False)
                     Else
-                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitName", lcdtList.Rows(a).Item("trndtlUOM"), four_d_result, False)
+                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUnitName", lcdtList.Rows(a).Item("trndtlUOM"), sSet, False)
                     End If
                     If lcdtList.Rows(a).Item("trndtlUOMRate") Is DBNull.Value Then
-                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUomRate", 1, four_d_result, False)
+                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUomRate", 1, sSet, False)
                     Else
-                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUomRate", lcdtList.Rows(a).Item("trndtlUOMRate"), four_d_result, False)
+                        mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlUomRate", lcdtList.Rows(a).Item("trndtlUOMRate"), sSet, False)
                     End If
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlType", enumTDOTransferType.SalesInvoice, four_d_result, False)
-                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlIsAccept", 0, four_d_result, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlType", enumTDOTransferType.SalesInvoice, sSet, False)
+                    mdDBUtil.mdDBInstString(sHdr, sItem, "dotrndtlIsAccept", 0, sSet, False)
                     mdSqlTSql.mdSQLTransInsert(ssql, "TDOTrnDtl", sHdr, sItem)
                 End If
 
@@ -336,7 +336,7 @@ Partial Public Class dlgSalesInvoice
 
             sHdr = ""
             sItem = ""
-            four_d_result = ""
+            sSet = ""
 
             clsDBExec.SQLGetDocName(ssql, "@docOrderNoid", "", False)
             clsDBExec.SQLGetDocName(ssql, "@docCardNumid", "", False)
@@ -344,91 +344,91 @@ Partial Public Class dlgSalesInvoice
             clsDBExec.SQLGetDocName(ssql, "@docMachineNameid", clsCommon.GetCashierMachineName(""), False)
 
 
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPointPrice", "-@trnhdrPointPrice", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrOrderNoDocid", "@docOrderNoid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCreateDate", "GETDATE()", four_d_result, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPointPrice", "-@trnhdrPointPrice", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrOrderNoDocid", "@docOrderNoid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCreateDate", "GETDATE()", sSet, True)
             ' All header money fields are negated, so the void cancels the original in totals.
             ' Received amount and round amount both come from txtTotalAmt, and change is 0.
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTotalAmt", -_decTotalAmt, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRemarks", txtMemo.Text.Trim, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTaxFee", "-@TotalGSTAmt", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrServiceFee", "-@TotalSvcAmt", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymRecvAmt", -mdUtil.mdVal(txtTotalAmt.Text), four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymChgAmt", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymNoDocid", "@docCardNumid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymType", enumPymType.Cash, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrServicePercent", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTaxPercent", gdecTaxFee, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrGrossAmt", (-_decGrossAmount), four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRoundAmt", -mdUtil.mdVal(txtTotalAmt.Text), four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRounding", -mdUtil.mdVal(txtRounding.Text), four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrHide", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "cstid", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPax", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMinusAmtBeforeTax", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMinusAmtAfterTax", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDiscountAmtBeforeTax", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDiscountAmtAfterTax", 0, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidDate", "GETDATE()", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidUserDocid", "@docUserNameid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCreateUserDocid", "@docUserNameid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrBillUserDocid", "@docBillUserid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMachineNameid", "@docMachineNameid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCost", "-@TotalCost", four_d_result, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTotalAmt", -_decTotalAmt, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRemarks", txtMemo.Text.Trim, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTaxFee", "-@TotalGSTAmt", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrServiceFee", "-@TotalSvcAmt", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymRecvAmt", -mdUtil.mdVal(txtTotalAmt.Text), sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymChgAmt", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymNoDocid", "@docCardNumid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPymType", enumPymType.Cash, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrServicePercent", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrTaxPercent", gdecTaxFee, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrGrossAmt", (-_decGrossAmount), sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRoundAmt", -mdUtil.mdVal(txtTotalAmt.Text), sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRounding", -mdUtil.mdVal(txtRounding.Text), sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrHide", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "cstid", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrPax", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMinusAmtBeforeTax", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMinusAmtAfterTax", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDiscountAmtBeforeTax", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDiscountAmtAfterTax", 0, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidDate", "GETDATE()", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidUserDocid", "@docUserNameid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCreateUserDocid", "@docUserNameid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrBillUserDocid", "@docBillUserid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMachineNameid", "@docMachineNameid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCost", "-@TotalCost", sSet, True)
             ' Sales before @TimeShiftHour count for the previous day, at midnight. With a shift
             ' hour of 4, a void at 02:30 on the 10th is dated the 9th, and one at 05:00 is dated
             ' the 10th.
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDateTrans", " case when DATEPART(hh, GetDate()) <@TimeShiftHour then DATEADD(dd, -1, DATEDIFF(dd, 0, GetDate())) else DATEADD(dd, 0, DATEDIFF(dd, 0, GetDate())) end ", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrType", enumTrnHdrLineType.HdrLineSalesVoid, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRefNo", txtRefNo.Text.Trim, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCollectDate", "NULL", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMbUniqueKey", clsUtil.GetRcpUniqueCode(), four_d_result, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDateTrans", " case when DATEPART(hh, GetDate()) <@TimeShiftHour then DATEADD(dd, -1, DATEDIFF(dd, 0, GetDate())) else DATEADD(dd, 0, DATEDIFF(dd, 0, GetDate())) end ", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrType", enumTrnHdrLineType.HdrLineSalesVoid, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRefNo", txtRefNo.Text.Trim, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrCollectDate", "NULL", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrMbUniqueKey", clsUtil.GetRcpUniqueCode(), sSet, False)
 
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRcpid", "@trnhdrRcpid", four_d_result, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRcpid", "@trnhdrRcpid", sSet, True)
 
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRcpStr", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrFranchiseId", sluCst.EditValue, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDpstRefid", _trnhdrid, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDvAddr", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDvMemo", "", four_d_result, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrRcpStr", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrFranchiseId", sluCst.EditValue, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDpstRefid", _trnhdrid, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDvAddr", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDvMemo", "", sSet, False)
             mdSqlTSql.mdSQLTransInsert(ssql, "TTrnHdr", sHdr, sItem)
 
             sHdr = ""
             sItem = ""
-            four_d_result = ""
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidUserDocid", "@docUserNameid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidDate", "GetDate()", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidReasonStr", _szVoidReason, four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDpstRefid", "@trnhdrid", four_d_result, True)
-            mdSqlTSql.mdSQLTransSet(ssql, "TTrnHdr", four_d_result, "trnhdrid=" & _trnhdrid)
+            sSet = ""
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidUserDocid", "@docUserNameid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidDate", "GetDate()", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrVoidReasonStr", _szVoidReason, sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrDpstRefid", "@trnhdrid", sSet, True)
+            mdSqlTSql.mdSQLTransSet(ssql, "TTrnHdr", sSet, "trnhdrid=" & _trnhdrid)
 
             If gnBchid = 9999 AndAlso _nViewType = ViewType.Franchise Then
 
                 sHdr = ""
                 sItem = ""
-                four_d_result = ""
+                sSet = ""
 
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrDocDate", "GETDATE()", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrCreatedUser", glUsrName, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrMemo", txtMemo.Text.Trim, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrAmt", -mdUtil.mdVal(txtTotalAmt.Text), four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefNo", txtRefNo.Text, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrBchid", gnBchid, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", sluCst.EditValue, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrType", enumTDOTransferType.SalesInvoice, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrDateCreated", "GetDate()", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", four_d_result, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrDocDate", "GETDATE()", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrCreatedUser", glUsrName, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrMemo", txtMemo.Text.Trim, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrAmt", -mdUtil.mdVal(txtTotalAmt.Text), sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefNo", txtRefNo.Text, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrBchid", gnBchid, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", sluCst.EditValue, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrType", enumTDOTransferType.SalesInvoice, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrDateCreated", "GetDate()", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", sSet, True)
 
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTAmt", "-@TotalGSTAmt", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRounding", -mdUtil.mdVal(txtRounding.Text), four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRoundAmt", -mdUtil.mdVal(txtTotalAmt.Text), four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTInclusive", gbTaxInclusive, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTCostInclusive", gbTaxInclusive, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrVoidRefNo", "@VoidRefRcpStr", four_d_result, True)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrIsAccept", 0, four_d_result, False)
-                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrReturnType", 0, four_d_result, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTAmt", "-@TotalGSTAmt", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRounding", -mdUtil.mdVal(txtRounding.Text), sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrRoundAmt", -mdUtil.mdVal(txtTotalAmt.Text), sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTInclusive", gbTaxInclusive, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrGSTCostInclusive", gbTaxInclusive, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrVoidRefNo", "@VoidRefRcpStr", sSet, True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrIsAccept", 0, sSet, False)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "dotrnhdrReturnType", 0, sSet, False)
 
                 mdSqlTSql.mdSQLTransInsert(ssql, "TDOTrnHdr", sHdr, sItem)
                 mdDBUtil.mdDBUpdateChangeTable(ssql, "TDOTrnHdr", sluCst.EditValue)
@@ -438,30 +438,30 @@ Partial Public Class dlgSalesInvoice
 
             sHdr = ""
             sItem = ""
-            four_d_result = ""
+            sSet = ""
 
             ' Only when gnBchid is 9999 is trnpymid given explicitly. Otherwise the column is not
             ' in the insert.
             If gnBchid = 9999 Then
-                mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymid", "@trnpymid", four_d_result & "|", True)
+                mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymid", "@trnpymid", sSet & "|", True)
             End If
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", four_d_result & "|", True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymType", enumPymType.Cash, four_d_result & "|", False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "pymtypeid", enumPymType.Cash, four_d_result & "|", False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnhdrid", "@trnhdrid", sSet & "|", True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymType", enumPymType.Cash, sSet & "|", False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "pymtypeid", enumPymType.Cash, sSet & "|", False)
             ' The refund is a single cash payment equal to the negated received amount on the
             ' header.
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymAmt", -mdUtil.mdVal(txtTotalAmt.Text), four_d_result & "|", False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymNo", "", four_d_result & "|", False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymCreateDate", "GETDATE()", four_d_result, True)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymUniqueId", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymTerminalId", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymApprovalCode", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymInvNo", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymIssuerId", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymIssuerName", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymTranId", "", four_d_result, False)
-            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymRefNo", "", four_d_result, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymAmt", -mdUtil.mdVal(txtTotalAmt.Text), sSet & "|", False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymNo", "", sSet & "|", False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "bchid", "@bchid", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymCreateDate", "GETDATE()", sSet, True)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymUniqueId", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymTerminalId", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymApprovalCode", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymInvNo", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymIssuerId", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymIssuerName", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymTranId", "", sSet, False)
+            mdDBUtil.mdDBInstString(sHdr, sItem, "trnpymRefNo", "", sSet, False)
             mdSqlTSql.mdSQLTransInsert(ssql, "TTrnPym", sHdr, sItem)
 
             ssql &= " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & 188 & "" & vbCrLf
