@@ -3,7 +3,7 @@ Partial Public Class dlgSalesInvoice
 
     Private Function Save() As Boolean
         Dim decQty, decUomRate As Decimal
-        Dim szFnm As String
+        Dim szFields As String
         Dim objRet As Object
         Save = False
         lcdtList.AcceptChanges()
@@ -27,9 +27,9 @@ Partial Public Class dlgSalesInvoice
             End If
 
             If Not (CashRecv()) Then Exit Function
-            szFnm = ""
-            Dim szFvlData As String = ""
-            Dim szEndFileData As String = ""
+            szFields = ""
+            Dim szValues As String = ""
+            Dim szSet As String = ""
             Dim drwData As DataRow
             Dim szSQL As String
             szSQL = ""
@@ -144,9 +144,9 @@ Partial Public Class dlgSalesInvoice
                     clsDBExec.SQLGetDocName(szSQL, "@docidRdmPhoneNumber", 0)
                     clsDBExec.SQLGetDocName(szSQL, "@docidCreateUser", glUsrName)
 
-                    szFnm = ""
-                    szFvlData = ""
-                    szEndFileData = ""
+                    szFields = ""
+                    szValues = ""
+                    szSet = ""
                     szSQL += " SET @trndtlIndex=(@trndtlIndex+1) " & vbCrLf
                     szSQL += " SET @mnitmid=0 " & vbCrLf
                     szSQL += " SET @stoitmid=" & drwData("stoitmid") & " " & vbCrLf
@@ -198,54 +198,54 @@ Partial Public Class dlgSalesInvoice
 
                     szSQL += " SET @trnhdrPointPrice=@trnhdrPointPrice+@trndtlPointPrice; " & vbCrLf
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlDesp1id", "@docid1", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRcpNameid", "@trndtlRcpNameid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlDesp2id", "@docid2", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlDesp3id", "@docid3", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlIndex", "@trndtlIndex", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrid", "@trnhdrid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlid", "@trndtlid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlQty", decQty, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlTakeAway", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "odrdtlid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "odrhdrid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlCost", "@Cost", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "ktnid", "@ktnid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlKtnNameid", "@docKtnNameid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "stoitmid", "@stoitmid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "mnitmid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "catitmid", "@catitmid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlCatNameid", "@catNameid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlPointPrice", "@trndtlPointPrice", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlCommission", "@trndtlCommission", szEndFileData, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlDesp1id", "@docid1", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRcpNameid", "@trndtlRcpNameid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlDesp2id", "@docid2", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlDesp3id", "@docid3", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlIndex", "@trndtlIndex", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrid", "@trnhdrid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlid", "@trndtlid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlQty", decQty, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlTakeAway", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "odrdtlid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "odrhdrid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlCost", "@Cost", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "ktnid", "@ktnid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlKtnNameid", "@docKtnNameid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "stoitmid", "@stoitmid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "mnitmid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "catitmid", "@catitmid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlCatNameid", "@catNameid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlPointPrice", "@trndtlPointPrice", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlCommission", "@trndtlCommission", szSet, True)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlPropAddAmt", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlPropMinusAmt", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlPropMinusPercent", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlPrice", drwData("trndtlPrice"), szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlPropAddAmt", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlPropMinusAmt", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlPropMinusPercent", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlPrice", drwData("trndtlPrice"), szSet)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlSpCat", enumSpCat.NonItem, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlLineType", enumTrnDtlLineType.LineSto, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlOrderTime", "GetDate()", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlOrderByUserDocid", "@docidCreateUser", szEndFileData, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlSpCat", enumSpCat.NonItem, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlLineType", enumTrnDtlLineType.LineSto, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlOrderTime", "GetDate()", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlOrderByUserDocid", "@docidCreateUser", szSet, True)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRdmPoint", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRdmMbinfid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRdmPsvid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRdmPhoneNumberDocid", "@docidRdmPhoneNumber", szEndFileData, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRdmPoint", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRdmMbinfid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRdmPsvid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRdmPhoneNumberDocid", "@docidRdmPhoneNumber", szSet, True)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlRcpLineAmt", drwData("trndtlLineAmt"), szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlRcpLineAmt", drwData("trndtlLineAmt"), szSet)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTCode", "@trndtlGSTCode", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTPercent", "@trndtlGSTPercent", szEndFileData, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTCode", "@trndtlGSTCode", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTPercent", "@trndtlGSTPercent", szSet, True)
 
                     If gbUseGST = True Then
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTInclusive", "@bGSTInclusive", szEndFileData, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTInclusive", "@bGSTInclusive", szSet, True)
                     Else
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTInclusive", False, szEndFileData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTInclusive", False, szSet)
                     End If
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlSvcAmt", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlSvcPercent", 0, szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlSvcAmt", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlSvcPercent", 0, szSet)
 
                     szSQL += " if @bGSTInclusive=1 begin " & vbCrLf
                     szSQL += " SET @trndtlGSTAmt=(@trndtlLineAmt*@trndtlGSTPercent/(100 + @trndtlGSTPercent)); " & vbCrLf
@@ -256,19 +256,19 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " SET @trndtlGSTLineAmt=(@trndtlLineAmt + @trndtlGSTAmt); " & vbCrLf
                     szSQL += " END  " & vbCrLf
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlLineAmt", "@trndtlLineAmt", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTLineAmt", "@trndtlGSTLineAmt", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlGSTAmt", "@trndtlGSTAmt", szEndFileData, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlLineAmt", "@trndtlLineAmt", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTLineAmt", "@trndtlGSTLineAmt", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlGSTAmt", "@trndtlGSTAmt", szSet, True)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlUOMDocid", "@docUomid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlUOMRate", decUomRate, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlIsGovTax", 1, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlIsSvcChg", 1, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", "@bchid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlSvcTaxPercent", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trndtlSvcTaxAmt", 0, szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlUOMDocid", "@docUomid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlUOMRate", decUomRate, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlIsGovTax", 1, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlIsSvcChg", 1, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "bchid", "@bchid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlSvcTaxPercent", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trndtlSvcTaxAmt", 0, szSet)
 
-                    mdSQLTransInsert(szSQL, "TTrnDtl", szFnm, szFvlData)
+                    mdSQLTransInsert(szSQL, "TTrnDtl", szFields, szValues)
                     szSQL += " if (@stoitmid >0) BEGIN " & vbCrLf
                     szSQL += " SET @stoitmMvAvg=ISNULL((select stoitmMvAvg from TStoItmMvg where bchid=" & _Refbchid & " and stoitmid=@stoitmid),0) " & vbCrLf
                     szSQL += " INSERT INTO TStoTrans(StoTransid,StoTransQty,StoTransCost,stoitmid,mnitmid,stoadjid,trnhdrid,trndtlid,StoTransType,StoTransRemarkDocid,StoTransCreateDate,ktnid,StoTransUserDocid,bchid)  " & vbCrLf
@@ -278,34 +278,34 @@ Partial Public Class dlgSalesInvoice
 
                     If gnBchid = 9999 AndAlso _nViewType = ViewType.Franchise Then
                         szSQL += " SET @trndtlQty=(" & decQty & "); " & vbCrLf
-                        szFnm = ""
-                        szFvlData = ""
-                        szEndFileData = ""
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlid", "@trndtlid", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "stoitmid", "@stoitmid", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "StoTransid", "@StoTransid", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlIndex", n + 1, szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlQty", decQty, szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlLineAmt", drwData("trndtlLineAmt"), szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlUnitAmt", drwData("trndtlPrice"), szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlItemName", drwData("trndtlDesp1"), szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlGSTCode", "TX", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlGSTPercent", "@trndtlGSTPercent", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlOrgLineAmt", "@trndtlLineAmt", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlGSTLineAmt", "@trndtlGSTLineAmt", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlGSTAmt", "@trndtlGSTAmt", szEndFileData, True)
+                        szFields = ""
+                        szValues = ""
+                        szSet = ""
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlid", "@trndtlid", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "stoitmid", "@stoitmid", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "StoTransid", "@StoTransid", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlIndex", n + 1, szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlQty", decQty, szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlLineAmt", drwData("trndtlLineAmt"), szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlUnitAmt", drwData("trndtlPrice"), szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlItemName", drwData("trndtlDesp1"), szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlGSTCode", "TX", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlGSTPercent", "@trndtlGSTPercent", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlOrgLineAmt", "@trndtlLineAmt", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlGSTLineAmt", "@trndtlGSTLineAmt", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlGSTAmt", "@trndtlGSTAmt", szSet, True)
 
                         If drwData("trndtlUOM") Is DBNull.Value Then
-                            mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlUnitName", "", szEndFileData)
+                            mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlUnitName", "", szSet)
                         Else
-                            mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlUnitName", drwData("trndtlUOM"), szEndFileData)
+                            mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlUnitName", drwData("trndtlUOM"), szSet)
                         End If
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlUomRate", decUomRate, szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlIsAccept", 0, szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrndtlType", enumTDOTransferType.SalesInvoice, szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", sluCst.EditValue, szEndFileData)
-                        mdSQLTransInsert(szSQL, "TDOTrnDtl", szFnm, szFvlData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlUomRate", decUomRate, szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlIsAccept", 0, szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "dotrndtlType", enumTDOTransferType.SalesInvoice, szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "bchid", sluCst.EditValue, szSet)
+                        mdSQLTransInsert(szSQL, "TDOTrnDtl", szFields, szValues)
                     End If
 
                     szSQL += " SET @TotalCost=(@Cost+@TotalCost) " & vbCrLf
@@ -313,156 +313,156 @@ Partial Public Class dlgSalesInvoice
                     szSQL += " SET @StoTransid=@StoTransid + 1; " & vbCrLf
                     szSQL += " SET @trndtlid=@trndtlid + 1 " & vbCrLf
                 Next
-                szFnm = ""
-                szFvlData = ""
-                szEndFileData = ""
+                szFields = ""
+                szValues = ""
+                szSet = ""
                 clsDBExec.SQLGetDocName(szSQL, "@docOrderNoid", "")
                 clsDBExec.SQLGetDocName(szSQL, "@docCardNumid", _szCardNum)
                 clsDBExec.SQLGetDocName(szSQL, "@docBillUserid", glUsrName)
                 clsDBExec.SQLGetDocName(szSQL, "@docMachineNameid", clsCommon.GetCashierMachineName(""))
 
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPointPrice", "@trnhdrPointPrice", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrOrderNoDocid", "@docOrderNoid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrCreateDate", dpInvDate.Value, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrTotalAmt", _decTotalAmt, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRemarks", txtMemo.Text.Trim, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrTaxFee", "@TotalGSTAmt", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrServiceFee", "@TotalSvcAmt", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrServicePercent", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrTaxPercent", gdecTaxFee, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrGrossAmt", _decGrossAmount, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRoundAmt", mdUtil.mdVal(txtTotalAmt.Text), szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRounding", mdUtil.mdVal(txtRounding.Text), szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrHide", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPax", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrMinusAmtBeforeTax", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrMinusAmtAfterTax", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrDiscountAmtBeforeTax", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrDiscountAmtAfterTax", 0, szEndFileData)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPointPrice", "@trnhdrPointPrice", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrOrderNoDocid", "@docOrderNoid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrCreateDate", dpInvDate.Value, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrTotalAmt", _decTotalAmt, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRemarks", txtMemo.Text.Trim, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrTaxFee", "@TotalGSTAmt", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrServiceFee", "@TotalSvcAmt", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrServicePercent", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrTaxPercent", gdecTaxFee, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrGrossAmt", _decGrossAmount, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRoundAmt", mdUtil.mdVal(txtTotalAmt.Text), szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRounding", mdUtil.mdVal(txtRounding.Text), szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrHide", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPax", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrMinusAmtBeforeTax", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrMinusAmtAfterTax", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrDiscountAmtBeforeTax", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrDiscountAmtAfterTax", 0, szSet)
 
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrVoidDate", "null", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrCreateUserDocid", "@docUserNameid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrBillUserDocid", "@docBillUserid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrMachineNameid", "@docMachineNameid", szEndFileData, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrVoidDate", "null", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrCreateUserDocid", "@docUserNameid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrBillUserDocid", "@docBillUserid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrMachineNameid", "@docMachineNameid", szSet, True)
 
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrVoidUserDocid", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrCost", "@TotalCost", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrDateTrans", " case when DATEPART(hh, GetDate()) <@TimeShiftHour then DATEADD(dd, -1, DATEDIFF(dd, 0, GetDate())) else DATEADD(dd, 0, DATEDIFF(dd, 0, GetDate())) end ", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrType", enumTrnHdrLineType.HdrLineSales, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRefNo", txtRefNo.Text.Trim, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrCollectDate", "NULL", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrMbUniqueKey", clsUtil.GetRcpUniqueCode(), szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrid", "@trnhdrid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRcpid", "@trnhdrRcpid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRcpStr", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", "@bchid", szEndFileData, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrVoidUserDocid", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrCost", "@TotalCost", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrDateTrans", " case when DATEPART(hh, GetDate()) <@TimeShiftHour then DATEADD(dd, -1, DATEDIFF(dd, 0, GetDate())) else DATEADD(dd, 0, DATEDIFF(dd, 0, GetDate())) end ", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrType", enumTrnHdrLineType.HdrLineSales, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRefNo", txtRefNo.Text.Trim, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrCollectDate", "NULL", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrMbUniqueKey", clsUtil.GetRcpUniqueCode(), szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrid", "@trnhdrid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRcpid", "@trnhdrRcpid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRcpStr", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "bchid", "@bchid", szSet, True)
 
                 If _nViewType = ViewType.Customer Then
                     If sluCst.EditValue Is Nothing Then
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "cstid", 0, szEndFileData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "cstid", 0, szSet)
                     Else
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "cstid", sluCst.EditValue, szEndFileData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "cstid", sluCst.EditValue, szSet)
                     End If
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrFranchiseId", 0, szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrFranchiseId", 0, szSet)
                 ElseIf _nViewType = ViewType.Franchise Then
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "cstid", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrFranchiseId", sluCst.EditValue, szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "cstid", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrFranchiseId", sluCst.EditValue, szSet)
                 End If
 
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPymRecvAmt", _decPymRecvAmt, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPymChgAmt", _decPymChgAmt, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPymNoDocid", "@docCardNumid", szEndFileData, True)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrPymType", _PymTypeid, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrRcpPrfx", "@docPrefix", szEndFileData, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPymRecvAmt", _decPymRecvAmt, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPymChgAmt", _decPymChgAmt, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPymNoDocid", "@docCardNumid", szSet, True)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrPymType", _PymTypeid, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrRcpPrfx", "@docPrefix", szSet, True)
 
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrCstSchType", 0, szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrDvAddr", "", szEndFileData)
-                mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrDvMemo", "", szEndFileData)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrCstSchType", 0, szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrDvAddr", "", szSet)
+                mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrDvMemo", "", szSet)
 
-                mdSQLTransInsert(szSQL, "TTrnHdr", szFnm, szFvlData)
+                mdSQLTransInsert(szSQL, "TTrnHdr", szFields, szValues)
 
                 If gnBchid = 9999 AndAlso _nViewType = ViewType.Franchise Then
-                    szFnm = ""
-                    szFvlData = ""
-                    szEndFileData = ""
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrDocDate", dpInvDate.Value, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrCreatedUser", glUsrName, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrMemo", txtMemo.Text.Trim, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrAmt", mdUtil.mdVal(txtTotalAmt.Text), szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrRefNo", txtRefNo.Text, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrBchid", gnBchid, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", sluCst.EditValue, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrType", enumTDOTransferType.SalesInvoice, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrDateCreated", "GetDate()", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrGSTAmt", "@TotalGSTAmt", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrRounding", mdUtil.mdVal(txtRounding.Text), szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrRoundAmt", mdUtil.mdVal(txtTotalAmt.Text), szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrGSTInclusive", gbTaxInclusive, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrGSTCostInclusive", gbTaxInclusive, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrIsAccept", 0, szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "dotrnhdrReturnType", 0, szEndFileData)
-                    mdSQLTransInsert(szSQL, "TDOTrnHdr", szFnm, szFvlData)
+                    szFields = ""
+                    szValues = ""
+                    szSet = ""
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrDocDate", dpInvDate.Value, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrCreatedUser", glUsrName, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrMemo", txtMemo.Text.Trim, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrAmt", mdUtil.mdVal(txtTotalAmt.Text), szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrRefNo", txtRefNo.Text, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrBchid", gnBchid, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "bchid", sluCst.EditValue, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrType", enumTDOTransferType.SalesInvoice, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrDateCreated", "GetDate()", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrRefDocNo", "@docPrefix + RIGHT('00000000' + CAST(@trnhdrRcpid AS varchar(8)), 8)", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrGSTAmt", "@TotalGSTAmt", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrRounding", mdUtil.mdVal(txtRounding.Text), szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrRoundAmt", mdUtil.mdVal(txtTotalAmt.Text), szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrGSTInclusive", gbTaxInclusive, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrGSTCostInclusive", gbTaxInclusive, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrIsAccept", 0, szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "dotrnhdrReturnType", 0, szSet)
+                    mdSQLTransInsert(szSQL, "TDOTrnHdr", szFields, szValues)
                     mdDBUtil.mdDBUpdateChangeTable(szSQL, "TDOTrnHdr", sluCst.EditValue)
                     mdDBUtil.mdDBUpdateChangeTable(szSQL, "TDOTrnDtl", sluCst.EditValue)
                 End If
 
                 If _dtPym IsNot Nothing AndAlso _dtPym.Rows.Count > 0 Then
                     For rc As Integer = 0 To _dtPym.Rows.Count - 1
-                        szFnm = ""
-                        szFvlData = ""
-                        szEndFileData = ""
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrid", "@trnhdrid", , True)
+                        szFields = ""
+                        szValues = ""
+                        szSet = ""
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrid", "@trnhdrid", , True)
                         If gnBchid = 9999 Then
-                            mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymid", "@trnpymid", , True)
+                            mdDBUtil.mdDBInstString(szFields, szValues, "trnpymid", "@trnpymid", , True)
                         End If
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymType", _dtPym.Rows(rc)("trnpymType"))
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "pymtypeid", _dtPym.Rows(rc)("trnpymType"))
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymAmt", _dtPym.Rows(rc)("trnpymAmt"))
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymNo", _dtPym.Rows(rc)("trnpymNo"))
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", "@bchid", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymCreateDate", "GETDATE()", szEndFileData, True)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymUniqueId", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymTerminalId", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymApprovalCode", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymInvNo", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymIssuerId", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymIssuerName", "", szEndFileData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymType", _dtPym.Rows(rc)("trnpymType"))
+                        mdDBUtil.mdDBInstString(szFields, szValues, "pymtypeid", _dtPym.Rows(rc)("trnpymType"))
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymAmt", _dtPym.Rows(rc)("trnpymAmt"))
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymNo", _dtPym.Rows(rc)("trnpymNo"))
+                        mdDBUtil.mdDBInstString(szFields, szValues, "bchid", "@bchid", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymCreateDate", "GETDATE()", szSet, True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymUniqueId", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymTerminalId", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymApprovalCode", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymInvNo", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymIssuerId", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymIssuerName", "", szSet)
 
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymTranId", "", szEndFileData)
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymRefNo", "", szEndFileData)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymTranId", "", szSet)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymRefNo", "", szSet)
 
-                        mdSQLTransInsert(szSQL, "TTrnPym", szFnm, szFvlData)
+                        mdSQLTransInsert(szSQL, "TTrnPym", szFields, szValues)
                         If gnBchid = 9999 Then
                             szSQL += " SET @trnpymid=@trnpymid + 1; " & vbCrLf
                         End If
                     Next
                 Else
-                    szFnm = ""
-                    szFvlData = ""
-                    szEndFileData = ""
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnhdrid", "@trnhdrid", , True)
+                    szFields = ""
+                    szValues = ""
+                    szSet = ""
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnhdrid", "@trnhdrid", , True)
                     If gnBchid = 9999 Then
-                        mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymid", "@trnpymid", , True)
+                        mdDBUtil.mdDBInstString(szFields, szValues, "trnpymid", "@trnpymid", , True)
                     End If
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymType", _PymTypeid)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "pymtypeid", _PymTypeid)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymAmt", _decRoundAmt)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymNo", _szCardNum)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "bchid", "@bchid", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymCreateDate", "GETDATE()", szEndFileData, True)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymUniqueId", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymTerminalId", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymApprovalCode", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymInvNo", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymIssuerId", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymIssuerName", "", szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymType", _PymTypeid)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "pymtypeid", _PymTypeid)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymAmt", _decRoundAmt)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymNo", _szCardNum)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "bchid", "@bchid", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymCreateDate", "GETDATE()", szSet, True)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymUniqueId", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymTerminalId", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymApprovalCode", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymInvNo", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymIssuerId", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymIssuerName", "", szSet)
 
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymTranId", "", szEndFileData)
-                    mdDBUtil.mdDBInstString(szFnm, szFvlData, "trnpymRefNo", "", szEndFileData)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymTranId", "", szSet)
+                    mdDBUtil.mdDBInstString(szFields, szValues, "trnpymRefNo", "", szSet)
 
-                    mdSQLTransInsert(szSQL, "TTrnPym", szFnm, szFvlData)
+                    mdSQLTransInsert(szSQL, "TTrnPym", szFields, szValues)
                 End If
 
                 szSQL += " UPDATE TCommon SET comInt32=@trnhdrid WHERE comid=" & 188 & vbCrLf
