@@ -7,8 +7,8 @@ set -e
 cd "$(dirname "$0")"
 prog="${1:-mPos}"; shift || true
 case "$prog" in
-    mPos) exe=001_mPos/src/bin/Debug/mPos.exe ;;
-    mPosBack) exe=002_mPosBack/src/bin/Debug/mPosBack.exe ;;
+    mPos) exe=mPos/src/bin/Debug/mPos.exe ;;
+    mPosBack) exe=mPosBack/src/bin/Debug/mPosBack.exe ;;
     *) echo "usage: $0 mPos|mPosBack [arguments]" >&2; exit 2 ;;
 esac
 [ -f "$exe" ] || dotnet build mPosSuite.sln -nologo -v:q -clp:NoSummary
@@ -19,7 +19,7 @@ bash stubs/HQWebSvc/start.sh
 bash stubs/EOrderApi/start.sh
 work="${MPOS_WORKFOLDER:-$HOME/mPosWork}"
 mkdir -p "$work"
-[ -f "$work/PaymentMethod.txt" ] || cp 002_mPosBack/src/bin/Debug/PaymentMethod.txt "$work/"  # the account exports' payment methods
+[ -f "$work/PaymentMethod.txt" ] || cp mPosBack/src/bin/Debug/PaymentMethod.txt "$work/"  # the account exports' payment methods
 csharp -e "var k = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(@\"Software\\Fenleria\\mPos\\1.0\");
 foreach (var v in new[] { new[] {\"Server\", \"(local)\"}, new[] {\"DBName\", \"${MPOS_DBNAME:-mPos}\"}, new[] {\"WorkFolder\", \"$work\"} })
     if (k.GetValue(v[0]) == null) k.SetValue(v[0], v[1]);

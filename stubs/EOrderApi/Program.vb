@@ -1,4 +1,4 @@
-' Stand-in for the vendor's e-order server, the REST API that 003_lanlaTor/src/clsApiSvc.vb and the
+' Stand-in for the vendor's e-order server, the REST API that lanlaTor/src/clsApiSvc.vb and the
 ' back office's e-order screens call at mdGetEOrderURL() & "/api/...". An HttpListener program: each
 ' POST's JSON (or multipart, for images) body is answered from the stand-in's own database "gatethis"
 ' on the SQL Server stand-in (Schema.sql), in the shape its callers read. It also serves the files

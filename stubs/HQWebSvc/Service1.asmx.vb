@@ -7,7 +7,7 @@ Imports System.Xml.Serialization
 
 ''' <summary>
 ''' Stand-in for the company's HQ web service, the SOAP service behind the programs' WebSvcHQ.Service1
-''' proxy (003_lanlaTor/src/WebSvcHQ/Service1.vb): only the operations the back office and the POS call,
+''' proxy (lanlaTor/src/WebSvcHQ/Service1.vb): only the operations the back office and the POS call,
 ''' with the proxy's signatures. Each does its work on the HQ database (clsHQDB): a database made by the
 ''' program itself, whose TCompany row holds the company code (cmpMchtId) the branches send and the HQ's
 ''' own branch id, and whose TSyncCtrl lists the tables a branch uploads (syncType 0), downloads (1) or,

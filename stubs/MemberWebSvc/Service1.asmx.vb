@@ -3,7 +3,7 @@ Imports System.Web.Services
 
 ''' <summary>
 ''' Stand-in for the member (loyalty) web service the programs reach through MemberWebSvc.Service1
-''' (002_mPosBack/src/MemberWebSvc/Service1.vb): only the operations the programs call, with the
+''' (mPosBack/src/MemberWebSvc/Service1.vb): only the operations the programs call, with the
 ''' proxy's signatures, answering from what mdStore holds. MMActivation is a licence activation and
 ''' always refuses.
 ''' </summary>

@@ -296,7 +296,7 @@ lbl_Next:
         End If
     End Sub
 End Class
-' One copy: 003_lanlaTor's clsHWUniqueCode and clsIniPf are built instead of these two.
+' One copy: lanlaTor's clsHWUniqueCode and clsIniPf are built instead of these two.
 #If False Then
 Public Class clsHWUniqueCode
     Private Shared _szHash As String = ""
