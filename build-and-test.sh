@@ -16,11 +16,20 @@ for t in tests/*/bin/Debug/*.Tests.dll; do
     # Forms need a display, of a number of its own: an X server of another job on the host can answer the
     # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run. A run
     # whose forms could not open their display (now and then seen in torvaBex.Tests, cause not found) runs once more,
-    # as does one that Mono ended in a native crash (now and then in libgdiplus' text layout). A crashed Mono can
-    # hang in its crash report and outlive the timeout's TERM: KILL follows.
+    # as does one that Mono ended in a native crash (now and then in libgdiplus' text layout, or as it frees fonts
+    # on its way out). A crashed Mono can hang in its crash report, past the timeout too: its run is killed a minute
+    # after the report begins, and the log is a file, not a pipe, so that nothing waits on what a run leaves.
     for try in 1 2; do
-        rc=0; timeout -k 30 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none 2>&1 | tee /tmp/mpos-test-run.log || rc=1
-        [ $rc = 0 ] || ! grep -qE "Could not open display|Native Crash Reporting" /tmp/mpos-test-run.log && break
+        rc=0; log=/tmp/mpos-test-run.log
+        timeout -k 30 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none >"$log" 2>&1 &
+        pid=$!  # timeout leads a process group of its own
+        while kill -0 $pid 2>/dev/null; do
+            if grep -q "Native Crash Reporting" "$log"; then sleep 60; kill -KILL -- -$pid 2>/dev/null || true; fi
+            sleep 5
+        done
+        wait $pid || rc=1
+        cat "$log"
+        [ $rc = 0 ] || ! grep -qE "Could not open display|Native Crash Reporting" "$log" && break
     done
     [ $rc = 0 ] || failed=1
 done
