@@ -28,7 +28,6 @@ Public Class clsEOrder
 
     Public Function DoSendOrder(ByVal dsWeb As DataSet, ByVal lEorderSetting As enumEOrder_Setting) As Boolean
         Dim bOk As Boolean
-        Dim bIsError As Boolean = False
         Dim dtOdrHdr As DataTable = New DataTable
         Dim dtOdrDtl As DataTable = New DataTable
         Dim dtOdrTxn As DataTable = New DataTable
@@ -309,7 +308,7 @@ Public Class clsEOrder
             Throw New Exception("DoEOrderAutoSendOrder", ex)
         End Try
 
-        Return bIsError
+        Return bOk
     End Function
 
     ''' <summary>

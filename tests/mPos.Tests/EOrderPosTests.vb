@@ -77,6 +77,14 @@ Public Class EOrderPosTests
         Assert.Equal(CInt(dt.Rows(0)("odrhdrid")), CInt(ServerOrder(lOrder).Tables("ListOfTrnHdr").Rows(0)("ma")))
     End Sub
 
+    ' clsEOrder's send of a scan-and-order to its table answers True when the order is saved.
+    <Fact>
+    Public Sub SendOrderAnswersTrueWhenTheOrderIsSaved()
+        Dim lOrder As Long = OrderAtTable("17")
+        Assert.True(New clsEOrder().DoSendOrder(ServerOrder(lOrder), enumEOrder_Setting.ScanAndOrderSentToKtn))
+        Assert.Equal(CStr(lOrder), SqlValue(" SELECT odrhdrEodrRefid FROM TOdrHdr WHERE odrhdrOrderNo=@p0 ", "17"))
+    End Sub
+
     <Fact>
     Public Sub EOrderListLoadsTheOrderIntoItsTableAndThePaidOrderEndsOnTheServer()
         Dim lOrder As Long = OrderAtTable("13")
