@@ -67,9 +67,8 @@ Public Class clsPrintDevRpt
         End If
 
         Dim rpt = oRpt.LoadRpt()
-        ' Printing wraps the table as "TransactionList", while the design overload uses
-        ' "ItemTransactionList", so a layout binds only when it uses this name.
-        rpt.DataSource = clsRptDesigner.CreateDataSet(_dtList, "TransactionList")
+        ' Printing wraps the table as "ItemTransactionList", the name the design overload uses.
+        rpt.DataSource = clsRptDesigner.CreateDataSet(_dtList, "ItemTransactionList")
 
         If bPreview Then
             If bShowDialog Then
