@@ -70,7 +70,7 @@ Public Class dlgUserFingerPnt
         LogException("dlgUserFingerPnt_Load: " & 4, Nothing)
 
         m_ImageWidth = _FingerPnt.m_ImageWidth
-        m_ImageHeight = _FingerPnt.m_ImageWidth
+        m_ImageHeight = _FingerPnt.m_ImageHeight
         LogException("dlgUserFingerPnt_Load: " & 5, Nothing)
         If _bEdit = False Then
             btDel.Visible = False
