@@ -302,14 +302,14 @@ Public Class Service1
     Public Function TestGetConn(ByVal szKeyCode As String, ByVal szMerchantCode As String) As String
         If clsKeyCode.IsKeyCodeValid(szKeyCode, szMerchantCode) = False Then Return "Error: Code"
         If SetSession(szMerchantCode) = False Then Return "Error: Session/Server Code"
-        Return mdGetSQLConnectString()
+        Return Split(mdGetSQLConnectString(), ";Password=")(0)
     End Function
 
     <WebMethod(True)> _
     Public Function GetCode(ByVal szKeyCode As String, ByVal szMerchantCode As String) As String
         If clsKeyCode.IsKeyCodeValid(szKeyCode, szMerchantCode) = False Then Return "Error: Code"
         If SetSession(szMerchantCode) = False Then Return "Error: Session/Server Code"
-        Return mdGetSQLConnectString()
+        Return Split(mdGetSQLConnectString(), ";Password=")(0)
     End Function
 
 
