@@ -31,6 +31,29 @@ Public Class LoginTests
         Assert.Equal({"Cash", "Credit Card"}, ds.Tables("PymType").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("pymtypeName"))))
     End Sub
 
+    ' A waiter's password logs in under the waiter's own name only.
+    <Fact>
+    Public Sub PasswordOfAnotherUserDoesNotLogIn()
+        Dim svc As New Service1()
+        Exec("INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrMegnaticCard,usrCardNumber,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,usrCommLevel,usrPrinterName,bchid) VALUES(2,N'waiter',N'Waiter',@p0,N'',N'',1,1,0,0,0,0,N'',0)", clsKeyCode.GetPasswordEncrypt("5678"))
+        Try
+            Assert.Equal("Error: Wrong user name or password!", svc.GetUserControl(clsKeyCode.GetKeyCode(), "", "admin", "5678", "1.0.0.18"))
+            Assert.Equal("waiter", ReadAnswer(svc.GetUserControl(clsKeyCode.GetKeyCode(), "", "waiter", "5678", "1.0.0.18")).Tables("UserTable").Rows(0)("usrName"))
+        Finally
+            Exec("DELETE FROM TUser WHERE usrid=2")
+        End Try
+    End Sub
+
+    ' The connection test answers which server and database the service uses, without the password.
+    <Fact>
+    Public Sub ConnectionTestHidesThePassword()
+        Dim svc As New Service1()
+        Dim szConn As String = svc.TestGetConn(clsKeyCode.GetKeyCode(), "")
+        Assert.Contains("Database=torvaBexLogin;", szConn)
+        Assert.DoesNotContain("Password", szConn)
+        Assert.Equal(szConn, svc.GetCode(clsKeyCode.GetKeyCode(), ""))
+    End Sub
+
     ' Past 300 receipts an unregistered copy no longer logs in.
     <Fact>
     Public Sub UnregisteredCopyIsRefusedPastTheTrialLimit()

@@ -221,8 +221,8 @@ ErrExit:
         sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.TakeAwayHidden & ") as TakeAwayHidden "
         sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.TableCode & ") as TableCodeEnable "
         sSQL &= ",(Select comInt32 from TCommon where comid=" & mdConst.enumCommon.PropPriceInGrid & ") as PropPriceInGrid "
-        sSQL = "Select usrLevel,usrName,'" & mdDBUtil.mdSQLMkStr(clsKeyCode.GetKeyCode) & "' as szKeyCode, " & sSQL & "  from TUser where usrActive<>0 and usrPassword=N'" & mdDBUtil.mdSQLMkStr(szPasswordEncrypt) & "' and ((usrLevel & " & mdConst.enumUsrLevel.LevelOrderInput & ")=" & mdConst.enumUsrLevel.LevelOrderInput & ")"
-        mdSqlComm.mdSQLFillData(sSQL, ds)
+        sSQL = "Select usrLevel,usrName,'" & mdDBUtil.mdSQLMkStr(clsKeyCode.GetKeyCode) & "' as szKeyCode, " & sSQL & "  from TUser where usrActive<>0 and usrName=@p0 and usrPassword=N'" & mdDBUtil.mdSQLMkStr(szPasswordEncrypt) & "' and ((usrLevel & " & mdConst.enumUsrLevel.LevelOrderInput & ")=" & mdConst.enumUsrLevel.LevelOrderInput & ")"
+        ds = mdSqlComm.mdSQLFillParam(sSQL, szUsrName)
         ds.Tables(0).TableName = "UserTable"
         ds.Tables.Add(New DataTable("VersionTable"))
 
