@@ -310,7 +310,7 @@ Module mdDBUtil
             Next
 
             If bAllTbl Then
-                bExist = False
+                ' With bAllTbl every source row is refreshed; bExist stays set once any matched.
             Else
                 If bExist Then
                     Exit For
