@@ -65,7 +65,7 @@ Public Class clsPrintDevRpt
         If Not cRptDesigner.SelectReportid(dlgRptSelect.enumAction.Print) Then Exit Sub
 
         Dim _devicesrp As DevExpress.XtraReports.UI.XtraReport = cRptDesigner.LoadRpt()
-        _devicesrp.DataSource = clsRptDesigner.CreateDataSet(_dtList, "TransactionList", False)
+        _devicesrp.DataSource = clsRptDesigner.CreateDataSet(_dtList, "ItemTransactionList", False)
 
         If bPreview Then
             If bShowDialog Then

@@ -82,4 +82,23 @@ Public Class ReportLayoutTests
         Assert.Equal({"Daily takings"}, Stored().AsEnumerable().Select(Function(r) CStr(r("xmlstoName"))))
     End Sub
 
+    <Fact>
+    Public Sub TablePrintBindsTheLayoutOfTheTableDesign()
+        ' The table overloads wrap the table as ItemTransactionList, the name a layout designed through them binds to.
+        clsXmlSto.Save("Items", True, 0, 1, clsXmlSto.enumXmlStoType.TypeRptTrnDtlList, "<XtraReport Title=""Items""><Table Name=""ItemTransactionList""><Field Name=""Code"" /></Table></XtraReport>")
+        Dim dt As New DataTable
+        dt.Columns.Add("Code")
+        For i As Integer = 1 To 150
+            dt.Rows.Add("Item " & i)
+        Next
+        Using frm As New Form
+            Dim rpt As New clsPrintDevRpt
+            rpt.DevReportPrint(frm, dt, clsXmlSto.enumXmlStoType.TypeRptTrnDtlList, True, False)
+        End Using
+        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+        Dim nPages As Integer = frmPreview.Controls.OfType(Of FlowLayoutPanel).Single().Controls.Count
+        frmPreview.Close()
+        Assert.True(nPages > 1)
+    End Sub
+
 End Class
