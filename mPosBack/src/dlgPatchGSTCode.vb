@@ -54,9 +54,15 @@ Public Class dlgPatchGSTCode
         ' Lines whose transaction has no matching header are never updated, because the null
         ' create date fails the comparison.
         StrSql = StrSql & " Where dtl.trndtlGSTCode='" & origst & "' AND hdr.trnhdrCreateDate > '2014-03-31' " & vbNewLine
+        ' The closing "select 0" comes back only when the update ran; a failed one gives Nothing.
+        StrSql = StrSql & " select 0 " & vbNewLine
         Res = mdSQLTransEndRet(StrSql)
 
         mdWait(False)
+        If Not TypeOf Res Is Integer Then
+            MsgBox("Patch Fail", MsgBoxStyle.Exclamation)
+            Return OK
+        End If
         OK = True
         Return OK
     End Function

@@ -150,4 +150,35 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PatchGSTCodeThatFailsIsNotReportedComplete()
+        ' Account > GST Code Listing: the two zero-rated codes the patch offers first, ES to ZRL.
+        For Each szCode As String In {"ES", "ZRL"}
+            ShowAndAnswer(New dlgGSTAccInfo, Sub(dlgAcc)
+                                                 dlgAcc.txtCode.Text = szCode
+                                                 dlgAcc.btOK.PerformClick()
+                                             End Sub)
+        Next
+        AddStoItem(2, "RICE", "Rice", 5D, 4D)
+        AddSale(2, 1, Now, 1, 2, 1D, 5D, 4D, "ES", 0D, 0D, 1)
+        ' Another till holds the sale's line for longer than the program's SQL waits.
+        mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "2")
+        Using conn As New Data.SqlClient.SqlConnection(mdConst.mdGetSQLConnectString())
+            conn.Open()
+            Dim tr As Data.SqlClient.SqlTransaction = conn.BeginTransaction()
+            Call New Data.SqlClient.SqlCommand(" UPDATE TTrnDtl SET trndtlQty=1 WHERE trnhdrid=2 ", conn, tr).ExecuteNonQuery()
+            Dim dlg As New dlgPatchGSTCode
+            AddHandler dlg.Shown, Sub()
+                                      dlg.OK_Button.PerformClick()
+                                      If dlg.Visible Then dlg.Cancel_Button.PerformClick()
+                                  End Sub
+            Try
+                Assert.Equal({"Patch Fail"}, MessagesOf(Sub() dlg.ShowDialog()))
+            Finally
+                mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "210")
+            End Try
+        End Using
+        Assert.Equal("ES", ExecSQL(" SELECT trndtlGSTCode FROM TTrnDtl WHERE trnhdrid=2 "))
+    End Sub
+
 End Class
