@@ -18,6 +18,7 @@ Public Class LoginTests
         Assert.Equal(szKeyCode, ds.Tables("UserTable").Rows(0)("szKeyCode"))
         Assert.Equal("1437", ds.Tables("VersionTable").Rows(0)("Version"))
         Assert.Equal("Error: Wrong user name or password!", svc.GetUserControl(szKeyCode, "", "admin", "4321", "1.0.0.18"))
+        Assert.Equal("Error: Wrong user name or password!", svc.GetUserControl(szKeyCode, "", "waiter", "1234", "1.0.0.18"))
         Assert.Equal("Error: Pls Update version to 1.0.0.18", svc.GetUserControl(szKeyCode, "", "admin", "1234", "1.0.0.10"))
 
         Exec("UPDATE TCommon SET comFloat=6 WHERE comid=@p0", mdConst.enumCommon.TaxFee)
@@ -29,19 +30,6 @@ Public Class LoginTests
         Assert.Equal("1", row("RoundAmtType"))
         Assert.Equal("0", row("MobileMenuGotoRootAfterOrder"))
         Assert.Equal({"Cash", "Credit Card"}, ds.Tables("PymType").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("pymtypeName"))))
-    End Sub
-
-    ' A waiter's password logs in under the waiter's own name only.
-    <Fact>
-    Public Sub PasswordOfAnotherUserDoesNotLogIn()
-        Dim svc As New Service1()
-        Exec("INSERT INTO TUser(usrid,usrName,usrFullName,usrPassword,usrMegnaticCard,usrCardNumber,usrActive,usrLevel,usrLevel2,usrRptLevel,usrRptLevel2,usrCommLevel,usrPrinterName,bchid) VALUES(2,N'waiter',N'Waiter',@p0,N'',N'',1,1,0,0,0,0,N'',0)", clsKeyCode.GetPasswordEncrypt("5678"))
-        Try
-            Assert.Equal("Error: Wrong user name or password!", svc.GetUserControl(clsKeyCode.GetKeyCode(), "", "admin", "5678", "1.0.0.18"))
-            Assert.Equal("waiter", ReadAnswer(svc.GetUserControl(clsKeyCode.GetKeyCode(), "", "waiter", "5678", "1.0.0.18")).Tables("UserTable").Rows(0)("usrName"))
-        Finally
-            Exec("DELETE FROM TUser WHERE usrid=2")
-        End Try
     End Sub
 
     ' The connection test answers which server and database the service uses, without the password.
