@@ -62,10 +62,7 @@ Public Class ReportLayoutTests
     Public Sub PrintPreviewsTheDataThroughTheStoredLayout()
         Assert.IsType(Of Integer)(clsXmlSto.Save("Takings", True, 0, 1, clsXmlSto.enumXmlStoType.TypeRptTrnHdrList, Layout))
         Assert.Empty(Click(Function(f) f.btReportPrint, Nothing))
-        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
-        Dim nPages As Integer = frmPreview.Controls.OfType(Of FlowLayoutPanel).Single().Controls.Count
-        frmPreview.Close()
-        Assert.Equal(1, nPages)
+        Assert.Equal(1, PreviewPages())
     End Sub
 
     <Fact>
@@ -95,10 +92,14 @@ Public Class ReportLayoutTests
             Dim rpt As New clsPrintDevRpt
             rpt.DevReportPrint(frm, dt, clsXmlSto.enumXmlStoType.TypeRptTrnDtlList, True, False)
         End Using
-        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
-        Dim nPages As Integer = frmPreview.Controls.OfType(Of FlowLayoutPanel).Single().Controls.Count
-        frmPreview.Close()
-        Assert.True(nPages > 1)
+        Assert.True(PreviewPages() > 1)
     End Sub
+
+    ''' <summary>The pages of the print preview the report left open, which it closes.</summary>
+    Private Function PreviewPages() As Integer
+        Dim frmPreview As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Preview")
+        PreviewPages = frmPreview.Controls.OfType(Of FlowLayoutPanel).Single().Controls.Count
+        frmPreview.Close()
+    End Function
 
 End Class
