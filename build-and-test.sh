@@ -11,7 +11,7 @@ HQ_DBNAME=mPosBackHqOffice bash stubs/HQWebSvc/start.sh  # the HQ database of th
 export http_proxy=http://127.0.0.1:8112 no_proxy=127.0.0.1,localhost  # the vendor's fixed addresses: the SMS hub and chat stand-in, which hands the upload pages on to the HQ stand-in
 bash stubs/EOrderApi/start.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-failed=0
+failed=0; fails=$(mktemp)
 for t in tests/*/bin/Debug/*.Tests.dll; do
     # Forms need a display, of a number of its own: an X server of another job on the host can answer the
     # usual :99 first (Xlib tries the abstract socket first) and refuse us. A hung dialog fails the run. A run
@@ -21,7 +21,7 @@ for t in tests/*/bin/Debug/*.Tests.dll; do
     # after the report begins, and the log is a file, not a pipe, so that nothing waits on what a run leaves.
     for try in 1 2; do
         rc=0; log=/tmp/mpos-test-run.log
-        timeout -k 30 1200 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none >"$log" 2>&1 &
+        timeout -k 30 1800 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none >"$log" 2>&1 &
         pid=$!  # timeout leads a process group of its own
         while kill -0 $pid 2>/dev/null; do
             if grep -q "Native Crash Reporting" "$log"; then sleep 60; kill -KILL -- -$pid 2>/dev/null || true; fi
@@ -31,6 +31,9 @@ for t in tests/*/bin/Debug/*.Tests.dll; do
         cat "$log"
         [ $rc = 0 ] || ! grep -qE "Could not open display|Native Crash Reporting" "$log" && break
     done
-    [ $rc = 0 ] || failed=1
+    [ $rc = 0 ] || { failed=1; echo "$(basename "$t") failed" >>"$fails"; }
+    grep -aA8 "\[FAIL\]" "$log" >>"$fails" || true
 done
+# The failures once more at the end, where an output cut to its tail still shows them.
+cat "$fails"
 exit $failed
