@@ -1,6 +1,8 @@
 #!/bin/bash
 # Stand-in for the vendor's SMS hub and chat service: makes a local certificate authority and a
-# certificate for their host names (openssl) once, has Mono trust the authority (cert-sync --user),
+# certificate for their host names (openssl) once, has Mono trust the authority (cert-sync --user; the
+# authority's name is new each time, as Mono files trusted authorities by name and drops the one of an earlier
+# run, which a new one of the same name would lose with it),
 # builds this folder's program when its sources change, and runs it as the web proxy on
 # 127.0.0.1:8112 that the programs reach those addresses through (start.sh of the root sets
 # http_proxy to it). What it gets goes to MSGHUB_DATA (sms.txt, chat.txt). `start.sh stop` ends it.
@@ -13,7 +15,7 @@ if [ "$1" = stop ]; then stop; exit 0; fi
 mkdir -p "$DATA/ca"
 CA="$DATA/ca"
 if [ ! -f "$CA/hub.pfx" ]; then
-    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=mPos stand-in CA" -keyout "$CA/ca.key" -out "$CA/ca.crt" 2>/dev/null
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=mPos stand-in CA $(date +%s%N)" -keyout "$CA/ca.key" -out "$CA/ca.crt" 2>/dev/null
     openssl req -newkey rsa:2048 -nodes -subj "/CN=tasksvc.posvendor.example" -keyout "$CA/hub.key" -out "$CA/hub.csr" 2>/dev/null
     printf 'subjectAltName=DNS:tasksvc.posvendor.example,DNS:tasksvc.smshost.example,DNS:chat.posvendor.example\n' >"$CA/ext.cnf"
     openssl x509 -req -in "$CA/hub.csr" -CA "$CA/ca.crt" -CAkey "$CA/ca.key" -CAcreateserial -days 3650 -extfile "$CA/ext.cnf" -out "$CA/hub.crt" 2>/dev/null
