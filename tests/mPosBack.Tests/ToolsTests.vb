@@ -162,7 +162,6 @@ Public Class ToolsTests
         AddStoItem(2, "RICE", "Rice", 5D, 4D)
         AddSale(2, 1, Now, 1, 2, 1D, 5D, 4D, "ES", 0D, 0D, 1)
         ' Another till holds the sale's line for longer than the program's SQL waits.
-        mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "2")
         Using conn As New Data.SqlClient.SqlConnection(mdConst.mdGetSQLConnectString())
             conn.Open()
             Dim tr As Data.SqlClient.SqlTransaction = conn.BeginTransaction()
@@ -173,6 +172,7 @@ Public Class ToolsTests
                                       If dlg.Visible Then dlg.Cancel_Button.PerformClick()
                                   End Sub
             Try
+                mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "2")
                 Assert.Equal({"Patch Fail"}, MessagesOf(Sub() dlg.ShowDialog()))
             Finally
                 mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "210")
