@@ -586,6 +586,7 @@ Partial Public Class frmOrder_Main_1
                                 odrdtl.Rows(nSelRow)("odrdtlQty") += 1
                                 odrdtl.Rows(nSelRow)("odrdtlPrice") = decRefPrice
                             ElseIf decRefQty <> 0 Then
+                                odrdtl.Rows(nSelRow)("odrdtlQty") += decRefQty.ToString("##0.####")
                                 odrdtl.Rows(nSelRow)("odrdtlPrice") = mdVal(dlgStoItm.txtPrice.Text)
                             Else
                                 odrdtl.Rows(nSelRow)("odrdtlQty") += 1

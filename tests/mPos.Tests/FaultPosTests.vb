@@ -166,6 +166,25 @@ Public Class FaultPosFnbTests
         Assert.Equal("Kuih", f._dtOdrDtl.Rows.Cast(Of DataRow).Single()("odrdtlDesp1"))
     End Sub
 
+    ' Advance Setting's Combine Order Item: a stock item scanned again with its quantity ("code+qty")
+    ' adds that quantity to its unsent line.
+    <Fact>
+    Public Sub ScannedQuantityIsAddedToTheCombinedLine()
+        _bStarted = False ' a database of its own; the order screen above starts its own again
+        StartPos("mPosFaultPosCombine", enumStartUpType.POS_Barcode)
+        AddStockItem("9555004", "Nasi Lemak", 6.5D)
+        PrintingTests.SaveAdvSetting(Sub(d) d.ckCombineOrderItem.Checked = True)
+        Assert.Empty(RunJob(Sub() LogIn("1234"), OpenTable("3")))
+        Dim f As frmOrder_Main_1 = _fOrder_Main
+        For i As Integer = 1 To 2
+            f.txtBarcode.Text = "9555004+2"
+            f.btFormReturn.PerformClick()
+        Next
+        Dim row As DataRow = f._dtOdrDtl.Rows.Cast(Of DataRow).Single()
+        Assert.Equal(4D, CDec(row("odrdtlQty")))
+        Assert.Equal(26D, CDec(row("odrdtlLineAmt")))
+    End Sub
+
     ' The edition (TCommon 206, as a registration sets it) gates Open Cash: Offline Lite lacks it
     ' and says which editions have it; the new database's trial (Offline Pro) opens the cash.
     <Fact>
