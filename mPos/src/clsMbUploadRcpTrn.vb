@@ -121,6 +121,7 @@ Public Class clsMbUploadRcpTrn
                 bAcquired = True
             End Try
             If bAcquired Then
+                Directory.CreateDirectory(Path.GetDirectoryName(GetMbUploadTrnFileName()))
                 File.AppendAllText(GetMbUploadTrnFileName(), szTmp)
             Else
             End If

@@ -135,6 +135,7 @@ Public Class clsMbUploadRcpTrn
             End Try
             If (bLocked = True) Then
                 szFileName = GetMbUploadTrnFileName()
+                System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(szFileName))
                 System.IO.File.AppendAllText(szFileName, szFileData)
             End If
         Catch ex As Exception

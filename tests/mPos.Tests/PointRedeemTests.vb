@@ -141,7 +141,8 @@ Public Class PointRedeemTests
         ' PC's hardware key and deleted once the service takes it; the member then scans the receipt.
         OrderScreen()
         Dim szMb As String = Path.Combine(clsCommon.GetTmpFolder().Replace("\", "/"), "mb")
-        Directory.CreateDirectory(szMb)
+        ' A new work folder has no queue folder: the first receipt queued makes it.
+        If Directory.Exists(szMb) Then Directory.Delete(szMb, True)
         clsMbUploadRcpTrn.SaveMbRcpTrn(_szMcht, 7001, "R000801;5.00;5")
         ' The worker takes the queue once the connection test page answers.
         Dim dtEnd As Date = Now.AddSeconds(10)
