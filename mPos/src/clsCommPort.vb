@@ -220,7 +220,11 @@ Public Class clsCommPort
             Dim szWeightFromScale As String
             Dim szWeight As String
             Dim SerialPort As SerialPort = CType(sender, SerialPort)
-            szWeightFromScale = SerialPort.ReadExisting()
+            ' A frame read only in part (STX without "?" or its five weight characters) is kept in
+            ' _szBuf and read on with the next data.
+            szWeightFromScale = _szBuf & SerialPort.ReadExisting()
+            _szBuf = ""
+            If szWeightFromScale.Length < 6 AndAlso szWeightFromScale.IndexOf(Chr(2)) = 0 AndAlso szWeightFromScale.IndexOf("?"c) <> 1 Then _szBuf = szWeightFromScale : Exit Sub
             If _szPrevData = szWeightFromScale Then Exit Sub
             If _szPrevData = "" Then _szPrevData = szWeightFromScale
 
