@@ -454,7 +454,7 @@ Partial Public Class dlgAxisStoItmInfo
                     Exit Sub
                 End If
 
-                nComm = CDec(sluTypeView.GetRowCellValue(sluTypeView.GetSelectedRows()(0), "itmtypeMoney01"))
+                nComm = CDec(CType(sluType.Properties.DataSource, DataTable).Select("itmtypeid=" & sluType.EditValue)(0)("itmtypeMoney01"))
                 nSellPrice = CDec(txtSellPrice.Text)
 
                 ' The tag percentage is taken off the selling price. For example, a price of
