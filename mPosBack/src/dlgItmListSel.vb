@@ -512,6 +512,7 @@ from VStoItmAcc sia where stoitmActive=1 and {1}
                     Call DispDetailbyID(dlgSi._nId)
                 End If
                 dgLV.SelectAll()
+                _id = dlgSi._nId
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             End If

@@ -23,18 +23,7 @@ Public Class dlgPostChatSend
         ElseIf txtMessage.Text.Trim = "" Then
             MsgBox(mdTools.mdGetLangString("Global", "MessageCannotEmpty", ""))
         Else
-            'Test stack
-            Dim i As Int32 = 1
-
-            ' The loop ends once i reaches 200, so 199 messages go out, "Test 1" to "Test 199",
-            ' each followed by a 3-second sleep on the calling thread: about 10 minutes in all.
-            Do
-                clsCommon.SendToPostchat(txtChatAccToken.Text.Trim, txtSenderToken.Text.Trim, "Test " & i, mdConst.enumPostchatMsgType.Text)
-                Threading.Thread.Sleep(3000)
-                i += 1
-            Loop Until Not i <> 200
-
-            clsCommon.SendToPostchat(txtChatAccToken.Text.Trim, txtSenderToken.Text.Trim, "End", mdConst.enumPostchatMsgType.Text)
+            clsCommon.SendToPostchat(txtChatAccToken.Text.Trim, txtSenderToken.Text.Trim, txtMessage.Text, mdConst.enumPostchatMsgType.Text)
             Return True
         End If
     End Function

@@ -1056,7 +1056,8 @@ Public Class frmMnItmComList
                     For X = 0 To dtMnCat.Rows.Count - 1
 
                         sSQL = String.Format(My.Resources.SQLChgKtn_MnCat, dlgKtnSel._nKtnId, dtMnCat.Rows(X).Item("mncatid"), mdSQLMkStr(dtMnCat.Rows(X).Item("mncatName").ToString()))
-
+                        dtTmp.Clear()
+                        dtTmp.Columns.Clear()
                         mdSQLFillData(sSQL, dtTmp, Nothing)
                         lthdCatOri.Add(dtMnCat.Rows(X).Item("mncatid"))
                         lthdCatDes.Add(dtTmp.Rows(0).Item(0))

@@ -158,6 +158,48 @@ Public Class CateringMenuTests
         Assert.Equal(1, AnswerMessageBoxes(Sub() fMain.Close()))
     End Sub
 
+    <Fact>
+    Public Sub MenuItemMovedToAnotherKitchenKeepsEachOfItsCategories()
+        ' The Grill department and two categories of the first kitchen, through their lists.
+        ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeKitchen}, Sub(dlg)
+                                                                                                        AddGridRow(dlg.dgLV, Nothing, Nothing, "Grill", "")
+                                                                                                        dlg.OK_Button.PerformClick()
+                                                                                                    End Sub)
+        For Each szCat As String In {"Soups", "Specials"}
+            ShowAndAnswer(New dlgEditList With {._DialogType = dlgEditList.enumDialogType.TypeMnCat}, Sub(dlg)
+                                                                                                          dlg.dgLV.CurrentCell = dlg.dgLV.Rows(dlg.dgLV.NewRowIndex).Cells("mncatName")
+                                                                                                          WhenShown(Of dlgCatInfo)(Sub(dlgCat)
+                                                                                                                                       dlgCat.txtName.Text = szCat
+                                                                                                                                       dlgCat.OK_Button.PerformClick()
+                                                                                                                                   End Sub, Sub() dlg.btEdit.PerformClick())
+                                                                                                          dlg.OK_Button.PerformClick()
+                                                                                                      End Sub)
+        Next
+        Using frm As New frmMnItmComList With {._FormType = frmMnItmComList.enumFormType.TypeMnItem}
+            frm.Show()
+            WhenShown(Of dlgMnItmInfo)(Sub(dlg)
+                                           dlg.txtName.Text = "Sup Ekor"
+                                           dlg.cbPriceType.SelectedIndex = 2 ' Custom Price
+                                           WhenShown(Of dlgMapList)(Sub(dlgMap)
+                                                                        For Each r As DataRow In dlgMap.lcdtList.Select("mncatHierachyName IN ('Soups','Specials')")
+                                                                            r("Active") = True
+                                                                        Next
+                                                                        dlgMap.OK_Button.PerformClick()
+                                                                    End Sub, Sub() dlg.btAddMnCat.PerformClick())
+                                           dlg.OK_Button.PerformClick()
+                                       End Sub, Sub() frm.btAdd.PerformClick())
+            ' Change Kitchen on the item's row, to Grill.
+            frm.dgLV.ClearSelection()
+            frm.dgLV.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("mnitmName").Value) = "Sup Ekor").Selected = True
+            WhenShown(Of dlgKtnSel)(Sub(dlg)
+                                        dlg.lstKtn.SelectedIndex = dlg.lstKtn.FindStringExact("Grill")
+                                        dlg.OK_Button.PerformClick()
+                                    End Sub, Sub() frm.cmLVHdrChgKtn.PerformClick())
+        End Using
+        ' Each category is mapped to the Grill's category of its own name.
+        Assert.Equal({"Soups Grill", "Specials Grill"}, Query("SELECT c.mncatName, k.ktnName FROM TMapItmCat m JOIN TMnItem i ON i.mnitmid=m.mnitmid JOIN TMnCat c ON c.mncatid=m.mncatid JOIN TKitchen k ON k.ktnid=c.ktnid AND k.bchid=0 WHERE i.mnitmName=N'Sup Ekor' ORDER BY c.mncatName").AsEnumerable().Select(Function(r) CStr(r(0)) & " " & CStr(r(1))))
+    End Sub
+
     ''' <summary>Two menu items, Satay then Rojak, with a price each; returns their ids.</summary>
     Private Shared Function TwoItems(ByVal nFirstId As Integer) As Integer()
         For Each nId As Integer In {nFirstId, nFirstId + 1}

@@ -31,4 +31,17 @@ Public Class MessagingTests
         Assert.Contains(File.ReadAllLines(Path.Combine(HubFolder(), "chat.txt")), Function(s) s.EndsWith("ACC1 SND1: " & szMsg))
     End Sub
 
+    <Fact>
+    Public Sub PostChatSendMessageSendsTheTypedMessage()
+        UseDatabase("mPosBackMessagingTest")
+        Dim szMsg As String = NewNumber("Stock count at 5pm ")
+        MenuJobTests.OnMain(Sub(main) WhenShown(Of dlgPostChatSend)(Sub(dlg)
+                                                                      dlg.txtChatAccToken.Text = "ACC2"
+                                                                      dlg.txtSenderToken.Text = "SND2"
+                                                                      dlg.txtMessage.Text = szMsg
+                                                                      dlg.OK_Button.PerformClick()
+                                                                  End Sub, Sub() main.SendToolStripMenuItem.PerformClick()))
+        Assert.Contains(File.ReadAllLines(Path.Combine(HubFolder(), "chat.txt")), Function(s) s.EndsWith("ACC2 SND2: " & szMsg))
+    End Sub
+
 End Class
