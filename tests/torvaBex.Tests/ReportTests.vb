@@ -22,6 +22,9 @@ Public Class ReportTests
 
         Dim drHdr As DataRow = ReadAnswer(svc.GetTrnHdr(szKeyCode, "", Now.ToString("yyyy-MM-dd"), "admin")).Tables("TrnHdrTable").Rows(0)
         Assert.Equal("7.50", drHdr("trnhdrRoundAmt"))
+        ' With no user name the day's receipts of every user are listed; a user name unknown has none.
+        Assert.Equal(drHdr("trnhdrid"), ReadAnswer(svc.GetTrnHdr(szKeyCode, "", Now.ToString("yyyy-MM-dd"), "")).Tables("TrnHdrTable").Rows(0)("trnhdrid"))
+        Assert.Equal(0, ReadAnswer(svc.GetTrnHdr(szKeyCode, "", Now.ToString("yyyy-MM-dd"), "nobody")).Tables.Count)
         Dim szFrom As String = Now.AddHours(-1).ToString(mdConst.gszDateTimeShortFormat)
         Dim szTo As String = Now.AddHours(1).ToString(mdConst.gszDateTimeShortFormat)
         Assert.Equal(drHdr("trnhdrid"), ReadAnswer(svc.GetTrnHdrByDate(szKeyCode, "", szFrom, szTo, "admin", "Cash")).Tables("TrnHdrTable").Rows(0)("trnhdrid"))

@@ -46,6 +46,8 @@ Public Class TableTests
         Assert.Equal("", svc.CopyTblItem(szKeyCode, "", CStr(nOdrHdrid), "9", "admin"))
         Assert.Equal(17D, CDec(Scalar("SELECT SUM(d.odrdtlLineAmt) FROM TOdrDtl d JOIN TOdrHdr h ON h.odrhdrid=d.odrhdrid WHERE h.odrhdrOrderNo=@p0 AND h.odrhdrFinish=0", "9")))
         Assert.Equal(2, ReadAnswer(svc.GetDirtyTable(szKeyCode, "")).Tables("DirtyTable").Rows.Count)
+        ' Table 9 is taken now: a second copy to it is refused, and the app is told so.
+        Assert.StartsWith("Error: ", svc.CopyTblItem(szKeyCode, "", CStr(nOdrHdrid), "9", "admin"))
     End Sub
 
 End Class

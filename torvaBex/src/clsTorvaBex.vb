@@ -1137,7 +1137,7 @@ PrintEnd:
             re = clsDBExec.CopyTable(CInt(mdUtil.mdVal(szOdrHdrid)), CStr(mdUtil.mdVal(decDestTblNo)), szUsrName, szFromTblNo)
             If (re = False) Then
                 clsCommon.LogException("CopyTblItem--CopyTable---Fail-", Nothing)
-
+                sErr = "Error: " & szFromTblNo
                 GoTo ErrorExit
             End If
         Catch ex As Exception
@@ -2516,7 +2516,7 @@ quitSub:
         End Try
 
         gdtTimeDayShift = CDate(ds.Tables(0).Rows(0)(0))
-        usrLevel = CLng(ds.Tables(1).Rows(0)(0))
+        If ds.Tables(1).Rows.Count > 0 Then usrLevel = CLng(ds.Tables(1).Rows(0)(0))
 
         dtNow = Now
 
