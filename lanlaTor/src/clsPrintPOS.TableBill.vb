@@ -162,15 +162,6 @@ Partial Public Class clsPrintPOS
 
         DrawLine(fntHD2, e.MarginBounds.Left, y, e.MarginBounds.Right, e.Graphics)
 
-        '--- Line Item X Start Position
-        szTmp = "000"
-        sf = e.Graphics.MeasureString(szTmp, fntHD2)
-        nTmpWidth1 = sf.Width
-
-        szTmp = "[  ]"
-        sf = e.Graphics.MeasureString(szTmp, fntHD2)
-        nTmpWidth2 = sf.Width + nTmpWidth1
-
         '--- Get Font
         nPointInc = mdUtil.mdVal(mdRegistry.mdRegGetLocalMachineString("OrderListFontPoint", "0"))
         szFontName = mdRegistry.mdRegGetLocalMachineString("OrderListFontName", Me._szFontRptName)
@@ -182,7 +173,15 @@ Partial Public Class clsPrintPOS
         fntHD2 = New Font(szFontName, 10 + nPointInc)
         fntHD1 = New Font(szFontName, 11 + nPointInc)
         fntTitle = New Font(szFontName, 16 + nPointInc)
+
+        '--- Line Item X Start Position
+        szTmp = "000"
         sf = e.Graphics.MeasureString(szTmp, fntHD2)
+        nTmpWidth1 = sf.Width
+
+        szTmp = "[  ]"
+        sf = e.Graphics.MeasureString(szTmp, fntHD2)
+        nTmpWidth2 = sf.Width + nTmpWidth1
 
         Dim nLeftMarUsed As Integer = 30
 

@@ -327,6 +327,25 @@ Public Class PrintingTests
         Assert.Equal({"Cancel", ""}, aType)
     End Sub
 
+    ' More... > Print Order List with the registry's OrderListFontPoint 10 points up: each line's
+    ' quantity, box and item stay apart in the larger font.
+    <Fact>
+    Public Sub OrderListPrintsInTheRegistrysFontSize()
+        Dim f As frmOrder_Main_1 = FnbShop()
+        Assert.Empty(RunJob(Sub() f.btTableSel.PerformClick(), FaultPosFnbTests.OpenTable("1")))
+        f.txtBarcode.Text = "9555012+2"
+        f.btFormReturn.PerformClick()
+        Assert.Empty(RunJob(Sub() f.btSendToKtn.PerformClick(), FaultPosFnbTests.OpenTable("1")))
+        Dim dtFrom As DateTime = Now.AddSeconds(-1)
+        Try
+            mdRegistry.mdRegSetLocalMachineString("OrderListFontPoint", "10")
+            Assert.Empty(RunJob(Sub() f.DoPrintOrderList()))
+        Finally
+            mdRegistry.mdRegSetLocalMachineString("OrderListFontPoint", "0")
+        End Try
+        Assert.Contains("2 [ ]Mee Goreng", PrintedTexts(dtFrom, 1, "Order List").DefaultIfEmpty("").First())
+    End Sub
+
     ' POS Report > Log: the print log of a date range, on the receipt printer.
     <Fact>
     Public Sub LogReportPrints()
