@@ -559,9 +559,8 @@ Partial Public Class frmMainRetail
 
         Dim bRes As Boolean
         Dim decChgAmt As Decimal
-        ' Saving happens only when GetGrpID returns exactly one group. Otherwise the local tables
-        ' are cleared without saving and without DoClear, so the header table is left empty. A
-        ' failed save keeps the order on screen.
+        ' Saving happens only when GetGrpID returns exactly one group. Otherwise, as after a failed
+        ' save, the order stays on screen.
         If lstGrpID.Count = 1 Then
             If bIsInvoice Then
                 bRes = SaveInvoice(Me, _dtOdrHdr, _dtOdrDtl, _dtOdrDtlRowVer, _dtTrnHdr, decChgAmt)
@@ -571,10 +570,6 @@ Partial Public Class frmMainRetail
             If bRes Then
                 DoClear()
             End If
-        Else
-            imgStoItem.Images.Clear()
-            _dtOdrDtl.Clear()
-            _dtOdrHdr.Clear()
         End If
         _bIsMember = False
         If _gcVFD IsNot Nothing Then

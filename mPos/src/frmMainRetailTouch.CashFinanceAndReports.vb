@@ -261,8 +261,8 @@ Partial Public Class frmMainRetailTouch
         Dim ret As Boolean
         Dim decTotalIncome As Decimal
 
-        ' The bill is saved only when it maps to exactly one group. Otherwise both tables are
-        ' emptied without saving.
+        ' The bill is saved only when it maps to exactly one group. Otherwise it stays on screen
+        ' unsaved.
         If lst.Count = 1 Then
             If bIsInvoice = True Then
                 ret = SaveInvoice(Me, _dtOdrHdr, _dtOdrDtl, _dtOdrDtlRowVer, _dtTrnHdr, decTotalIncome)
@@ -301,9 +301,6 @@ Partial Public Class frmMainRetailTouch
                 End With
                 LVRefresh()
             End If
-        Else
-            _dtOdrDtl.Clear()
-            _dtOdrHdr.Clear()
         End If
         If Not _gcVFD Is Nothing Then
             _gcVFD.MsgLine2 = ""

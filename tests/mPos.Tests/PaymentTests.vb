@@ -90,6 +90,34 @@ Public Class PaymentTests
         Assert.Equal(2.6D, CDec(dt.Rows(1)("trnpymAmt")))
     End Sub
 
+    ' Runs the job while another till holds the order table longer than the program's SQL waits.
+    Friend Shared Sub WhileOrderTableIsHeld(ByVal job As Action)
+        Using conn As New Data.SqlClient.SqlConnection(mdConst.mdGetSQLConnectString())
+            conn.Open()
+            Call New Data.SqlClient.SqlCommand(" TRUNCATE TABLE TOdrHdr ", conn, conn.BeginTransaction()).ExecuteNonQuery()
+            Try
+                mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "2")
+                job()
+            Finally
+                mdRegistry.mdRegSetLocalMachineString("SQLExecTimeout", "210")
+            End Try
+        End Using
+    End Sub
+
+    ' Cash finds no group for the sale while the order table is held: the sale stays on the screen
+    ' and is paid once the table is free.
+    <Fact>
+    Public Sub SaleWhoseGroupIsNotReadStaysToBePaid()
+        Dim f As frmMainRetail = RetailScreen()
+        f.txtBarcode.Text = "9555002"
+        f.btFormReturn.PerformClick()
+        WhileOrderTableIsHeld(Sub() RunJob(Sub() f.btCash.PerformClick()))
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Dim lstMsg = Pay(f, Sub(d) d.txtPaymentAmt.Text = "10")
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(4.2D, CDec(SqlValue(" SELECT trnhdrRoundAmt FROM TTrnHdr WHERE trnhdrid=(SELECT MAX(trnhdrid) FROM TTrnHdr) ")))
+    End Sub
+
     <Fact>
     Public Sub InvoiceNeedsACustomerAndIsSavedUnpaid()
         Dim f As frmMainRetail = RetailScreen()

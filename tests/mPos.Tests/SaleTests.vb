@@ -289,6 +289,27 @@ Public Class TouchSaleTests
         Assert.Equal(2.0, CDbl(SqlValue(" SELECT SUM(trndtlQty) FROM TTrnDtl ")))
     End Sub
 
+    ' Cash finds no group for the sale while the order table is held (PaymentTests): the sale stays
+    ' on the screen and is paid after.
+    <Fact>
+    Public Sub SaleWhoseGroupIsNotReadStaysToBePaid()
+        StartPos("mPosTouchHeldTest", enumStartUpType.POS_RetailTouchScreen)
+        AddStockItem("9555009", "Ais Kacang", 5.5D)
+        LogIn("1234")
+        Dim f As frmMainRetailTouch = _fOrder_RtlTouch
+        f.ctlBtnAryCat._cParentBtItm._lstBtItm.First(Function(b) b._szText = "Ais Kacang")._btBtn.PerformClick()
+        PaymentTests.WhileOrderTableIsHeld(Sub() RunJob(Sub() f.btCash.PerformClick()))
+        Assert.Equal(1, f._dtOdrDtl.Rows.Count)
+        Dim lstMsg = RunJob(Sub() f.btCash.PerformClick(),
+                            Answer(Sub(d As dlgOrder_CashRecv)
+                                       d.txtPaymentAmt.Text = "10"
+                                       d.btOK.PerformClick()
+                                   End Sub),
+                            Answer(Sub(d As dlgOrder_PymChg) d.btClose.PerformClick()))
+        Assert.True(lstMsg.Count = 0, String.Join(" | ", lstMsg))
+        Assert.Equal(5.5D, CDec(SqlValue(" SELECT SUM(trndtlLineAmt) FROM TTrnDtl ")))
+    End Sub
+
     ' A quantity typed in the grid cell of the first of two lines, closed with Enter as the message loop
     ' hands it to the cell's editor: the quantity is taken and the sale stays open.
     <Fact>
