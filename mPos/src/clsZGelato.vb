@@ -112,8 +112,8 @@ Public Class clsZGelato
         Return True
     End Function
     ''' <summary>
-    ''' Adds the parked items to the current list without clearing it, then deletes the file so they
-    ''' restore only once. ReadAllText throws when there is no file.
+    ''' Replaces the current list with the parked items, which keep the indexes their lines hold,
+    ''' then deletes the file so they restore only once. ReadAllText throws when there is no file.
     ''' </summary>
     Public Function ReadCls() As Boolean
         Dim szFull As String = ""
@@ -131,6 +131,7 @@ Public Class clsZGelato
         szSplit = szFull.Split(New String() {"$$$"}, StringSplitOptions.RemoveEmptyEntries)
 
         Dim cItem As clsItem
+        _lstItem.Clear()
         For ii = 0 To szSplit.Length - 1
             cItem = New clsItem(Me)
             cItem.ReadCls(szSplit(ii))

@@ -38,4 +38,25 @@ Public Class HoldBillTests
         Assert.DoesNotContain(szName, clsXmlSto.GetHoldBillList())
     End Sub
 
+    ' Gelato items parked with a held bill come back under the indexes its lines keep, though the
+    ' order the recall replaces has items of its own.
+    <Fact>
+    Public Sub ParkedGelatoItemComesBackUnderItsIndex()
+        UseStartSettings()
+        Dim cGelato As New clsZGelato
+        Dim AddItem = Sub(szCup As String)
+                          cGelato._cItem = New clsZGelato.clsItem(cGelato)
+                          cGelato._cItem._lstMnItmIDCups.Add(4)
+                          cGelato._cItem._lstMnItmNameCups.Add(szCup)
+                          cGelato._cItem._lstMnItmIDFavours.Add(5)
+                          cGelato._cItem._lstMnItmNameFavours.Add("Vanilla")
+                          cGelato.AddItemToList()
+                      End Sub
+        AddItem("Cone")
+        Assert.True(cGelato.WriteCls())
+        AddItem("Cup")
+        Assert.True(cGelato.ReadCls())
+        Assert.Equal("Cone", cGelato.GetItem(0)._lstMnItmNameCups(0))
+    End Sub
+
 End Class
