@@ -19,15 +19,24 @@ for t in tests/*/bin/Debug/*.Tests.dll; do
     # as does one that Mono ended in a native crash (now and then in libgdiplus' text layout, or as it frees fonts
     # on its way out). A crashed Mono can hang in its crash report, past the timeout too: its run is killed a minute
     # after the report begins, and the log is a file, not a pipe, so that nothing waits on what a run leaves.
+    # A run whose tests have finished ("Finished:" printed) and that does not end within a minute is ended, and
+    # counts as passed when it printed no failure: seen in CI as mPos.Tests, its last test through and no failure,
+    # staying on till the timeout, and here as a double free as libgdiplus freed a font after "Finished:", before
+    # the summary.
     for try in 1 2; do
         rc=0; log=/tmp/mpos-test-run.log
         timeout -k 30 1800 xvfb-run -n $((100 + RANDOM % 9000)) -a mono "$runner" "$t" -noshadow -parallel none >"$log" 2>&1 &
         pid=$!  # timeout leads a process group of its own
         while kill -0 $pid 2>/dev/null; do
             if grep -q "Native Crash Reporting" "$log"; then sleep 60; kill -KILL -- -$pid 2>/dev/null || true; fi
+            if grep -q "^  Finished: " "$log"; then
+                for i in $(seq 1 12); do kill -0 $pid 2>/dev/null && sleep 5; done
+                kill -KILL -- -$pid 2>/dev/null || true
+            fi
             sleep 5
         done
         wait $pid || rc=1
+        if [ $rc != 0 ] && grep -q "^  Finished: " "$log" && ! grep -qE "\[FAIL\]|Errors: [1-9]|Failed: [1-9]" "$log"; then rc=0; fi
         cat "$log"
         [ $rc = 0 ] || ! grep -qE "Could not open display|Native Crash Reporting" "$log" && break
     done
